@@ -1,0 +1,4 @@
+Partial Class DDControlHandles
+    Inherits System.Windows.Forms.UserControl
+
+End Class

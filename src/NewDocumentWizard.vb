@@ -1,0 +1,49 @@
+Imports System.Windows.Forms
+
+Public Class NewDocumentWizard
+
+
+    ''' <summary>
+    ''' The document is shown maximised only if every dialog is confirmed. Any cancel closes and
+    ''' disposes it.
+    ''' </summary>
+    Public Sub New(ByRef unShownDocument As frmMidaDexDocument)
+        ' On an error the document is passed to errorOut and is neither shown nor disposed.
+        On Error GoTo eh
+
+        Dim I As New frmLabelCreationWizardOptions(unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout)
+
+        Select Case I.ShowDialog(unShownDocument.ParentForm)
+            Case DialogResult.Cancel
+                unShownDocument.Close()
+                unShownDocument.Dispose()
+                Exit Sub
+            Case Else
+        End Select
+
+        If I.rbLabelStockPredefined.Checked Then
+            ' A False from choose ends the wizard the same way as a cancel.
+            If unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition.choose() = False Then
+                unShownDocument.Close()
+                unShownDocument.Dispose()
+                Exit Sub
+            End If
+        Else
+            Dim stock As New frmLabelCreationWizardStockDefinition(unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout)
+            Select Case stock.ShowDialog(unShownDocument.ParentForm)
+                Case DialogResult.Cancel
+                    unShownDocument.Close()
+                    unShownDocument.Dispose()
+                    Exit Sub
+                Case Else
+            End Select
+        End If
+        unShownDocument.WindowState = FormWindowState.Maximized
+        unShownDocument.Show()
+        Exit Sub
+eh:
+        Debugger.errorOut("Error-NewDocumentWizard:New")
+    End Sub
+
+
+End Class

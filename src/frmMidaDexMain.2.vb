@@ -1,0 +1,4 @@
+Partial Public Class frmMidaDexMain
+    Inherits System.Windows.Forms.RibbonForm
+
+End Class
