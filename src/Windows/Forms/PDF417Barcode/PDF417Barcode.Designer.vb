@@ -18,5 +18,10 @@ Partial Public Class PDF417Barcode
         MyBase.Dispose(disposing)
     End Sub
 
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container()
+        Me.Name = "PDF417Barcode"
+    End Sub
+
 End Class
 End Namespace
