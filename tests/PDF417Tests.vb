@@ -17,10 +17,37 @@ Public Class PDF417Tests
     End Function
 
     ''' <summary>
-    ''' ZXingReader -escape writes CR and LF as &lt;CR&gt; and &lt;LF&gt;.
+    ''' The text as ZXingReader -escape writes it: CR, LF and characters past ASCII in angle brackets.
     ''' </summary>
     Private Shared Function Escaped(ByVal s As String) As String
-        Return s.Replace(vbCr, "<CR>").Replace(vbLf, "<LF>")
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In s
+            If c = vbCr Then
+                sb.Append("<CR>")
+            ElseIf c = vbLf Then
+                sb.Append("<LF>")
+            ElseIf AscW(c) > 126 Then
+                sb.Append("<U+" & Hex(AscW(c)) & ">")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
+
+    ''' <summary>
+    ''' ZXingReader's full report of the picture (EC level, Structured Append and so on).
+    ''' </summary>
+    Private Shared Function Describe(ByVal b As PDF417Barcode) As String
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "midadex-pdf417-" & Guid.NewGuid().ToString("N") & ".png")
+        b.BMPPicture.Save(file, Imaging.ImageFormat.Png)
+        Dim info As New ProcessStartInfo("ZXingReader", "-escape -format PDF417 """ & file & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(info)
+            Dim output As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            IO.File.Delete(file)
+            Return output
+        End Using
     End Function
 
     Private Shared Function Read(ByVal b As PDF417Barcode) As List(Of String)
@@ -31,7 +58,6 @@ Public Class PDF417Tests
     Public Sub DrawsTheDataToEncode()
         Dim b As PDF417Barcode = NewBarcode()
         b.DataToEncode = "MidaDex.com PDF417 Control"
-        b.BMPPicture.Save("/tmp/pdf417-default.png")
         Assert.Equal({"MidaDex.com PDF417 Control"}, Read(b))
     End Sub
 
@@ -49,5 +75,91 @@ Public Class PDF417Tests
         b.PDFColumns = columns
         b.DataToEncode = data
         Assert.Equal({Escaped(data)}, Read(b))
+        Assert.Contains("EC Level:   " & level, Describe(b))
+    End Sub
+
+    ''' <summary>
+    ''' Columns and rows as set, and the truncated form without right row indicator and stop
+    ''' pattern: 17 modules a column plus 69 (37 truncated) of 8 px, rows of 32 px, margins 8 px. Too
+    ''' few rows for the 18 codewords (9 of text, 8 of level 2, the length) grow to fit.
+    ''' </summary>
+    <Theory>
+    <InlineData(3, 10, False, 10)>
+    <InlineData(2, 6, True, 9)>
+    <InlineData(6, 3, False, 3)>
+    Public Sub DrawsTheColumnsAndRowsAsSet(ByVal columns As Integer, ByVal rows As Integer, ByVal truncated As Boolean, ByVal expectedRows As Integer)
+        Dim b As PDF417Barcode = NewBarcode()
+        b.PDFColumns = columns
+        b.PDFRows = rows
+        b.Truncated = truncated
+        b.DataToEncode = "rows and columns"
+        Assert.Equal(New Size((columns * 17 + If(truncated, 37, 69)) * 8 + 16, expectedRows * 32 + 16), b.BMPPicture.Size)
+        Assert.Equal({"rows and columns"}, Read(b))
+    End Sub
+
+    <Theory>
+    <InlineData(1, 17, True, "Structured Append: symbol 2 of 2 (parity/id: '017')")>
+    <InlineData(3, 899, False, "Structured Append: symbol 4 of 0 (parity/id: '899')")>
+    Public Sub DrawsMacroPDF417Segments(ByVal segment As Integer, ByVal fileID As Integer, ByVal last As Boolean, ByVal expected As String)
+        Dim b As PDF417Barcode = NewBarcode()
+        b.DataToEncode = "one segment of a file"
+        b.MacroPDFEnable = True
+        b.MacroPDFSegmentIndex = segment
+        b.MacroPDFFileID = fileID
+        b.MacroPDFLastSegment = last
+        Dim report As String = Describe(b)
+        Assert.Contains("Text:       ""one segment of a file""", report)
+        Assert.Contains(expected, report)
+    End Sub
+
+    <Theory>
+    <InlineData(True, "A~d066C~~D~x")>
+    <InlineData(False, "A~d066C~~D~x")>
+    Public Sub AppliesTheTildeEscapesOnlyWhenAsked(ByVal applyTilde As Boolean, ByVal data As String)
+        Dim b As PDF417Barcode = NewBarcode()
+        b.ApplyTilde = applyTilde
+        b.DataToEncode = data
+        Assert.Equal({If(applyTilde, "ABC~D~x", data)}, Read(b))
+    End Sub
+
+    <Fact>
+    Public Sub DataTooLongForTheColumnsDrawsNoSymbolUntilItFits()
+        Dim b As PDF417Barcode = NewBarcode()
+        b.PDFColumns = 3
+        b.DataToEncode = New String("x"c, 1200)
+        Assert.Empty(Read(b))
+        b.DataToEncode = "fits again"
+        Assert.Equal({"fits again"}, Read(b))
+    End Sub
+
+    ''' <summary>
+    ''' The page opens from the control showing its settings, and what is changed there reaches
+    ''' the control on OK.
+    ''' </summary>
+    <Fact>
+    Public Sub PropertyPageEditsTheControl()
+        Dim b As PDF417Barcode = NewBarcode()
+        b.PDFErrorCorrectionLevel = 3
+        Dim shown As String = Nothing
+        Dim editor As New Timer With {.Interval = 200}
+        AddHandler editor.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms
+                                        If TypeOf f Is PropertyPage.frmBarcodeProperties AndAlso f.Visible Then
+                                            editor.Stop()
+                                            Dim level As ComboBox = CType(f.Controls.Find("cmboPDFErrorCorrectionLevel", True)(0), ComboBox)
+                                            shown = level.Text
+                                            level.SelectedIndex = 6
+                                            f.Controls.Find("txDataToEncode", True)(0).Text = "Changed in the property page"
+                                            CType(f.Controls.Find("butOK", True)(0), Button).PerformClick()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        editor.Start()
+        b.ShowPropertiesDialogBox()
+        editor.Dispose()
+        Assert.Equal("3", shown)
+        Assert.Equal(6, b.PDFErrorCorrectionLevel)
+        Assert.Equal({"Changed in the property page"}, Read(b))
     End Sub
 End Class

@@ -184,19 +184,19 @@ Partial Class frmBarcodeProperties
         '
         Me.lblLeft.Location = New System.Drawing.Point(8, 15)
         Me.lblLeft.Name = "lblLeft"
-        Me.lblLeft.Size = New System.Drawing.Size(110, 16)
+        Me.lblLeft.Size = New System.Drawing.Size(130, 16)
         Me.lblLeft.Text = "Left:"
         Me.lblLeft.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nbLeft
         '
-        Me.nbLeft.Location = New System.Drawing.Point(124, 12)
+        Me.nbLeft.Location = New System.Drawing.Point(144, 12)
         Me.nbLeft.Name = "nbLeft"
         Me.nbLeft.Size = New System.Drawing.Size(80, 20)
         '
         'lblLeftUnits
         '
-        Me.lblLeftUnits.Location = New System.Drawing.Point(208, 15)
+        Me.lblLeftUnits.Location = New System.Drawing.Point(228, 15)
         Me.lblLeftUnits.Name = "lblLeftUnits"
         Me.lblLeftUnits.Size = New System.Drawing.Size(40, 16)
         Me.lblLeftUnits.Text = "cm"
@@ -206,19 +206,19 @@ Partial Class frmBarcodeProperties
         '
         Me.lblTop.Location = New System.Drawing.Point(8, 43)
         Me.lblTop.Name = "lblTop"
-        Me.lblTop.Size = New System.Drawing.Size(110, 16)
+        Me.lblTop.Size = New System.Drawing.Size(130, 16)
         Me.lblTop.Text = "Top:"
         Me.lblTop.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nbTop
         '
-        Me.nbTop.Location = New System.Drawing.Point(124, 40)
+        Me.nbTop.Location = New System.Drawing.Point(144, 40)
         Me.nbTop.Name = "nbTop"
         Me.nbTop.Size = New System.Drawing.Size(80, 20)
         '
         'lblTopUnits
         '
-        Me.lblTopUnits.Location = New System.Drawing.Point(208, 43)
+        Me.lblTopUnits.Location = New System.Drawing.Point(228, 43)
         Me.lblTopUnits.Name = "lblTopUnits"
         Me.lblTopUnits.Size = New System.Drawing.Size(40, 16)
         Me.lblTopUnits.Text = "cm"
@@ -228,13 +228,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblAngle.Location = New System.Drawing.Point(8, 71)
         Me.lblAngle.Name = "lblAngle"
-        Me.lblAngle.Size = New System.Drawing.Size(110, 16)
+        Me.lblAngle.Size = New System.Drawing.Size(130, 16)
         Me.lblAngle.Text = "Angle:"
         Me.lblAngle.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmbAngle
         '
-        Me.cmbAngle.Location = New System.Drawing.Point(124, 68)
+        Me.cmbAngle.Location = New System.Drawing.Point(144, 68)
         Me.cmbAngle.Name = "cmbAngle"
         Me.cmbAngle.Size = New System.Drawing.Size(80, 20)
         Me.cmbAngle.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
@@ -261,13 +261,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblPDFMode.Location = New System.Drawing.Point(8, 13)
         Me.lblPDFMode.Name = "lblPDFMode"
-        Me.lblPDFMode.Size = New System.Drawing.Size(110, 16)
+        Me.lblPDFMode.Size = New System.Drawing.Size(130, 16)
         Me.lblPDFMode.Text = "Mode:"
         Me.lblPDFMode.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmboPDFMode
         '
-        Me.cmboPDFMode.Location = New System.Drawing.Point(124, 10)
+        Me.cmboPDFMode.Location = New System.Drawing.Point(144, 10)
         Me.cmboPDFMode.Name = "cmboPDFMode"
         Me.cmboPDFMode.Size = New System.Drawing.Size(120, 20)
         Me.cmboPDFMode.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
@@ -277,13 +277,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblPDFErrorCorrectionLevel.Location = New System.Drawing.Point(8, 39)
         Me.lblPDFErrorCorrectionLevel.Name = "lblPDFErrorCorrectionLevel"
-        Me.lblPDFErrorCorrectionLevel.Size = New System.Drawing.Size(110, 16)
+        Me.lblPDFErrorCorrectionLevel.Size = New System.Drawing.Size(130, 16)
         Me.lblPDFErrorCorrectionLevel.Text = "Error correction:"
         Me.lblPDFErrorCorrectionLevel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmboPDFErrorCorrectionLevel
         '
-        Me.cmboPDFErrorCorrectionLevel.Location = New System.Drawing.Point(124, 36)
+        Me.cmboPDFErrorCorrectionLevel.Location = New System.Drawing.Point(144, 36)
         Me.cmboPDFErrorCorrectionLevel.Name = "cmboPDFErrorCorrectionLevel"
         Me.cmboPDFErrorCorrectionLevel.Size = New System.Drawing.Size(120, 20)
         Me.cmboPDFErrorCorrectionLevel.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
@@ -293,13 +293,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblPDFColumns.Location = New System.Drawing.Point(8, 65)
         Me.lblPDFColumns.Name = "lblPDFColumns"
-        Me.lblPDFColumns.Size = New System.Drawing.Size(110, 16)
+        Me.lblPDFColumns.Size = New System.Drawing.Size(130, 16)
         Me.lblPDFColumns.Text = "Columns (0 = auto):"
         Me.lblPDFColumns.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nudPDFColumns
         '
-        Me.nudPDFColumns.Location = New System.Drawing.Point(124, 62)
+        Me.nudPDFColumns.Location = New System.Drawing.Point(144, 62)
         Me.nudPDFColumns.Name = "nudPDFColumns"
         Me.nudPDFColumns.Size = New System.Drawing.Size(60, 20)
         Me.nudPDFColumns.Maximum = New Decimal(30)
@@ -308,13 +308,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblPDFRows.Location = New System.Drawing.Point(8, 91)
         Me.lblPDFRows.Name = "lblPDFRows"
-        Me.lblPDFRows.Size = New System.Drawing.Size(110, 16)
+        Me.lblPDFRows.Size = New System.Drawing.Size(130, 16)
         Me.lblPDFRows.Text = "Rows (0 = auto):"
         Me.lblPDFRows.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nudPDFRows
         '
-        Me.nudPDFRows.Location = New System.Drawing.Point(124, 88)
+        Me.nudPDFRows.Location = New System.Drawing.Point(144, 88)
         Me.nudPDFRows.Name = "nudPDFRows"
         Me.nudPDFRows.Size = New System.Drawing.Size(60, 20)
         Me.nudPDFRows.Maximum = New Decimal(90)
@@ -323,13 +323,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblXtoYRatio.Location = New System.Drawing.Point(8, 117)
         Me.lblXtoYRatio.Name = "lblXtoYRatio"
-        Me.lblXtoYRatio.Size = New System.Drawing.Size(110, 16)
+        Me.lblXtoYRatio.Size = New System.Drawing.Size(130, 16)
         Me.lblXtoYRatio.Text = "Row height / X:"
         Me.lblXtoYRatio.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nbXtoYRatio
         '
-        Me.nbXtoYRatio.Location = New System.Drawing.Point(124, 114)
+        Me.nbXtoYRatio.Location = New System.Drawing.Point(144, 114)
         Me.nbXtoYRatio.Name = "nbXtoYRatio"
         Me.nbXtoYRatio.Size = New System.Drawing.Size(60, 20)
         '
@@ -337,13 +337,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblPDFTruncated.Location = New System.Drawing.Point(8, 143)
         Me.lblPDFTruncated.Name = "lblPDFTruncated"
-        Me.lblPDFTruncated.Size = New System.Drawing.Size(110, 16)
+        Me.lblPDFTruncated.Size = New System.Drawing.Size(130, 16)
         Me.lblPDFTruncated.Text = "Truncated:"
         Me.lblPDFTruncated.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'ckPDFTruncated
         '
-        Me.ckPDFTruncated.Location = New System.Drawing.Point(124, 140)
+        Me.ckPDFTruncated.Location = New System.Drawing.Point(144, 140)
         Me.ckPDFTruncated.Name = "ckPDFTruncated"
         Me.ckPDFTruncated.Size = New System.Drawing.Size(20, 20)
         '
@@ -351,13 +351,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblPDFApplyTilde.Location = New System.Drawing.Point(8, 167)
         Me.lblPDFApplyTilde.Name = "lblPDFApplyTilde"
-        Me.lblPDFApplyTilde.Size = New System.Drawing.Size(110, 16)
+        Me.lblPDFApplyTilde.Size = New System.Drawing.Size(130, 16)
         Me.lblPDFApplyTilde.Text = "Apply tilde:"
         Me.lblPDFApplyTilde.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'ckPDFApplyTilde
         '
-        Me.ckPDFApplyTilde.Location = New System.Drawing.Point(124, 164)
+        Me.ckPDFApplyTilde.Location = New System.Drawing.Point(144, 164)
         Me.ckPDFApplyTilde.Name = "ckPDFApplyTilde"
         Me.ckPDFApplyTilde.Size = New System.Drawing.Size(20, 20)
         '
@@ -365,13 +365,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblMacroPDFEnable.Location = New System.Drawing.Point(8, 191)
         Me.lblMacroPDFEnable.Name = "lblMacroPDFEnable"
-        Me.lblMacroPDFEnable.Size = New System.Drawing.Size(110, 16)
+        Me.lblMacroPDFEnable.Size = New System.Drawing.Size(130, 16)
         Me.lblMacroPDFEnable.Text = "Macro PDF417:"
         Me.lblMacroPDFEnable.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'ckMacroPDFEnable
         '
-        Me.ckMacroPDFEnable.Location = New System.Drawing.Point(124, 188)
+        Me.ckMacroPDFEnable.Location = New System.Drawing.Point(144, 188)
         Me.ckMacroPDFEnable.Name = "ckMacroPDFEnable"
         Me.ckMacroPDFEnable.Size = New System.Drawing.Size(20, 20)
         '
@@ -379,13 +379,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblMacroPDFSegmentIndex.Location = New System.Drawing.Point(8, 215)
         Me.lblMacroPDFSegmentIndex.Name = "lblMacroPDFSegmentIndex"
-        Me.lblMacroPDFSegmentIndex.Size = New System.Drawing.Size(110, 16)
+        Me.lblMacroPDFSegmentIndex.Size = New System.Drawing.Size(130, 16)
         Me.lblMacroPDFSegmentIndex.Text = "Segment index:"
         Me.lblMacroPDFSegmentIndex.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nudMacroPDFSegmentIndex
         '
-        Me.nudMacroPDFSegmentIndex.Location = New System.Drawing.Point(124, 212)
+        Me.nudMacroPDFSegmentIndex.Location = New System.Drawing.Point(144, 212)
         Me.nudMacroPDFSegmentIndex.Name = "nudMacroPDFSegmentIndex"
         Me.nudMacroPDFSegmentIndex.Size = New System.Drawing.Size(80, 20)
         Me.nudMacroPDFSegmentIndex.Maximum = New Decimal(99998)
@@ -394,13 +394,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblMacroPDFFileID.Location = New System.Drawing.Point(8, 241)
         Me.lblMacroPDFFileID.Name = "lblMacroPDFFileID"
-        Me.lblMacroPDFFileID.Size = New System.Drawing.Size(110, 16)
+        Me.lblMacroPDFFileID.Size = New System.Drawing.Size(130, 16)
         Me.lblMacroPDFFileID.Text = "File ID:"
         Me.lblMacroPDFFileID.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nudMacroPDFFileID
         '
-        Me.nudMacroPDFFileID.Location = New System.Drawing.Point(124, 238)
+        Me.nudMacroPDFFileID.Location = New System.Drawing.Point(144, 238)
         Me.nudMacroPDFFileID.Name = "nudMacroPDFFileID"
         Me.nudMacroPDFFileID.Size = New System.Drawing.Size(80, 20)
         Me.nudMacroPDFFileID.Maximum = New Decimal(899)
@@ -409,13 +409,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblMacroPDFLastSegment.Location = New System.Drawing.Point(8, 267)
         Me.lblMacroPDFLastSegment.Name = "lblMacroPDFLastSegment"
-        Me.lblMacroPDFLastSegment.Size = New System.Drawing.Size(110, 16)
+        Me.lblMacroPDFLastSegment.Size = New System.Drawing.Size(130, 16)
         Me.lblMacroPDFLastSegment.Text = "Last segment:"
         Me.lblMacroPDFLastSegment.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'ckMacroPDFLastSegment
         '
-        Me.ckMacroPDFLastSegment.Location = New System.Drawing.Point(124, 264)
+        Me.ckMacroPDFLastSegment.Location = New System.Drawing.Point(144, 264)
         Me.ckMacroPDFLastSegment.Name = "ckMacroPDFLastSegment"
         Me.ckMacroPDFLastSegment.Size = New System.Drawing.Size(20, 20)
         '
@@ -423,19 +423,19 @@ Partial Class frmBarcodeProperties
         '
         Me.lblXDim.Location = New System.Drawing.Point(8, 15)
         Me.lblXDim.Name = "lblXDim"
-        Me.lblXDim.Size = New System.Drawing.Size(110, 16)
+        Me.lblXDim.Size = New System.Drawing.Size(130, 16)
         Me.lblXDim.Text = "X dimension:"
         Me.lblXDim.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nbXDim
         '
-        Me.nbXDim.Location = New System.Drawing.Point(124, 12)
+        Me.nbXDim.Location = New System.Drawing.Point(144, 12)
         Me.nbXDim.Name = "nbXDim"
         Me.nbXDim.Size = New System.Drawing.Size(80, 20)
         '
         'lblXDimUnits
         '
-        Me.lblXDimUnits.Location = New System.Drawing.Point(208, 15)
+        Me.lblXDimUnits.Location = New System.Drawing.Point(228, 15)
         Me.lblXDimUnits.Name = "lblXDimUnits"
         Me.lblXDimUnits.Size = New System.Drawing.Size(40, 16)
         Me.lblXDimUnits.Text = "cm"
@@ -445,19 +445,19 @@ Partial Class frmBarcodeProperties
         '
         Me.lblLeftMargin.Location = New System.Drawing.Point(8, 43)
         Me.lblLeftMargin.Name = "lblLeftMargin"
-        Me.lblLeftMargin.Size = New System.Drawing.Size(110, 16)
+        Me.lblLeftMargin.Size = New System.Drawing.Size(130, 16)
         Me.lblLeftMargin.Text = "Left margin:"
         Me.lblLeftMargin.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nbLeftMargin
         '
-        Me.nbLeftMargin.Location = New System.Drawing.Point(124, 40)
+        Me.nbLeftMargin.Location = New System.Drawing.Point(144, 40)
         Me.nbLeftMargin.Name = "nbLeftMargin"
         Me.nbLeftMargin.Size = New System.Drawing.Size(80, 20)
         '
         'lblLeftMarginUnits
         '
-        Me.lblLeftMarginUnits.Location = New System.Drawing.Point(208, 43)
+        Me.lblLeftMarginUnits.Location = New System.Drawing.Point(228, 43)
         Me.lblLeftMarginUnits.Name = "lblLeftMarginUnits"
         Me.lblLeftMarginUnits.Size = New System.Drawing.Size(40, 16)
         Me.lblLeftMarginUnits.Text = "cm"
@@ -467,19 +467,19 @@ Partial Class frmBarcodeProperties
         '
         Me.lblTopMargin.Location = New System.Drawing.Point(8, 71)
         Me.lblTopMargin.Name = "lblTopMargin"
-        Me.lblTopMargin.Size = New System.Drawing.Size(110, 16)
+        Me.lblTopMargin.Size = New System.Drawing.Size(130, 16)
         Me.lblTopMargin.Text = "Top margin:"
         Me.lblTopMargin.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nbTopMargin
         '
-        Me.nbTopMargin.Location = New System.Drawing.Point(124, 68)
+        Me.nbTopMargin.Location = New System.Drawing.Point(144, 68)
         Me.nbTopMargin.Name = "nbTopMargin"
         Me.nbTopMargin.Size = New System.Drawing.Size(80, 20)
         '
         'lblTopMarginUnits
         '
-        Me.lblTopMarginUnits.Location = New System.Drawing.Point(208, 71)
+        Me.lblTopMarginUnits.Location = New System.Drawing.Point(228, 71)
         Me.lblTopMarginUnits.Name = "lblTopMarginUnits"
         Me.lblTopMarginUnits.Size = New System.Drawing.Size(40, 16)
         Me.lblTopMarginUnits.Text = "cm"
@@ -534,13 +534,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblTopCaptionAlign.Location = New System.Drawing.Point(8, 103)
         Me.lblTopCaptionAlign.Name = "lblTopCaptionAlign"
-        Me.lblTopCaptionAlign.Size = New System.Drawing.Size(110, 16)
+        Me.lblTopCaptionAlign.Size = New System.Drawing.Size(130, 16)
         Me.lblTopCaptionAlign.Text = "Alignment:"
         Me.lblTopCaptionAlign.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cboUpperAlignment
         '
-        Me.cboUpperAlignment.Location = New System.Drawing.Point(124, 100)
+        Me.cboUpperAlignment.Location = New System.Drawing.Point(144, 100)
         Me.cboUpperAlignment.Name = "cboUpperAlignment"
         Me.cboUpperAlignment.Size = New System.Drawing.Size(100, 20)
         Me.cboUpperAlignment.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
@@ -550,20 +550,20 @@ Partial Class frmBarcodeProperties
         '
         Me.lblTopCaptionColorText.Location = New System.Drawing.Point(8, 131)
         Me.lblTopCaptionColorText.Name = "lblTopCaptionColorText"
-        Me.lblTopCaptionColorText.Size = New System.Drawing.Size(110, 16)
+        Me.lblTopCaptionColorText.Size = New System.Drawing.Size(130, 16)
         Me.lblTopCaptionColorText.Text = "Color:"
         Me.lblTopCaptionColorText.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'lblUpperCaptionColor
         '
-        Me.lblUpperCaptionColor.Location = New System.Drawing.Point(124, 128)
+        Me.lblUpperCaptionColor.Location = New System.Drawing.Point(144, 128)
         Me.lblUpperCaptionColor.Name = "lblUpperCaptionColor"
         Me.lblUpperCaptionColor.Size = New System.Drawing.Size(40, 20)
         Me.lblUpperCaptionColor.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'cmdSetUpperColor
         '
-        Me.cmdSetUpperColor.Location = New System.Drawing.Point(170, 126)
+        Me.cmdSetUpperColor.Location = New System.Drawing.Point(190, 126)
         Me.cmdSetUpperColor.Name = "cmdSetUpperColor"
         Me.cmdSetUpperColor.Size = New System.Drawing.Size(80, 24)
         Me.cmdSetUpperColor.Text = "Set..."
@@ -572,19 +572,19 @@ Partial Class frmBarcodeProperties
         '
         Me.lblTopCaptionSpace.Location = New System.Drawing.Point(8, 161)
         Me.lblTopCaptionSpace.Name = "lblTopCaptionSpace"
-        Me.lblTopCaptionSpace.Size = New System.Drawing.Size(110, 16)
+        Me.lblTopCaptionSpace.Size = New System.Drawing.Size(130, 16)
         Me.lblTopCaptionSpace.Text = "Space:"
         Me.lblTopCaptionSpace.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nbUpperSpace
         '
-        Me.nbUpperSpace.Location = New System.Drawing.Point(124, 158)
+        Me.nbUpperSpace.Location = New System.Drawing.Point(144, 158)
         Me.nbUpperSpace.Name = "nbUpperSpace"
         Me.nbUpperSpace.Size = New System.Drawing.Size(80, 20)
         '
         'lblTopCaptionSpaceUnit
         '
-        Me.lblTopCaptionSpaceUnit.Location = New System.Drawing.Point(208, 161)
+        Me.lblTopCaptionSpaceUnit.Location = New System.Drawing.Point(228, 161)
         Me.lblTopCaptionSpaceUnit.Name = "lblTopCaptionSpaceUnit"
         Me.lblTopCaptionSpaceUnit.Size = New System.Drawing.Size(40, 16)
         Me.lblTopCaptionSpaceUnit.Text = "cm"
@@ -592,7 +592,7 @@ Partial Class frmBarcodeProperties
         '
         'cmdUpperCaptionFont
         '
-        Me.cmdUpperCaptionFont.Location = New System.Drawing.Point(124, 188)
+        Me.cmdUpperCaptionFont.Location = New System.Drawing.Point(144, 188)
         Me.cmdUpperCaptionFont.Name = "cmdUpperCaptionFont"
         Me.cmdUpperCaptionFont.Size = New System.Drawing.Size(80, 24)
         Me.cmdUpperCaptionFont.Text = "Font..."
@@ -617,13 +617,13 @@ Partial Class frmBarcodeProperties
         '
         Me.lblBottomCaptionAlign.Location = New System.Drawing.Point(8, 103)
         Me.lblBottomCaptionAlign.Name = "lblBottomCaptionAlign"
-        Me.lblBottomCaptionAlign.Size = New System.Drawing.Size(110, 16)
+        Me.lblBottomCaptionAlign.Size = New System.Drawing.Size(130, 16)
         Me.lblBottomCaptionAlign.Text = "Alignment:"
         Me.lblBottomCaptionAlign.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cboBottomAlignment
         '
-        Me.cboBottomAlignment.Location = New System.Drawing.Point(124, 100)
+        Me.cboBottomAlignment.Location = New System.Drawing.Point(144, 100)
         Me.cboBottomAlignment.Name = "cboBottomAlignment"
         Me.cboBottomAlignment.Size = New System.Drawing.Size(100, 20)
         Me.cboBottomAlignment.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
@@ -633,20 +633,20 @@ Partial Class frmBarcodeProperties
         '
         Me.lblBottomCaptionColorText.Location = New System.Drawing.Point(8, 131)
         Me.lblBottomCaptionColorText.Name = "lblBottomCaptionColorText"
-        Me.lblBottomCaptionColorText.Size = New System.Drawing.Size(110, 16)
+        Me.lblBottomCaptionColorText.Size = New System.Drawing.Size(130, 16)
         Me.lblBottomCaptionColorText.Text = "Color:"
         Me.lblBottomCaptionColorText.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'lblBottomCaptionColor
         '
-        Me.lblBottomCaptionColor.Location = New System.Drawing.Point(124, 128)
+        Me.lblBottomCaptionColor.Location = New System.Drawing.Point(144, 128)
         Me.lblBottomCaptionColor.Name = "lblBottomCaptionColor"
         Me.lblBottomCaptionColor.Size = New System.Drawing.Size(40, 20)
         Me.lblBottomCaptionColor.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'cmdSetBottomColor
         '
-        Me.cmdSetBottomColor.Location = New System.Drawing.Point(170, 126)
+        Me.cmdSetBottomColor.Location = New System.Drawing.Point(190, 126)
         Me.cmdSetBottomColor.Name = "cmdSetBottomColor"
         Me.cmdSetBottomColor.Size = New System.Drawing.Size(80, 24)
         Me.cmdSetBottomColor.Text = "Set..."
@@ -655,19 +655,19 @@ Partial Class frmBarcodeProperties
         '
         Me.lblBottomCaptionSpace.Location = New System.Drawing.Point(8, 161)
         Me.lblBottomCaptionSpace.Name = "lblBottomCaptionSpace"
-        Me.lblBottomCaptionSpace.Size = New System.Drawing.Size(110, 16)
+        Me.lblBottomCaptionSpace.Size = New System.Drawing.Size(130, 16)
         Me.lblBottomCaptionSpace.Text = "Space:"
         Me.lblBottomCaptionSpace.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'nbBottomSpace
         '
-        Me.nbBottomSpace.Location = New System.Drawing.Point(124, 158)
+        Me.nbBottomSpace.Location = New System.Drawing.Point(144, 158)
         Me.nbBottomSpace.Name = "nbBottomSpace"
         Me.nbBottomSpace.Size = New System.Drawing.Size(80, 20)
         '
         'lblBottomCaptionSpaceUnit
         '
-        Me.lblBottomCaptionSpaceUnit.Location = New System.Drawing.Point(208, 161)
+        Me.lblBottomCaptionSpaceUnit.Location = New System.Drawing.Point(228, 161)
         Me.lblBottomCaptionSpaceUnit.Name = "lblBottomCaptionSpaceUnit"
         Me.lblBottomCaptionSpaceUnit.Size = New System.Drawing.Size(40, 16)
         Me.lblBottomCaptionSpaceUnit.Text = "cm"
@@ -675,7 +675,7 @@ Partial Class frmBarcodeProperties
         '
         'cmdCaptionFontBottom
         '
-        Me.cmdCaptionFontBottom.Location = New System.Drawing.Point(124, 188)
+        Me.cmdCaptionFontBottom.Location = New System.Drawing.Point(144, 188)
         Me.cmdCaptionFontBottom.Name = "cmdCaptionFontBottom"
         Me.cmdCaptionFontBottom.Size = New System.Drawing.Size(80, 24)
         Me.cmdCaptionFontBottom.Text = "Font..."

@@ -129,15 +129,15 @@ Partial Public Class frmBarcodeProperties
     End Sub
 
     ''' <summary>
-    ''' Draws the barcode's resolution independent picture into the preview, keeping its aspect.
+    ''' Draws the barcode's bitmap into the preview, scaled to fit and keeping its aspect.
     ''' </summary>
     Private Sub UpdatePictureBox()
         Dim bm As New Bitmap(PictureBox1.Width, PictureBox1.Height)
         Dim g As Graphics = Graphics.FromImage(bm)
         Try
-            Dim emf As Imaging.Metafile = mBarcode.IndependentEMF
-            Dim scale As Single = System.Math.Min(CSng(PictureBox1.Width / emf.Width), CSng(PictureBox1.Height / emf.Height))
-            g.DrawImage(emf, (PictureBox1.Width - emf.Width * scale) / 2, (PictureBox1.Height - emf.Height * scale) / 2, emf.Width * scale, emf.Height * scale)
+            Dim pic As Bitmap = mBarcode.BMPPicture
+            Dim scale As Single = System.Math.Min(CSng(PictureBox1.Width / pic.Width), CSng(PictureBox1.Height / pic.Height))
+            g.DrawImage(pic, (PictureBox1.Width - pic.Width * scale) / 2, (PictureBox1.Height - pic.Height * scale) / 2, pic.Width * scale, pic.Height * scale)
         Catch
             g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
         End Try
