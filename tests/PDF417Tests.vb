@@ -97,6 +97,26 @@ Public Class PDF417Tests
         Assert.Equal({"rows and columns"}, Read(b))
     End Sub
 
+    ''' <summary>
+    ''' The way a label draws the element: onto its own graphics at an offset, turned as set.
+    ''' </summary>
+    <Theory>
+    <InlineData(RotationAngles.Zero_Degrees)>
+    <InlineData(RotationAngles.Ninety_Degrees)>
+    <InlineData(RotationAngles.Two_Hundred_Seventy_Degrees)>
+    Public Sub PaintsOnAGraphicsAtAnOffset(ByVal angle As RotationAngles)
+        Dim b As PDF417Barcode = NewBarcode()
+        b.RotationAngle = angle
+        b.DataToEncode = "on the label"
+        Using page As New Bitmap(1000, 1000)
+            Using g As Graphics = Graphics.FromImage(page)
+                g.Clear(Color.White)
+                b.PaintOnGraphics(g, 60, 40)
+            End Using
+            Assert.Equal({"on the label"}, ReadBack(page, "PDF417"))
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(1, 17, True, "Structured Append: symbol 2 of 2 (parity/id: '017')")>
     <InlineData(3, 899, False, "Structured Append: symbol 4 of 0 (parity/id: '899')")>
