@@ -422,7 +422,7 @@ errorHandler:
                 If Me.Barcode1.DataToEncode <> Me(1) Then Me.Barcode1.DataToEncode = Me(1)
 
                 ' Any other angle leaves newRotationAngle at the enum's zero value.
-                Select Case Me.get_Angle(False)
+                Select Case Me.Angle(False)
                     Case RotationAngles.angle_0
                         newRotationAngle = MidaDex.Windows.Forms.QRCodeBarcode.RotationAngles.Zero_Degrees
                     Case RotationAngles.angle_90

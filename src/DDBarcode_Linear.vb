@@ -857,7 +857,7 @@ errorHandler:
             ' A rebuild happens when there is no metafile, it is invalid, or the data differs.
             If Me.mMetaFile Is Nothing = True Or Me.metaFileValid = False Or Barcode1.DataToEncode <> Me.Value Then
                 If Barcode1.DataToEncode <> Me.Value Then Barcode1.DataToEncode = Me.Value
-                Dim angle As RotationAngles = Me.get_Angle(False)
+                Dim angle As RotationAngles = Me.Angle(False)
                 Dim lngAngle As Windows.Forms.LinearBarCode.RotationAngles
                 ' Any other angle leaves lngAngle at the enum's zero value.
                 If angle = RotationAngles.angle_0 Then

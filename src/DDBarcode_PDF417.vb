@@ -172,7 +172,7 @@ errorHandler:
         'all distances should be adjusted by xOffset and yOffset
         Try
             ' A value of "NULL" draws nothing.
-            If ValueSug = "NULL" Then Exit Sub
+            If Value = "NULL" Then Exit Sub
             Dim originalUnit As System.Drawing.GraphicsUnit = g.PageUnit
 
             Select Case g.PageUnit
@@ -245,7 +245,7 @@ errorHandler:
             ' points.
             metaGraphics.PageUnit = GraphicsUnit.Point
             sourceLine = "If Me.Value = ""NULL"" Or skipImage = False Then"
-            If Me.ValueSug <> "NULL" And Not skipImage Then
+            If Me.Value <> "NULL" And Not skipImage Then
                 sourceLine = "metaGraphics.DrawImage(Barcode1.IndependentEMF , 0, 0, componentWidth, componentHeight)"
                 metaGraphics.DrawImage(Barcode1.IndependentEMF, 0, 0, componentWidth, componentHeight)
             End If
@@ -273,8 +273,8 @@ errorHandler:
         ' If Angle matches none of the cases, this keeps its default value.
         Dim rotationAngle As MidaDex.Windows.Forms.PDF417Barcode.RotationAngles
         Try
-            ' DataToEncode is kept equal to ValueSug before the picture is probed.
-            If Barcode1.DataToEncode <> Me.ValueSug Then Barcode1.DataToEncode = Me.ValueSug
+            ' DataToEncode is kept equal to Value before the picture is probed.
+            If Barcode1.DataToEncode <> Me.Value Then Barcode1.DataToEncode = Me.Value
 
             ' Same probe as in updateMetaFile. A throw here goes to the Catch below, which hides
             ' the component and records an empty metafile.
@@ -283,12 +283,12 @@ errorHandler:
 
             ' With a real value, painting resumes. If the component was hidden, the barcode is
             ' invalidated and the metafile rebuilt.
-            If Me.ValueSug <> "NULL" Then
+            If Me.Value <> "NULL" Then
                 stopPaint = False
                 If doNotDrawMe = True Then
                     doNotDrawMe = False
                     Barcode1.RotationAngle = Barcode1.RotationAngle 'by changing the data to encode i set meta file invalid
-                    Barcode1.DataToEncode = Me.ValueSug 'by changing the data to encode i set meta file invalid
+                    Barcode1.DataToEncode = Me.Value 'by changing the data to encode i set meta file invalid
                     metaFileValid = False
                     updateMetaFile()
                 Else
@@ -327,9 +327,9 @@ errorHandler:
             ' changed.
             If mMetaFile Is Nothing _
                 Or metaFileValid = False _
-                Or Barcode1.DataToEncode <> Me.ValueSug Then
+                Or Barcode1.DataToEncode <> Me.Value Then
 
-                If Barcode1.DataToEncode <> Me.ValueSug Then Barcode1.DataToEncode = Me.ValueSug
+                If Barcode1.DataToEncode <> Me.Value Then Barcode1.DataToEncode = Me.Value
 
                 Select Case Me.Angle
                     Case RotationAngles.angle_0

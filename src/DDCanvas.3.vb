@@ -60,7 +60,7 @@ Partial Public Class DDCanvas
                 ddcomp.DdSubComponent1.drawSelf(ComponentGraphics, ddcomp.DdSubComponent1.componentLeft, ddcomp.DdSubComponent1.componentTop, printing)
 
                 If ShowDebugInfo Then
-                    ComponentGraphics.DrawString("vis: " & Left(CStr(ddcomp.Visible), 1) & " subvis: " & Left(CStr(ddcomp.DdSubComponent1.Visible), 1) & " select: " & Left(CStr(ddcomp.Selected), 1) & " id: " & CStr(ddcomp.DdSubComponent1.componentID), drawFont, Brushes.Black, ddcomp.DdSubComponent1.componentLeft, ddcomp.DdSubComponent1.componentTop)
+                    ComponentGraphics.DrawString("vis: " & Strings.Left(CStr(ddcomp.Visible), 1) & " subvis: " & Strings.Left(CStr(ddcomp.DdSubComponent1.Visible), 1) & " select: " & Strings.Left(CStr(ddcomp.Selected), 1) & " id: " & CStr(ddcomp.DdSubComponent1.componentID), drawFont, Brushes.Black, ddcomp.DdSubComponent1.componentLeft, ddcomp.DdSubComponent1.componentTop)
                 End If
 
             End If
@@ -124,7 +124,7 @@ L0:
         skipSelectedItems = False
         Dim ddcomp As DDComponent
         For Each ddcomp In selectedDDComponents()
-            Dim stretchingMode As stretchModes = ddcomp.stretchMode
+            Dim stretchingMode As Boolean = ddcomp.stretchMode
         Next
         ' The previous metafile is disposed before the new one is built, so any reference to it
         ' held elsewhere becomes unusable.

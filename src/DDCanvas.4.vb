@@ -465,14 +465,14 @@ errorH:
         ' With no blueprint the user is asked for a file when none is set yet, and the image is
         ' then sized to its original dimensions.
         If mblueprint Is Nothing Then
-            If mI.fileName = "" Then mI.fileName = frmDDImage.getImagePath(mI)
+            If mI.imagePath = "" Then mI.imagePath = frmDDImage.getImagePath(mI)
             mI.scaleOriginalDimensions()
         Else
             mI.bluePrint = mblueprint
         End If
         ' A standard-valued image still without a file name is taken as cancelled. It is deleted
         ' and disposed and Nothing is returned before any undo entry is made.
-        If mI.fileName = "" And mI.LinkedDataValues(1).valueType = linkedValueTypes.standard Then
+        If mI.imagePath = "" And mI.LinkedDataValues(1).valueType = linkedValueTypes.standard Then
             mI.deleteMe()
             mI.Dispose()
             mI = Nothing
@@ -700,7 +700,7 @@ errorH:
 
         ' Cleared before the button test so that releasing any button ends the pending press.
         mouseDownOnCanvasAtPoint = Nothing
-        If Not (e.Button = Windows.Forms.MouseButtons.Left) Then Exit Sub
+        If Not (e.Button = System.Windows.Forms.MouseButtons.Left) Then Exit Sub
 
         Dim g As Graphics = Me.getCanvasGraphicsGDI
 

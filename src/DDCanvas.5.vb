@@ -174,7 +174,7 @@ Partial Public Class DDCanvas
                         ' The scroll offsets are added back before the pending location is stored.
                         ' Clearing the pending values afterwards stops the next stretch from
                         ' reusing them.
-                        dci(False) = New DDSubComponent.LocationAndSize(New exactPoint(dci.locationToUpdateOnNextDrawing.x + DesignSpaceParent.ScrollX_Offset_pts, dci.locationToUpdateOnNextDrawing.y + DesignSpaceParent.ScrollY_Offset_pts), New exactSize(dci.sizeToUpdateOnNextDrawing.width, dci.sizeToUpdateOnNextDrawing.height))
+                        dci.componentLocationAndSize(False) = New DDSubComponent.LocationAndSize(New exactPoint(dci.locationToUpdateOnNextDrawing.x + DesignSpaceParent.ScrollX_Offset_pts, dci.locationToUpdateOnNextDrawing.y + DesignSpaceParent.ScrollY_Offset_pts), New exactSize(dci.sizeToUpdateOnNextDrawing.width, dci.sizeToUpdateOnNextDrawing.height))
 
                         dci.locationToUpdateOnNextDrawing = Nothing
                         dci.sizeToUpdateOnNextDrawing = Nothing

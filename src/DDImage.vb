@@ -18,6 +18,18 @@ Public Class DDImage
 
     Private mpictureLocation As String
     Private mimg As Image
+
+    ''' <summary>
+    ''' The picture's file, which is the element's value.
+    ''' </summary>
+    Public Property imagePath() As String
+        Get
+            Return Me(1)
+        End Get
+        Set(ByVal newPath As String)
+            Me(1) = newPath
+        End Set
+    End Property
     Private tryedToLoadButFailed As Boolean
 
 

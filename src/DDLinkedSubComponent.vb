@@ -64,6 +64,18 @@ Public Class DDLinkedSubComponent
     ''' <summary>
     ''' This value may contain the current action being completed such as Updating if an action is currently occuring in the background; otherwise, it contains the text which will be used for the specified subcomponent
     ''' </summary>
+    ''' <summary>
+    ''' The element indexed directly, as in Me(1), is its Value.
+    ''' </summary>
+    Default Public Property Item(ByVal Index As Integer) As String
+        Get
+            Return Value(Index)
+        End Get
+        Set(ByVal newValue As String)
+            Value(Index) = newValue
+        End Set
+    End Property
+
     Public Property Value(Optional ByVal Index As Integer = 1) As String
         Get
             Dim rtn As String = ""

@@ -64,6 +64,15 @@ Public Class DDShape
         Me.New(DDShapes.Rectangle)
     End Sub
 
+    Public Sub New(ByVal shapeType As DDShapes)
+        MyBase.New()
+        InitializeComponent()
+        mShapeType = shapeType
+        mborderwidth = 1
+        mborderColor = Color.Black
+        mShapeColor = Color.Transparent
+    End Sub
+
     Private Const mNodeName As String = "Shape"
 
     Public Overrides ReadOnly Property NodeName() As String

@@ -744,7 +744,7 @@ Public Class DDSubComponent
     ''' it. includingSubComponents and saveLocation are not used here. On any error, a missing
     ''' canvas included, the error is logged and Nothing is returned.
     ''' </summary>
-    Public Overridable Property bluePrint(ByVal parentNode As XmlNode, Optional ByVal includingSubComponents As Boolean = True, Optional ByVal saveLocation As String = "") As XmlNode Implements Iblueprint.bluePrint
+    Public Overridable ReadOnly Property bluePrint(ByVal parentNode As XmlNode, Optional ByVal includingSubComponents As Boolean = True, Optional ByVal saveLocation As String = "") As XmlNode Implements Iblueprint.bluePrint
         Get
             On Error GoTo L0
             Dim newDocument As XmlDocument = parentNode.OwnerDocument
@@ -785,11 +785,29 @@ Public Class DDSubComponent
 L0:
             Debugger.errorOut("DDSubComponent:bluePrint", False, True, 0, Nothing)
         End Get
+    End Property
+
+    ''' <summary>
+    ''' Loads the place, size, angle, anchors and ID from a SubComponent node as the getter writes
+    ''' it.
+    ''' </summary>
+    Public Overridable WriteOnly Property bluePrint() As XmlNode Implements Iblueprint.blueprint
         Set(ByVal Value As XmlNode)
+            On Error GoTo L0
+            With Value.Attributes
+                componentLocationAndSize(True) = New LocationAndSize(New exactPoint(Convert.ToSingle(.Item("left").Value, CI_US), Convert.ToSingle(.Item("top").Value, CI_US)), New exactSize(Convert.ToSingle(.Item("width").Value, CI_US), Convert.ToSingle(.Item("height").Value, CI_US)))
+                If Not .Item("angle") Is Nothing Then Angle = CInt(.Item("angle").Value)
+                If Not .Item("anchor_h") Is Nothing Then anchoring_h = CInt(.Item("anchor_h").Value)
+                If Not .Item("anchor_v") Is Nothing Then anchoring_v = CInt(.Item("anchor_v").Value)
+                If Not .Item("componentID") Is Nothing Then componentID = CInt(.Item("componentID").Value)
+            End With
+            Exit Property
+L0:
+            Debugger.errorOut("DDSubComponent:bluePrint", False, True, 0, Nothing)
         End Set
     End Property
 
-    Public Function fullBluePrint(Optional ByVal includingSubComponents As Boolean = False) As XmlNode Implements Iblueprint.fullBluePrint
+    Public Function fullBluePrint(Optional ByVal includingSubComponents As Boolean = False) As XmlNode
         On Error GoTo L0
         Dim newDoc As XmlDocument = New XmlDocument
         Dim tempNode As XmlNode = newDoc.CreateNode(XmlNodeType.Element, "Document", "")
@@ -1144,6 +1162,14 @@ L0:
 
     Public Function UnitsToPoints(ByVal value As Single) As Single
         Return RulerConverter.UnitsToPoints(value, Units)
+    End Function
+
+    Public Function PointsToUnits(ByVal value As Single, ByVal units As supportedUnits) As Single
+        Return RulerConverter.PointsToUnits(value, units)
+    End Function
+
+    Public Function UnitsToPoints(ByVal value As Single, ByVal units As supportedUnits) As Single
+        Return RulerConverter.UnitsToPoints(value, units)
     End Function
 
     Private mComponentID As Integer

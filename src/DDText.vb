@@ -255,7 +255,7 @@ Err_Renamed:
                         lineCount = 1
                     Else
                         'finish last line and start new line at the begining
-                        If Right(newString, 1) <> vbLf And g.MeasureString(newString & line, mFont, New PointF(0.0!, 0.0!), StringFormat.GenericTypographic).Width > mwidth Then
+                        If Strings.Right(newString, 1) <> vbLf And g.MeasureString(newString & line, mFont, New PointF(0.0!, 0.0!), StringFormat.GenericTypographic).Width > mwidth Then
                             newString = newString & CR & LTrim(line)
                         Else
                             newString &= line
@@ -280,10 +280,10 @@ Err_Renamed:
                             For i2 As Integer = Len(line) To InStr(line, " ", CompareMethod.Text) Step -1
                                 If line.Chars(i2 - 1) = " " Then
                                     If newString = "" Then
-                                        newString = Trim(Left(line, i2)) & CR
+                                        newString = Trim(Strings.Left(line, i2)) & CR
                                         lineCount = 1
                                     Else
-                                        newString = newString & RTrim(Left(line, i2 - 1)) & CR
+                                        newString = newString & RTrim(Strings.Left(line, i2 - 1)) & CR
                                         lineCount = lineCount + 1
                                     End If
                                     ' Moves i to the character after the chosen space. For
@@ -297,13 +297,13 @@ Err_Renamed:
                             'not enough room to get a single word. Force a character wrap
                             If line <> "" Then
                                 If newString = "" Then
-                                    newString = Trim(Left(line, 1))
+                                    newString = Trim(Strings.Left(line, 1))
                                     lineCount = 1
                                 Else
-                                    If Right(newString, 1) = vbLf Then
+                                    If Strings.Right(newString, 1) = vbLf Then
                                         newString = newString & LTrim(line)
                                     Else
-                                        newString = newString & CR & LTrim(Left(line, 1))
+                                        newString = newString & CR & LTrim(Strings.Left(line, 1))
                                         lineCount = lineCount + 1
                                     End If
                                 End If
@@ -313,13 +313,13 @@ Err_Renamed:
                         Else
                             'force a wrap
                             For i2 As Integer = Len(line) To 1 Step -1
-                                ts = g.MeasureString(Left(line, i2), mFont, New PointF(0.0!, 0.0!), StringFormat.GenericTypographic)
+                                ts = g.MeasureString(Strings.Left(line, i2), mFont, New PointF(0.0!, 0.0!), StringFormat.GenericTypographic)
                                 If rulerConverter.UnitsToPoints(ts.Width / g.DpiX, supportedUnits.inch) <= componentWidth Then
                                     If newString = "" Then
-                                        newString = Trim(Left(line, i2)) & CR
+                                        newString = Trim(Strings.Left(line, i2)) & CR
                                         lineCount = 1
                                     Else
-                                        newString = newString & RTrim(Left(line, i2)) & CR
+                                        newString = newString & RTrim(Strings.Left(line, i2)) & CR
                                         lineCount = lineCount + 1
                                     End If
                                     i = i - Len(line) + i2 + 1
@@ -330,13 +330,13 @@ Err_Renamed:
                             'not enough room to get a single character. Force a character wrap
                             If line <> "" Then
                                 If newString = "" Then
-                                    newString = Trim(Left(line, 1))
+                                    newString = Trim(Strings.Left(line, 1))
                                     lineCount = 1
                                 Else
-                                    If Right(newString, 1) = vbLf Then
+                                    If Strings.Right(newString, 1) = vbLf Then
                                         newString = newString & LTrim(line)
                                     Else
-                                        newString = newString & CR & LTrim(Left(line, 1))
+                                        newString = newString & CR & LTrim(Strings.Left(line, 1))
                                         lineCount = lineCount + 1
                                     End If
                                 End If
@@ -356,7 +356,7 @@ Err_Renamed:
                     newString = Trim(line)
                     lineCount = 1
                 Else
-                    If Right(newString, 1) = vbLf Then
+                    If Strings.Right(newString, 1) = vbLf Then
                         newString = Trim(newString) & Trim(line)
                     Else
                         newString = Trim(newString) & CR & Trim(line)
@@ -1056,7 +1056,7 @@ Err_Renamed:
         ' removes the last character in append mode and clears the value otherwise.
         If appendMode Then
             If isBackSpace And Len(LinkedDataValues(1).mStandardValue) > 0 Then
-                LinkedDataValues(1).mStandardValue = Left(LinkedDataValues(1).mStandardValue, Len(LinkedDataValues(1).mStandardValue) - 1)
+                LinkedDataValues(1).mStandardValue = Strings.Left(LinkedDataValues(1).mStandardValue, Len(LinkedDataValues(1).mStandardValue) - 1)
             ElseIf Not isBackSpace Then
                 LinkedDataValues(1).mStandardValue = LinkedDataValues(1).mStandardValue & Text
             End If

@@ -155,7 +155,7 @@ ErrorHandler:
 
         ' A cancelled dialog leaves mFileName unchanged. If a name already existed, the save below
         ' still goes to it.
-        If SaveFileDialog1.ShowDialog(Me.ParentForm) = Windows.Forms.DialogResult.OK Then
+        If SaveFileDialog1.ShowDialog(Me.ParentForm) = System.Windows.Forms.DialogResult.OK Then
           'use has opted to save
           mFileName = SaveFileDialog1.FileName
         Else
@@ -201,7 +201,7 @@ ErrorHandler:
     OpenFileDialog1.InitialDirectory = myDir.FullName
 
     ' The dialog is owned by the MDI frame, not by the label's own form as in save.
-    If OpenFileDialog1.ShowDialog(Me.ParentForm.MdiParent) = Windows.Forms.DialogResult.OK Then
+    If OpenFileDialog1.ShowDialog(Me.ParentForm.MdiParent) = System.Windows.Forms.DialogResult.OK Then
       Me.Cursor = Cursors.WaitCursor
       loadFromFile(OpenFileDialog1.FileName)
       Me.Cursor = Cursors.Default
@@ -337,7 +337,7 @@ ErrorHandler:
       ' The linked data set is indexed from 1.
       For index As Integer = 1 To LabelComponent1.ExternalDataSet.AllLinkedData.Count
         'save the external data
-        m_LinkedData = LabelComponent1.ExternalDataSet.Item(index).bluePrint(myNode, True, saveLocation)
+        m_LinkedData = LabelComponent1.ExternalDataSet.LinkedData(index).bluePrint(myNode, True, saveLocation)
       Next
       m_LinkedData = LabelComponent1.PrintingLayout.bluePrint(myNode, True)
 

@@ -25,6 +25,7 @@ Public Class LinkedData
         Oracle = 10
         ODBC_DSN = 11
         ODBC_FileDSN = 12
+        SQLOLEDB = 13
     End Enum
     Public Const midaDexDateFileType As String = "idf"
     ''' <summary>
@@ -84,7 +85,7 @@ Public Class LinkedData
                 fe = New frmErrorDisplay("", ErrorReasonMessage, ACEVersionFoundMessage, "", "", False, False)
             End If
 
-            If fe.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If fe.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 ' The download page opens only for an administrator on a supported Windows.
                 ' Everyone else just sees the message.
                 If isAdmin And IsSupportedOs Then
@@ -122,7 +123,7 @@ Public Class LinkedData
                 fe = New frmErrorDisplay("", ErrorReasonMessage, MDACVersionFoundMessage, "", "", False, False)
             End If
 
-            If fe.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If fe.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 If isAdmin Then
                     MidaDex.Browser.Open("http://www.vendor.example/labelsoftware/DependencyInstalls/mdac.aspx", "to access MDAC Redirector to Microsoft's Download page.")
                 End If

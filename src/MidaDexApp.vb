@@ -324,11 +324,20 @@ ErrorHandler:
 
     End Enum
 
-    Public Shared Property RenderingMethod_RegistryEvaluation() As RenderingTypes
+    ''' <summary>
+    ''' True while this copy runs as the demo version, which limits what it prints.
+    ''' </summary>
+    Public Shared ReadOnly Property gbdemo() As Boolean
         Get
-            Return RenderingTypes.GDI
+            Return frmAbout.amIADemo()
         End Get
-        Set(ByVal value As RenderingTypes)
+    End Property
+
+    Public Shared Property RenderingMethod_RegistryEvaluation() As MidaDex.RenderingTypes
+        Get
+            Return MidaDex.RenderingTypes.GDI
+        End Get
+        Set(ByVal value As MidaDex.RenderingTypes)
             Const appName As String = "MidaDex"
 
             Dim regKey As Microsoft.Win32.RegistryKey

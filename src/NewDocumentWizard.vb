@@ -23,13 +23,13 @@ Public Class NewDocumentWizard
 
         If I.rbLabelStockPredefined.Checked Then
             ' A False from choose ends the wizard the same way as a cancel.
-            If unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition.choose() = False Then
+            If unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition.choose(True) = False Then
                 unShownDocument.Close()
                 unShownDocument.Dispose()
                 Exit Sub
             End If
         Else
-            Dim stock As New frmLabelCreationWizardStockDefinition(unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout)
+            Dim stock As New frmLabelCreationWizardStockDefinition(unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout, True)
             Select Case stock.ShowDialog(unShownDocument.ParentForm)
                 Case DialogResult.Cancel
                     unShownDocument.Close()

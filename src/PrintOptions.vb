@@ -622,8 +622,8 @@ errorOut:
         frmPrintingStatus.MaximizeBox = False
         lblPrintingStatus.AutoSize = True
         lblPrintingStatus.Visible = True
-        frmPrintingStatus.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedToolWindow
-        frmPrintingStatus.StartPosition = Windows.Forms.FormStartPosition.CenterScreen
+        frmPrintingStatus.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        frmPrintingStatus.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         frmPrintingStatus.Show()
 
     End Sub
@@ -1084,7 +1084,7 @@ errorOut:
             mStrip = Me.PrintPreviewDialog1.Controls(1)
             mStrip.Items.Item(0).Visible = False
         Else
-            CType(Me.PrintPreviewDialog1.Controls(1), Windows.Forms.ToolBar).Buttons(0).Visible = False
+            CType(Me.PrintPreviewDialog1.Controls(1), System.Windows.Forms.ToolBar).Buttons(0).Visible = False
         End If
 
         ' The MDI parent's menus are refreshed only when the preview is an MDI child.

@@ -1,3 +1,4 @@
+Namespace Global
 ''' <summary>
 ''' Values count quarter turns from 0 to 3; multiply by 90 for degrees.
 ''' </summary>
@@ -7,3 +8,4 @@ Public Enum RotationAngles
     One_Hundred_Eighty_Degrees
     Two_Hundred_Seventy_Degrees
 End Enum
+End Namespace

@@ -709,7 +709,7 @@ errorOut:
             SaveFileDialog1.InitialDirectory = fio.FullName
             SaveFileDialog1.Filter = "MidaDex Stock Template(*.ids)|*.ids"
             SaveFileDialog1.FileName = fio.FullName & LabelName & ".ids"
-            If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Dim fic As New IO.FileInfo(SaveFileDialog1.FileName)
 
                 ' Only the base name picked in the dialog is kept. The file always goes into the
@@ -753,7 +753,7 @@ errorOut:
                 lbWizard.Owner = mPrintOptions.LabelComponent1.DDCanvas1.DesignSpaceParent.ParentForm
             End If
         End If
-        If lbWizard.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If lbWizard.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             If Not lbWizard.selectedStockDefinition Is Nothing Then
                 Dim xmldoc As New System.Xml.XmlDocument
                 Dim xmlDefinitionRoot As Xml.XmlNode

@@ -260,6 +260,10 @@ Partial Public Class frmDDCanvas : Inherits frmRoundedDialog
 
 End Sub
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     Public Sub New(ByRef srcControl As DDCanvas)
         ' Builds the controls first, because ReInitializePropertyPageValues writes to them.
         Me.New()
@@ -430,7 +434,7 @@ errlabel:
         ' Opens on the pending colour, not the canvas colour, so a choice not yet applied is kept.
         ' Any result other than Cancel is accepted.
         ColorDialog1.Color = tmpColor
-        If ColorDialog1.ShowDialog(Me) <> Windows.Forms.DialogResult.Cancel Then
+        If ColorDialog1.ShowDialog(Me) <> System.Windows.Forms.DialogResult.Cancel Then
             tmpColor = ColorDialog1.Color
         End If
 

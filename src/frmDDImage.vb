@@ -57,8 +57,8 @@ SubError:
                         intCount -= 1
                     End While
 
-                    strPath = Left(.imagePath, intCount)
-                    strFile = Right(.imagePath, Len(.imagePath) - intCount)
+                    strPath = Strings.Left(.imagePath, intCount)
+                    strFile = Strings.Right(.imagePath, Len(.imagePath) - intCount)
 
                     OpenFileDialog1.InitialDirectory = strPath
                     OpenFileDialog1.FileName = strFile
@@ -71,7 +71,7 @@ SubError:
             End If
 
             ' Cancel falls through to "", which the caller takes as no change.
-            If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If OpenFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Return OpenFileDialog1.FileName
             End If
 

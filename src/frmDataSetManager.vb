@@ -15,7 +15,7 @@ Public Class frmDataSetManager
                 ' The "$" is stripped for display, and every lookup below compares against the
                 ' same stripped name, so the first entry whose stripped name matches is the one
                 ' used.
-                cbdataTables.Items.Add(externalDataSet.Item(i).FriendlyName.Replace("$", ""))
+                cbdataTables.Items.Add(externalDataSet.LinkedData(i).FriendlyName.Replace("$", ""))
             Next
         End If
         mExternalDataSetReference = externalDataSet

@@ -5,6 +5,25 @@ Public Class frmErrorDisplay
     Private spacerSize As Integer
     Public SendErrorReport As Boolean
 
+    Public Sub New(ByVal sourceMethod As String, ByVal description As String, ByVal details As String, ByVal source As String, ByVal number As String, ByVal DisplaySendOption As Boolean, ByVal DisplaySendAsCancelOption As Boolean)
+        InitializeComponent()
+        Me.Text = VersionInfo.name & " - Error"
+        lblSourceMethodValue.Text = sourceMethod
+        txDescr.Text = description
+        txDetails.Text = details
+        lblSourceValue.Text = source
+        lblNumberValue.Text = number
+        butSend.Visible = DisplaySendOption
+        butSend2.Visible = DisplaySendOption
+        ' In cancel mode the send buttons stand for Cancel.
+        bDisplaySendAsCancelOption = DisplaySendAsCancelOption
+        If DisplaySendAsCancelOption Then
+            butSend.Text = "Cancel"
+            butSend2.Text = "Cancel"
+        End If
+        spacerSize = lblSourceMethod.Left
+    End Sub
+
     Private Sub butDetails_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butDetails.Click
 
         butDetails.Visible = False
@@ -25,13 +44,13 @@ Public Class frmErrorDisplay
         butSend.Visible = butSend2.Visible
         Me.ClientSize = New Size(Me.ClientSize.Width, butDetails.Top + butDetails.Height + spacerSize)
     End Sub
-    Private Sub frmErrorDisplay_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmErrorDisplay_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.butHide.Visible = False
         Me.ClientSize = New Size(Me.ClientSize.Width, butDetails.Top + butDetails.Height + spacerSize)
     End Sub
     Private Sub butOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butOK2.Click, butOK.Click
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
@@ -41,7 +60,7 @@ Public Class frmErrorDisplay
         If Me.bDisplaySendAsCancelOption = False Then
             SendErrorReport = True
         Else
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
 
         Me.Close()

@@ -79,7 +79,7 @@ Err_:
         On Error GoTo Err_
         SaveFileDialog1.Filter = "MidaDexDataFile(*.idf)|*.idf"
         SaveFileDialog1.FileName = "Datafile1.idf"
-        If SaveFileDialog1.ShowDialog(Me.ParentForm) = Windows.Forms.DialogResult.OK Then
+        If SaveFileDialog1.ShowDialog(Me.ParentForm) = System.Windows.Forms.DialogResult.OK Then
             Me.Cursor = Cursors.WaitCursor
             saveToFile(SaveFileDialog1.FileName)
             ' saveToFile traps its own errors, so the cursor is reset even when writing fails.
@@ -168,10 +168,10 @@ Err_:
             hti = DataGrid1.HitTest(e.X, e.Y)
 
             Select Case hti.Type
-                Case Windows.Forms.DataGrid.HitTestType.ColumnHeader
+                Case System.Windows.Forms.DataGrid.HitTestType.ColumnHeader
                     cmColRightClickOptions.Show(DataGrid1, New Point(e.X, e.Y))
 
-                Case Windows.Forms.DataGrid.HitTestType.RowHeader
+                Case System.Windows.Forms.DataGrid.HitTestType.RowHeader
                     DataGrid1.ForceSelectionReset()
                     ' Stepping down one row and back leaves the current cell where it was, but the
                     ' grid leaves the row once before Select(hti.Row).

@@ -207,7 +207,7 @@ L0:
                             Return True
                         Case frmBut1But2But3Box.But1But2But3Results.But2, frmBut1But2But3Box.But1But2But3Results.None
                             s.LabelName = s.LabelName & "-" & i
-                            If ((s.Edit(Me.wizardMode, Me.Units, Me.mPrintOptions.PrinterName) = Windows.Forms.DialogResult.Cancel) = False) Then
+                            If ((s.Edit(Me.wizardMode, Me.Units, Me.mPrintOptions.PrinterName) = System.Windows.Forms.DialogResult.Cancel) = False) Then
                                 ' Recursing re-checks the edited name, so a new clash prompts
                                 ' again; the definition is saved only after it is stored.
                                 If Me.addANewStockToKnownList(s) Then
@@ -399,7 +399,7 @@ L0:
         ' The name is made unique before the editor opens. A product changed in the editor is
         ' checked again when the stock is added.
         s.LabelName = uniqueName(s.ProductName, "New Custom Label Definition")
-        If s.Edit(wizardMode, Units, Me.mPrintOptions.PrinterName) <> Windows.Forms.DialogResult.Cancel Then
+        If s.Edit(wizardMode, Units, Me.mPrintOptions.PrinterName) <> System.Windows.Forms.DialogResult.Cancel Then
             If Me.addANewStockToKnownList(s) Then
                 If Not lstLabelNames.Items.Contains(s.LabelName) Then
                     lstLabelNames.Items.Add(s.LabelName)

@@ -130,7 +130,7 @@ errorHandler:
         Get
             ' The mode is read back from the border style, so FixedDialog means plain dialog and
             ' anything else means wizard.
-            If FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog Then
+            If FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog Then
                 Return False
             Else
                 Return True
@@ -138,9 +138,9 @@ errorHandler:
         End Get
         Set(ByVal value As Boolean)
             If value = False Then
-                Me.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog
+                Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
             Else
-                Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
+                Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
             End If
             ' Before the form is shown, Load applies the sizing, so resizing here as well would
             ' shrink the form twice.
@@ -185,7 +185,7 @@ errorHandler:
 
         Me.Cursor = Cursors.WaitCursor
         If validateData() Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             GoNext = True
             Me.Close()
         End If
@@ -202,7 +202,7 @@ errorHandler:
         If validateData() Then
             ' Abort with GoNext False lets callers tell finishing apart from cancelling, which
             ' sets Cancel.
-            Me.DialogResult = Windows.Forms.DialogResult.Abort
+            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
             GoNext = False
             Me.Close()
         End If
@@ -214,7 +214,7 @@ errorHandler:
     Private Sub butCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butCancel.Click
         On Error GoTo errorHandler
 
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         GoNext = False
         Me.Close()
 
@@ -228,7 +228,7 @@ errorHandler:
         ' The form gets these keys even when a child control has focus, because KeyPreview is set
         ' in the designer.
         If e.KeyValue = Keys.Escape Then
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
             GoNext = False
             Me.Close()
         ElseIf e.KeyCode = Keys.F1 Then

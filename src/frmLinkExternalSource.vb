@@ -41,9 +41,9 @@ Public Class frmLinkExternalSource
         ' Excel sheet names are stored with a trailing "$", and quoted when they contain a space,
         ' which is the form butLinkData builds. This strips them to the bare sheet name: "Sheet1$"
         ' becomes "Sheet1", and "'My Sheet$'" (11 chars) gives Mid from 2 for 8 chars, "My Sheet".
-        If (externalData.ExternalDataType = LinkedData.ExternalDataTypes.Excel Or externalData.ExternalDataType = LinkedData.ExternalDataTypes.Excel2007) And Right(externalData.ExternalDataTableName, 1) = "$" Then
-            sheetName = Left(externalData.ExternalDataTableName, Len(externalData.ExternalDataTableName) - 1)
-        ElseIf (externalData.ExternalDataType = LinkedData.ExternalDataTypes.Excel Or externalData.ExternalDataType = LinkedData.ExternalDataTypes.Excel2007) And Right(externalData.ExternalDataTableName, 1) = "'" And Left(externalData.ExternalDataTableName, 1) = "'" Then
+        If (externalData.ExternalDataType = LinkedData.ExternalDataTypes.Excel Or externalData.ExternalDataType = LinkedData.ExternalDataTypes.Excel2007) And Strings.Right(externalData.ExternalDataTableName, 1) = "$" Then
+            sheetName = Strings.Left(externalData.ExternalDataTableName, Len(externalData.ExternalDataTableName) - 1)
+        ElseIf (externalData.ExternalDataType = LinkedData.ExternalDataTypes.Excel Or externalData.ExternalDataType = LinkedData.ExternalDataTypes.Excel2007) And Strings.Right(externalData.ExternalDataTableName, 1) = "'" And Strings.Left(externalData.ExternalDataTableName, 1) = "'" Then
             sheetName = Mid(externalData.ExternalDataTableName, 2, Len(externalData.ExternalDataTableName) - 3)
         ElseIf externalData.ExternalDataType = LinkedData.ExternalDataTypes.SQLServer Then
             'txSourcePath contains SERVERNAME/NETWORKLOC
@@ -111,36 +111,36 @@ ErrorHandler:
                 Case LinkedData.ExternalDataTypes.Access, LinkedData.ExternalDataTypes.Access2007
                     ' The extension is checked on the last characters, ignoring case, so
                     ' "Orders.ACCDB" and "old.mdb" both pass.
-                    If (Not LCase(Right(OpenFileDialog1.FileName, 5)) = "accdb") And (Not LCase(Right(OpenFileDialog1.FileName, 3)) = "mdb") Then
+                    If (Not LCase(Strings.Right(OpenFileDialog1.FileName, 5)) = "accdb") And (Not LCase(Strings.Right(OpenFileDialog1.FileName, 3)) = "mdb") Then
                         MsgBox(OpenFileDialog1.FileName + " not a " + cmboDataSourceType.Text + " file")
                         Exit Sub
                     End If
                     'try to add figure out the table name from this connection
                     fillTables(OpenFileDialog1.FileName)
                 Case LinkedData.ExternalDataTypes.Excel, LinkedData.ExternalDataTypes.Excel2007
-                    If (Not LCase(Right(OpenFileDialog1.FileName, 4)) = "xlsx") And (Not LCase(Right(OpenFileDialog1.FileName, 3)) = "xls") Then
+                    If (Not LCase(Strings.Right(OpenFileDialog1.FileName, 4)) = "xlsx") And (Not LCase(Strings.Right(OpenFileDialog1.FileName, 3)) = "xls") Then
                         MsgBox(OpenFileDialog1.FileName + " not a " + cmboDataSourceType.Text + " file")
                         Exit Sub
                     End If
                     'try to add figure out the table name from this connection
                     fillTables(OpenFileDialog1.FileName)
                 Case LinkedData.ExternalDataTypes.Text
-                    If Not LCase(Right(OpenFileDialog1.FileName, 3)) = "txt" Then
+                    If Not LCase(Strings.Right(OpenFileDialog1.FileName, 3)) = "txt" Then
                         MsgBox(OpenFileDialog1.FileName + " not a " + cmboDataSourceType.Text + " file")
                         Exit Sub
                     End If
                 Case LinkedData.ExternalDataTypes.CSV
-                    If Not LCase(Right(OpenFileDialog1.FileName, 3)) = "csv" Then
+                    If Not LCase(Strings.Right(OpenFileDialog1.FileName, 3)) = "csv" Then
                         MsgBox(OpenFileDialog1.FileName + " not a " + cmboDataSourceType.Text + " file")
                         Exit Sub
                     End If
                 Case LinkedData.ExternalDataTypes.MidaDexDataFile
-                    If Not LCase(Right(OpenFileDialog1.FileName, 3)) = "idf" Then
+                    If Not LCase(Strings.Right(OpenFileDialog1.FileName, 3)) = "idf" Then
                         MsgBox(OpenFileDialog1.FileName + " not a " + cmboDataSourceType.Text)
                         Exit Sub
                     End If
                 Case LinkedData.ExternalDataTypes.ODBC_FileDSN
-                    If Not LCase(Right(OpenFileDialog1.FileName, 3)) = "dsn" Then
+                    If Not LCase(Strings.Right(OpenFileDialog1.FileName, 3)) = "dsn" Then
                         MsgBox(OpenFileDialog1.FileName + " not a " + cmboDataSourceType.Text)
                         Exit Sub
                     Else
@@ -174,7 +174,7 @@ ErrorHandler:
         ' any failure after that goes to errorOut.
         Dim attempt As Integer
         cmboSourceTable.Items.Clear()
-        Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+        Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
         attempt = 1
 startOver:
         Try
@@ -229,14 +229,14 @@ startOver:
                     Else
                         'This search is for a specific table name selection...
                         If .Rows(rowI).Item("TABLE_TYPE").ToString = "TABLE" Then
-                            If (Not tableName = "Database") And (Not Right(tableName, 10) = "Print_Area") Then
+                            If (Not tableName = "Database") And (Not Strings.Right(tableName, 10) = "Print_Area") Then
                                 ' Same stripping as in the constructor: "Sheet1$" shows as
                                 ' "Sheet1" and "'My Sheet$'" shows as "My Sheet". butLinkData adds
                                 ' the suffix and quotes back.
-                                If Left(cmboDataSourceType.Text, 5) = "Excel" And Right(tableName, 1) = "$" Then
+                                If Strings.Left(cmboDataSourceType.Text, 5) = "Excel" And Strings.Right(tableName, 1) = "$" Then
                                     'remove the $ for searching...
-                                    tableName = Left(tableName, Len(tableName) - 1)
-                                ElseIf Left(cmboDataSourceType.Text, 5) = "Excel" And Right(tableName, 1) = "'" And Left(tableName, 1) = "'" Then
+                                    tableName = Strings.Left(tableName, Len(tableName) - 1)
+                                ElseIf Strings.Left(cmboDataSourceType.Text, 5) = "Excel" And Strings.Right(tableName, 1) = "'" And Strings.Left(tableName, 1) = "'" Then
                                     'remove the ' for searching and display...
                                     tableName = Mid(tableName, 2, Len(tableName) - 3)
                                 End If
@@ -260,7 +260,7 @@ startOver:
                     GoTo startOver
                 Else
                     Err.Clear()
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                     LinkedData.ACE_Validation_And_Install(True)
                     MsgBox("Please relink the datasource after installation is complete")
                 End If
@@ -268,7 +268,7 @@ startOver:
                 Call Debugger.errorOut("Could not read from data source", False, False, 0, Nothing)
             End If
         End Try
-        Me.Cursor = Windows.Forms.Cursors.Default 'done
+        Me.Cursor = System.Windows.Forms.Cursors.Default 'done
     End Sub
 
     Private Sub cmboDataSourceType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -475,9 +475,9 @@ ErrorHandler:
             last1 -= 1
         Loop
         If cmboSourceTable.Text = "" Then
-            DataGrid1.CaptionText = "Project currently linked to - " + Right(txSourcePath.Text, Len(txSourcePath.Text) - last1)
+            DataGrid1.CaptionText = "Project currently linked to - " + Strings.Right(txSourcePath.Text, Len(txSourcePath.Text) - last1)
         Else
-            DataGrid1.CaptionText = "Project currently linked to - " + Right(txSourcePath.Text, Len(txSourcePath.Text) - last1) + ":" + cmboSourceTable.Text
+            DataGrid1.CaptionText = "Project currently linked to - " + Strings.Right(txSourcePath.Text, Len(txSourcePath.Text) - last1) + ":" + cmboSourceTable.Text
         End If
         Exit Sub
 ErrorHandler:
@@ -498,9 +498,9 @@ ErrorHandler:
                 If txSourcePath.Text = "" Or cmboSourceTable.Text = "" Then
                     MsgBox("Both Source Path and Source Table must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     externalData.linkExternalAccess2007File(txSourcePath.Text, cmboSourceTable.Text, ckEmbedData.Checked)
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case LinkedData.ExternalDataTypes.Access
                 ' An accdb file needs ACE even under the older Access type, so the check runs only
@@ -511,15 +511,15 @@ ErrorHandler:
                 If txSourcePath.Text = "" Or cmboSourceTable.Text = "" Then
                     MsgBox("Both Source Path and Source Table must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     externalData.linkExternalAccessFile(txSourcePath.Text, cmboSourceTable.Text, ckEmbedData.Checked)
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case LinkedData.ExternalDataTypes.Excel2007
                 If txSourcePath.Text = "" Or cmboSourceTable.Text = "" Then
                     MsgBox("Both Source Path and Source Sheet must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     ' Sheet names with a space are sent quoted, so "My Sheet" becomes "'My
                     ' Sheet$'" and "Sheet1" becomes "Sheet1$". The constructor and fillTables undo
                     ' this for display.
@@ -528,7 +528,7 @@ ErrorHandler:
                     Else
                         externalData.linkExternalExcel2007File(txSourcePath.Text, cmboSourceTable.Text + "$", ckHeaderRow.Checked, ckEmbedData.Checked)
                     End If
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case LinkedData.ExternalDataTypes.Excel
                 ' An xlsx file needs ACE even under the older Excel type, so the check runs only
@@ -539,29 +539,29 @@ ErrorHandler:
                 If txSourcePath.Text = "" Or cmboSourceTable.Text = "" Then
                     MsgBox("Both Source Path and Source Sheet must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     If InStr(cmboSourceTable.Text, " ", CompareMethod.Text) > 0 Then
                         externalData.linkExternalExcelFile(txSourcePath.Text, "'" + cmboSourceTable.Text + "$'", ckHeaderRow.Checked, ckEmbedData.Checked)
                     Else
                         externalData.linkExternalExcelFile(txSourcePath.Text, cmboSourceTable.Text + "$", ckHeaderRow.Checked, ckEmbedData.Checked)
                     End If
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case LinkedData.ExternalDataTypes.CSV, LinkedData.ExternalDataTypes.Text
                 If txSourcePath.Text = "" Then
                     MsgBox("A Source Path must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     externalData.linkExternalCSVTextFile(txSourcePath.Text, ckHeaderRow.Checked, ckEmbedData.Checked)
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case LinkedData.ExternalDataTypes.MidaDexDataFile
                 If txSourcePath.Text = "" Then
                     MsgBox("A Source Path must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     externalData.linkExternalMidaDexDataFile(txSourcePath.Text, ckEmbedData.Checked)
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case LinkedData.ExternalDataTypes.SQLServer
                 If txSourcePath.Text = "" Then
@@ -571,33 +571,33 @@ ErrorHandler:
                 ElseIf cmboSourceTable.Text = "" Then
                     MsgBox("A Source Table must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     externalData.linkExternalSQLServerFile(txSourcePath.Text, cmboDataBaseName.Text, cmboSourceTable.Text, ckEmbedData.Checked)
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case LinkedData.ExternalDataTypes.Oracle
                 If txSourcePath.Text = "" Or cmboSourceTable.Text = "" Then
                     MsgBox("Both Server Name and Source Table must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     externalData.linkExternalOracle(txSourcePath.Text, cmboSourceTable.Text, ckEmbedData.Checked)
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case LinkedData.ExternalDataTypes.ODBC_DSN
                 If txSourcePath.Text = "" Or cmboDataBaseName.Text = "" Then
                     MsgBox("Both DSN Name and Source Table must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     externalData.linkExternalODBC_DSN(txSourcePath.Text, cmboDataBaseName.Text, ckEmbedData.Checked)
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case LinkedData.ExternalDataTypes.ODBC_FileDSN
                 If txSourcePath.Text = "" Or cmboDataBaseName.Text = "" Then
                     MsgBox("Both Source Path and Source Table must be provided", MsgBoxStyle.Critical, "Error")
                 Else
-                    Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+                    Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
                     externalData.linkExternalODBC_FileDSN(txSourcePath.Text, cmboDataBaseName.Text, ckEmbedData.Checked)
-                    Me.Cursor = Windows.Forms.Cursors.Default 'done
+                    Me.Cursor = System.Windows.Forms.Cursors.Default 'done
                 End If
             Case Else
                 MsgBox("Error in Data Linking: Unexpected Data Source Type")
@@ -653,7 +653,7 @@ ErrorHandler:
 
     Private Sub butClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butClose.Click
         On Error GoTo ErrorHandler
-        Me.Cursor = Windows.Forms.Cursors.WaitCursor 'will take a while
+        Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'will take a while
         Me.Close()
         Exit Sub
 ErrorHandler:

@@ -324,7 +324,7 @@ ErrorHandler:
             ' OK continues printing and, if the box is ticked, stores the current stamp so this
             ' printer is not warned again until the stamp changes. Any other result stops the
             ' print.
-            If frm2.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            If frm2.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 If frm2.ckDisableWarning.Checked = True Then
                     regKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\" & companyName & "\\Barcode Label Software\\StopWarningPrinters", True)
                     If regKey Is Nothing Then
@@ -354,7 +354,7 @@ ErrorHandler:
 
         Dim printerName As String = Me.cmboPrinter.GetItemText(Me.cmboPrinter.Items(Me.cmboPrinter.SelectedIndex))
         If Not isDriverOK(printerName) Then
-            Me.DialogResult = Windows.Forms.DialogResult.Abort
+            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
             Exit Sub
         End If
 
@@ -369,16 +369,16 @@ ErrorHandler:
                 'set the amount of labels to print if the data source is populated
                 If .getCanvas.ExternalDataSet Is Nothing Then
                     lastLabelNumberToPrint = 1
-                ElseIf .getCanvas.getLabelComp(1).linkedDataTable Is Nothing Then
+                ElseIf .getCanvas.ExternalData(1).linkedDataTable Is Nothing Then
                     lastLabelNumberToPrint = 1
                 Else
                     lastLabelNumberToPrint = 1
                     ' The last label is the largest row count among the linked tables, with a
                     ' minimum of 1. For example, tables of 40 and 120 rows print labels 1 to 120.
                     For i = 1 To .getCanvas.ExternalDataSet.AllLinkedData.Count
-                        If Not IsNothing(.getCanvas.getLabelComp(i).linkedDataTable) Then
-                            If lastLabelNumberToPrint < .getCanvas.getLabelComp(i).linkedDataTable.Rows.Count Then
-                                lastLabelNumberToPrint = .getCanvas.getLabelComp(i).linkedDataTable.Rows.Count
+                        If Not IsNothing(.getCanvas.ExternalData(i).linkedDataTable) Then
+                            If lastLabelNumberToPrint < .getCanvas.ExternalData(i).linkedDataTable.Rows.Count Then
+                                lastLabelNumberToPrint = .getCanvas.ExternalData(i).linkedDataTable.Rows.Count
                             End If
                         End If
                     Next i
@@ -409,7 +409,7 @@ ErrorHandler:
                     lastLabelNumberToPrint = Math.Abs(CInt(nudLastLabel.Text))
                 End If
                 If .setPrintRange(firstLabelNumberToPrint, lastLabelNumberToPrint) = False Then
-                    Me.DialogResult = Windows.Forms.DialogResult.Abort
+                    Me.DialogResult = System.Windows.Forms.DialogResult.Abort
                     Exit Sub 'setPrintRange shows error
                 End If
             Else
@@ -443,7 +443,7 @@ ErrorHandler:
         mPrintOptions.UseSubsetForFirstPageOnly = Me.ckUseSubsetOnFirstPageOnly.Checked
         If Me.cmboPrinter.SelectedIndex = -1 Then
             MsgBox("First select a valid printer.", MsgBoxStyle.Information)
-            Me.DialogResult = Windows.Forms.DialogResult.Abort
+            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
         Else
             mPrintOptions.PrinterName = Me.cmboPrinter.GetItemText(Me.cmboPrinter.Items(Me.cmboPrinter.SelectedIndex))
         End If
@@ -464,7 +464,7 @@ ErrorHandler:
             ' floating division, so 30001 labels at 30 per page gives 1000.03 and is blocked.
             If ((lastLabelNumberToPrint - firstLabelNumberToPrint + 1) / mPrintOptions.LabelsToPrintPerPage) > 1000 Then
                 MsgBox("The maximum pages allowed to preview is 1000.", MsgBoxStyle.Information)
-                Me.DialogResult = Windows.Forms.DialogResult.Abort
+                Me.DialogResult = System.Windows.Forms.DialogResult.Abort
             End If
         End If
 
@@ -477,7 +477,7 @@ ErrorHandler:
 
     Private Sub butCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butCancel.Click
         On Error GoTo ErrorHandler
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
 
         Exit Sub
@@ -559,11 +559,11 @@ ErrorHandler:
                         Me.rbAll.Visible = False
                         Me.lblAll.Visible = False
                         Me.rbRange.Checked = True
-                    ElseIf .getCanvas.getLabelComp(1) Is Nothing Then
+                    ElseIf .getCanvas.ExternalData(1) Is Nothing Then
                         Me.rbAll.Visible = False
                         Me.lblAll.Visible = False
                         Me.rbRange.Checked = True
-                    ElseIf .getCanvas.getLabelComp(1).linkedDataTable Is Nothing Then
+                    ElseIf .getCanvas.ExternalData(1).linkedDataTable Is Nothing Then
                         Me.rbAll.Visible = False
                         Me.lblAll.Visible = False
                         Me.rbRange.Checked = True
@@ -580,16 +580,16 @@ ErrorHandler:
 
 
             If Not .getCanvas.ExternalDataSet Is Nothing Then
-                If Not .getCanvas.getLabelComp(1) Is Nothing Then
-                    If Not .getCanvas.getLabelComp(1).linkedDataTable Is Nothing Then
+                If Not .getCanvas.ExternalData(1) Is Nothing Then
+                    If Not .getCanvas.ExternalData(1).linkedDataTable Is Nothing Then
                         'set the amount of labels to print if the data source is populated
                         Dim i As Integer
 
                         Dim maxLabels As Integer = 1
                         For i = 1 To .getCanvas.ExternalDataSet.AllLinkedData.Count
-                            If Not .getCanvas.getLabelComp(i).linkedDataTable Is Nothing Then
-                                If maxLabels < .getCanvas.getLabelComp(i).linkedDataTable.Rows.Count Then
-                                    maxLabels = .getCanvas.getLabelComp(i).linkedDataTable.Rows.Count
+                            If Not .getCanvas.ExternalData(i).linkedDataTable Is Nothing Then
+                                If maxLabels < .getCanvas.ExternalData(i).linkedDataTable.Rows.Count Then
+                                    maxLabels = .getCanvas.ExternalData(i).linkedDataTable.Rows.Count
                                 End If
                             End If
                         Next i
@@ -661,7 +661,7 @@ ErrorHandler:
     Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
         On Error GoTo ErrorHandler
         If e.KeyValue = Keys.Escape Then
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Me.Close()
         ElseIf e.KeyCode = Keys.F1 Then
             HelpFile.Open()
@@ -716,7 +716,7 @@ ErrorHandler:
     Private Sub butPrinterProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butPrinterProperties.Click
         Me.PrintDialog1.PrinterSettings.PrinterName = Me.cmboPrinter.GetItemText(Me.cmboPrinter.SelectedItem)
 
-        If Me.PrintDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+        If Me.PrintDialog1.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
             ' The document settings and the saved printer name follow the dialog only on OK, and
             ' the combo is moved to the chosen printer.
             mPrintOptions.PrintDocument1.PrinterSettings = Me.PrintDialog1.PrinterSettings

@@ -116,12 +116,12 @@ init_Error:
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub butCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
     Private Sub butOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butOK.Click
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         ' The print document is released here, so the form cannot be reused after OK.
         mPrintDocument.Dispose()
         ps.saveKnownPrinters()
@@ -130,10 +130,10 @@ init_Error:
     End Sub
     Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
         On Error GoTo ErrHand
-        If e.KeyValue = Windows.Forms.Keys.Escape Then
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        If e.KeyValue = System.Windows.Forms.Keys.Escape Then
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Me.Close()
-        ElseIf e.KeyCode = Windows.Forms.Keys.F1 Then
+        ElseIf e.KeyCode = System.Windows.Forms.Keys.F1 Then
             HelpFile.Open()
         End If
 Leave_Proc:

@@ -5,11 +5,11 @@ Public Class frmPrinterWarning
     End Sub
     Private Sub butContinue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butContinue.Click
         ' ShowDialog returns this result to the caller; OK means go ahead and print.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
     Private Sub butCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
     Private Sub lblDisableWarning_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblDisableWarning.Click

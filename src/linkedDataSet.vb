@@ -155,7 +155,7 @@ Public Class LinkedDataSet '' mainly here to create new LinkedData objects, and 
             If ld IsNot Nothing Then
                 ' Only tables drawn from an outside source are reloaded; Embedded and None have
                 ' nothing to re-read.
-                If ld.ExternalDataType <> LinkedData.ExternalDataTypes.Embedded And Not ld.ExternalDataType = LinkedData.ExternalDataTypes.None Then
+                If ld.ExternalDataType <> MidaDex.LinkedData.ExternalDataTypes.Embedded And Not ld.ExternalDataType = MidaDex.LinkedData.ExternalDataTypes.None Then
                     ld.refresh()
                 End If
             End If
@@ -169,7 +169,7 @@ Public Class LinkedDataSet '' mainly here to create new LinkedData objects, and 
         For x As Integer = 1 To AllLinkedData.Count
             Dim ld As LinkedData = LinkedData(x)
             If ld IsNot Nothing Then
-                If Not ld.ExternalDataType = LinkedData.ExternalDataTypes.Embedded And Not ld.ExternalDataType = LinkedData.ExternalDataTypes.None Then
+                If Not ld.ExternalDataType = MidaDex.LinkedData.ExternalDataTypes.Embedded And Not ld.ExternalDataType = MidaDex.LinkedData.ExternalDataTypes.None Then
                     Return True
                 End If
             End If

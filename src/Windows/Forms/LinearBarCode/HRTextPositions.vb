@@ -4,6 +4,7 @@ Namespace Windows.Forms.LinearBarCode
         ''' Top is 0, the value of an unset position.
         ''' </summary>
         Top
+        Above = Top
         Bottom
     End Enum
 End Namespace

@@ -9,6 +9,7 @@ Namespace Windows.Forms.LinearBarCode
         ''' Quarter-turn count 0 to 3, not the angle itself.
         ''' </summary>
         Zero_Degrees
+        Normal = Zero_Degrees
         Ninety_Degrees
         One_Hundred_Eighty_Degrees
         Two_Hundred_Seventy_Degrees

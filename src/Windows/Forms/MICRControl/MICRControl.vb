@@ -10,7 +10,7 @@ Partial Public Class MICRControl
 
 	' *** Instance variables *** 
 	Private mOneBitPerPixelImage As Boolean
-	Private mRotationAngle As RotationAngles
+	Private mRotationAngle As Global.RotationAngles
 	Private MICR_bmp As Bitmap
 	Dim topMarginPixels, leftMarginPixels, charSpacingPixels As Integer
 	Dim FontToDraw As MicrFont
@@ -159,11 +159,11 @@ Partial Public Class MICRControl
 		End Get
 	End Property
 	<Description("The rotation of the MICR text within the control area.")> _
-	Public Property RotationAngle() As RotationAngles
+	Public Property RotationAngle() As Global.RotationAngles
 		Get
 			Return mRotationAngle
 		End Get
-		Set(ByVal Value As RotationAngles)
+		Set(ByVal Value As Global.RotationAngles)
 			mRotationAngle = Value
 			GetNewBitmap = True
 			Refresh()
@@ -236,18 +236,18 @@ Partial Public Class MICRControl
 			Dim rf As RotateFlipType = RotateFlipType.RotateNoneFlipNone
 
 			leftMarginPixels = CInt(Fix(leftMarginIN * grfx.DpiX))
-			If mRotationAngle = RotationAngles.Zero_Degrees Then
+			If mRotationAngle = Global.RotationAngles.Zero_Degrees Then
 				rf = RotateFlipType.RotateNoneFlipNone
 				' Spacing follows the text run, which uses DpiX when the text is horizontal and
 				' DpiY at 90 and 270 degrees. For example, 0.011 in at 96 dpi gives 1 px.
 				charSpacingPixels = CInt(Fix(mCharacterSpacing * .DpiX))
-			ElseIf mRotationAngle = RotationAngles.Ninety_Degrees Then
+			ElseIf mRotationAngle = Global.RotationAngles.Ninety_Degrees Then
 				rf = RotateFlipType.Rotate90FlipNone
 				charSpacingPixels = CInt(Fix(mCharacterSpacing * .DpiY))
-			ElseIf mRotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+			ElseIf mRotationAngle = Global.RotationAngles.One_Hundred_Eighty_Degrees Then
 				rf = RotateFlipType.Rotate180FlipNone
 				charSpacingPixels = CInt(Fix(mCharacterSpacing * .DpiX))
-			ElseIf mRotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
+			ElseIf mRotationAngle = Global.RotationAngles.Two_Hundred_Seventy_Degrees Then
 				rf = RotateFlipType.Rotate270FlipNone
 				charSpacingPixels = CInt(Fix(mCharacterSpacing * .DpiY))
 			End If
@@ -345,7 +345,7 @@ Partial Public Class MICRControl
 		' For example, a 9 px top margin gives (18 + 10) * 1 = 28 px.
 		Dim totalHeight As Single = CSng((topMarginPixels * 2 + 10) * characterHeight)
 		Dim z As Size = ClientSize
-		If mRotationAngle = RotationAngles.Zero_Degrees OrElse mRotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+		If mRotationAngle = Global.RotationAngles.Zero_Degrees OrElse mRotationAngle = Global.RotationAngles.One_Hundred_Eighty_Degrees Then
 			z.Width = CInt(Fix(totalWidth))
 			z.Height = CInt(Fix(totalHeight))
 		Else
@@ -379,7 +379,7 @@ Partial Public Class MICRControl
 		' wide, and 48*2 + 60 = 156 px high.
 		Dim myWidth As Integer = (55 * UserData.Length + charSpacingPixels * UserData.Length + leftMarginPixels * 2)
 		myWidth = CInt(Fix(myWidth * characterWidth))
-		If mRotationAngle = RotationAngles.Zero_Degrees OrElse mRotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+		If mRotationAngle = Global.RotationAngles.Zero_Degrees OrElse mRotationAngle = Global.RotationAngles.One_Hundred_Eighty_Degrees Then
 			MICR_bmp = New Bitmap(myWidth, myHeight)
 		Else
 			MICR_bmp = New Bitmap(myHeight, myWidth)
@@ -399,13 +399,13 @@ Partial Public Class MICRControl
 		grfx.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
 
 		Dim rf As RotateFlipType = RotateFlipType.RotateNoneFlipNone
-		If mRotationAngle = RotationAngles.Zero_Degrees Then
+		If mRotationAngle = Global.RotationAngles.Zero_Degrees Then
 			rf = RotateFlipType.RotateNoneFlipNone
-		ElseIf mRotationAngle = RotationAngles.Ninety_Degrees Then
+		ElseIf mRotationAngle = Global.RotationAngles.Ninety_Degrees Then
 			rf = RotateFlipType.Rotate90FlipNone
-		ElseIf mRotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+		ElseIf mRotationAngle = Global.RotationAngles.One_Hundred_Eighty_Degrees Then
 			rf = RotateFlipType.Rotate180FlipNone
-		ElseIf mRotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
+		ElseIf mRotationAngle = Global.RotationAngles.Two_Hundred_Seventy_Degrees Then
 			rf = RotateFlipType.Rotate270FlipNone
 		End If
 

@@ -81,9 +81,9 @@ Partial Class frmBarcodeProperties
     Friend lblAztecErrorCorrectionLevel As System.Windows.Forms.Label
     Private cmboAztecErrorCorrectionLevel As System.Windows.Forms.ComboBox
     Private tbSize As System.Windows.Forms.TabPage
-    Friend nbAztecXDim As MidaDex.Windows.Forms.NumberBox
-    Friend nbAztecTopMargin As MidaDex.Windows.Forms.NumberBox
-    Friend nbAztecLeftMargin As MidaDex.Windows.Forms.NumberBox
+    Friend nbAztecXDim As MidaDex.NumberBox
+    Friend nbAztecTopMargin As MidaDex.NumberBox
+    Friend nbAztecLeftMargin As MidaDex.NumberBox
     Friend lblAztecXDimUnits As System.Windows.Forms.Label
     Friend lblAztecXDim As System.Windows.Forms.Label
     Friend lblAztecLeftMarginUnits As System.Windows.Forms.Label

@@ -303,7 +303,7 @@ Public Class frmBarcodeProperties
     ''' Lines labels up beside their controls by measured text width, then fills every control from
     ''' mBarcode in the given units.
     ''' </summary>
-    Sub ReInitializePropertyPageValues(ByVal units As UnitTypes.supportedUnits)
+    Sub ReInitializePropertyPageValues(ByVal units As supportedUnits)
         Dim tmpSymbology As String
         Dim symbology As String
         Dim count As Integer
@@ -623,7 +623,7 @@ Public Class frmBarcodeProperties
         End Try
     End Sub
 
-    Private Sub LoadCaptionValues(ByVal units As UnitTypes.supportedUnits)
+    Private Sub LoadCaptionValues(ByVal units As supportedUnits)
         Me.txtBottomCaption.Text = mBarcode.CaptionBelow
         Dim alignment As String
         alignment = mBarcode.CaptionBottomAlignment.ToString
@@ -690,10 +690,10 @@ Public Class frmBarcodeProperties
     End Sub
 
     Public Sub showPropertyDialogBox()
-        showPropertyDialogBox(UnitTypes.supportedUnits.cm)
+        showPropertyDialogBox(supportedUnits.cm)
     End Sub
 
-    Public Sub showPropertyDialogBox(ByVal units As UnitTypes.supportedUnits)
+    Public Sub showPropertyDialogBox(ByVal units As supportedUnits)
         ' Controls and the pending colours are reloaded from mBarcode on every show, so those
         ' edits left unapplied last time are replaced. The first tab is selected each time.
         ReInitializePropertyPageValues(units)

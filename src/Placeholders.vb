@@ -1,0 +1,714 @@
+' SCAFFOLDING ONLY: placeholder declarations of the classes that the open issues fill in, so that the
+' rest of the first commit compiles meanwhile. Each one leaves this file when its issue lands.
+Namespace Global.System.Windows.Forms
+    Public Class Ribbon : Inherits Control
+        Public Property CaptionBarHeight As Object
+        Public Property Renderer As Object
+        Public Property TabsMargin As Object
+        Public Property Tabs As Object
+        Public Property QuickAcessToolbar As Object
+        Public Property OrbImage As Object
+        Public Property OrbDropDown As Object
+        Public Property Minimized As Object
+        Public Property ActiveTab As Object
+        Public Event ActiveTabChanged As EventHandler
+        Public Event OrbClicked As EventHandler
+    End Class
+    Public Class RibbonForm : Inherits Form
+        Public Property Ribbon As Ribbon
+        Public Property Helper As RibbonFormHelper
+    End Class
+    Public Class RibbonFormHelper
+        Public Sub SetMargins(ByVal p As Padding)
+        End Sub
+    End Class
+    Public Class RibbonTab
+        Public Sub Activate()
+        End Sub
+        Public Property Visible As Object
+        Public Property Text As Object
+        Public Property Panels As Object
+        Public Event ActiveChanged As EventHandler
+    End Class
+    Public Class RibbonPanel
+        Public Property Bounds As Object
+        Public Property Visible As Object
+        Public Property ButtonMoreEnabled As Object
+        Public Property Text As Object
+        Public Property Items As Object
+        Public Property Image As Object
+        Public Property ButtonMoreVisible As Object
+        Public Event Click As EventHandler
+    End Class
+    Public Class RibbonItem
+        Public Enum RibbonItemTextAlignment
+            Left
+            Center
+            Right
+        End Enum
+        Public Event Click As EventHandler
+        Public Event CheckBoxCheckChanged As EventHandler
+        Public Event DropDownShowing As EventHandler
+    End Class
+    Public Class RibbonItemCollection : Inherits List(Of RibbonItem)
+    End Class
+    Public Class RibbonButton : Inherits RibbonItem
+        Public Event MouseUp As MouseEventHandler
+        Public Sub New(Optional ByVal t As String = "")
+        End Sub
+        Public Property Visible As Object
+        Public Property CheckedGroup As Object
+        Public Property Style As Object
+        Public Property TextAlignment As Object
+        Public Property DropDownItems As Object
+        Public Property MaxSizeMode As Object
+        Public Property DrawIconsBar As Object
+        Public Property Checked As Object
+        Public Property CheckOnClick As Object
+        Public Property ToolTipTitle As Object
+        Public Property ToolTip As Object
+        Public Property Text As Object
+        Public Property SmallImage As Object
+        Public Property MinSizeMode As Object
+        Public Property Image As Object
+        Public Property DropDownArrowDirection As Object
+        Public Property Enabled As Object
+    End Class
+    Public Class RibbonButtonList : Inherits RibbonItem
+        Public Property ToolTipTitle As Object
+        Public Property ToolTip As Object
+        Public Property Text As Object
+        Public Property MinSizeMode As Object
+        Public Property MaxSizeMode As Object
+        Public Property ItemsWideInMediumMode As Object
+        Public Property ItemsWideInLargeMode As Object
+        Public Property ItemsSizeInDropwDownMode As Object
+        Public Property Image As Object
+        Public Property FlowToBottom As Object
+        Public Property DropDownItems As Object
+        Public Property ButtonsSizeMode As Object
+        Public Property Buttons As Object
+    End Class
+    Public Class RibbonCheckBox : Inherits RibbonItem
+        Public Property Visible As Object
+        Public Property CheckedGroup As Object
+        Public Property Text As Object
+        Public Property Checked As Object
+    End Class
+    Public Class RibbonComboBox : Inherits RibbonItem
+        Public Property DropDownItems As Object
+        Public Property TextBoxWidth As Object
+        Public Property TextBoxText As Object
+        Public Property Text As Object
+    End Class
+    Public Class RibbonSeparator : Inherits RibbonItem
+    End Class
+    Public Class RibbonOrbMenuItem : Inherits RibbonButton
+        Public Property Style As Object
+        Public Property DropDownItems As Object
+        Public Property Text As Object
+        Public Property SmallImage As Object
+        Public Property Image As Object
+        Public Property DropDownArrowDirection As Object
+        Public Property Enabled As Object
+    End Class
+    Public Class RibbonOrbRecentItem : Inherits RibbonButton
+        Public Property SmallImage As Object
+        Public Property Image As Object
+        Public Property ToolTip As Object
+        Public Property Text As Object
+        Public Property Enabled As Object
+    End Class
+    Public Class RibbonOrbOptionButton : Inherits RibbonButton
+        Public Property Text As Object
+        Public Property SmallImage As Object
+        Public Property Image As Object
+    End Class
+    Public Class RibbonElementPaintEventArgs : Inherits EventArgs
+    End Class
+    Public Class RibbonElementMeasureSizeEventArgs : Inherits EventArgs
+    End Class
+    Public Delegate Sub RibbonElementPopupEventHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Public Class RibbonProfessionalRenderer
+        Public Property ColorTable As Object
+    End Class
+    Public Class RibbonProfesionalRendererColorTableBlack
+    End Class
+    Public Enum RibbonElementSizeMode
+        None
+        Medium
+        Compact
+        Large
+    End Enum
+End Namespace
+Namespace Global.System.Windows.Forms.RibbonHelpers
+    Public Class WinApi
+        Public Structure MARGINS
+            Public a As Integer
+            Public Sub New(ByVal l As Integer, ByVal r As Integer, ByVal t As Integer, ByVal b As Integer)
+            End Sub
+        End Structure
+        Public Shared Sub FillForGlass(ByVal g As Graphics, ByVal r As Rectangle)
+        End Sub
+        Public Shared Function DwmExtendFrameIntoClientArea(ParamArray a() As Object) As Object
+        End Function
+        Public Shared Property IsVista As Object
+    End Class
+End Namespace
+Namespace Windows.Forms.LinearBarCode
+    Public Class LinearEncoder : Inherits UserControl
+        Public symbology As Symbologies
+        Public Property applyTilde As Object
+        Public Property fiveSuplement As Object
+        Public Property setUPCEEven As Object
+        Public Property setUPCEOdd As Object
+        Public Property UPCESystem1 As Object
+        Public Property UPCESystem0 As Object
+        Public Property setEANRight As Object
+        Public Property setEANLeftB As Object
+        Public Property setEANCode As Object
+        Public Property setEANLeftA As Object
+        Public Property setUPCARight As Object
+        Public Property setUPCALeft As Object
+        Public Property setPOSTNET As Object
+        Public Property setPLANET As Object
+        Public Property CODE93_BAR_PATTERN As Object
+        Public Property CODE11_BAR_PATTERN As Object
+        Public Property set11 As Object
+        Public Property setCODABAR As Object
+        Public Property CODABAR_BAR_PATTERN As Object
+        Public Property setMSI As Object
+        Public Property set25 As Object
+        Public Property set128 As Object
+        Public Property set128C As Object
+        Public Property set128A As Object
+        Public Property set128B As Object
+        Public Property CODE128_BAR_PATTERN As Object
+        Public Property set39 As Object
+        Public Property CODE39_BAR_PATTERN As Object
+        Public Property TELEPEN_STOP As Object
+        Public Property TELEPEN_START As Object
+        Public Property setTELEPEN As Object
+        Public Property findChar As Object
+        Public Property EnsureNumber As Object
+        Public Property set93 As Object
+        Public Property UPCEANSupplement As Object
+        Public Property blnUPCEANSupplement5 As Object
+        Public Property blnUPCEANSupplement2 As Object
+        Public Property checkCharacter As Object
+        Public Function ClearTableValues(ParamArray a() As Object) As Object
+        End Function
+        Public Property HRText As Object
+        Public Property EncodedData As Object
+        Public Function EncodeDataForBarcoding(ParamArray a() As Object) As Object
+        End Function
+        Public Property DataErrors As Object
+        Public Function InitializeComponent(ParamArray a() As Object) As Object
+        End Function
+        Public Property UserData As Object
+        Public Property Code128CharacterSet As Object
+        Public Property inCODABARStopChar As Object
+        Public Property inCODABARStartChar As Object
+        Public Property inUPCESystem As Object
+        Public Property inCheckCharacterInText As Object
+    End Class
+End Namespace
+Namespace Windows.Forms.QRCodeBarcode
+    Public Class QRCodeBarcodeEncoder : Inherits UserControl
+        Public Property version As Object
+        Public Property encodingMode As Object
+        Public Property applyTilde As Object
+        Public Property ec As Object
+        Public Property applyBestMask As Object
+        Public Property UserData As Object
+        Public Property FontEncodeQR As Object
+        Public Function InitializeComponent(ParamArray a() As Object) As Object
+        End Function
+        Public Property EncodeMatrix As Object
+        Public Property QRBmpSize As Object
+    End Class
+End Namespace
+Namespace Windows.Forms.QRCodeBarcode.PropertyPage
+    Public Class frmBarcodeProperties : Inherits Form
+        Public Sub New(ParamArray a() As Object)
+        End Sub
+        Public Sub ReInitializePropertyPageValues(ParamArray a() As Object)
+        End Sub
+        Public Function showPropertyDialogBox(ParamArray a() As Object) As Object
+        End Function
+        Public Sub apply_SizeProperites()
+        End Sub
+        Public Sub apply_ColorProperites()
+        End Sub
+        Public Sub apply_PDF_Properties()
+        End Sub
+        Public Sub apply_QRCode_Properties()
+        End Sub
+    End Class
+End Namespace
+Namespace Windows.Forms.PDF417Barcode
+    Public Class PDF417Encoder : Inherits UserControl
+        Public Property applyTilde As Object
+        Public Property inPDFErrorCorrectionLevel As Object
+        Public Property inPDFColumns As Object
+        Public Property inPDFRows As Object
+        Public Property inXtoYRatio As Object
+        Public Property inMacroPDFFileID As Object
+        Public Property inMacroPDFSegmentIndex As Object
+        Public Function InitializeComponent(ParamArray a() As Object) As Object
+        End Function
+        Public Property bMacroPDFLastSegment As Object
+        Public Property bMacroPDFEnable As Object
+        Public Property ProcessTilde As Object
+        Public Property UserData As Object
+        Public Property PDF417Mode As Object
+        Public Property DTEncodePDF417 As Object
+        Public Property iarrCodeWords As Object
+        Public Property PDF417_BITS As Object
+        Public Property PDF417_START As Object
+        Public Property toXSecuence As Object
+        Public Property PDF_ECLevel As Object
+        Public Property privDoPaint As Object
+        Public Property errorDescription As Object
+        Public Property truncated As Object
+        Public Property numberPDF417Columns As Object
+        Public Function EncodePDF417(ParamArray a() As Object) As Object
+        End Function
+        Public Property runtimeRows As Object
+        Public Property xToyRatio As Object
+    End Class
+End Namespace
+Namespace Windows.Forms.PDF417Barcode.PropertyPage
+    Public Class frmBarcodeProperties : Inherits Form
+        Public Sub New(ParamArray a() As Object)
+        End Sub
+        Public Sub ReInitializePropertyPageValues(ParamArray a() As Object)
+        End Sub
+        Public Function showPropertyDialogBox(ParamArray a() As Object) As Object
+        End Function
+        Public Sub apply_SizeProperites()
+        End Sub
+        Public Sub apply_ColorProperites()
+        End Sub
+        Public Sub apply_PDF_Properties()
+        End Sub
+        Public Sub apply_QRCode_Properties()
+        End Sub
+    End Class
+End Namespace
+Namespace Windows.Forms.Maxicode
+    Public Class MaxicodeEncoder : Inherits UserControl
+        Public Const HEX_SEPARATOR As Single = 1
+        Public Shadows Function Layout(ParamArray a() As Object) As Object
+        End Function
+        Public Property zipCode As String
+        Public Property encodingMode As EncodingModes
+        Public Property applyTilde As Boolean
+        Public Property positionOfCode As Integer
+        Public Property numberOfCodes As Integer
+        Public Property inServiceClass As String
+        Public Property inCountryCode As String
+        Public Property UserData As String
+        Public Function InitializeComponent(ParamArray a() As Object) As Object
+        End Function
+        Public Function createLayout(ParamArray a() As Object) As Object
+        End Function
+        Public Function DoMaxicodeStuff(ByVal d As String) As SByte()
+        End Function
+    End Class
+End Namespace
+Namespace Windows.Forms.Databar_Barcode
+    Public Class Databar : Inherits UserControl
+        Public Property ApplyTilde As Object
+        Public Property CaptionAbove As Object
+        Public Property CaptionBelow As Object
+        Public Property CaptionBottomAlignment As Object
+        Public Property CaptionBottomColor As Object
+        Public Property CaptionTopAlignment As Object
+        Public Property CaptionTopColor As Object
+        Public Property Code128Set As Object
+        Public Property CompositeData As Object
+        Public Property DataBarSuggestedHeight As Object
+        Public Property DataToEncode As Object
+        Public Property DoPaint As Object
+        Public Property ExpandedStackedSegments As Object
+        Public Property FitControlToBarcode As Object
+        Public Property IncludeAIinHRText As Object
+        Public Property IncludeLinkageFlaginHRText As Object
+        Public Property IndependentEMF As Object
+        Public Property IsComposite As Object
+        Public Property PDFColumns As Object
+        Public Property PDFErrorCorrectionLevel As Object
+        Public Property PDFMode As Object
+        Public Property PDFRows As Object
+        Public Property Picture As Object
+        Public Property Resolution As Object
+        Public Property ResolutionCustomDPI As Object
+        Public Property RotationAngle As Object
+        Public Property ShowText As Object
+        Public Property ShowTextLocation As Object
+        Public Property SymbologyID As Object
+        Public Property TextFontColor As Object
+        Public Property TruncatePDF417 As Object
+        Public Property UPCESystem As Object
+        Public Property XtoYRatio As Object
+        Public Property CaptionBottomSpace As Single
+        Public Property CaptionTopSpace As Single
+        Public Property LeftMarginCM As Single
+        Public Property TopMarginCM As Single
+        Public Property XDimensionCM As Single
+        Public Property XDimensionMILS As Single
+        Public Property BarHeightCM As Single
+        Public Property SuppSeparationCM As Single
+        Public Property TextMarginCM As Single
+        Public Property CharacterGrouping As Single
+        Public Property CaptionFontAbove As Font
+        Public Property CaptionFontBelow As Font
+        Public Sub PaintOnGraphics(ByVal g As Graphics, ByVal x As Single, ByVal y As Single)
+        End Sub
+        Public Enum Resolutions
+            Custom
+            Screen
+            Printer
+        End Enum
+        Public Enum Code128CharacterSets
+            Auto
+            A
+            B
+            C
+        End Enum
+        Public Enum RotationAngles
+            Zero_Degrees
+            Ninety_Degrees
+            One_Hundred_Eighty_Degrees
+            Two_Hundred_Seventy_Degrees
+        End Enum
+        Public Enum HRTextPositions
+            Top
+            Bottom
+            Above
+            Below
+        End Enum
+        Public Enum Symbologies
+            Databar
+            DatabarTruncated
+            DatabarStacked
+            DatabarStackedOmnidirectional
+            DatabarLimited
+            DatabarExpanded
+            Ean13
+            Ean8
+            UPCa
+            UPCe
+            Code128
+            MicroPDF417
+            PDF417
+        End Enum
+        Public Enum UPCESystems
+            System0
+            System1
+        End Enum
+    End Class
+    Public Class PDF417
+        Public Enum ErrorCorrectionLevels
+            Zero
+            One
+            Two
+            Three
+            Four
+            Five
+            Six
+            Seven
+            Eight
+        End Enum
+    End Class
+    Public Class MicroPDF417
+        Public Enum MicroPDF417_CompactionModes
+            Binary
+            Text
+        End Enum
+    End Class
+End Namespace
+Namespace Windows.Forms.Databar_Barcode.PropertyPage
+    Partial Class frmBarcodeProperties
+        Private Sub InitializeComponent()
+        End Sub
+    End Class
+End Namespace
+Namespace Windows.Forms.AztecBarcode.PropertyPage
+    Partial Class frmBarcodeProperties
+        Private Sub InitializeComponent()
+        End Sub
+    End Class
+    Public Class Debugger
+        Public Shared Sub errorOut(ByVal headerMesg As String, ByVal ex As Exception)
+        End Sub
+    End Class
+End Namespace
+Namespace Windows.Forms.AztecBarcode
+    Partial Public Class AztecBarcode
+        Private Sub InitializeComponent()
+        End Sub
+    End Class
+End Namespace
+Namespace Windows.Forms.DataMatrixBarcode
+    Partial Public Class DataMatrixBarcode
+        Private Sub InitializeComponent()
+        End Sub
+    End Class
+End Namespace
+Namespace Windows.Forms.MICRControl
+    Partial Class MICRControl
+        Private Sub InitializeComponent()
+        End Sub
+    End Class
+End Namespace
+Namespace Windows.Forms.MICRControl
+    Public Class MicrFont
+        Public Sub New(ParamArray a() As Object)
+        End Sub
+        Public Function renderFontTogether(ParamArray a() As Object) As Object
+        End Function
+        Public Property GetMICRBitmap As Object
+    End Class
+End Namespace
+Namespace Windows.Forms.DataMatrixBarcode.PropertyPage
+    Public Class frmBarcodeProperties : Inherits Form
+        Public Sub New(ParamArray a() As Object)
+        End Sub
+        Public Sub ReInitializePropertyPageValues(ParamArray a() As Object)
+        End Sub
+        Public Function showPropertyDialogBox(ParamArray a() As Object) As Object
+        End Function
+        Public Sub apply_SizeProperites()
+        End Sub
+        Public Sub apply_ColorProperites()
+        End Sub
+        Public Sub apply_PDF_Properties()
+        End Sub
+        Public Sub apply_QRCode_Properties()
+        End Sub
+    End Class
+End Namespace
+Public Class frmSplash : Inherits Form
+End Class
+Public Class frmDDSubComponent : Inherits frmRoundedDialog
+    Friend WithEvents nbLeft As NumberBox = New NumberBox
+    Friend WithEvents nbTop As NumberBox = New NumberBox
+    Friend WithEvents nbWidth As NumberBox = New NumberBox
+    Friend WithEvents nbHeight As NumberBox = New NumberBox
+    Friend WithEvents lblLeft As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblTop As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblWidth As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblHeight As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblLeftUnits As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblTopUnits As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblWidthUnits As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblHeightUnits As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblAngle As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblAnchor As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents cmbAngle As System.Windows.Forms.ComboBox = New System.Windows.Forms.ComboBox
+    Friend WithEvents tpAnchor As System.Windows.Forms.TabPage = New System.Windows.Forms.TabPage
+    Friend WithEvents tpPosition As System.Windows.Forms.TabPage = New System.Windows.Forms.TabPage
+    Friend WithEvents butOK As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butApply As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butCancel As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butAnchorTopLeft As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butAnchorTopCenter As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butAnchorTopRight As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butAnchorMiddleLeft As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butAnchorMiddleCenter As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butAnchorMiddleRight As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butAnchorBottomLeft As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butAnchorBottomCenter As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents butAnchorBottomRight As System.Windows.Forms.Button = New System.Windows.Forms.Button
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl = New System.Windows.Forms.TabControl
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox = New System.Windows.Forms.PictureBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip = New System.Windows.Forms.ToolTip
+    Public myDDSubComponent As DDSubComponent
+    Public Sub New()
+    End Sub
+    Public Sub New(ByVal dd As DDSubComponent)
+        myDDSubComponent = dd
+    End Sub
+    Public Overridable Sub ReInitializePropertyPageValues(ByVal ParentPagesToo As Boolean)
+    End Sub
+    Protected Overridable Sub applyAll()
+    End Sub
+End Class
+Public Class frmDDLinkedSubComponent : Inherits frmDDSubComponent
+    Protected Sub applyDDLinkedSubComponentHelper(ByVal x As Object)
+    End Sub
+    Friend WithEvents tpValue As System.Windows.Forms.TabPage = New System.Windows.Forms.TabPage
+    Friend WithEvents cmboValueType As System.Windows.Forms.ComboBox = New System.Windows.Forms.ComboBox
+    Friend WithEvents cmboTableName As System.Windows.Forms.ComboBox = New System.Windows.Forms.ComboBox
+    Friend WithEvents gbStandardValue As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
+    Friend WithEvents gbIncrementedValue As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
+    Friend WithEvents gbformulaValue As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
+    Friend WithEvents gbLinkedValue As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
+    Friend WithEvents gbGlobalAppendValues As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
+    Friend WithEvents tx_SV_StandardValue As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
+    Friend WithEvents txPrefix As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
+    Friend WithEvents txSuffix As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
+    Friend WithEvents txExample As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
+    Friend WithEvents txValue As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
+    Friend WithEvents nb_fv_StartValue As NumberBox = New NumberBox
+    Friend WithEvents nbStepValue As NumberBox = New NumberBox
+    Friend WithEvents FormulaControl1 As FormulaControl = New FormulaControl
+    Friend WithEvents nudSourceColumn As System.Windows.Forms.NumericUpDown = New System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudStartIndex As System.Windows.Forms.NumericUpDown = New System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudLength As System.Windows.Forms.NumericUpDown = New System.Windows.Forms.NumericUpDown
+    Friend WithEvents chFullLinkedCell As System.Windows.Forms.CheckBox = New System.Windows.Forms.CheckBox
+    Friend WithEvents DataGrid1 As System.Windows.Forms.DataGrid = New System.Windows.Forms.DataGrid
+    Friend WithEvents lblExample As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblFullLinkedCell As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblLength As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblPrefix As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblSourceColumn As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblStartIndex As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblStartValue As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblStepValue As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblSuffix As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblTableName As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblValue As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Friend WithEvents lblValueType As System.Windows.Forms.Label = New System.Windows.Forms.Label
+    Public Sub New()
+    End Sub
+    Public Sub New(ByVal dd As DDSubComponent)
+        MyBase.New(dd)
+    End Sub
+End Class
+Public Class frmDDText : Inherits frmDDLinkedSubComponent
+    Public Sub New(ByVal dd As DDSubComponent)
+    End Sub
+End Class
+Public Class frmDDLine : Inherits frmDDSubComponent
+    Public Sub New(ByVal dd As DDSubComponent)
+    End Sub
+End Class
+Public Class frmDDShape : Inherits frmDDSubComponent
+    Public Sub New(ByVal dd As DDSubComponent)
+    End Sub
+End Class
+Public Class frmDDBarcode_DataMatrix : Inherits frmDDLinkedSubComponent
+    Public Sub New(ByVal dd As DDSubComponent)
+    End Sub
+End Class
+Public Class frmDDBarCode_Databar : Inherits frmDDLinkedSubComponent
+    Public Sub New(ByVal dd As DDSubComponent)
+    End Sub
+End Class
+Partial Public Class DDComponent
+    Public Sub New(ByVal subComponent As DDSubComponent, ByVal canvas As DDCanvas)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class DDCanvas
+    Public Sub New(ByVal owner As LabelComponent, ByVal dataSet As LinkedDataSet, ByVal designSpace As DesignSpace)
+        Throw New NotImplementedException()
+    End Sub
+    Public Function undo() As String
+        Throw New NotImplementedException()
+    End Function
+    Public Function redo() As String
+        Throw New NotImplementedException()
+    End Function
+End Class
+Partial Public Class frmMidaDexMain
+        Public Property Helper As Object
+    Public Sub New(ByVal fileName As String)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmPrintOptions
+    Public Sub New(ByVal options As PrintOptions)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmLabelCreationWizardOptions
+    Public Sub New(ByVal options As PrintOptions)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmLabelCreationWizardLabelStockPicker
+    Public Sub New(ByVal wizardMode As Boolean, ByVal options As PrintOptions)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmLabelCreationWizardStockDefinition
+    Public Sub New(ByVal stock As StockDefn, ByVal units As supportedUnits, ByVal wizardMode As Boolean, ByVal printerName As String)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmExternalDataEditor
+    Public Sub New()
+        Throw New NotImplementedException()
+    End Sub
+    Public Sub New(ByVal data As LinkedData)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmPrinterConfig
+    Public Sub New(ByVal units As supportedUnits, ByVal printerName As String)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class DesignSpace
+    Public Sub loadFromFile(ByVal fileName As String)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmDDBarCode_Aztec
+    Public Sub New(ByVal dd As DDSubComponent)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmDDBarCode_QRCode
+    Public Sub New(ByVal dd As DDSubComponent)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmDDBarcode_Linear
+    Public Sub New(ByVal dd As DDSubComponent)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmDDBarcode_Maxicode
+    Public Sub New(ByVal dd As DDSubComponent)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmDDBarcode_PDF417
+    Public Sub New(ByVal dd As DDSubComponent)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmDDImage
+    Public Sub New(ByVal dd As DDSubComponent)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmDDMicr
+    Public Sub New(ByVal dd As DDSubComponent)
+        Throw New NotImplementedException()
+    End Sub
+End Class
+Partial Public Class frmDDMicr
+    Private Sub FillComboBoxFontName(ByVal x As String)
+    End Sub
+End Class
+Namespace Windows.Forms.LinearBarCode.PropertyPage
+    Partial Public Class NumberBox
+        Public Property NumberBoxStyle As NumberBoxStyles
+    End Class
+    Public Enum NumberBoxStyles
+        Positive
+    End Enum
+End Namespace
+Namespace Windows.Forms.LinearBarCode.PropertyPage
+    Partial Public Class frmBarcodeProperties
+        Public Sub New(ParamArray a() As Object)
+        End Sub
+    End Class
+End Namespace
