@@ -45,6 +45,27 @@ Partial Public Class DDCanvas
     Public LabelFields As LabelFields
 #Region " Component Designer generated code "
 	#Region " Constructors "
+    ''' <summary>
+    ''' The design surface of one label, owned by its label component, drawing on the data set
+    ''' given and shown in designSpace.
+    ''' </summary>
+    Public Sub New(ByVal owner As LabelComponent, ByVal dataSet As LinkedDataSet, ByVal designSpace As DesignSpace)
+        MyBase.New()
+        InitializeComponent()
+        OwnerLabelComponent = owner
+        mExternalDataSet = dataSet
+        mDesignSpace = designSpace
+        LabelFields = New LabelFields(Me)
+        undoList = New Collection
+        redoList = New Collection
+        mZoomRatio = 1
+        mcurrentLabelNumber = 1
+        AddHandler Load, AddressOf DDCanvas_Load
+        AddHandler Resize, AddressOf DDCanvas_Resize
+        AddHandler MouseUp, AddressOf DDCanvas_MouseUp
+        AddHandler MouseWheel, AddressOf DDCanvas_MouseWheel
+        AddHandler MouseHover, AddressOf DDCanvas_MouseHover
+    End Sub
 	#End Region
 
     ''' <summary>

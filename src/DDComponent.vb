@@ -2,6 +2,30 @@ Partial Public Class DDComponent
     Inherits System.Windows.Forms.UserControl
     Protected mDDCanvas As DDCanvas
 
+    ''' <summary>
+    ''' The frame and handles of one element of canvas; the canvas's own frame when subComponent is
+    ''' the canvas. An element's frame is laid on the canvas and takes its place at the front.
+    ''' </summary>
+    Public Sub New(ByVal subComponent As DDSubComponent, ByVal canvas As DDCanvas)
+        MyBase.New()
+        InitializeComponent()
+        mDDCanvas = canvas
+        DdSubComponent1 = subComponent
+        subComponent.ParentDDComponent = Me
+        subComponent.Location = New Point(ldd.Width, tdd.Height)
+        Controls.Add(subComponent)
+        AddHandler subComponent.MouseDown, AddressOf grab
+        AddHandler subComponent.MouseMove, AddressOf drag
+        AddHandler subComponent.MouseUp, AddressOf drop
+        AddHandler subComponent.KeyDown, AddressOf multiSelectTest
+        AddHandler subComponent.KeyDown, AddressOf keyboardControl
+        AddHandler Load, AddressOf DDComponent_Load
+        If Not subComponent Is canvas Then
+            canvas.Controls.Add(Me)
+            mOrderedID = canvas.addToLayeredList(Me)
+        End If
+    End Sub
+
 #Region " Line Properties "
     Private mIsLine As Boolean
 

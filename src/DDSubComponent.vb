@@ -1137,7 +1137,7 @@ L0:
     ''' IDs count up per canvas in load order, starting at 1; without a canvas the ID stays 0.
     ''' Elements other than the canvas, and their parents, start hidden.
     ''' </summary>
-    Private Sub DDSubComponent_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DDSubComponent_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo L0
         stopResize = False
         ' increments and gets component ID

@@ -16,11 +16,15 @@ Namespace Global.System.Windows.Forms
     End Class
     Public Class RibbonForm : Inherits Form
         Public Property Ribbon As Ribbon
-        Public Property Helper As RibbonFormHelper
+        Public Property Helper As New RibbonFormHelper
     End Class
     Public Class RibbonFormHelper
         Public Sub SetMargins(ByVal p As Padding)
         End Sub
+        Public Property Ribbon As Ribbon
+        Public Property MarginsChecked As Boolean
+        Public Function WndProc(ByRef m As Message) As Boolean
+        End Function
     End Class
     Public Class RibbonTab
         Public Sub Activate()
@@ -599,27 +603,13 @@ Public Class frmDDBarCode_Databar : Inherits frmDDLinkedSubComponent
     Public Sub New(ByVal dd As DDSubComponent)
     End Sub
 End Class
-Partial Public Class DDComponent
-    Public Sub New(ByVal subComponent As DDSubComponent, ByVal canvas As DDCanvas)
-        Throw New NotImplementedException()
-    End Sub
-End Class
 Partial Public Class DDCanvas
-    Public Sub New(ByVal owner As LabelComponent, ByVal dataSet As LinkedDataSet, ByVal designSpace As DesignSpace)
-        Throw New NotImplementedException()
-    End Sub
     Public Function undo() As String
         Throw New NotImplementedException()
     End Function
     Public Function redo() As String
         Throw New NotImplementedException()
     End Function
-End Class
-Partial Public Class frmMidaDexMain
-        Public Property Helper As Object
-    Public Sub New(ByVal fileName As String)
-        Throw New NotImplementedException()
-    End Sub
 End Class
 Partial Public Class frmPrintOptions
     Public Sub New(ByVal options As PrintOptions)

@@ -200,4 +200,28 @@ Partial Public Class frmMidaDexMain
     ''' </summary>
     Public Declare Ansi Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
+    ''' <summary>
+    ''' The main window, in the look the user chose last; a file name given at the start is opened
+    ''' once the window has loaded, as a recent file is.
+    ''' </summary>
+    Public Sub New(ByVal fileName As String)
+        InitializeComponent()
+        AddHandler Activated, AddressOf frmMidaDexMain_Activated
+        AddHandler Paint, AddressOf frmMidaDexMain_Paint
+        AddHandler Shown, AddressOf frmMidaDexMain_Shown
+        AddHandler SizeChanged, AddressOf frmMidaDexMain_SizeChanged
+        AddHandler MdiChildActivate, AddressOf frmMidaDexMain_MdiChildActivate
+        AddHandler Timer1.Tick, AddressOf Timer1_Tick
+        initializeQuickAccessToolBar()
+        If MidaDexApp.registryUseRibbonsTheme Then
+            setRibbonTheme()
+        Else
+            setClassicView()
+        End If
+        UpdateMainMenuItemsAndToolBarButtons()
+        If fileName <> "" Then
+            AddHandler Load, Sub() miFileRecentFilesX_Click(New MenuItem(fileName), EventArgs.Empty)
+        End If
+    End Sub
+
 End Class
