@@ -16,5 +16,10 @@ Partial Class Maxicode
         MyBase.Dispose(disposing)
     End Sub
 
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container()
+        Me.Name = "Maxicode"
+    End Sub
+
 End Class
 End Namespace
