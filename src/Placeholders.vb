@@ -296,27 +296,6 @@ Namespace Windows.Forms.PDF417Barcode.PropertyPage
         End Sub
     End Class
 End Namespace
-Namespace Windows.Forms.Maxicode
-    Public Class MaxicodeEncoder : Inherits UserControl
-        Public Const HEX_SEPARATOR As Single = 1
-        Public Shadows Function Layout(ParamArray a() As Object) As Object
-        End Function
-        Public Property zipCode As String
-        Public Property encodingMode As EncodingModes
-        Public Property applyTilde As Boolean
-        Public Property positionOfCode As Integer
-        Public Property numberOfCodes As Integer
-        Public Property inServiceClass As String
-        Public Property inCountryCode As String
-        Public Property UserData As String
-        Public Function InitializeComponent(ParamArray a() As Object) As Object
-        End Function
-        Public Function createLayout(ParamArray a() As Object) As Object
-        End Function
-        Public Function DoMaxicodeStuff(ByVal d As String) As SByte()
-        End Function
-    End Class
-End Namespace
 Namespace Windows.Forms.Databar_Barcode
     Public Class Databar : Inherits UserControl
         Public Property ApplyTilde As Object

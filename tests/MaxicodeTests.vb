@@ -65,8 +65,8 @@ Public Class MaxicodeTests
                                           Dim page As PropertyPage.frmBarcodeProperties = TryCast(f, PropertyPage.frmBarcodeProperties)
                                           If page IsNot Nothing AndAlso page.Visible Then
                                               user.Stop()
-                                              page.cboMXEncodingMode.SelectedItem = "Mode3"
-                                              page.txtZipCode.Text = "B1050"
+                                              CType(page.Controls.Find("cboMXEncodingMode", True)(0), ComboBox).SelectedItem = "Mode3"
+                                              page.Controls.Find("txtZipCode", True)(0).Text = "B1050"
                                               page.AcceptButton.PerformClick()
                                               Exit For
                                           End If

@@ -104,7 +104,7 @@ Namespace Windows.Forms.Maxicode
 
         ' For 90 and 270 degrees the symbol is turned on its side, so the client area swaps the
         ' canvas width and height.
-        If rotationAngle = RotationAngles.Zero_Degrees OrElse rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+        If rotationAngle = RotationAngles.None OrElse rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
             cs.Width = CInt(Fix(CanvasSize.Width))
             cs.Height = CInt(Fix(CanvasSize.Height))
         Else
@@ -236,7 +236,7 @@ Namespace Windows.Forms.Maxicode
 
         ' Maps the caller's offset into the rotated coordinate frame used by RotateTheImage. At 90
         ' degrees, xOffset 10 and yOffset 20 become mXOffset 20 and mYOffset -10.
-        If rotationAngle = RotationAngles.Zero_Degrees Then
+        If rotationAngle = RotationAngles.None Then
             mXOffset = xOffset
             mYOffset = yOffset
         ElseIf rotationAngle = RotationAngles.Ninety_Degrees Then
@@ -469,7 +469,7 @@ Namespace Windows.Forms.Maxicode
         ' 90 and 270 degrees the offsets and the width and height are swapped to cover the turned
         ' symbol.
         If IsImageObject AndAlso backgroundColor <> Color.Transparent Then
-            If rotationAngle = RotationAngles.Zero_Degrees Then
+            If rotationAngle = RotationAngles.None Then
                 grfx.FillRectangle(New SolidBrush(Me.backgroundColor), mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
             ElseIf rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
                 grfx.FillRectangle(New SolidBrush(Me.backgroundColor), -mXOffset, -mYOffset, CanvasSize.Width, CanvasSize.Height)
