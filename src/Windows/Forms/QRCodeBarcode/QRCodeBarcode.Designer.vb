@@ -21,6 +21,10 @@ Partial Class QRCodeBarcode
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.Container = Nothing
 
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container()
+    End Sub
+
 End Class
 
 End Namespace
