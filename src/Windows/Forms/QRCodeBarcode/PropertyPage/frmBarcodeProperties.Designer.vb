@@ -153,7 +153,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             '
             Me.TabControl1.Name = "TabControl1"
             Me.TabControl1.Location = New System.Drawing.Point(8, 8)
-            Me.TabControl1.Size = New System.Drawing.Size(392, 318)
+            Me.TabControl1.Size = New System.Drawing.Size(450, 318)
             Me.TabControl1.TabIndex = 0
             '
             'tpPositionAndValue
@@ -161,7 +161,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             Me.tpPositionAndValue.Name = "tpPositionAndValue"
             Me.tpPositionAndValue.Text = "Position and Value"
             Me.tpPositionAndValue.TabIndex = 0
-            Me.tpPositionAndValue.Size = New System.Drawing.Size(384, 292)
+            Me.tpPositionAndValue.Size = New System.Drawing.Size(442, 292)
             Me.tpPositionAndValue.Location = New System.Drawing.Point(4, 22)
             Me.TabControl1.Controls.Add(Me.tpPositionAndValue)
             '
@@ -170,7 +170,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             Me.tpQRCode.Name = "tpQRCode"
             Me.tpQRCode.Text = "QR Code"
             Me.tpQRCode.TabIndex = 1
-            Me.tpQRCode.Size = New System.Drawing.Size(384, 292)
+            Me.tpQRCode.Size = New System.Drawing.Size(442, 292)
             Me.tpQRCode.Location = New System.Drawing.Point(4, 22)
             Me.TabControl1.Controls.Add(Me.tpQRCode)
             '
@@ -179,7 +179,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             Me.tbSize.Name = "tbSize"
             Me.tbSize.Text = "Size"
             Me.tbSize.TabIndex = 2
-            Me.tbSize.Size = New System.Drawing.Size(384, 292)
+            Me.tbSize.Size = New System.Drawing.Size(442, 292)
             Me.tbSize.Location = New System.Drawing.Point(4, 22)
             Me.TabControl1.Controls.Add(Me.tbSize)
             '
@@ -188,7 +188,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             Me.tpColor.Name = "tpColor"
             Me.tpColor.Text = "Color"
             Me.tpColor.TabIndex = 3
-            Me.tpColor.Size = New System.Drawing.Size(384, 292)
+            Me.tpColor.Size = New System.Drawing.Size(442, 292)
             Me.tpColor.Location = New System.Drawing.Point(4, 22)
             Me.TabControl1.Controls.Add(Me.tpColor)
             '
@@ -197,7 +197,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             Me.tpTopCaption.Name = "tpTopCaption"
             Me.tpTopCaption.Text = "Top Caption"
             Me.tpTopCaption.TabIndex = 4
-            Me.tpTopCaption.Size = New System.Drawing.Size(384, 292)
+            Me.tpTopCaption.Size = New System.Drawing.Size(442, 292)
             Me.tpTopCaption.Location = New System.Drawing.Point(4, 22)
             Me.TabControl1.Controls.Add(Me.tpTopCaption)
             '
@@ -206,7 +206,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             Me.tpBottomCaption.Name = "tpBottomCaption"
             Me.tpBottomCaption.Text = "Bottom Caption"
             Me.tpBottomCaption.TabIndex = 5
-            Me.tpBottomCaption.Size = New System.Drawing.Size(384, 292)
+            Me.tpBottomCaption.Size = New System.Drawing.Size(442, 292)
             Me.tpBottomCaption.Location = New System.Drawing.Point(4, 22)
             Me.TabControl1.Controls.Add(Me.tpBottomCaption)
             '
@@ -297,7 +297,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             '
             Me.txDataToEncode.Name = "txDataToEncode"
             Me.txDataToEncode.Location = New System.Drawing.Point(12, 120)
-            Me.txDataToEncode.Size = New System.Drawing.Size(360, 150)
+            Me.txDataToEncode.Size = New System.Drawing.Size(418, 150)
             Me.txDataToEncode.TabIndex = 9
             Me.txDataToEncode.Multiline = True
             Me.txDataToEncode.AcceptsReturn = True
@@ -706,7 +706,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             '
             Me.butOK.Name = "butOK"
             Me.butOK.Text = "OK"
-            Me.butOK.Location = New System.Drawing.Point(164, 334)
+            Me.butOK.Location = New System.Drawing.Point(222, 334)
             Me.butOK.Size = New System.Drawing.Size(75, 24)
             Me.butOK.TabIndex = 1
             '
@@ -714,7 +714,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             '
             Me.butCancel.Name = "butCancel"
             Me.butCancel.Text = "Cancel"
-            Me.butCancel.Location = New System.Drawing.Point(245, 334)
+            Me.butCancel.Location = New System.Drawing.Point(303, 334)
             Me.butCancel.Size = New System.Drawing.Size(75, 24)
             Me.butCancel.TabIndex = 2
             '
@@ -722,14 +722,14 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             '
             Me.butApply.Name = "butApply"
             Me.butApply.Text = "Apply"
-            Me.butApply.Location = New System.Drawing.Point(325, 334)
+            Me.butApply.Location = New System.Drawing.Point(383, 334)
             Me.butApply.Size = New System.Drawing.Size(75, 24)
             Me.butApply.TabIndex = 3
             '
             'frmBarcodeProperties
             '
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-            Me.ClientSize = New System.Drawing.Size(408, 366)
+            Me.ClientSize = New System.Drawing.Size(466, 366)
             Me.Controls.Add(Me.TabControl1)
             Me.Controls.Add(Me.butOK)
             Me.Controls.Add(Me.butCancel)
