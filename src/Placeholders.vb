@@ -213,39 +213,6 @@ Namespace Windows.Forms.LinearBarCode
         Public Property inCheckCharacterInText As Object
     End Class
 End Namespace
-Namespace Windows.Forms.QRCodeBarcode
-    Public Class QRCodeBarcodeEncoder : Inherits UserControl
-        Public Property version As Object
-        Public Property encodingMode As Object
-        Public Property applyTilde As Object
-        Public Property ec As Object
-        Public Property applyBestMask As Object
-        Public Property UserData As Object
-        Public Property FontEncodeQR As Object
-        Public Function InitializeComponent(ParamArray a() As Object) As Object
-        End Function
-        Public Property EncodeMatrix As Object
-        Public Property QRBmpSize As Object
-    End Class
-End Namespace
-Namespace Windows.Forms.QRCodeBarcode.PropertyPage
-    Public Class frmBarcodeProperties : Inherits Form
-        Public Sub New(ParamArray a() As Object)
-        End Sub
-        Public Sub ReInitializePropertyPageValues(ParamArray a() As Object)
-        End Sub
-        Public Function showPropertyDialogBox(ParamArray a() As Object) As Object
-        End Function
-        Public Sub apply_SizeProperites()
-        End Sub
-        Public Sub apply_ColorProperites()
-        End Sub
-        Public Sub apply_PDF_Properties()
-        End Sub
-        Public Sub apply_QRCode_Properties()
-        End Sub
-    End Class
-End Namespace
 Namespace Windows.Forms.PDF417Barcode
     Public Class PDF417Encoder : Inherits UserControl
         Public Property applyTilde As Object
