@@ -18,5 +18,10 @@ Partial Class MICRControl
 	'Required by the Control Designer 
 	Private components As System.ComponentModel.Container
 
+	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+		components = New System.ComponentModel.Container()
+		Me.Name = "MICRControl"
+	End Sub
+
 End Class
 End Namespace
