@@ -47,11 +47,12 @@ Public Class MicrTests
         Return TestSupport.WithDemoReminderClosed(Function() New MICRControl())
     End Function
 
-    ' The demo mark drops every 5; "-", "t", "a", "o" and "d" become the symbols, the rest goes.
+    ' The demo mark drops every 5; "-", "t", "a", "o" and "d" become the symbols, the rest goes:
+    ' an Arabic-Indic 3 passes the control's number check but has no E-13B shape.
     <Theory>
     <InlineData(Nothing, "C101C  A12346789A 12346C", False)>
     <InlineData(Nothing, "C101C  A12346789A 12346C", True)>
-    <InlineData("t0210-0089t o98o a1234a x?", "A0210D0089A C98C B1234B ", False)>
+    <InlineData("t0210-0089t o98o a1234a x?" & ChrW(&H663) & "7", "A0210D0089A C98C B1234B 7", False)>
     Public Sub DrawsTheDataAsE13BGlyphs(ByVal data As String, ByVal drawn As String, ByVal onScreen As Boolean)
         Dim micr As MICRControl = NewControl()
         If data IsNot Nothing Then micr.DataToEncode = data
