@@ -457,21 +457,6 @@ Namespace Windows.Forms.DataMatrixBarcode
         End Sub
     End Class
 End Namespace
-Namespace Windows.Forms.MICRControl
-    Partial Class MICRControl
-        Private Sub InitializeComponent()
-        End Sub
-    End Class
-End Namespace
-Namespace Windows.Forms.MICRControl
-    Public Class MicrFont
-        Public Sub New(ParamArray a() As Object)
-        End Sub
-        Public Function renderFontTogether(ParamArray a() As Object) As Object
-        End Function
-        Public Property GetMICRBitmap As Object
-    End Class
-End Namespace
 Namespace Windows.Forms.DataMatrixBarcode.PropertyPage
     Public Class frmBarcodeProperties : Inherits Form
         Public Sub New(ParamArray a() As Object)
