@@ -50,25 +50,31 @@ Public Class MicrTests
     ' The demo mark drops every 5; "-", "t", "a", "o" and "d" become the symbols, the rest goes:
     ' an Arabic-Indic 3 passes the control's number check but has no E-13B shape.
     <Theory>
-    <InlineData(Nothing, "C101C  A12346789A 12346C", False)>
-    <InlineData(Nothing, "C101C  A12346789A 12346C", True)>
-    <InlineData("t0210-0089t o98o a1234a x?" & ChrW(&H663) & "7", "A0210D0089A C98C B1234B 7", False)>
-    Public Sub DrawsTheDataAsE13BGlyphs(ByVal data As String, ByVal drawn As String, ByVal onScreen As Boolean)
+    <InlineData(Nothing, "C101C  A12346789A 12346C")>
+    <InlineData("t0210-0089t o98o a1234a x?" & ChrW(&H663) & "7", "A0210D0089A C98C B1234B 7")>
+    Public Sub DrawsTheDataAsE13BGlyphs(ByVal data As String, ByVal drawn As String)
         Dim micr As MICRControl = NewControl()
         If data IsNot Nothing Then micr.DataToEncode = data
-        Dim bmp As Bitmap
-        If onScreen Then
-            bmp = New Bitmap(400, 40)
-            bmp.SetResolution(96, 96)
-            Using g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                micr.PaintOnGraphics(g, 0, 0)
-            End Using
-        Else
-            bmp = micr.MICRImage
-            Assert.Equal(480.0F, bmp.HorizontalResolution)
-        End If
+        Dim bmp As Bitmap = micr.MICRImage
+        Assert.Equal(480.0F, bmp.HorizontalResolution)
         Assert.Empty(Mismatches(bmp, drawn, 0.011F))
+    End Sub
+
+    ' The element paints through the control (PaintOnGraphics) at the canvas' or printer's resolution.
+    <Theory>
+    <InlineData(96)>
+    <InlineData(600)>
+    Public Sub TheElementDrawsE13BGlyphs(ByVal dpi As Integer)
+        Dim element As DDMicr = TestSupport.WithDemoReminderClosed(Function() New DDMicr())
+        element.Value = "C101C  A123456789A 123456C"
+        Dim bmp As New Bitmap(4 * dpi, dpi \ 2)
+        bmp.SetResolution(dpi, dpi)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            g.PageUnit = GraphicsUnit.Pixel
+            element.drawSelf(g, 0, 0, dpi > 96)
+        End Using
+        Assert.Empty(Mismatches(bmp, "C101C  A12346789A 12346C", 0.009F))
     End Sub
 
     ' At 90 degrees the line runs along the Y resolution, so a 300 x 600 dpi surface lays it out at 600.

@@ -261,7 +261,7 @@ Partial Public Class MICRControl
 			' SizeControlArea reads topMarginPixels, so it must run after the margin conversion
 			' above.
 			If DoAutoSize = True Then SizeControlArea(grfx)
-			Dim bmp As Bitmap = FontToDraw.GetMICRBitmap(StripInvalidCharacters(), Me.leftMarginIN, Me.topMarginIN, GetNewBitmap)
+			Dim bmp As Bitmap = FontToDraw.GetMICRBitmap(StripInvalidCharacters(), Me.leftMarginIN, Me.topMarginIN, GetNewBitmap, .DpiX, .DpiY)
 			' The offsets are non-zero only during PaintOnGraphics.
 			If Not bmp Is Nothing Then .DrawImage(bmp, New PointF(mXOffset, mYOffset))
 		End With

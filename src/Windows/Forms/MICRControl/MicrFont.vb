@@ -46,15 +46,20 @@ Public Class MicrFont
 	End Sub
 
 	''' <summary>
-	''' Returns the text on a bitmap of the back color at the display resolution, with the margins
-	''' (inches) on both sides. The last bitmap is reused unless newBitmap is True.
+	''' Returns the text on a bitmap of the back color, with the margins (inches) on both sides, at
+	''' the resolution of the graphics it is for (the character spacing is in its pixels), else at
+	''' the display's. The last bitmap is reused unless newBitmap is True or the resolution changed.
 	''' </summary>
-	Public Function GetMICRBitmap(ByVal text As String, ByVal left As Single, ByVal top As Single, ByVal newBitmap As Boolean) As Bitmap
-		If newBitmap OrElse mBitmap Is Nothing Then
-			If Not mBitmap Is Nothing Then mBitmap.Dispose()
+	Public Function GetMICRBitmap(ByVal text As String, ByVal left As Single, ByVal top As Single, ByVal newBitmap As Boolean, Optional ByVal dpiX As Single = 0, Optional ByVal dpiY As Single = 0) As Bitmap
+		If dpiX <= 0 OrElse dpiY <= 0 Then
 			Using screen As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(screen)
-				mBitmap = Render(text, g.DpiX, g.DpiY, left, top, mBackColor)
+				dpiX = g.DpiX
+				dpiY = g.DpiY
 			End Using
+		End If
+		If newBitmap OrElse mBitmap Is Nothing OrElse mBitmap.HorizontalResolution <> dpiX OrElse mBitmap.VerticalResolution <> dpiY Then
+			If Not mBitmap Is Nothing Then mBitmap.Dispose()
+			mBitmap = Render(text, dpiX, dpiY, left, top, mBackColor)
 		End If
 		Return mBitmap
 	End Function
