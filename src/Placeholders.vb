@@ -217,56 +217,6 @@ Namespace Windows.Forms.LinearBarCode
         Public Property inCheckCharacterInText As Object
     End Class
 End Namespace
-Namespace Windows.Forms.PDF417Barcode
-    Public Class PDF417Encoder : Inherits UserControl
-        Public Property applyTilde As Object
-        Public Property inPDFErrorCorrectionLevel As Object
-        Public Property inPDFColumns As Object
-        Public Property inPDFRows As Object
-        Public Property inXtoYRatio As Object
-        Public Property inMacroPDFFileID As Object
-        Public Property inMacroPDFSegmentIndex As Object
-        Public Function InitializeComponent(ParamArray a() As Object) As Object
-        End Function
-        Public Property bMacroPDFLastSegment As Object
-        Public Property bMacroPDFEnable As Object
-        Public Property ProcessTilde As Object
-        Public Property UserData As Object
-        Public Property PDF417Mode As Object
-        Public Property DTEncodePDF417 As Object
-        Public Property iarrCodeWords As Object
-        Public Property PDF417_BITS As Object
-        Public Property PDF417_START As Object
-        Public Property toXSecuence As Object
-        Public Property PDF_ECLevel As Object
-        Public Property privDoPaint As Object
-        Public Property errorDescription As Object
-        Public Property truncated As Object
-        Public Property numberPDF417Columns As Object
-        Public Function EncodePDF417(ParamArray a() As Object) As Object
-        End Function
-        Public Property runtimeRows As Object
-        Public Property xToyRatio As Object
-    End Class
-End Namespace
-Namespace Windows.Forms.PDF417Barcode.PropertyPage
-    Public Class frmBarcodeProperties : Inherits Form
-        Public Sub New(ParamArray a() As Object)
-        End Sub
-        Public Sub ReInitializePropertyPageValues(ParamArray a() As Object)
-        End Sub
-        Public Function showPropertyDialogBox(ParamArray a() As Object) As Object
-        End Function
-        Public Sub apply_SizeProperites()
-        End Sub
-        Public Sub apply_ColorProperites()
-        End Sub
-        Public Sub apply_PDF_Properties()
-        End Sub
-        Public Sub apply_QRCode_Properties()
-        End Sub
-    End Class
-End Namespace
 Namespace Windows.Forms.Databar_Barcode
     Public Class Databar : Inherits UserControl
         Public Property ApplyTilde As Object

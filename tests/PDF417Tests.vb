@@ -1,4 +1,5 @@
 Imports MidaDex.Windows.Forms.PDF417Barcode
+Imports Angles = MidaDex.Windows.Forms.PDF417Barcode.RotationAngles
 
 ''' <summary>
 ''' The PDF417 control (PDF417Barcode over PDF417Encoder) drawn and read back with ZXingReader, and
@@ -54,6 +55,9 @@ Public Class PDF417Tests
         Return ReadBack(b.BMPPicture, "PDF417")
     End Function
 
+    ''' <summary>
+    ''' Job 11: the PDF417 control draws its data as a symbol that reads back.
+    ''' </summary>
     <Fact>
     Public Sub DrawsTheDataToEncode()
         Dim b As PDF417Barcode = NewBarcode()
@@ -101,10 +105,10 @@ Public Class PDF417Tests
     ''' The way a label draws the element: onto its own graphics at an offset, turned as set.
     ''' </summary>
     <Theory>
-    <InlineData(RotationAngles.Zero_Degrees)>
-    <InlineData(RotationAngles.Ninety_Degrees)>
-    <InlineData(RotationAngles.Two_Hundred_Seventy_Degrees)>
-    Public Sub PaintsOnAGraphicsAtAnOffset(ByVal angle As RotationAngles)
+    <InlineData(Angles.Zero_Degrees)>
+    <InlineData(Angles.Ninety_Degrees)>
+    <InlineData(Angles.Two_Hundred_Seventy_Degrees)>
+    Public Sub PaintsOnAGraphicsAtAnOffset(ByVal angle As Angles)
         Dim b As PDF417Barcode = NewBarcode()
         b.RotationAngle = angle
         b.DataToEncode = "on the label"

@@ -85,7 +85,7 @@ Partial Public Class PDF417Barcode
     Friend Sub SizeControlArea(ByVal grfx As System.Drawing.Graphics)
 
         Dim pixelSize As New System.Drawing.Size(0, 0)
-        If MyBase.rotationAngle = RotationAngles.Zero_Degrees Or MyBase.rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+        If MyBase.rotationAngle = RotationAngles.No_Rotation Or MyBase.rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
             pixelSize.Width = CInt(Fix(CanvasSize.Width))
             pixelSize.Height = CInt(Fix(CanvasSize.Height))
         Else
@@ -200,7 +200,7 @@ Partial Public Class PDF417Barcode
     ''' the end, so the offsets never affect later paints.
     ''' </summary>
     Public Sub PaintOnGraphics(ByVal grfx As Graphics, ByVal xOffset As Single, ByVal yOffset As Single)
-        If MyBase.rotationAngle = RotationAngles.Zero_Degrees Then
+        If MyBase.rotationAngle = RotationAngles.No_Rotation Then
             mXOffset = xOffset
             mYOffset = yOffset
         ElseIf MyBase.rotationAngle = RotationAngles.Ninety_Degrees Then
@@ -313,7 +313,7 @@ Partial Public Class PDF417Barcode
             ' This fill runs before RotateTheImage, so it undoes the offset mapping done in
             ' PaintOnGraphics. For example, at 90° it draws at (-mYOffset, mXOffset), which is the
             ' caller's original (x, y). At 90° and 270° the width and height are swapped.
-            If MyBase.rotationAngle = RotationAngles.Zero_Degrees Then
+            If MyBase.rotationAngle = RotationAngles.No_Rotation Then
                 grfx.FillRectangle(New SolidBrush(backgroundColor), mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
             ElseIf MyBase.rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
                 grfx.FillRectangle(New SolidBrush(backgroundColor), -mXOffset, -mYOffset, CanvasSize.Width, CanvasSize.Height)
