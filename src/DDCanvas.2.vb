@@ -358,6 +358,35 @@ errorOut:
         End Get
     End Property
 
+    ''' <summary>
+    ''' Reads a Canvas node as the getter (or copy) writes it: the label colour and grid lines, the
+    ''' canvas's own SubComponent (label size), the LabelFields, and each element, which is added
+    ''' through addItem and left selected.
+    ''' </summary>
+    Public Overrides WriteOnly Property bluePrint() As XmlNode
+        Set(ByVal Value As XmlNode)
+            On Error GoTo errorOut
+            For Each att As XmlAttribute In Value.Attributes
+                Select Case UCase(att.Name)
+                    Case "LABELCOLOR" : labelColor = System.Drawing.Color.FromArgb(CInt(att.Value))
+                    Case "SHOWGRIDLINES" : showGridLines = CBool(att.Value)
+                End Select
+            Next
+            For Each child As XmlNode In Value.ChildNodes
+                If UCase(child.Name) = UCase(MyBase.NodeName) Then
+                    MyBase.bluePrint = child
+                ElseIf UCase(child.Name) = UCase(LabelFields.NodeName) Then
+                    LabelFields.blueprint = child
+                Else
+                    addItem(child, False)
+                End If
+            Next
+            Exit Property
+errorOut:
+            Debugger.errorOut("DDCanvas:bluePrint", False, True, 0, Nothing)
+        End Set
+    End Property
+
 
 #End Region
 

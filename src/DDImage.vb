@@ -158,6 +158,54 @@ errHandler:
             errorOut("DDImage:bluePrint", False, True, 0, Nothing)
         End Get
     End Property
+
+    ''' <summary>
+    ''' Reads the Image node the getter writes and hands its LinkedSubComponent child (which holds
+    ''' the path as the value) to the base. When the picture was embedded and its file can't be
+    ''' read here, the embedded Base64 copy is shown instead.
+    ''' </summary>
+    Public Overrides WriteOnly Property bluePrint() As System.Xml.XmlNode
+        Set(ByVal Value As System.Xml.XmlNode)
+            On Error GoTo errHandler
+            If UCase(Value.Name) <> UCase(mNodeName) Then
+                MsgBox(mNodeName & " was unable to parse " & Value.InnerXml & " FOR " & Value.Name & " NODE")
+                Exit Property
+            End If
+            BlueprintLoad = True
+            Dim embedded As Boolean = False
+            For Each att As XmlAttribute In Value.Attributes
+                Select Case UCase(att.Name)
+                    Case "IMAGEPATH"
+                    Case "EMBEDDED" : embedded = CBool(att.Value)
+                    Case Else
+                        MsgBox("Error: " & mNodeName & "-unknown attribute:" & att.Name)
+                End Select
+            Next
+            For Each child As XmlNode In Value.ChildNodes
+                If child.NodeType = XmlNodeType.Element Then
+                    If UCase(child.Name) = UCase(MyBase.NodeName) Then
+                        MyBase.bluePrint = child
+                    Else
+                        MsgBox(mNodeName & " was unable to parse " & child.OuterXml & " FOR " & child.Name & " NODE")
+                    End If
+                End If
+            Next
+            For Each child As XmlNode In Value.ChildNodes
+                If child.NodeType = XmlNodeType.Text AndAlso embedded AndAlso Not checkPictureOK(Me(1)) Then
+                    mimg = Image.FromStream(New MemoryStream(Convert.FromBase64String(child.Value)))
+                    mpictureLocation = Me(1)
+                    originalHeight = mimg.GetBounds(GraphicsUnit.Point).Height
+                    originalWidth = mimg.GetBounds(GraphicsUnit.Point).Width
+                End If
+            Next
+            BlueprintLoad = False
+            metaFileValid = False
+            Exit Property
+errHandler:
+            BlueprintLoad = False
+            errorOut("DDImage:bluePrint", False, True, 0, Nothing)
+        End Set
+    End Property
 #End Region
 #End Region
 

@@ -258,6 +258,39 @@ errorHandler:
             Debugger.errorOut("DDLine:bluePrint", False, True, 0, Nothing)
         End Get
     End Property
+    ''' <summary>
+    ''' Reads the Line node the getter writes. The SubComponent child (place and size) is applied
+    ''' first, because lineAngle places the end handles from them.
+    ''' </summary>
+    Public Overrides WriteOnly Property bluePrint() As XmlNode
+        Set(ByVal Value As XmlNode)
+            On Error GoTo errorHandler
+            If UCase(Value.Name) <> UCase(mNodeName) Then
+                MsgBox(mNodeName & " was unable to parse " & Value.InnerXml & " FOR " & Value.Name & " NODE")
+                Exit Property
+            End If
+            For Each child As XmlNode In Value.ChildNodes
+                If UCase(child.Name) = UCase(MyBase.NodeName) Then
+                    MyBase.bluePrint = child
+                Else
+                    MsgBox(mNodeName & " was unable to parse " & child.OuterXml & " FOR " & child.Name & " NODE")
+                End If
+            Next
+            For Each att As XmlAttribute In Value.Attributes
+                Select Case UCase(att.Name)
+                    Case "LINECOLOR" : lineColor = Color.FromArgb(CInt(att.Value))
+                    Case "LINETHICKNESS" : lineThickness = Convert.ToSingle(att.Value, CI_US)
+                    Case "LINEANGLE" : lineAngle = Convert.ToSingle(att.Value, CI_US)
+                    Case Else
+                        MsgBox("Error: " & mNodeName & "-unknown attribute:" & att.Name)
+                End Select
+            Next
+            metaFileValid = False
+            Exit Property
+errorHandler:
+            Debugger.errorOut("DDLine:bluePrint", False, True, 0, Nothing)
+        End Set
+    End Property
     '*************************************************************************************************
     '* Procedure: drawSelf 
     '* Arguments: Graphics, Single, Single

@@ -316,6 +316,60 @@ err_handler:    errorOut("DDLinkedSubComponent:bluePrint", False, True, 0, Nothi
         End Get
     End Property
 
+    ''' <summary>
+    ''' Reads a LinkedSubComponent node as the getter writes it ("_n" names fill value n, adding
+    ''' values as needed) and hands its SubComponent child to the base.
+    ''' </summary>
+    Public Overrides WriteOnly Property bluePrint() As System.Xml.XmlNode
+        Set(ByVal Value As System.Xml.XmlNode)
+            On Error GoTo err_handler
+            If UCase(Value.Name) <> UCase(mNodeName) Then
+                MsgBox(mNodeName & " was unable to parse " & Value.InnerXml & " FOR " & Value.Name & " NODE")
+                Exit Property
+            End If
+            For Each aAtt As XmlAttribute In Value.Attributes
+                Dim attName As String = aAtt.Name
+                Dim lp As Integer = 1
+                Dim us As Integer = InStrRev(attName, "_")
+                If us > 0 AndAlso IsNumeric(Mid(attName, us + 1)) Then
+                    lp = CInt(Mid(attName, us + 1))
+                    attName = Mid(attName, 1, us - 1)
+                End If
+                While mLinkedDataValue.Count < lp
+                    mLinkedDataValue.Add(New LinkedDataValue(Me))
+                End While
+                Dim LDV As LinkedDataValue = LinkedDataValues(lp)
+                Select Case UCase(attName)
+                    Case "VALUETYPE" : LDV.mValueType = CType(CInt(aAtt.Value), linkedValueTypes)
+                    Case "APPENDPREFIX" : LDV.mAppendPrefix = aAtt.Value
+                    Case "APPENDSUFFIX" : LDV.mAppendSuffix = aAtt.Value
+                    Case "STANDARDVALUE" : LDV.mStandardValue = aAtt.Value
+                    Case "FORMULAVALUE" : LDV.mFormulaValue = aAtt.Value
+                    Case "FORMULAVALUESTART" : LDV.mFormulaValueStart = New precisionNumber(aAtt.Value)
+                    Case "FORMULAVALUESTEP" : LDV.mFormulaValueStep = New precisionNumber(aAtt.Value)
+                    Case "LINKEDVALUECOLUMN" : LDV.mLinkedValueColumn = CInt(aAtt.Value)
+                    Case "LINKEDVALUESTART" : LDV.mLinkedValueStart = CInt(aAtt.Value)
+                    Case "LINKEDVALUELENGTH" : LDV.mLinkedValueLength = CInt(aAtt.Value)
+                    Case "LINKEDVALUEFULLCELL" : LDV.mLinkedValueFullCell = CBool(aAtt.Value)
+                    Case "TABLEKEY" : LDV.mtableKey = aAtt.Value
+                    Case Else
+                        MsgBox("Error: " & mNodeName & "-unknown attribute:" & aAtt.Name)
+                End Select
+            Next
+            For Each child As XmlNode In Value.ChildNodes
+                If UCase(child.Name) = UCase(MyBase.NodeName) Then
+                    MyBase.bluePrint = child
+                Else
+                    MsgBox(mNodeName & " was unable to parse " & child.OuterXml & " FOR " & child.Name & " NODE")
+                End If
+            Next
+            invalidateCachedLinkedDataValues()
+            metaFileValid = False
+            Exit Property
+err_handler:    errorOut("DDLinkedSubComponent:bluePrint", False, True, 0, Nothing)
+        End Set
+    End Property
+
 End Class
 
 ''' <summary>

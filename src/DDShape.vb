@@ -123,6 +123,39 @@ errorOut:
             errorOut("DDShape:bluePrint", False, True, 0, Nothing)
         End Get
     End Property
+
+    ''' <summary>
+    ''' Reads the Shape node the getter writes and hands its SubComponent child to the base.
+    ''' </summary>
+    Public Overrides WriteOnly Property bluePrint() As System.Xml.XmlNode
+        Set(ByVal Value As System.Xml.XmlNode)
+            On Error GoTo errorOut
+            If UCase(Value.Name) <> UCase(mNodeName) Then
+                MsgBox(mNodeName & " was unable to parse " & Value.InnerXml & " FOR " & Value.Name & " NODE")
+                Exit Property
+            End If
+            For Each att As System.Xml.XmlAttribute In Value.Attributes
+                Select Case UCase(att.Name)
+                    Case "SHAPETYPE" : shapeType = CType(CInt(att.Value), DDShapes)
+                    Case "SHAPECOLOR" : shapeColor = Color.FromArgb(CInt(att.Value))
+                    Case "BORDERCOLOR" : borderColor = Color.FromArgb(CInt(att.Value))
+                    Case "BORDERWIDTH" : borderWidth = Convert.ToSingle(att.Value, CI_US)
+                    Case Else
+                        MsgBox("Error: " & mNodeName & "-unknown attribute:" & att.Name)
+                End Select
+            Next
+            For Each child As System.Xml.XmlNode In Value.ChildNodes
+                If UCase(child.Name) = UCase(MyBase.NodeName) Then
+                    MyBase.bluePrint = child
+                Else
+                    MsgBox(mNodeName & " was unable to parse " & child.OuterXml & " FOR " & child.Name & " NODE")
+                End If
+            Next
+            Exit Property
+errorOut:
+            errorOut("DDShape:bluePrint", False, True, 0, Nothing)
+        End Set
+    End Property
     Public Overrides Sub drawSelf(ByVal g As System.Drawing.Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
         On Error GoTo errorOut
         Dim smode As System.Drawing.Drawing2D.SmoothingMode = g.SmoothingMode

@@ -204,6 +204,47 @@ Err_Renamed:
             errorOut("DDText:bluePrint", False, True, 0, Nothing)
         End Get
     End Property
+
+    ''' <summary>
+    ''' Reads the node the getter writes (named NodeName, so "Micr" for DDMicr) and hands its
+    ''' LinkedSubComponent child to the base. Attributes it does not know, such as those DDMicr has
+    ''' already read and cleared, are skipped.
+    ''' </summary>
+    Public Overrides WriteOnly Property bluePrint() As System.Xml.XmlNode
+        Set(ByVal Value As System.Xml.XmlNode)
+            On Error GoTo Err_Renamed
+            If UCase(Value.Name) <> UCase(NodeName) Then
+                MsgBox(NodeName & " was unable to parse " & Value.InnerXml & " FOR " & Value.Name & " NODE")
+                Exit Property
+            End If
+            Dim fontName As String = mFont.Name
+            Dim fontSize As Single = mFont.Size
+            Dim fontStyle As FontStyle = mFont.Style
+            For Each att As System.Xml.XmlAttribute In Value.Attributes
+                Select Case UCase(att.Name)
+                    Case "FONTCOLOR" : FontColor = Color.FromArgb(CInt(att.Value))
+                    Case "FONTNAME" : fontName = att.Value
+                    Case "FONTSTYLE" : fontStyle = CType(CInt(att.Value), FontStyle)
+                    Case "FONTSIZE" : fontSize = Convert.ToSingle(att.Value, CI_US)
+                    Case "JUSTIFICATION" : Justification = CType(CInt(att.Value), TextJustificationTypes)
+                    Case "AUTOWORDWRAP" : AutoWordWrap = CBool(att.Value)
+                    Case "AUTOSIZEHORIZONTALLY" : AutoSizeHorizontally = CBool(att.Value)
+                End Select
+            Next
+            mFont = New Font(fontName, fontSize, fontStyle)
+            For Each child As System.Xml.XmlNode In Value.ChildNodes
+                If UCase(child.Name) = UCase(MyBase.NodeName) Then
+                    MyBase.bluePrint = child
+                Else
+                    MsgBox(NodeName & " was unable to parse " & child.OuterXml & " FOR " & child.Name & " NODE")
+                End If
+            Next
+            metaFileValid = False
+            Exit Property
+Err_Renamed:
+            errorOut("DDText:bluePrint", False, True, 0, Nothing)
+        End Set
+    End Property
     ''' <summary>
     ''' Measures the text and returns what will be drawn. Mode 1 keeps the text on one line. Mode 2
     ''' inserts line feeds so that each line fits the available width. Any other mode leaves ts and

@@ -242,6 +242,29 @@ ErrorHandler:
 ErrorHandler:
     errorOut("DesignSpace:saveToFile", False, True, 0, Nothing)
   End Sub
+
+  ''' <summary>
+  ''' Opens a label document (.ida) as saveToFile writes it and applies it to this design space;
+  ''' filename is set once it has loaded.
+  ''' </summary>
+  Public Sub loadFromFile(ByVal fileName As String)
+    On Error GoTo ErrorHandler
+    RaiseEvent ActionOccured("Opening " & fileName)
+    Dim myDom As New Xml.XmlDocument
+    myDom.XmlResolver = Nothing
+    myDom.Load(fileName)
+    LabelOpeningState = True
+    blueprint = myDom.DocumentElement
+    LabelOpeningState = False
+    mFileName = fileName
+    DDCanvas1.unSelectAll()
+    DDCanvas1.validateSettings(True)
+    RaiseEvent ActionOccured(fileName & " Opened")
+    Exit Sub
+ErrorHandler:
+    LabelOpeningState = False
+    errorOut("DesignSpace:loadFromFile", False, True, 0, Nothing)
+  End Sub
 #End Region
 
 #Region "BluePrint"

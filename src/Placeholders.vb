@@ -497,21 +497,6 @@ Partial Public Class frmPrintOptions
         Throw New NotImplementedException()
     End Sub
 End Class
-Partial Public Class frmLabelCreationWizardOptions
-    Public Sub New(ByVal options As PrintOptions)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmLabelCreationWizardLabelStockPicker
-    Public Sub New(ByVal wizardMode As Boolean, ByVal options As PrintOptions)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmLabelCreationWizardStockDefinition
-    Public Sub New(ByVal stock As StockDefn, ByVal units As supportedUnits, ByVal wizardMode As Boolean, ByVal printerName As String)
-        Throw New NotImplementedException()
-    End Sub
-End Class
 Partial Public Class frmExternalDataEditor
     Public Sub New()
         Throw New NotImplementedException()
@@ -522,11 +507,6 @@ Partial Public Class frmExternalDataEditor
 End Class
 Partial Public Class frmPrinterConfig
     Public Sub New(ByVal units As supportedUnits, ByVal printerName As String)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class DesignSpace
-    Public Sub loadFromFile(ByVal fileName As String)
         Throw New NotImplementedException()
     End Sub
 End Class

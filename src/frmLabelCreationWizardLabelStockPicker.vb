@@ -58,6 +58,22 @@ Public Class frmLabelCreationWizardLabelStockPicker
     Private Units As supportedUnits
     Private mPrintOptions As PrintOptions
 
+    ''' <summary>
+    ''' Shows the predefined and custom stocks in the units of the document whose print options are
+    ''' given (inches without them).
+    ''' </summary>
+    Public Sub New(ByVal wizardMode As Boolean, ByVal options As PrintOptions)
+        InitializeComponent()
+        mWizardmode = wizardMode
+        Me.wizardMode = wizardMode
+        mPrintOptions = options
+        If options Is Nothing Then
+            Units = supportedUnits.inch
+        Else
+            Units = options.LabelComponent1.DDCanvas1.Units
+        End If
+    End Sub
+
 
 #End Region
 

@@ -9,6 +9,15 @@ Public Class frmLabelCreationWizardOptions
     ''' </summary>
     Private mPrintOptions As PrintOptions
 
+    ''' <summary>
+    ''' The first step of the new label wizard, for the document whose print options are given:
+    ''' units, printer and whether the stock is predefined or custom.
+    ''' </summary>
+    Public Sub New(ByVal options As PrintOptions)
+        InitializeComponent()
+        mPrintOptions = options
+        populatePrinters(cmboPrinter)
+    End Sub
 
     Private Sub populatePrinters(ByRef mCmboPrinter As System.Windows.Forms.ComboBox)
         On Error GoTo ErrorHandler

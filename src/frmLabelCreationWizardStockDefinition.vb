@@ -49,6 +49,14 @@ WriteError:
     ''' Keeps the print options so the preview can draw the current design and validateData can
     ''' apply the paper size to the printer.
     ''' </summary>
+    Sub New(ByVal stock As StockDefn, ByVal units As supportedUnits, ByVal wizardMode As Boolean, ByVal printerName As String)
+        InitializeComponent()
+        mStockValue = stock
+        setUnits(units)
+        Me.wizardMode = wizardMode
+        myPrinterName = printerName
+    End Sub
+
     Sub New(ByRef PrintingOptions As PrintOptions, ByVal wizardMode As Boolean)
         MyClass.New(PrintingOptions.LabelStockDefinition, _
                     PrintingOptions.LabelComponent1.DDCanvas1.Units, _
