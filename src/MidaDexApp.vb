@@ -134,9 +134,30 @@ ErrorHandler:
     Public Shared Sub Main(ByVal CmdArgs() As String)
         On Error GoTo ErrorHandler
         MidaDexSplashScreen.Show()
+        MidaDexSplashScreen.Refresh()
         verifyNetworkAccessToCHMFiles()
         verifyFileTypeRegistration()
         LinkedData.MDAC_Validation_And_Install(isAdmin())
+        Dim fileName As String = readArguments(CmdArgs)
+
+        If Not WMIFunctions.isSpoolerRuning() Then
+            MsgBox("Either the 'Window Management Instrumentation' service or the 'Print Spooler' service is not running." & vbCrLf & "Please start these services to enable printing capabilities.", MsgBoxStyle.Critical)
+        End If
+
+        System.Windows.Forms.Application.Run(New frmMidaDexMain(fileName))
+        Exit Sub
+
+ErrorHandler:
+        Debugger.errorOut("MidaDexApp:main", False, True, 0, Nothing)
+        Exit Sub
+
+    End Sub
+
+    ''' <summary>
+    ''' Reads the start arguments: /D=n sets Debugger.debugThreshHold, any other /switch shows the
+    ''' usage message, and the rest, joined by spaces, is the file name returned.
+    ''' </summary>
+    Public Shared Function readArguments(ByVal CmdArgs() As String) As String
         Dim fileName As String = ""
         For i As Integer = 0 To UBound(CmdArgs)
             If Left(CmdArgs(i), 3) = "/D=" Then
@@ -152,20 +173,8 @@ ErrorHandler:
                 fileName = fileName & " " & CmdArgs(i)
             End If
         Next
-        fileName = Trim(fileName)
-
-        If Not WMIFunctions.isSpoolerRuning() Then
-            MsgBox("Either the 'Window Management Instrumentation' service or the 'Print Spooler' service is not running." & vbCrLf & "Please start these services to enable printing capabilities.", MsgBoxStyle.Critical)
-        End If
-
-        System.Windows.Forms.Application.Run(New frmMidaDexMain(fileName))
-        Exit Sub
-
-ErrorHandler:
-        Debugger.errorOut("MidaDexApp:main", False, True, 0, Nothing)
-        Exit Sub
-
-    End Sub
+        Return Trim(fileName)
+    End Function
 
     Public Shared Sub usage(ByVal appendedText As String)
         On Error GoTo ErrorHandler

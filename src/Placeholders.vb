@@ -375,8 +375,6 @@ Namespace Windows.Forms.DataMatrixBarcode.PropertyPage
         End Sub
     End Class
 End Namespace
-Public Class frmSplash : Inherits Form
-End Class
 Public Class frmDDSubComponent : Inherits frmRoundedDialog
     Friend WithEvents nbLeft As NumberBox = New NumberBox
     Friend WithEvents nbTop As NumberBox = New NumberBox

@@ -7,10 +7,10 @@ Public Class StockDefn
             Dim idx As Integer
             Dim tpath As String = ""
 
-            ' The loop scans backwards for the last backslash and keeps it in tpath. If there is
-            ' none, tpath stays empty and a bare file name is returned.
+            ' The loop scans backwards for the last backslash (or the platform's separator) and
+            ' keeps it in tpath. If there is none, tpath stays empty and a bare file name is returned.
             For idx = Len(System.Windows.Forms.Application.ExecutablePath) To 1 Step -1
-                If Mid(System.Windows.Forms.Application.ExecutablePath, idx, 1) = "\" Then
+                If Mid(System.Windows.Forms.Application.ExecutablePath, idx, 1) = "\" Or Mid(System.Windows.Forms.Application.ExecutablePath, idx, 1) = IO.Path.DirectorySeparatorChar Then
                     tpath = Microsoft.VisualBasic.Left$(System.Windows.Forms.Application.ExecutablePath, idx)
                     Exit For
                 End If
