@@ -67,6 +67,9 @@ Partial Public Class Barcode
     End Sub
 #Region " Component Designer generated code "
     Private components As System.ComponentModel.Container
+    Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container()
+    End Sub
     ' Clean up any resources being used.
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then

@@ -3063,8 +3063,7 @@ Public Class CalculateSizePaint
 
                 Case Symbologies.Telepen
                     ' The start pattern's base widths. Each data character that follows takes its
-                    ' pattern from setTELEPEN by character code 0 to 127, odd positions white,
-                    ' followed by a 1-module gap.
+                    ' pattern from setTELEPEN by character code 0 to 127, odd positions white.
                     For i As Integer = 0 To TELEPEN_START.Length - 1
                         If TELEPEN_START.Substring(i, 1) = "w" Then
                             CanvasSize.Width += (wideBarWidthPixels)
@@ -3073,15 +3072,12 @@ Public Class CalculateSizePaint
                         End If
                     Next i
 
-                    'Add a modulde gap between Start Charatcer and Data
-                    CanvasSize.Width += (XDimensionPixels)
-
                     Dim ByteValue As Integer
                     Dim EncodedDataAsArray() As Char = EncodedData.ToString.ToCharArray
                     For t As Integer = 0 To EncodedData.Length - 1
                         Dim spaceValue As String
                         ByteValue = AscW(EncodedDataAsArray(t))
-                        ' Codes above 127 add no elements but still get the gap after the If.
+                        ' Codes above 127 add no elements.
                         If ByteValue >= 0 AndAlso ByteValue <= 127 Then
                             spaceValue = setTELEPEN(ByteValue)
                             For k As Integer = 0 To spaceValue.Length - 1
@@ -3105,10 +3101,6 @@ Public Class CalculateSizePaint
                                     End If
                                 End If
                             Next k
-                        End If
-                        CanvasSize.Width += XDimensionPixels
-                        If whiteBarIncrease > 0 Then
-                            CanvasSize.Width += whiteBarIncrease * XDimensionPixels
                         End If
                     Next
 
@@ -3364,9 +3356,9 @@ Public Class CalculateSizePaint
 #Region " new "
 
     ''' <summary>
-    ''' Telepen: the start pattern and a 1-module gap, then each character's elements from
-    ''' setTELEPEN by code, alternating black and white, each followed by a 1-module gap, then the
-    ''' stop pattern. Codes above 127 draw nothing.
+    ''' Telepen: the start pattern, then each character's elements from setTELEPEN by code,
+    ''' alternating black and white, then the stop pattern. Telepen characters follow each other
+    ''' with no gap. Codes above 127 draw nothing.
     ''' </summary>
     Private Sub PaintTelepen(ByVal grfx As Graphics)
         'Add the Start Data
@@ -3375,8 +3367,6 @@ Public Class CalculateSizePaint
         Dim CharTable() As String = setTELEPEN
 
         DrawBar(grfx, "bwbwbwbwbwbw", TELEPEN_START, False)
-        'Add a modulde gap between Start Charatcer and Data
-        XCoordForBar += XDimensionPixels
 
         Dim ByteValue As Integer
         Dim EncodedDataAsArray() As Char = EncodedData.ToString.ToCharArray
@@ -3396,7 +3386,6 @@ Public Class CalculateSizePaint
                     End If
                 Next k
                 DrawBar(grfx, barpattern, spaceValue, False)
-                XCoordForBar += XDimensionPixels
             End If
         Next
 

@@ -73,6 +73,14 @@ Public Class NumberBox
             _numberOfDecimalPlaces = Value
         End Set
     End Property
+    Public Property NumberBoxStyle() As NumberBoxStyles
+        Get
+            Return If(mpositiveNumbersOnly, NumberBoxStyles.Positive, NumberBoxStyles.Any)
+        End Get
+        Set(ByVal Value As NumberBoxStyles)
+            mpositiveNumbersOnly = (Value = NumberBoxStyles.Positive)
+        End Set
+    End Property
     Private mpositiveNumbersOnly As Boolean
     ''' <summary>
     ''' Only consulted for text that fails IsNumeric, such as a lone negative sign while typing.

@@ -9,4 +9,12 @@ Namespace Windows.Forms.LinearBarCode.PropertyPage
         inch
         display
     End Enum
+
+    ''' <summary>
+    ''' Positive keeps a NumberBox to numbers without a sign (positiveNumbersOnly).
+    ''' </summary>
+    Public Enum NumberBoxStyles
+        Any
+        Positive
+    End Enum
 End Namespace

@@ -36,6 +36,15 @@ Public Class frmBarcodeProperties
 
     End Sub
 
+    ''' <summary>
+    ''' Apply writes straight to the barcode passed in; Captions also loads and applies the captions.
+    ''' </summary>
+    Public Sub New(ByVal srcBarCode As Barcode, ByVal Captions As Boolean)
+        Me.New()
+        mBarcode = srcBarCode
+        blnShowCaptions = Captions
+    End Sub
+
     Public Function get_PositionValueTabPage() As System.Windows.Forms.TabPage
         Return Me.tpPositionAndValue
     End Function
