@@ -110,6 +110,8 @@ Public Class NumberBox
         End Get
         Set(ByVal Value As precisionNumber)
             original = Value
+            ' Nothing (as the designer sets it) leaves the box as it is.
+            If Value Is Nothing Then Exit Property
             Dim negativeSign As String = ""
             ' Guards against a doubled sign, since integerValue of a negative number already
             ' begins with it.

@@ -34,6 +34,30 @@ Public Class frmBarcodeProperties
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
+        ' The handlers below are attached here, since the designer fields are not WithEvents.
+        AddHandler butApply.Click, AddressOf butApply_Click
+        AddHandler butOK.Click, AddressOf butOK_Click
+        AddHandler butCancel.Click, AddressOf butCancel_Click
+        AddHandler cmboEncoding.SelectedIndexChanged, AddressOf cmboEncoding_SelectedIndexChanged
+        AddHandler cmbAngle.SelectedIndexChanged, AddressOf cmbAngle_SelectedIndexChanged
+        AddHandler ckUseCheckDigit.CheckedChanged, AddressOf ckUseCheckDigit_CheckedChanged
+        AddHandler rbTextAbove.Click, AddressOf showFontSizeSelection
+        AddHandler rbTextBelow.Click, AddressOf showFontSizeSelection
+        AddHandler rbTextNone.Click, AddressOf hideFontSizeSelection
+        AddHandler butBackgroundColor.Click, AddressOf butBackgroundColor_Click
+        AddHandler butBarCodeColor.Click, AddressOf butBarCodeColor_Click
+        AddHandler butTextColor.Click, AddressOf butTextColor_Click
+        AddHandler cmdSetUpperColor.Click, AddressOf cmdSetUpperColor_Click
+        AddHandler cmdCaptionFontBottom.Click, AddressOf cmdCaptionFontBottom_Click
+        AddHandler TabControl1.SelectedIndexChanged, AddressOf TabControl1_SelectedIndexChanged
+        AddHandler Me.Resize, AddressOf frmBarcodeProperties_Resize
+        AddHandler nudNarrowtoWideRatio.Leave, AddressOf nudNarrowtoWideRatio_Leave
+        AddHandler lblShowCheckDigit.Click, AddressOf lblShowCheckDigit_Click
+        AddHandler lblTextBelow.Click, AddressOf lblTextBelow_Click
+        AddHandler lblTextAbove.Click, AddressOf lblTextAbove_Click
+        AddHandler lblTextNone.Click, AddressOf lblTextNone_Click
+        AddHandler lblApplyTilde.Click, AddressOf lblApplyTilde_Click
+        AddHandler lblUseCheckDigit.Click, AddressOf lblUseCheckDigit_Click
     End Sub
 
     ''' <summary>
