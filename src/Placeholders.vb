@@ -159,64 +159,6 @@ Namespace Global.System.Windows.Forms.RibbonHelpers
         Public Shared Property IsVista As Object
     End Class
 End Namespace
-Namespace Windows.Forms.LinearBarCode
-    Public Class LinearEncoder : Inherits UserControl
-        Public symbology As Symbologies
-        Public Property applyTilde As Object
-        Public Property fiveSuplement As Object
-        Public Property setUPCEEven As Object
-        Public Property setUPCEOdd As Object
-        Public Property UPCESystem1 As Object
-        Public Property UPCESystem0 As Object
-        Public Property setEANRight As Object
-        Public Property setEANLeftB As Object
-        Public Property setEANCode As Object
-        Public Property setEANLeftA As Object
-        Public Property setUPCARight As Object
-        Public Property setUPCALeft As Object
-        Public Property setPOSTNET As Object
-        Public Property setPLANET As Object
-        Public Property CODE93_BAR_PATTERN As Object
-        Public Property CODE11_BAR_PATTERN As Object
-        Public Property set11 As Object
-        Public Property setCODABAR As Object
-        Public Property CODABAR_BAR_PATTERN As Object
-        Public Property setMSI As Object
-        Public Property set25 As Object
-        Public Property set128 As Object
-        Public Property set128C As Object
-        Public Property set128A As Object
-        Public Property set128B As Object
-        Public Property CODE128_BAR_PATTERN As Object
-        Public Property set39 As Object
-        Public Property CODE39_BAR_PATTERN As Object
-        Public Property TELEPEN_STOP As Object
-        Public Property TELEPEN_START As Object
-        Public Property setTELEPEN As Object
-        Public Property findChar As Object
-        Public Property EnsureNumber As Object
-        Public Property set93 As Object
-        Public Property UPCEANSupplement As Object
-        Public Property blnUPCEANSupplement5 As Object
-        Public Property blnUPCEANSupplement2 As Object
-        Public Property checkCharacter As Object
-        Public Function ClearTableValues(ParamArray a() As Object) As Object
-        End Function
-        Public Property HRText As Object
-        Public Property EncodedData As Object
-        Public Function EncodeDataForBarcoding(ParamArray a() As Object) As Object
-        End Function
-        Public Property DataErrors As Object
-        Public Function InitializeComponent(ParamArray a() As Object) As Object
-        End Function
-        Public Property UserData As Object
-        Public Property Code128CharacterSet As Object
-        Public Property inCODABARStopChar As Object
-        Public Property inCODABARStartChar As Object
-        Public Property inUPCESystem As Object
-        Public Property inCheckCharacterInText As Object
-    End Class
-End Namespace
 Namespace Windows.Forms.Databar_Barcode
     Public Class Databar : Inherits UserControl
         Public Property ApplyTilde As Object
@@ -569,17 +511,3 @@ Partial Public Class frmDDMicr
     Private Sub FillComboBoxFontName(ByVal x As String)
     End Sub
 End Class
-Namespace Windows.Forms.LinearBarCode.PropertyPage
-    Partial Public Class NumberBox
-        Public Property NumberBoxStyle As NumberBoxStyles
-    End Class
-    Public Enum NumberBoxStyles
-        Positive
-    End Enum
-End Namespace
-Namespace Windows.Forms.LinearBarCode.PropertyPage
-    Partial Public Class frmBarcodeProperties
-        Public Sub New(ParamArray a() As Object)
-        End Sub
-    End Class
-End Namespace

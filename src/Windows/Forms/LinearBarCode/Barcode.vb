@@ -108,7 +108,7 @@ Partial Public Class Barcode
     Friend Sub SizeControlArea(ByVal grfx As System.Drawing.Graphics)
         Dim siz As New System.Drawing.Size
 
-        If rotationAngle = MidaDex.Windows.Forms.LinearBarCode.RotationAngles.Zero_Degrees OrElse rotationAngle = MidaDex.Windows.Forms.LinearBarCode.RotationAngles.One_Hundred_Eighty_Degrees Then
+        If rotationAngle = MidaDex.Windows.Forms.LinearBarCode.RotationAngles.Normal OrElse rotationAngle = MidaDex.Windows.Forms.LinearBarCode.RotationAngles.One_Hundred_Eighty_Degrees Then
             siz.Width = CInt(Fix(CanvasSize.Width))
             siz.Height = CInt(Fix(CanvasSize.Height))
         Else
@@ -227,7 +227,7 @@ Partial Public Class Barcode
     ''' is stored as (5, -10).
     ''' </summary>
     Public Sub PaintOnGraphics(ByVal grfx As System.Drawing.Graphics, ByVal xOffset As Single, ByVal yOffset As Single)
-        If rotationAngle = RotationAngles.Zero_Degrees Then
+        If rotationAngle = RotationAngles.Normal Then
             mXOffset = xOffset
             mYOffset = yOffset
         ElseIf rotationAngle = RotationAngles.Ninety_Degrees Then
@@ -440,7 +440,7 @@ Partial Public Class Barcode
             ' Fills in pre-rotation coordinates, which is why offsets and dimensions are swapped
             ' for 90 and 270 degrees.
             If IsImageObject = True AndAlso backgroundColor <> Color.Transparent Then 'need to correct clearing the graphics here, seems to do both ways confusingly.
-                If rotationAngle = RotationAngles.Zero_Degrees Then
+                If rotationAngle = RotationAngles.Normal Then
                     grfx.FillRectangle(New SolidBrush(backgroundColor), _
                         mXOffset, mYOffset, _
                         CanvasSize.Width, CanvasSize.Height)
@@ -465,7 +465,7 @@ Partial Public Class Barcode
             End If
             ' UPC/EAN text positions must be known before any human-readable text is drawn.
             CalculateUPCEANTextPositions(grfx, textFont, EncodedData.ToString)
-            If MyBase.showText = True AndAlso MyBase.showTextLocation = HRTextPositions.Top Then
+            If MyBase.showText = True AndAlso MyBase.showTextLocation = HRTextPositions.Above Then
                 DrawHRText(grfx, HRText.ToString, dpi)
                 ' PaintBarcode starts the bars below the top text. For example, a margin of 10
                 ' plus caption spacing 5, caption height 12, text height 14 and text margin 3
