@@ -90,6 +90,32 @@ Public Class LinearBarcodeTests
         Assert.Equal(New String() {"MidaDex 2024"}, ReadBack(bmp, "Code128").ToArray)
     End Sub
 
+    ''' <summary>
+    ''' The way a label prints the control: onto its own graphics at an offset, turned as set.
+    ''' </summary>
+    <Theory>
+    <InlineData("Zero_Degrees")>
+    <InlineData("Ninety_Degrees")>
+    <InlineData("One_Hundred_Eighty_Degrees")>
+    <InlineData("Two_Hundred_Seventy_Degrees")>
+    Public Sub PaintsOnAGraphicsAtAnOffsetTurned(ByVal angle As String)
+        Dim bc As Barcode = NewBarcode(Symbologies.Code128, "Turned 128", "ShowText=True;RotationAngle=" & angle)
+        Dim size As Size = bc.BMPPicture.Size
+        Dim bmp As New Bitmap(size.Width + 60, size.Height + 40)
+        bmp.SetResolution(300, 300)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            bc.PaintOnGraphics(g, 60, 40)
+        End Using
+        Assert.Equal(New String() {"Turned 128"}, ReadBack(bmp).ToArray)
+        For x As Integer = 0 To bmp.Width - 1
+            Assert.False(IsDark(bmp, x, 39), "nothing above the offset")
+        Next
+        For y As Integer = 0 To bmp.Height - 1
+            Assert.False(IsDark(bmp, 59, y), "nothing left of the offset")
+        Next
+    End Sub
+
     <Theory>
     <InlineData(Symbologies.Codabar, "12345", "CheckCharacter=True", "123450")>
     <InlineData(Symbologies.Code39, "CODE 39", "CheckCharacter=True", "CODE 39R")>
