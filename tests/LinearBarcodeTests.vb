@@ -91,6 +91,26 @@ Public Class LinearBarcodeTests
     End Sub
 
     ''' <summary>
+    ''' The property page shows the control's settings and applies them back, as the element's dialog
+    ''' does (Code39Ext is found in the list although Code39 comes first).
+    ''' </summary>
+    <Fact>
+    Public Sub PropertyPageAppliesTheSettingsItShows()
+        Dim bc As Barcode = NewBarcode(Symbologies.Code39Ext, "Page", "CheckCharacter=True;Code128Set=C;UPCESystem=1")
+        Dim page As New PropertyPage.frmBarcodeProperties(bc, False)
+        page.ReInitializePropertyPageValues(PropertyPage.supportedUnits.cm)
+        bc.SymbologyID = Symbologies.Codabar
+        bc.CheckCharacter = False
+        bc.Code128Set = Code128CharacterSets.Auto
+        bc.UPCESystem = "0"
+        page.apply_EncodingProperites()
+        Assert.Equal(Symbologies.Code39Ext, bc.SymbologyID)
+        Assert.True(bc.CheckCharacter)
+        Assert.Equal(Code128CharacterSets.C, bc.Code128Set)
+        Assert.Equal("1", bc.UPCESystem)
+    End Sub
+
+    ''' <summary>
     ''' The way a label prints the control: onto its own graphics at an offset, turned as set.
     ''' </summary>
     <Theory>
