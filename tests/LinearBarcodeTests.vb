@@ -78,6 +78,10 @@ Public Class LinearBarcodeTests
         Return pattern.ToString
     End Function
 
+    ''' <summary>
+    ''' Job 8: the control paints itself (OnPaint) at screen resolution, Code 128 by default; the first
+    ''' paint fits it to the symbol, and its data reads back.
+    ''' </summary>
     <Fact>
     Public Sub PaintedControlReadsBack()
         Dim bc As Barcode = WithDemoReminderClosed(Function() New Barcode())
