@@ -28,11 +28,6 @@ Public Class LinearBarcodeTests
         Return bc
     End Function
 
-    Private Shared Function ErrorDescription(ByVal bc As Barcode) As String
-        Dim errors As Object = GetType(LinearEncoder).GetField("DataErrors", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(bc)
-        Return CStr(errors.GetType().GetProperty("ErrorDescription").GetValue(errors, Nothing))
-    End Function
-
     Private Shared Function IsDark(ByVal bmp As Bitmap, ByVal x As Integer, ByVal y As Integer) As Boolean
         Return bmp.GetPixel(x, y).GetBrightness() < 0.5F
     End Function
@@ -209,6 +204,6 @@ Public Class LinearBarcodeTests
     Public Sub BadDataGivesItsErrorDescription(ByVal symbology As Symbologies, ByVal settings As String, ByVal data As String, ByVal description As String)
         Dim bc As Barcode = NewBarcode(symbology, data, settings)
         Assert.NotNull(bc.BMPPicture)
-        Assert.Equal(description, ErrorDescription(bc))
+        Assert.Equal(description, bc.DataErrors.ErrorDescription)
     End Sub
 End Class
