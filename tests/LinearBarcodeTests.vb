@@ -33,9 +33,10 @@ Public Class LinearBarcodeTests
     End Function
 
     ''' <summary>
-    ''' Elements along row y from the first bar to the last, n for one module, w for wide.
+    ''' Elements along row y from the first bar to the last, n for one module, w for wide (or, in
+    ''' modules, their widths as module counts).
     ''' </summary>
-    Private Shared Function WidthPattern(ByVal bmp As Bitmap, ByVal y As Integer) As String
+    Private Shared Function WidthPattern(ByVal bmp As Bitmap, ByVal y As Integer, Optional ByVal modules As Boolean = False) As String
         Dim pattern As New System.Text.StringBuilder
         Dim x As Integer = 0
         Do While x < bmp.Width AndAlso Not IsDark(bmp, x, y)
@@ -48,7 +49,7 @@ Public Class LinearBarcodeTests
                 width += 1
                 x += 1
             Loop
-            If dark OrElse x < bmp.Width Then pattern.Append(If(width <= 6, "n", "w"))
+            If dark OrElse x < bmp.Width Then pattern.Append(If(modules, CStr(Math.Round(width / 4.0)), If(width <= 6, "n", "w")))
         Loop
         Return pattern.ToString
     End Function
@@ -187,6 +188,19 @@ Public Class LinearBarcodeTests
             Case Else
                 Assert.Equal(expected, WidthPattern(bmp, 130))
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' EAN/UPC add-ons (which ZXingReader does not read) end the symbol with their published
+    ''' pattern, in modules: the parity of 34 is even-odd (34 mod 4 = 2), that of 52495 even-odd-even-
+    ''' odd-odd (checksum 1). Read below the demo mark, which stays over the main symbol.
+    ''' </summary>
+    <Theory>
+    <InlineData(Symbologies.Ean8, "9638507+34", "1121141111132")>
+    <InlineData(Symbologies.UPCa, "03600029145+52495", "1121321112122112311113112111231")>
+    Public Sub AddOnsEndWithTheirPublishedPattern(ByVal symbology As Symbologies, ByVal data As String, ByVal expected As String)
+        Dim bc As Barcode = NewBarcode(symbology, data, "")
+        Assert.EndsWith(expected, WidthPattern(bc.BMPPicture, 100, True))
     End Sub
 
     <Theory>
