@@ -73,6 +73,14 @@ Public Class NumberBox
             _numberOfDecimalPlaces = Value
         End Set
     End Property
+    Public Property NumberBoxStyle() As NumberBoxStyles
+        Get
+            Return If(mpositiveNumbersOnly, NumberBoxStyles.Positive, NumberBoxStyles.Any)
+        End Get
+        Set(ByVal Value As NumberBoxStyles)
+            mpositiveNumbersOnly = (Value = NumberBoxStyles.Positive)
+        End Set
+    End Property
     Private mpositiveNumbersOnly As Boolean
     ''' <summary>
     ''' Only consulted for text that fails IsNumeric, such as a lone negative sign while typing.
@@ -102,6 +110,8 @@ Public Class NumberBox
         End Get
         Set(ByVal Value As precisionNumber)
             original = Value
+            ' Nothing (as the designer sets it) leaves the box as it is.
+            If Value Is Nothing Then Exit Property
             Dim negativeSign As String = ""
             ' Guards against a doubled sign, since integerValue of a negative number already
             ' begins with it.
