@@ -48,6 +48,7 @@ Public Class DocumentsTests
                                           main = New frmMidaDexMain("")
                                           main.Show()
                                           Application.DoEvents()
+                                          main.OpenNewDocument()
                                       End Sub)
         File.WriteAllText("/tmp/explore.txt", String.Join(vbLf & "----" & vbLf, msgs))
     End Sub
