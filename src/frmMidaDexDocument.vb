@@ -9,6 +9,15 @@ Partial Public Class frmMidaDexDocument
 
     Public bAllDesignChangesSaved As Boolean
 
+    ''' <summary>
+    ''' An empty label document; the main window makes it an MDI child and fills it through the new
+    ''' label wizard or by opening a file.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        spawnedFormsCollection = New Microsoft.VisualBasic.Collection
+    End Sub
+
 
     'the parent form of docs in the mdi configuration will call these
     'to check if the components of the design did not save completely
