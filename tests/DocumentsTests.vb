@@ -3,19 +3,22 @@ Imports System.Reflection
 
 ''' <summary>
 ''' The program's start and label documents: the start arguments through MidaDexApp and
-''' frmMidaDexMain, and a label document saved and opened again.
+''' frmMidaDexMain, the new label wizard, and a label document saved, closed and opened again.
 ''' </summary>
 Public Class DocumentsTests
 
     ''' <summary>
-    ''' Runs act while a timer closes each message box and error display that opens, as a user
-    ''' would, and returns their texts.
+    ''' Runs act while a timer answers what opens as a user would: message boxes and error displays
+    ''' are closed (their texts are returned), answer gets each other form first, and a modal form
+    ''' nobody answers is closed after a few seconds so that a test cannot hang.
     ''' </summary>
-    Private Shared Function WithMessagesClosed(ByVal act As Action) As List(Of String)
+    Private Shared Function WithDialogsAnswered(ByVal act As Action, Optional ByVal answer As Func(Of Form, Boolean) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
+        Dim waiting As New Dictionary(Of Form, Integer)
         Dim closer As New Timer With {.Interval = 200}
         AddHandler closer.Tick, Sub()
                                     For Each f As Form In Application.OpenForms
+                                        If Not f.Visible Then Continue For
                                         If f.GetType().Name = "MessageBoxForm" Then
                                             seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                                             f.Close()
@@ -24,6 +27,15 @@ Public Class DocumentsTests
                                             seen.Add(f.Controls.Find("txDescr", True)(0).Text & " | " & f.Controls.Find("txDetails", True)(0).Text)
                                             f.Close()
                                             Exit For
+                                        ElseIf answer IsNot Nothing AndAlso answer(f) Then
+                                            Exit For
+                                        ElseIf f.Modal AndAlso Not TypeOf f Is DemoForm.frmDemo Then
+                                            waiting(f) = If(waiting.ContainsKey(f), waiting(f), 0) + 1
+                                            If waiting(f) > 25 Then
+                                                seen.Add("unanswered " & f.GetType().Name)
+                                                f.Close()
+                                                Exit For
+                                            End If
                                         End If
                                     Next
                                 End Sub
@@ -40,16 +52,56 @@ Public Class DocumentsTests
         Return seen
     End Function
 
-    <Fact>
-    Public Sub Explore()
+    Private Shared Sub Click(ByVal f As Form, ByVal buttonName As String)
+        CType(f.Controls.Find(buttonName, True)(0), Button).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' The wizard as a user goes through it: a predefined stock, then the Letter sheet of address
+    ''' labels.
+    ''' </summary>
+    Private Shared Function ChooseAddressLabels(ByVal f As Form) As Boolean
+        If TypeOf f Is frmLabelCreationWizardOptions Then
+            CType(f, frmLabelCreationWizardOptions).rbLabelStockPredefined.Checked = True
+            Click(f, "butNext")
+            Return True
+        ElseIf TypeOf f Is frmLabelCreationWizardLabelStockPicker Then
+            With CType(f, frmLabelCreationWizardLabelStockPicker)
+                .cmboLabelProducts.SelectedItem = "Sheet Labels"
+                .lstLabelNames.SelectedIndex = .lstLabelNames.FindString("Address Labels")
+            End With
+            Click(f, "butNext")
+            Return True
+        End If
+        Return False
+    End Function
+
+    Private Shared Function NewMainWindow(ByVal fileName As String) As frmMidaDexMain
         MidaDexApp.registryUseRibbonsTheme = False
+        Dim main As New frmMidaDexMain(fileName)
+        main.Show()
+        Application.DoEvents()
+        Return main
+    End Function
+
+    <Fact>
+    Public Sub NewRunsTheWizardToAnEmptyLabelOfTheChosenStock()
         Dim main As frmMidaDexMain = Nothing
-        Dim msgs = WithMessagesClosed(Sub()
-                                          main = New frmMidaDexMain("")
-                                          main.Show()
-                                          Application.DoEvents()
-                                          main.OpenNewDocument()
-                                      End Sub)
-        File.WriteAllText("/tmp/explore.txt", String.Join(vbLf & "----" & vbLf, msgs))
+        Dim msgs = WithDialogsAnswered(Sub()
+                                           main = NewMainWindow("")
+                                           main.OpenNewDocument()
+                                       End Sub, AddressOf ChooseAddressLabels)
+        Try
+            Assert.Empty(msgs)
+            Dim doc = Assert.IsType(Of frmMidaDexDocument)(main.ActiveMdiChild)
+            Dim stock As StockDefn = doc.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition
+            Assert.Equal(3, stock.ColsPerPage)
+            Assert.Equal(10, stock.RowsPerPage)
+            Assert.Equal(189.0F, doc.DesignSpace1.DDCanvas1.componentWidth, 2)
+            Assert.Equal(72.0F, doc.DesignSpace1.DDCanvas1.componentHeight, 2)
+            Assert.Empty(doc.DesignSpace1.DDCanvas1.layeredDDComponents)
+        Finally
+            main.Dispose()
+        End Try
     End Sub
 End Class
