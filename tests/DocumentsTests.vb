@@ -15,6 +15,7 @@ Public Class DocumentsTests
     Private Shared Function WithDialogsAnswered(ByVal act As Action, Optional ByVal answer As Func(Of Form, Boolean) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim waiting As New Dictionary(Of Form, Integer)
+        Dim answered As New HashSet(Of Form)
         Dim closer As New Timer With {.Interval = 200}
         AddHandler closer.Tick, Sub()
                                     For Each f As Form In Application.OpenForms
@@ -27,7 +28,11 @@ Public Class DocumentsTests
                                             seen.Add(f.Controls.Find("txDescr", True)(0).Text & " | " & f.Controls.Find("txDetails", True)(0).Text)
                                             f.Close()
                                             Exit For
-                                        ElseIf answer IsNot Nothing AndAlso answer(f) Then
+                                        ElseIf answer IsNot Nothing AndAlso Not answered.Contains(f) Then
+                                            ' Answered outside the tick, which a modal dialog opened by the answer would block.
+                                            answered.Add(f)
+                                            Dim form As Form = f
+                                            f.BeginInvoke(Sub() answer(form))
                                             Exit For
                                         ElseIf f.Modal AndAlso Not TypeOf f Is DemoForm.frmDemo Then
                                             waiting(f) = If(waiting.ContainsKey(f), waiting(f), 0) + 1
