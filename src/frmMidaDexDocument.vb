@@ -9,10 +9,6 @@ Partial Public Class frmMidaDexDocument
 
     Public bAllDesignChangesSaved As Boolean
 
-    ''' <summary>
-    ''' An empty label document; the main window makes it an MDI child and fills it through the new
-    ''' label wizard or by opening a file.
-    ''' </summary>
     Public Sub New()
         InitializeComponent()
         spawnedFormsCollection = New Microsoft.VisualBasic.Collection
