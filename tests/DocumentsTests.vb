@@ -22,7 +22,12 @@ Public Class DocumentsTests
                                         If Not f.Visible Then Continue For
                                         If f.GetType().Name = "MessageBoxForm" Then
                                             seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                            f.Close()
+                                            ' "No" to a question such as saving changes, OK otherwise.
+                                            Dim no As Control = Nothing
+                                            For Each c As Control In f.Controls
+                                                If c.Text.Replace("&", "") = "No" Then no = c
+                                            Next
+                                            If no Is Nothing Then f.Close() Else CType(no, Button).PerformClick()
                                             Exit For
                                         ElseIf TypeOf f Is frmErrorDisplay Then
                                             seen.Add(f.Controls.Find("txDescr", True)(0).Text & " | " & f.Controls.Find("txDetails", True)(0).Text)
@@ -89,6 +94,13 @@ Public Class DocumentsTests
         Return main
     End Function
 
+    Private Shared Sub CloseMainWindow(ByVal main As frmMidaDexMain)
+        WithDialogsAnswered(Sub()
+                                main.Close()
+                                main.Dispose()
+                            End Sub)
+    End Sub
+
     <Fact>
     Public Sub NewRunsTheWizardToAnEmptyLabelOfTheChosenStock()
         Dim main As frmMidaDexMain = Nothing
@@ -106,7 +118,7 @@ Public Class DocumentsTests
             Assert.Equal(72.0F, doc.DesignSpace1.DDCanvas1.componentHeight, 2)
             Assert.Empty(doc.DesignSpace1.DDCanvas1.layeredDDComponents)
         Finally
-            main.Dispose()
+            CloseMainWindow(main)
         End Try
     End Sub
 End Class
