@@ -492,11 +492,6 @@ Partial Public Class DDCanvas
         Throw New NotImplementedException()
     End Function
 End Class
-Partial Public Class frmPrintOptions
-    Public Sub New(ByVal options As PrintOptions)
-        Throw New NotImplementedException()
-    End Sub
-End Class
 Partial Public Class frmLabelCreationWizardOptions
     Public Sub New(ByVal options As PrintOptions)
         Throw New NotImplementedException()
@@ -517,11 +512,6 @@ Partial Public Class frmExternalDataEditor
         Throw New NotImplementedException()
     End Sub
     Public Sub New(ByVal data As LinkedData)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmPrinterConfig
-    Public Sub New(ByVal units As supportedUnits, ByVal printerName As String)
         Throw New NotImplementedException()
     End Sub
 End Class

@@ -10,6 +10,11 @@ Public Class frmPrintOptions
     ''' </summary>
     Protected mPrintOptions As PrintOptions
 
+    Public Sub New(ByVal options As PrintOptions)
+        InitializeComponent()
+        mPrintOptions = options
+    End Sub
+
     Private mBackGroundBMP As Bitmap
     Private Sub pbExample_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pbExample.Paint
         On Error GoTo ErrorHandler
@@ -227,7 +232,7 @@ ErrorHandler:
         updateExample()
     End Sub
 
-    Private Sub frmResize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmResize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         On Error GoTo ErrorHandler
         If Me.Visible = False Then Exit Sub
         ' Keeps the width fixed at the right edge of butCancel plus 10, which is 352 + 96 + 10 =
@@ -506,7 +511,7 @@ ErrorHandler:
         errorOut("frmPrintOptions:populatePrinters", False, False, 0, Nothing)
     End Sub
 
-    Private Sub frmPrintOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmPrintOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo ErrorHandler
         If isDesignMode Then Exit Sub
 
@@ -654,7 +659,7 @@ ErrorHandler:
         errorOut("frmPrintOptions:rangeTypeSelect", False, True, 0, Nothing)
     End Sub
 
-    Private Sub rbOrientation_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbOrientation_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbHorizontal.CheckedChanged, rbVertical.CheckedChanged
         updateExample()
     End Sub
 

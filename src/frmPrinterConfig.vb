@@ -12,7 +12,15 @@ Public Class frmPrinterConfig
     Private ps As PrinterSpecs
     Private mDefaultPrinterNameToShow As String
     Private printerChanging As Boolean
-    Private Sub cmboPrinter_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+
+    Public Sub New(ByVal units As supportedUnits, ByVal printerName As String)
+        InitializeComponent()
+        Me.units = units
+        mDefaultPrinterNameToShow = printerName
+        mPrintDocument = New Printing.PrintDocument
+        ps = New PrinterSpecs(mPrintDocument)
+    End Sub
+    Private Sub cmboPrinter_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmboPrinter.SelectedIndexChanged
         Me.Cursor = Cursors.WaitCursor
         setValueofCurrentPrinter()
         Me.Cursor = Cursors.Default
@@ -58,7 +66,7 @@ init_Error:
         Call Debugger.errorOut("frmPrinterConfig:populatePrinters", False, True, 0, Nothing)
     End Sub
 
-    Private Sub frmPrinterConfig_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmPrinterConfig_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.lblMarginBottomUnits.Text = RulerConverter.UnitsName(units)
         Me.lblMarginLeftUnits.Text = RulerConverter.UnitsName(units)
         Me.lblMarginRightUnits.Text = RulerConverter.UnitsName(units)

@@ -1,6 +1,6 @@
 Public Class frmPrinterWarning
 
-    Private Sub lblWarningMessage_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lblWarningMessage_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblWarningMessage.LinkClicked
         Browser.Open("http://www.labelvendor.example/kb/nicelabel-printer-driver.html", "Knowledge Base Article about NiceDrivers")
     End Sub
     Private Sub butContinue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butContinue.Click
