@@ -512,14 +512,6 @@ Partial Public Class frmLabelCreationWizardStockDefinition
         Throw New NotImplementedException()
     End Sub
 End Class
-Partial Public Class frmExternalDataEditor
-    Public Sub New()
-        Throw New NotImplementedException()
-    End Sub
-    Public Sub New(ByVal data As LinkedData)
-        Throw New NotImplementedException()
-    End Sub
-End Class
 Partial Public Class frmPrinterConfig
     Public Sub New(ByVal units As supportedUnits, ByVal printerName As String)
         Throw New NotImplementedException()

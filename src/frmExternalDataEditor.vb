@@ -2,6 +2,30 @@ Public Class frmExternalDataEditor
 	Dim mLinkedData As LinkedData
 	Dim createdAInternalTable As Boolean
 
+    ''' <summary>
+    ''' With no document, the editor works on an embedded table of a data set of its own.
+    ''' </summary>
+    Public Sub New()
+        Me.New((New LinkedDataSet).LinkedData(1))
+    End Sub
+
+    ''' <summary>
+    ''' Edits the table of the linked data; one that has no table yet gets a new embedded table,
+    ''' which Cancel drops again.
+    ''' </summary>
+    Public Sub New(ByVal data As LinkedData)
+        InitializeComponent()
+        mLinkedData = data
+        If data.linkedDataTable Is Nothing Then
+            data.makeInternalDataTable()
+            createdAInternalTable = True
+        End If
+        tmpds = data.linkedDataTable
+        DataGrid1.DataSource = tmpds
+        Text = data.FriendlyName
+        fixColumnsWidths()
+    End Sub
+
     Private Sub butAddColumn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAddColumn.Click
         On Error GoTo Err_
         If DataGrid1.ReadOnly Then

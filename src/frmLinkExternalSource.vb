@@ -271,7 +271,7 @@ startOver:
         Me.Cursor = System.Windows.Forms.Cursors.Default 'done
     End Sub
 
-    Private Sub cmboDataSourceType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmboDataSourceType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmboDataSourceType.SelectedIndexChanged
         On Error GoTo ErrorHandler
         ' GroupBox1's caption records the last selected type, so the path, table list and grid are
         ' cleared only when the type actually changes.
@@ -660,7 +660,7 @@ ErrorHandler:
         Call Debugger.errorOut("frmLinkExternalSource:butClose_Click", False, True, 0, Nothing)
     End Sub
 
-    Private Sub ckEmbedData_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ckEmbedData_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckEmbedData.CheckedChanged
         On Error GoTo ErrorHandler
         If ckEmbedData.Checked Then
             butLinkData.Text = "Embed Data"
