@@ -7,12 +7,15 @@ Imports System.Data.Odbc
 Public Class DataSetTests
     <Fact>
     Public Sub TextTakesTheLinkedCellOfTheCurrentLabel()
+        Dim main As New frmMidaDexMain("")
+        main.Show()
         Dim doc As New frmMidaDexDocument()
+        doc.MdiParent = main
         doc.Show()
         Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
         Dim text As DDText = canvas.addText()
         Assert.NotNull(text)
         Assert.Equal("Text", text.Value)
-        doc.Close()
+        main.Close()
     End Sub
 End Class
