@@ -248,7 +248,7 @@ Namespace Global.System.Windows.Forms
                 ' OrbClicked comes first, so its handlers can update the items the menu then shows.
                 RaiseEvent OrbClicked(Me, EventArgs.Empty)
                 OrbDropDown.Fill()
-                OrbDropDown.Show(Me, New Point(_orbBounds.Left, _orbBounds.Bottom))
+                If OrbDropDown.Items.Count > 0 Then OrbDropDown.Show(Me, New Point(_orbBounds.Left, _orbBounds.Bottom))
             ElseIf hit Is QuickAcessToolbar Then
                 ShowDropDown(Nothing, QuickAcessToolbar.DropDownButtonItems, New Point(_quickAccessArrowBounds.Left, _quickAccessArrowBounds.Bottom))
             ElseIf TypeOf hit Is RibbonTab Then
