@@ -29,4 +29,5 @@ Imports System.Runtime.InteropServices
 ' by using the '*' as shown below:
 
 <Assembly: AssemblyVersion("2.0.8154.13585")> 
+<Assembly: AssemblyFileVersion("2.0.8154.13585")>
 <Assembly: Runtime.CompilerServices.InternalsVisibleTo("MidaDex.Tests")>

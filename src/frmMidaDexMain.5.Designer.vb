@@ -1364,6 +1364,9 @@ Partial Class frmMidaDexMain
         '
         Me.Ribbon1.OrbDropDown.BorderRoundness = 8
         Me.Ribbon1.OrbDropDown.Location = New System.Drawing.Point(0, 0)
+        Me.Ribbon1.OrbDropDown.MenuItems.AddRange(New System.Windows.Forms.RibbonItem() {Me.ribOrbMenuItemNew, Me.ribOrbMenuItemOpen, Me.ribOrbMenuItemSave, Me.RibbonSeparator5, Me.ribOrbMenuItemSaveAs, Me.RibbonSeparator6, Me.ribOrbMenuItemPrintDropDown, Me.ribOrbMenuItemLabelLayoutDropDown})
+        Me.Ribbon1.OrbDropDown.RecentItems.AddRange(New System.Windows.Forms.RibbonItem() {Me.ribOrbRecentItem1, Me.ribOrbRecentItem2, Me.ribOrbRecentItem3, Me.ribOrbRecentItem4, Me.ribOrbRecentItem5, Me.ribOrbRecentItem6, Me.ribOrbRecentItem7, Me.ribOrbRecentItem8, Me.ribOrbRecentItem9, Me.ribOrbRecentItem10})
+        Me.Ribbon1.OrbDropDown.OptionItems.Add(Me.ribOrbButExit)
         Me.Ribbon1.OrbDropDown.Name = ""
         Me.Ribbon1.OrbDropDown.Size = New System.Drawing.Size(527, 342)
         Me.Ribbon1.OrbDropDown.TabIndex = 0

@@ -2,7 +2,7 @@ Imports MidaDex
 Namespace Global.System.Windows.Forms
     ''' <summary>
     ''' A check box with its text: a click toggles Checked and raises CheckBoxCheckChanged, then
-    ''' MouseUp and Click. Setting Checked in code raises no event.
+    ''' MouseUp. Setting Checked in code raises no event.
     ''' </summary>
     Public Class RibbonCheckBox
         Inherits RibbonItem

@@ -139,7 +139,8 @@ Namespace Global.System.Windows.Forms
 
         ''' <summary>
         ''' A click on the item, on the ribbon or in a drop-down: CheckOnClick toggles Checked (checking
-        ''' unchecks the siblings of its CheckedGroup), then MouseUp and Click are raised.
+        ''' unchecks the siblings of its CheckedGroup), then MouseUp and Click are raised; a check
+        ''' box reports its click as CheckBoxCheckChanged only.
         ''' </summary>
         Friend Sub PerformClick(ByVal siblings As IEnumerable(Of RibbonItem), ByVal e As MouseEventArgs)
             If CheckOnClick Then
@@ -152,7 +153,7 @@ Namespace Global.System.Windows.Forms
                 OnCheckToggled()
             End If
             RaiseEvent MouseUp(Me, e)
-            RaiseEvent Click(Me, EventArgs.Empty)
+            If Not TypeOf Me Is RibbonCheckBox Then RaiseEvent Click(Me, EventArgs.Empty)
         End Sub
 
         Friend Overridable Sub OnCheckToggled()
