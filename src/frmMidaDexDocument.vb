@@ -9,6 +9,11 @@ Partial Public Class frmMidaDexDocument
 
     Public bAllDesignChangesSaved As Boolean
 
+    Public Sub New()
+        InitializeComponent()
+        spawnedFormsCollection = New Microsoft.VisualBasic.Collection
+    End Sub
+
 
     'the parent form of docs in the mdi configuration will call these
     'to check if the components of the design did not save completely
