@@ -46,4 +46,13 @@ Public Class DataSetTests
         Assert.Contains(shown, Function(t) t.StartsWith("Linked Data Source Error"))
         Assert.Null(data.linkedDataTable)
     End Sub
+
+    <Theory>
+    <InlineData("L# * 3 + 1 & ""MidaDex""", 2, "7MidaDex")>
+    <InlineData("""No. "" & L#", 12, "No. 12")>
+    Public Sub FormulaCombinesTheLabelNumberAndText(ByVal formula As String, ByVal labelNumber As Integer, ByVal expected As String)
+        Dim fc As New FormulaControl()
+        fc.formula = formula
+        Assert.Equal(expected, fc.resolveValue(labelNumber, True))
+    End Sub
 End Class
