@@ -94,8 +94,9 @@ Partial Public Class DDCanvas
             End If
         End If
 
-        ' The offsets are rounded to whole units before the bitmap is drawn.
-        g.DrawImage(b, CInt(xOffset), CInt(yOffset))
+        ' The offsets are rounded to whole units before the bitmap is drawn. The bitmap is drawn at
+        ' the label's size in points, which Mono does not take from the bitmap's resolution.
+        g.DrawImage(b, CInt(xOffset), CInt(yOffset), componentWidth, componentHeight)
 
         Exit Sub
 L0:

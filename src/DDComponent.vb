@@ -12,6 +12,7 @@ Partial Public Class DDComponent
         mDDCanvas = canvas
         DdSubComponent1 = subComponent
         subComponent.ParentDDComponent = Me
+        subComponent.OwnerLabelComponent = canvas.OwnerLabelComponent
         subComponent.Location = New Point(ldd.Width, tdd.Height)
         Controls.Add(subComponent)
         AddHandler subComponent.MouseDown, AddressOf grab

@@ -476,6 +476,10 @@ errorOut:
         ' This is a clone, so later changes to PrintDocument1.PrinterSettings show here only after
         ' another refresh.
         mPrinterSettings = PrintDocument1.PrinterSettings.Clone
+        ' Mono's Clone starts the copy's page settings afresh; the paper chosen for the stock is
+        ' carried over, as the copy would carry it on .NET.
+        mPrinterSettings.DefaultPageSettings.PaperSize = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize
+        mPrinterSettings.DefaultPageSettings.PaperSource = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSource
         mps_PrinterName = mPrinterSettings.PrinterName
 
         Dim minBottom As Integer = mPrinterSpecifications.minBottomMargin

@@ -1,0 +1,267 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>
+''' Printing: the range rules, where the labels land on a sheet (3 columns by 4 rows of 2.5 x 2 in
+''' labels on Letter, margins 0.25 / 0.5 in, gaps 0.25 / 0.5 in) and a real print to the CUPS queue
+''' PDF (cups-pdf writes each job as a PDF into ~/PDF). Labels are filled blue so their places show.
+''' </summary>
+Public Class PrintingTests
+
+    ''' <summary>Reads a Friend field or property (DesignSpace1, LabelComponent1, PrintingLayout, DDCanvas1).</summary>
+    Private Shared Function Inner(ByVal o As Object, ByVal name As String) As Object
+        Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly
+        Dim t As Type = o.GetType()
+        While t IsNot Nothing
+            Dim p As PropertyInfo = t.GetProperty(name, flags)
+            If p IsNot Nothing Then Return p.GetValue(o, Nothing)
+            Dim f As FieldInfo = t.GetField(name, flags)
+            If f IsNot Nothing Then Return f.GetValue(o)
+            t = t.BaseType
+        End While
+        Throw New MissingMemberException(o.GetType().Name, name)
+    End Function
+
+    ''' <summary>
+    ''' Runs act as a user meets the dialogs: message boxes and error displays are read and closed,
+    ''' the demo reminder is closed with OK, and each print options dialog that opens is handed to
+    ''' fillOptions (the n-th dialog gets n). Returns the texts of the messages.
+    ''' </summary>
+    Private Shared Function AsUser(ByVal act As Action, Optional ByVal fillOptions As Action(Of Form, Integer) = Nothing) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim handled As New List(Of Form)
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms
+                                        If f.GetType().Name = "MessageBoxForm" Then
+                                            seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                            f.Close()
+                                            Exit For
+                                        ElseIf TypeOf f Is frmErrorDisplay Then
+                                            seen.Add(f.Controls.Find("txDescr", True)(0).Text)
+                                            f.Close()
+                                            Exit For
+                                        ElseIf TypeOf f Is frmPrintOptions AndAlso f.Visible AndAlso Not handled.Contains(f) Then
+                                            handled.Add(f)
+                                            Dim n As Integer = handled.Count, dialog As Form = f
+                                            ' After this tick, so the timer goes on answering what the dialog opens.
+                                            f.BeginInvoke(New MethodInvoker(Sub() fillOptions(dialog, n)))
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            TestSupport.WithDemoReminderClosed(Function()
+                                                   act()
+                                                   Return True
+                                               End Function)
+        Finally
+            closer.Stop()
+            closer.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Private Shared Function Find(ByVal f As Form, ByVal name As String) As Control
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    ''' <summary>A label document in the main window on the sheet stock above, its labels blue.</summary>
+    Private Shared Function NewDocument() As PrintOptions
+        Dim layout As PrintOptions = Nothing
+        AsUser(Sub()
+                   Dim main As New frmMidaDexMain("")
+                   main.Show()
+                   Dim doc As New frmMidaDexDocument()
+                   doc.MdiParent = main
+                   doc.Show()
+                   Application.DoEvents()
+                   layout = Inner(Inner(Inner(doc, "DesignSpace1"), "LabelComponent1"), "PrintingLayout")
+                   Assert.True(layout.LabelStockDefinition.setDimensions(3, 4, 2.5, 2, 0.25, 0.5, 0.25, 0.5, 0.5, 0.25, 8.5, 11, "Letter", supportedUnits.inch, False))
+                   Assert.True(layout.attemptToSetPageSizeForCurrentPrinter(layout.LabelStockDefinition.PaperSize))
+                   layout.LabelComponent1.DDCanvas1.labelColor = Color.Blue
+               End Sub)
+        Return layout
+    End Function
+
+    ''' <summary>Fills the print options as a user: range first to last, copies, first position, duplicates, ordering.</summary>
+    Private Shared Function Options(ByVal first As String, ByVal last As String, Optional ByVal copies As Integer = 1, Optional ByVal position As Integer = 1, Optional ByVal duplicates As Integer = 0, Optional ByVal vertical As Boolean = False) As Action(Of Form, Integer)
+        Return Sub(f, n)
+                   If n > 1 Then ' the dialog came back after a refused range: the user gives up
+                       CType(Find(f, "butCancel"), Button).PerformClick()
+                       Return
+                   End If
+                   CType(Find(f, "rbRange"), RadioButton).Checked = True
+                   Find(f, "nudFirstLabel").Text = first
+                   Find(f, "nudLastLabel").Text = last
+                   Find(f, "nudCopies").Text = CStr(copies)
+                   Find(f, "nudDuplicates").Text = CStr(duplicates)
+                   CType(Find(f, If(vertical, "rbVertical", "rbHorizontal")), RadioButton).Checked = True
+                   CType(Find(f, "nudFirstLabelPositionToPrintOn"), NumericUpDown).Value = position
+                   CType(Find(f, "butPrint"), Button).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Pages as the print preview draws them (PreviewPrintController, as PrintPreviewDialog uses).</summary>
+    Private Shared Function PreviewPages(ByVal layout As PrintOptions) As List(Of Bitmap)
+        Dim controller As New Printing.PreviewPrintController
+        Dim saved As Printing.PrintController = layout.PrintDocument1.PrintController
+        layout.PrintDocument1.PrintController = controller
+        AsUser(Sub() layout.PrintDocument1.Print())
+        layout.PrintDocument1.PrintController = saved
+        Return controller.GetPreviewPageInfo().Select(Function(p) New Bitmap(p.Image)).ToList()
+    End Function
+
+    ''' <summary>Which of the 12 places (row by row) hold a label: "1" where the place is mostly blue.</summary>
+    Private Shared Function Places(ByVal page As Bitmap) As String
+        Dim dpi As Double = page.Width / 8.5
+        Dim s As String = ""
+        For r As Integer = 0 To 3
+            For c As Integer = 0 To 2
+                Dim blue As Integer = 0
+                For i As Integer = 1 To 9
+                    For j As Integer = 1 To 9
+                        Dim p As Color = page.GetPixel(CInt((0.25 + c * 2.75 + 2.5 * i / 10) * dpi), CInt((0.5 + r * 2.5 + 2 * j / 10) * dpi))
+                        If p.B > 180 And p.R < 90 And p.G < 90 Then blue += 1
+                    Next
+                Next
+                s &= If(blue > 40, "1", "0")
+            Next
+        Next
+        Return s
+    End Function
+
+    ' setPrintRange refuses a reversed range before a start below 1, and this demo copy more than 10
+    ' labels at a time; a refused range leaves the stored one as it was.
+    <Theory>
+    <InlineData(5, 2, "Error: first label number must proceed last label number")>
+    <InlineData(0, 3, "Error: first label number can not be less than 1")>
+    <InlineData(0, -1, "Error: first label number must proceed last label number")>
+    <InlineData(3, 13, "Error: This Demo version of the application will only allow a max of 10 labels to be printed at one time")>
+    <InlineData(3, 12, Nothing)>
+    Public Sub SetPrintRangeKeepsOnlyAValidRange(ByVal first As Integer, ByVal last As Integer, ByVal message As String)
+        Dim range As PrintRangeDefn = NewDocument().PrintRangeDefinition
+        Dim stored As Boolean
+        Dim seen = AsUser(Sub() stored = range.setPrintRange(first, last))
+        Assert.Equal(message Is Nothing, stored)
+        Assert.Equal(If(message Is Nothing, New List(Of String), New List(Of String) From {message}), seen)
+        Assert.Equal(If(stored, {first, last}, {1, 1}), {range.firstLabelToPrint, range.lastLabelToPrint})
+    End Sub
+
+    ' In the print options a range of 5 to 2, or 5 to nothing (the box falls back to 1), gets
+    ' setPrintRange's message and the dialog comes back; the user then cancels and nothing prints.
+    <Theory>
+    <InlineData("2")>
+    <InlineData("")>
+    Public Sub ThePrintOptionsReportAReversedRange(ByVal last As String)
+        Dim layout As PrintOptions = NewDocument()
+        Dim printed As Integer = 0
+        AddHandler layout.PrintDocument1.PrintPage, Sub() printed += 1
+        Dim seen = AsUser(Sub() layout.Print(False), Options("5", last))
+        Assert.Equal({"Error: first label number must proceed last label number"}, seen)
+        Assert.Equal(0, printed)
+    End Sub
+
+    ' Labels fill the places from the first position on, in the chosen order, each label number
+    ' duplicates + 1 times; later pages start again at place 1.
+    <Theory>
+    <InlineData(1, 5, 2, 0, False, "011111000000")>
+    <InlineData(1, 10, 4, 0, False, "000111111111,100000000000")>
+    <InlineData(2, 4, 1, 1, False, "111111000000")>
+    <InlineData(1, 5, 2, 0, True, "010110100100")>
+    Public Sub LabelsLandInTheirPlacesOnTheSheet(ByVal first As Integer, ByVal last As Integer, ByVal position As Integer, ByVal duplicates As Integer, ByVal vertical As Boolean, ByVal pages As String)
+        Dim layout As PrintOptions = NewDocument()
+        Dim result As DialogResult
+        AsUser(Sub() result = layout.showPrintOptions(True, False), Options(CStr(first), CStr(last), 1, position, duplicates, vertical))
+        Assert.Equal(DialogResult.OK, result)
+        Assert.Equal(pages, String.Join(",", PreviewPages(layout).Select(Function(b) Places(b))))
+    End Sub
+
+    ' Printed from the main window's print command path (Print with its options dialog) to the PDF
+    ' queue: the job carries the copies, the PDF page shows labels 1 to 5 from place 2 on, as the
+    ' preview does, and the QR code on them reads back.
+    <Fact>
+    Public Sub PrintsToThePdfQueue()
+        Dim layout As PrintOptions = NewDocument()
+        AsUser(Sub()
+                   Dim qr As DDBarCode_QRCode = layout.LabelComponent1.DDCanvas1.addBarcode_QRCode()
+                   qr.Barcode.ErrorCorrection = Windows.Forms.QRCodeBarcode.ErrorCorrectionLevels.H
+                   qr.Value = "MIDADEX-PRINT"
+               End Sub)
+        Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As String() = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {})
+
+        AsUser(Sub() layout.Print(False), Options("1", "5", 2, 2))
+
+        Dim pdf As String = Nothing
+        For i As Integer = 1 To 60
+            pdf = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf").Except(before).FirstOrDefault(), Nothing)
+            If pdf IsNot Nothing AndAlso New FileInfo(pdf).Length > 0 Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.NotNull(pdf)
+        Threading.Thread.Sleep(1000)
+
+        ' cups-pdf writes one copy; the copies are the job's, as CUPS holds them (job_N in the name).
+        Dim job As String = Text.RegularExpressions.Regex.Match(pdf, "job_(\d+)\.pdf$").Groups(1).Value
+        Dim query As String = Path.GetTempFileName()
+        File.WriteAllText(query, "{ OPERATION Get-Job-Attributes GROUP operation-attributes-tag ATTR charset attributes-charset utf-8 ATTR naturalLanguage attributes-natural-language en ATTR uri printer-uri $uri ATTR integer job-id $job ATTR keyword requested-attributes copies DISPLAY copies }")
+        Assert.Equal("2", Run("ipptool", "-d job=" & job & " ipp://localhost/printers/PDF " & query).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Last().Trim())
+        IO.File.Delete(query)
+
+        Dim prefix As String = Path.Combine(Path.GetTempPath(), "midadex-print-" & job)
+        Run("pdftoppm", "-r 200 -png """ & pdf & """ """ & prefix & """")
+        Dim pages As String() = Directory.GetFiles(Path.GetTempPath(), "midadex-print-" & job & "-*.png")
+        Assert.Single(pages)
+        Dim page As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(pages(0))))
+        IO.File.Delete(pages(0))
+        Assert.Equal(1700, page.Width) ' Letter, as the stock says
+        Assert.Equal("011111000000", Places(page))
+        Assert.Equal({"011111000000"}, PreviewPages(layout).Select(Function(b) Places(b)))
+
+        ' The QR codes sit at each label's top left corner.
+        Dim read As New List(Of String)
+        For Each c As Integer In {1, 2}
+            Using label As Bitmap = page.Clone(New Rectangle(CInt((0.25 + c * 2.75) * 200), CInt(0.5 * 200), 200, 200), page.PixelFormat)
+                read.AddRange(TestSupport.ReadBack(label, "QRCode"))
+            End Using
+        Next
+        Assert.Contains("MIDADEX-PRINT", read)
+    End Sub
+
+    Private Shared Function Run(ByVal file As String, ByVal args As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim output As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return output
+        End Using
+    End Function
+
+    ' The printer configuration dialog stores the hard margins in printerInfo.xml; a fresh cache
+    ' reads them back.
+    <Fact>
+    Public Sub ThePrinterConfigurationIsSavedAndReadBack()
+        Dim file As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "MidaDex Labels", "printerInfo.xml")
+        Dim before As String = If(IO.File.Exists(file), IO.File.ReadAllText(file), Nothing)
+        Dim margins As Integer() = Nothing
+        Try
+            AsUser(Sub()
+                       Dim dialog As New frmPrinterConfig(supportedUnits.inch, "PDF")
+                       dialog.Show()
+                       Application.DoEvents()
+                       Find(dialog, "nbLeftMargin").Text = "0.125"
+                       Find(dialog, "nbTopMargin").Text = "0.375"
+                       CType(Find(dialog, "butOK"), Button).PerformClick()
+                       PrinterSpecs.knownPrinters = Nothing
+                       Dim specs As New PrinterSpecs(New Printing.PrintDocument With {.PrinterSettings = New Printing.PrinterSettings With {.PrinterName = "PDF"}})
+                       margins = {specs.minLeftMargin, specs.minTopMargin}
+                   End Sub)
+        Finally
+            If before Is Nothing Then IO.File.Delete(file) Else IO.File.WriteAllText(file, before)
+            PrinterSpecs.knownPrinters = Nothing
+        End Try
+        Assert.Equal({125, 375}, margins)
+    End Sub
+End Class
