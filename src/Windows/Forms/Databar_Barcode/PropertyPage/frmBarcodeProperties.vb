@@ -1,3 +1,4 @@
+Imports UnitTypes = MidaDex.Windows.Forms.Databar_Barcode.PropertyPage
 Namespace Windows.Forms.Databar_Barcode.PropertyPage
 ''' <summary>
 ''' Edits one Databar barcode. ReInitializePropertyPageValues copies its values into the controls,
@@ -19,6 +20,21 @@ Public Class frmBarcodeProperties
 
         'Add any initialization after the InitializeComponent() call
 
+    End Sub
+    ''' <summary>
+    ''' Edits srcBarCode directly; without Captions the two caption pages are removed and their
+    ''' values neither loaded nor applied.
+    ''' </summary>
+    Public Sub New(ByVal srcBarCode As Databar, ByVal Captions As Boolean)
+        MyBase.New()
+        InitializeComponent()
+        Me.AcceptButton = butOK
+        mBarcode = srcBarCode
+        blnShowCaptions = Captions
+        If blnShowCaptions = False Then
+            TabControl1.Controls.Remove(tpBottomCaption)
+            TabControl1.Controls.Remove(tpTopCaption)
+        End If
     End Sub
     ''' <summary>
     ''' The tab pages are Private or Friend fields; these give callers access to them.
