@@ -72,6 +72,18 @@ Public Class CompositeBarcode
         Return CCBCoding.ToString()
     End Function
 
+    ''' <summary>The same bit string padded to the CC-A size of NumberColumns columns that holds it
+    '''(length 0 pad, so no CC-A size, when it holds more than the largest).</summary>
+    Public Function GetCompositeBarcodeCCA() As String
+        Dim CCACoding As New StringBuilder
+        Dim CompositeCodeType As String = GetCompositeEncodationMethod()
+        CCACoding.Append(CompositeCodeType)
+        CCACoding.Append(GetCompressedDataField(CompositeCodeType))
+        CCACoding.Append(DoGeneralPurposeCompaction(CCACoding.Length))
+        CCACoding.Append(PadDataToEncode(CCACoding.ToString))
+        Return CCACoding.ToString()
+    End Function
+
     ''' <summary>Pad out the coding to 59 (if gs1-128) or 78 code words.</summary>
     Private Function PadDataToEncode(ByVal dataToEncode As String) As String
         Dim TargetCodeWordSize As Integer = 0
@@ -646,9 +658,10 @@ Public Class CompositeBarcode
                 End If
 
                 ' This is the fallback when nothing above set the data: everything after the two
-                ' AI digits and six date digits goes to general-purpose compaction.
-                If GeneralPurposeData = "" AndAlso UserDataToEncode.Length > 8 Then
-                    GeneralPurposeData = UserDataToEncode.Substring(8)
+                ' AI digits and six date digits goes to general-purpose compaction, led by FNC1 so
+                ' that it is not read as an AI 10 lot number (FNC1 alone when nothing follows).
+                If GeneralPurposeData = "" AndAlso UserDataToEncode.IndexOf("10") <> 0 Then
+                    GeneralPurposeData = ChrW(FNC_1) & UserDataToEncode.Substring(Math.Min(8, UserDataToEncode.Length))
                 End If
 
             Catch
@@ -973,8 +986,9 @@ Public Class CompositeBarcode
 
                 If dataToCompactCharString(XCodingLoop) = ChrW(FNC_1) Then
 
-                    'code 128 encoding of FNC1
+                    'code 128 encoding of FNC1, after which compaction returns to numeric
                     DataCodeSet.Append("01111")
+                    CompactionMode = 1 : blnNumericLastCompaction = True
 
                 ElseIf (Char.IsNumber(dataToCompactCharString(XCodingLoop)) = False) AndAlso (dataToCompactCharString(XCodingLoop) <> ChrW(FNC_1)) AndAlso ((dataToCompactCharString(XCodingLoop) > "Z"c) OrElse (dataToCompactCharString(XCodingLoop) < "A"c)) AndAlso dataToCompactCharString(XCodingLoop) <> "*"c AndAlso dataToCompactCharString(XCodingLoop) <> ","c AndAlso dataToCompactCharString(XCodingLoop) <> "-"c AndAlso dataToCompactCharString(XCodingLoop) <> "."c AndAlso dataToCompactCharString(XCodingLoop) <> "/"c Then
 
@@ -1054,9 +1068,10 @@ Public Class CompositeBarcode
                 'AUTO_ALPHABETIC_COMPACTION_2 as an ISO646 latch.
 
                 If dataToCompactCharString(XCodingLoop) = ChrW(FNC_1) Then
-                    'use the Code 128 set A- coding method.
+                    'use the Code 128 set A- coding method, then back to numeric.
 
                     DataCodeSet.Append("01111")
+                    CompactionMode = 1 : blnNumericLastCompaction = True
                 Else
 
                     'At this point the characters are searched forward to see if it can

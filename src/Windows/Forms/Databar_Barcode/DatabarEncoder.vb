@@ -303,7 +303,7 @@ Partial Public Class DatabarEncoder
         Select Case kind
             Case Databar.Symbologies.Databar, Databar.Symbologies.DatabarTruncated
                 Dim row As String = WidthsToModules(w, False)
-                If linked Then EncodedRows.Add(New SymbolRow(Separator(row, 4, row.Length - 4), 1, False))
+                If linked Then EncodedRows.Add(New SymbolRow(Separator(row, 4, 4, {19, 65}, 13, True), 1, False))
                 EncodedRows.Add(New SymbolRow(row, If(kind = Databar.Symbologies.Databar, 33, 13), True))
             Case Else
                 Dim topW As New List(Of Integer)(w.Take(23))
@@ -312,7 +312,7 @@ Partial Public Class DatabarEncoder
                 bottomW.AddRange(w.Skip(23))
                 Dim top As String = WidthsToModules(topW, False)
                 Dim bottom As String = WidthsToModules(bottomW, True)
-                If linked Then EncodedRows.Add(New SymbolRow(Separator(top, 4, top.Length - 4), 1, False))
+                If linked Then EncodedRows.Add(New SymbolRow(Separator(top, 4, 4, {18}, 13, True), 1, False))
                 If kind = Databar.Symbologies.DatabarStacked Then
                     ' One separator row: dark where both rows are light, alternating where they differ.
                     Dim sep As New StringBuilder(New String("0"c, top.Length))
@@ -335,32 +335,36 @@ Partial Public Class DatabarEncoder
                         midRow(i) = "1"c
                     Next
                     EncodedRows.Add(New SymbolRow(top, 33, True))
-                    EncodedRows.Add(New SymbolRow(Separator(top, 18, 33), 1, False))
+                    EncodedRows.Add(New SymbolRow(Separator(top, 4, 4, {18}, 13, False), 1, False))
                     EncodedRows.Add(New SymbolRow(midRow.ToString, 1, False))
-                    EncodedRows.Add(New SymbolRow(Separator(bottom, 17, 32), 1, False))
+                    EncodedRows.Add(New SymbolRow(Separator(bottom, 4, 4, {19}, 13, True), 1, False))
                     EncodedRows.Add(New SymbolRow(bottom, 33, True))
                 End If
         End Select
     End Sub
 
     ''' <summary>
-    ''' The separator next to a row: the row's complement from module 4 to 4 before the end, and
-    ''' over the finder modules from finderStart to finderEnd (exclusive), light modules
-    ''' of the row alternate dark and light.
+    ''' The separator next to a row: its complement, light over leftPad and rightPad modules at the
+    ''' ends, and over span modules from each finder position light modules of the row alternate
+    ''' dark and light (dark after a bar). withF3 marks the finder of value 3 by one dark module.
     ''' </summary>
-    Friend Shared Function Separator(ByVal row As String, ByVal finderStart As Integer, ByVal finderEnd As Integer) As String
+    Friend Shared Function Separator(ByVal row As String, ByVal leftPad As Integer, ByVal rightPad As Integer, ByVal finders As IEnumerable(Of Integer), ByVal span As Integer, ByVal withF3 As Boolean) As String
         Dim sep As New StringBuilder(New String("0"c, row.Length))
-        For i As Integer = 4 To row.Length - 5
+        For i As Integer = leftPad To row.Length - rightPad - 1
             If row(i) = "0"c Then sep(i) = "1"c
         Next
-        Dim latch As Boolean = True
-        For i As Integer = finderStart To Math.Min(finderEnd, row.Length - 4) - 1
-            If row(i) = "0"c Then
-                sep(i) = If(latch, "1"c, "0"c)
-                latch = Not latch
-            Else
-                sep(i) = "0"c
-                latch = True
+        For Each fp As Integer In finders
+            For i As Integer = fp To Math.Min(fp + span, row.Length) - 1
+                If row(i) = "0"c Then
+                    sep(i) = If(row(i - 1) = "1"c OrElse sep(i - 1) = "0"c, "1"c, "0"c)
+                Else
+                    sep(i) = "0"c
+                End If
+            Next
+            If withF3 AndAlso fp + 13 <= row.Length AndAlso row.Substring(fp, 13) = "1111111110111" Then
+                For i As Integer = 0 To 12
+                    sep(fp + i) = If(i = 10, "1"c, "0"c)
+                Next
             End If
         Next
         Return sep.ToString
@@ -431,7 +435,7 @@ Partial Public Class DatabarEncoder
         HRText = digits & GS1CheckDigit(digits)
         HRText = If(IncludeAI, "(01)" & HRText, HRText)
         Dim row As String = WidthsToModules(LimitedWidths(digits, linked), False)
-        If linked Then EncodedRows.Add(New SymbolRow(Separator(row, 1, 0).Substring(0, row.Length - 5) & New String("0"c, 5), 1, False))
+        If linked Then EncodedRows.Add(New SymbolRow(Separator(row, 3, 9, {}, 0, False), 1, False))
         EncodedRows.Add(New SymbolRow(row, 10, True))
     End Sub
 #End Region
@@ -674,7 +678,14 @@ Partial Public Class DatabarEncoder
         For i As Integer = 5 To width - 5 Step 2
             midRow(i) = "1"c
         Next
-        If linked Then EncodedRows.Add(New SymbolRow(seps(0), 1, False))
+        If linked Then
+            Dim fps As New List(Of Integer)
+            For f As Integer = 0 To rows(0).Length - 14 Step 98
+                fps.Add(19 + f)
+                If 70 + f <= rows(0).Length - 13 Then fps.Add(70 + f)
+            Next
+            EncodedRows.Add(New SymbolRow(Separator(rows(0), 4, 4, fps, 13, False), 1, False))
+        End If
         For r As Integer = 0 To rowCount - 1
             If r > 0 Then EncodedRows.Add(New SymbolRow(seps(r).PadRight(width, "0"c), 1, False))
             EncodedRows.Add(New SymbolRow(rows(r).PadRight(width, "0"c), 34, True))
