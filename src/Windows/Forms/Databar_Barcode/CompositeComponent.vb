@@ -128,6 +128,8 @@ Partial Public Class DatabarEncoder
             Dim want As Char
             If fixedSet <> " "c Then
                 want = fixedSet
+            ElseIf c = FNC1 AndAlso cur = Nothing AndAlso CountDigits(data, i + 1) >= 2 Then
+                want = "C"c
             ElseIf cur = "C"c AndAlso (c = FNC1 OrElse (Char.IsDigit(c) AndAlso i + 1 < data.Length AndAlso Char.IsDigit(data(i + 1)))) Then
                 want = "C"c
             ElseIf Char.IsDigit(c) AndAlso CountDigits(data, i) >= If(i = 0 OrElse CountDigits(data, i) + i = data.Length, 4, 6) AndAlso CountDigits(data, i) Mod 2 = 0 Then
@@ -338,7 +340,11 @@ Partial Public Class DatabarEncoder
                 linearWidth = EncodedRows(EncodedRows.Count - 1).Modules.Length
                 Dim m As Integer = bytes.Count \ 6 * 5 + bytes.Count Mod 6
                 Dim level As Integer = If(m <= 40, 2, If(m <= 160, 3, If(m <= 320, 4, 5)))
-                Dim ccCols As Integer = If(pdfColumns > 0, pdfColumns, Math.Max(1, (linearWidth - 52) \ 17))
+                Dim ccCols As Integer = Math.Max(1, (linearWidth - 52) \ 17)
+                ' Columns are added while the symbol would need more than 30 rows.
+                While (cws.Count + 1 + (2 << level) + ccCols - 1) \ ccCols > 30 AndAlso ccCols < 30
+                    ccCols += 1
+                End While
                 ccRows = PDF417.Encode(cws, ccCols, 0, level, False)
                 rowHeight = 3
                 linOffset = 7
