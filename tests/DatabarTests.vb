@@ -120,6 +120,32 @@ Public Class DatabarTests
         Assert.Single(texts)
     End Sub
 
+    ''' <summary>
+    ''' The property page loads the control in inches and applies it back unchanged; a message box
+    ''' (the page's error report) is closed and counted as a failure.
+    ''' </summary>
+    <Fact>
+    Public Sub PropertyPageAppliesValuesBack()
+        Dim bc As Databar = Make(S.DatabarExpanded, "(01)09521234543213(10)AB", "(21)X1")
+        Dim boxes As Integer = 0
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms
+                                        If Not TypeOf f Is PropertyPage.frmBarcodeProperties Then boxes += 1 : f.Close() : Exit For
+                                    Next
+                                End Sub
+        closer.Start()
+        Dim page As New PropertyPage.frmBarcodeProperties(bc, True)
+        page.ReInitializePropertyPageValues(PropertyPage.supportedUnits.inch)
+        page.apply_SizeProperites() : page.apply_EncodingProperites() : page.apply_TextProperites()
+        page.apply_PositionAndValueProperites() : page.apply_CaptionProperties() : page.apply_PDF_Properties()
+        closer.Stop()
+        Assert.Equal(0, boxes)
+        Assert.Equal(S.DatabarExpanded, bc.SymbologyID)
+        Assert.Equal(0.08F, bc.XDimensionCM, 3)
+        Assert.Equal("(01)09521234543213(10)AB", Read(bc, bottomX:=34))
+    End Sub
+
     <Theory>
     <InlineData(S.Databar, "12345", "", "GS1 DataBar needs a GTIN of 13 digits, or 14 digits with its check digit.")>
     <InlineData(S.DatabarTruncated, "09521234543214", "", "Invalid check digit: the GTIN's check digit should be 3.")>

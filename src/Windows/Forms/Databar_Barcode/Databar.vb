@@ -460,10 +460,10 @@ Partial Public Class Databar
     <Description("The height of the bars, in CM.")> _
     Public Shadows Property BarHeightCM() As Single
         Get
-            Return barHeightCM
+            Return MyBase.barHeightCM
         End Get
         Set(ByVal Value As Single)
-            barHeightCM = Value
+            MyBase.barHeightCM = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -471,10 +471,10 @@ Partial Public Class Databar
     <Description("The caption to be placed above the barcode.")> _
     Public Shadows Property CaptionAbove() As String
         Get
-            Return captionAbove
+            Return MyBase.captionAbove
         End Get
         Set(ByVal Value As String)
-            captionAbove = Value
+            MyBase.captionAbove = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -482,10 +482,10 @@ Partial Public Class Databar
     <Description("The caption to be placed below the barcode.")> _
     Public Shadows Property CaptionBelow() As String
         Get
-            Return captionBelow
+            Return MyBase.captionBelow
         End Get
         Set(ByVal Value As String)
-            captionBelow = Value
+            MyBase.captionBelow = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -493,10 +493,10 @@ Partial Public Class Databar
     <Description("The alignment of the text of the caption below the barcode.")> _
     Public Shadows Property CaptionBottomAlignment() As System.Drawing.StringAlignment
         Get
-            Return captionBottomAlignment
+            Return MyBase.captionBottomAlignment
         End Get
         Set(ByVal Value As System.Drawing.StringAlignment)
-            captionBottomAlignment = Value
+            MyBase.captionBottomAlignment = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -504,10 +504,10 @@ Partial Public Class Databar
     <Description("The font color of the caption below the barcode.")> _
     Public Shadows Property CaptionBottomColor() As System.Drawing.Color
         Get
-            Return captionBottomColor
+            Return MyBase.captionBottomColor
         End Get
         Set(ByVal Value As System.Drawing.Color)
-            captionBottomColor = Value
+            MyBase.captionBottomColor = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -515,10 +515,10 @@ Partial Public Class Databar
     <Description("The amount of space, in CM, between the bottom of the barcode and the top of the bottom caption.")> _
     Public Shadows Property CaptionBottomSpace() As Single
         Get
-            Return captionBottomSpace
+            Return MyBase.captionBottomSpace
         End Get
         Set(ByVal Value As Single)
-            captionBottomSpace = Value
+            MyBase.captionBottomSpace = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -526,10 +526,10 @@ Partial Public Class Databar
     <Description("The font of the caption above the barcode.")> _
     Public Shadows Property CaptionFontAbove() As System.Drawing.Font
         Get
-            Return captionFontAbove
+            Return MyBase.captionFontAbove
         End Get
         Set(ByVal Value As System.Drawing.Font)
-            captionFontAbove = Value
+            MyBase.captionFontAbove = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -537,10 +537,10 @@ Partial Public Class Databar
     <Description("The font of the caption below the barcode.")> _
     Public Shadows Property CaptionFontBelow() As System.Drawing.Font
         Get
-            Return captionFontBelow
+            Return MyBase.captionFontBelow
         End Get
         Set(ByVal Value As System.Drawing.Font)
-            captionFontBelow = Value
+            MyBase.captionFontBelow = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -548,10 +548,10 @@ Partial Public Class Databar
     <Description("The alignment of the text of the caption above the barcode.")> _
     Public Shadows Property CaptionTopAlignment() As System.Drawing.StringAlignment
         Get
-            Return captionTopAlignment
+            Return MyBase.captionTopAlignment
         End Get
         Set(ByVal Value As System.Drawing.StringAlignment)
-            captionTopAlignment = Value
+            MyBase.captionTopAlignment = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -559,10 +559,10 @@ Partial Public Class Databar
     <Description("The font color of the caption above the barcode.")> _
     Public Shadows Property CaptionTopColor() As System.Drawing.Color
         Get
-            Return captionTopColor
+            Return MyBase.captionTopColor
         End Get
         Set(ByVal Value As System.Drawing.Color)
-            captionTopColor = Value
+            MyBase.captionTopColor = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -570,10 +570,10 @@ Partial Public Class Databar
     <Description("The amount of space, in CM, between the bottom of the top caption and the top of the barcode.")> _
     Public Shadows Property CaptionTopSpace() As Single
         Get
-            Return captionTopSpace
+            Return MyBase.captionTopSpace
         End Get
         Set(ByVal Value As Single)
-            captionTopSpace = Value
+            MyBase.captionTopSpace = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -614,10 +614,10 @@ Partial Public Class Databar
     <Description("If true the DataBar rows take the heights the specification suggests instead of BarHeightCM.")> _
     Public Shadows Property DataBarSuggestedHeight() As Boolean
         Get
-            Return suggestedHeight
+            Return MyBase.suggestedHeight
         End Get
         Set(ByVal Value As Boolean)
-            suggestedHeight = Value
+            MyBase.suggestedHeight = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -647,10 +647,10 @@ Partial Public Class Databar
     <Description("If true the human readable text shows the application identifiers in brackets.")> _
     Public Shadows Property IncludeAIinHRText() As Boolean
         Get
-            Return IncludeAI
+            Return MyBase.IncludeAI
         End Get
         Set(ByVal Value As Boolean)
-            IncludeAI = Value
+            MyBase.IncludeAI = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -680,10 +680,10 @@ Partial Public Class Databar
     <Description("Margin between the left side of the controls drawing area and the beginning of the bar code.")> _
     Public Shadows Property LeftMarginCM() As Single
         Get
-            Return leftMarginCM
+            Return MyBase.leftMarginCM
         End Get
         Set(ByVal Value As Single)
-            leftMarginCM = Value
+            MyBase.leftMarginCM = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -735,10 +735,10 @@ Partial Public Class Databar
     <Description("If true the human readable text is drawn.")> _
     Public Shadows Property ShowText() As Boolean
         Get
-            Return showText
+            Return MyBase.showText
         End Get
         Set(ByVal Value As Boolean)
-            showText = Value
+            MyBase.showText = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -757,10 +757,10 @@ Partial Public Class Databar
     <Description("The color of the human readable text.")> _
     Public Shadows Property TextFontColor() As System.Drawing.Color
         Get
-            Return textColor
+            Return MyBase.textColor
         End Get
         Set(ByVal Value As System.Drawing.Color)
-            textColor = Value
+            MyBase.textColor = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -768,10 +768,10 @@ Partial Public Class Databar
     <Description("The space, in CM, between the bars and the human readable text.")> _
     Public Shadows Property TextMarginCM() As Single
         Get
-            Return textMarginCM
+            Return MyBase.textMarginCM
         End Get
         Set(ByVal Value As Single)
-            textMarginCM = Value
+            MyBase.textMarginCM = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -779,10 +779,10 @@ Partial Public Class Databar
     <Description("Margin between the top of controls drawing area and the top of the barcode.")> _
     Public Shadows Property TopMarginCM() As Single
         Get
-            Return topMarginCM
+            Return MyBase.topMarginCM
         End Get
         Set(ByVal Value As Single)
-            topMarginCM = Value
+            MyBase.topMarginCM = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property

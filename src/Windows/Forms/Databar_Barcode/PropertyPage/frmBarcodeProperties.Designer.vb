@@ -286,6 +286,7 @@ Partial Class frmBarcodeProperties
         Me.tpPositionAndValue.Controls.Add(Me.nbLeft)
         Me.lblLeftUnits.Location = New System.Drawing.Point(290, 42)
         Me.lblLeftUnits.Size = New System.Drawing.Size(110, 20)
+        Me.lblLeftUnits.Text = "cm"
         Me.lblLeftUnits.Name = "lblLeftUnits"
         Me.tpPositionAndValue.Controls.Add(Me.lblLeftUnits)
         Me.lblTop.Location = New System.Drawing.Point(10, 72)
@@ -300,6 +301,7 @@ Partial Class frmBarcodeProperties
         Me.tpPositionAndValue.Controls.Add(Me.nbTop)
         Me.lblTopUnits.Location = New System.Drawing.Point(290, 72)
         Me.lblTopUnits.Size = New System.Drawing.Size(110, 20)
+        Me.lblTopUnits.Text = "cm"
         Me.lblTopUnits.Name = "lblTopUnits"
         Me.tpPositionAndValue.Controls.Add(Me.lblTopUnits)
         Me.lblAngle.Location = New System.Drawing.Point(10, 102)
@@ -337,6 +339,7 @@ Partial Class frmBarcodeProperties
         Me.tpSize.Controls.Add(Me.nbBarCodeHeight)
         Me.lblBarCodeHeightUnits.Location = New System.Drawing.Point(290, 12)
         Me.lblBarCodeHeightUnits.Size = New System.Drawing.Size(110, 20)
+        Me.lblBarCodeHeightUnits.Text = "cm"
         Me.lblBarCodeHeightUnits.Name = "lblBarCodeHeightUnits"
         Me.tpSize.Controls.Add(Me.lblBarCodeHeightUnits)
         Me.lblBarWidth.Location = New System.Drawing.Point(10, 42)
@@ -351,6 +354,7 @@ Partial Class frmBarcodeProperties
         Me.tpSize.Controls.Add(Me.nbXdimension)
         Me.lblBarWidthUnits.Location = New System.Drawing.Point(290, 42)
         Me.lblBarWidthUnits.Size = New System.Drawing.Size(110, 20)
+        Me.lblBarWidthUnits.Text = "cm"
         Me.lblBarWidthUnits.Name = "lblBarWidthUnits"
         Me.tpSize.Controls.Add(Me.lblBarWidthUnits)
         Me.lblBarCodeTopMargin.Location = New System.Drawing.Point(10, 72)
@@ -365,6 +369,7 @@ Partial Class frmBarcodeProperties
         Me.tpSize.Controls.Add(Me.nbBarCodeTopMargin)
         Me.lblBarCodeTopMarginUnits.Location = New System.Drawing.Point(290, 72)
         Me.lblBarCodeTopMarginUnits.Size = New System.Drawing.Size(110, 20)
+        Me.lblBarCodeTopMarginUnits.Text = "cm"
         Me.lblBarCodeTopMarginUnits.Name = "lblBarCodeTopMarginUnits"
         Me.tpSize.Controls.Add(Me.lblBarCodeTopMarginUnits)
         Me.lblBarCodeLeftMargin.Location = New System.Drawing.Point(10, 102)
@@ -379,6 +384,7 @@ Partial Class frmBarcodeProperties
         Me.tpSize.Controls.Add(Me.nbBarCodeLeftMargin)
         Me.lblBarCodeLeftMarginUnits.Location = New System.Drawing.Point(290, 102)
         Me.lblBarCodeLeftMarginUnits.Size = New System.Drawing.Size(110, 20)
+        Me.lblBarCodeLeftMarginUnits.Text = "cm"
         Me.lblBarCodeLeftMarginUnits.Name = "lblBarCodeLeftMarginUnits"
         Me.tpSize.Controls.Add(Me.lblBarCodeLeftMarginUnits)
         '
@@ -430,6 +436,7 @@ Partial Class frmBarcodeProperties
         Me.tpEncoding.Controls.Add(Me.lblApplyTilde)
         Me.ckApplyCode128Tilde.Location = New System.Drawing.Point(150, 102)
         Me.ckApplyCode128Tilde.Size = New System.Drawing.Size(130, 22)
+        Me.ckApplyCode128Tilde.Text = " "
         Me.ckApplyCode128Tilde.Name = "ckApplyCode128Tilde"
         Me.tpEncoding.Controls.Add(Me.ckApplyCode128Tilde)
         Me.lblUseCheckDigit.Location = New System.Drawing.Point(10, 132)
@@ -440,6 +447,7 @@ Partial Class frmBarcodeProperties
         Me.tpEncoding.Controls.Add(Me.lblUseCheckDigit)
         Me.ckUseCheckDigit.Location = New System.Drawing.Point(150, 132)
         Me.ckUseCheckDigit.Size = New System.Drawing.Size(130, 22)
+        Me.ckUseCheckDigit.Text = " "
         Me.ckUseCheckDigit.Name = "ckUseCheckDigit"
         Me.tpEncoding.Controls.Add(Me.ckUseCheckDigit)
         Me.lblUseExpandedStackSegments2.Location = New System.Drawing.Point(10, 162)
@@ -473,6 +481,7 @@ Partial Class frmBarcodeProperties
         Me.tpText.Controls.Add(Me.lblTextVisible)
         Me.rbTextVisible.Location = New System.Drawing.Point(150, 12)
         Me.rbTextVisible.Size = New System.Drawing.Size(130, 22)
+        Me.rbTextVisible.Text = " "
         Me.rbTextVisible.Name = "rbTextVisible"
         Me.tpText.Controls.Add(Me.rbTextVisible)
         Me.lblTextNone.Location = New System.Drawing.Point(10, 42)
@@ -483,6 +492,7 @@ Partial Class frmBarcodeProperties
         Me.tpText.Controls.Add(Me.lblTextNone)
         Me.rbTextNone.Location = New System.Drawing.Point(150, 42)
         Me.rbTextNone.Size = New System.Drawing.Size(130, 22)
+        Me.rbTextNone.Text = " "
         Me.rbTextNone.Name = "rbTextNone"
         Me.tpText.Controls.Add(Me.rbTextNone)
         Me.lblFontName.Location = New System.Drawing.Point(10, 72)
@@ -521,6 +531,7 @@ Partial Class frmBarcodeProperties
         Me.tpText.Controls.Add(Me.nbTextMargins)
         Me.lblTextMarginUnits.Location = New System.Drawing.Point(290, 132)
         Me.lblTextMarginUnits.Size = New System.Drawing.Size(110, 20)
+        Me.lblTextMarginUnits.Text = "cm"
         Me.lblTextMarginUnits.Name = "lblTextMarginUnits"
         Me.tpText.Controls.Add(Me.lblTextMarginUnits)
         Me.lblShowCheckDigit.Location = New System.Drawing.Point(10, 162)
@@ -531,6 +542,7 @@ Partial Class frmBarcodeProperties
         Me.tpText.Controls.Add(Me.lblShowCheckDigit)
         Me.ckShowCheckDigit.Location = New System.Drawing.Point(150, 162)
         Me.ckShowCheckDigit.Size = New System.Drawing.Size(130, 22)
+        Me.ckShowCheckDigit.Text = " "
         Me.ckShowCheckDigit.Name = "ckShowCheckDigit"
         Me.tpText.Controls.Add(Me.ckShowCheckDigit)
         Me.lblShowTextAbove.Location = New System.Drawing.Point(10, 192)
@@ -541,6 +553,7 @@ Partial Class frmBarcodeProperties
         Me.tpText.Controls.Add(Me.lblShowTextAbove)
         Me.ckShowTextAbove.Location = New System.Drawing.Point(150, 192)
         Me.ckShowTextAbove.Size = New System.Drawing.Size(130, 22)
+        Me.ckShowTextAbove.Text = " "
         Me.ckShowTextAbove.Name = "ckShowTextAbove"
         Me.tpText.Controls.Add(Me.ckShowTextAbove)
         '
@@ -647,6 +660,7 @@ Partial Class frmBarcodeProperties
         Me.tpPDF417.Controls.Add(Me.lblTruncated)
         Me.chkTruncated.Location = New System.Drawing.Point(150, 162)
         Me.chkTruncated.Size = New System.Drawing.Size(130, 22)
+        Me.chkTruncated.Text = " "
         Me.chkTruncated.Name = "chkTruncated"
         Me.tpPDF417.Controls.Add(Me.chkTruncated)
         Me.lblAppyTildePDF.Location = New System.Drawing.Point(10, 192)
@@ -657,6 +671,7 @@ Partial Class frmBarcodeProperties
         Me.tpPDF417.Controls.Add(Me.lblAppyTildePDF)
         Me.chkApplyTildePDF.Location = New System.Drawing.Point(150, 192)
         Me.chkApplyTildePDF.Size = New System.Drawing.Size(130, 22)
+        Me.chkApplyTildePDF.Text = " "
         Me.chkApplyTildePDF.Name = "chkApplyTildePDF"
         Me.tpPDF417.Controls.Add(Me.chkApplyTildePDF)
         '
@@ -713,6 +728,7 @@ Partial Class frmBarcodeProperties
         Me.tpTopCaption.Controls.Add(Me.txtUpperSpace)
         Me.lblTopCaptionSpaceUnit.Location = New System.Drawing.Point(290, 42)
         Me.lblTopCaptionSpaceUnit.Size = New System.Drawing.Size(110, 20)
+        Me.lblTopCaptionSpaceUnit.Text = "cm"
         Me.lblTopCaptionSpaceUnit.Name = "lblTopCaptionSpaceUnit"
         Me.tpTopCaption.Controls.Add(Me.lblTopCaptionSpaceUnit)
         Me.Label17.Location = New System.Drawing.Point(10, 72)
@@ -740,6 +756,7 @@ Partial Class frmBarcodeProperties
         Me.tpTopCaption.Controls.Add(Me.cmdSetUpperColor)
         Me.lblUpperCaptionColor.Location = New System.Drawing.Point(290, 102)
         Me.lblUpperCaptionColor.Size = New System.Drawing.Size(110, 20)
+        Me.lblUpperCaptionColor.Text = " "
         Me.lblUpperCaptionColor.Name = "lblUpperCaptionColor"
         Me.tpTopCaption.Controls.Add(Me.lblUpperCaptionColor)
         Me.lblUpperCaptionFont.Location = New System.Drawing.Point(10, 132)
@@ -781,6 +798,7 @@ Partial Class frmBarcodeProperties
         Me.tpBottomCaption.Controls.Add(Me.txtBottomSpace)
         Me.lblBottomCaptionSpaceUnit.Location = New System.Drawing.Point(290, 42)
         Me.lblBottomCaptionSpaceUnit.Size = New System.Drawing.Size(110, 20)
+        Me.lblBottomCaptionSpaceUnit.Text = "cm"
         Me.lblBottomCaptionSpaceUnit.Name = "lblBottomCaptionSpaceUnit"
         Me.tpBottomCaption.Controls.Add(Me.lblBottomCaptionSpaceUnit)
         Me.label7.Location = New System.Drawing.Point(10, 72)
@@ -808,6 +826,7 @@ Partial Class frmBarcodeProperties
         Me.tpBottomCaption.Controls.Add(Me.cmdSetBottomColor)
         Me.lblBottomCaptionColor.Location = New System.Drawing.Point(290, 102)
         Me.lblBottomCaptionColor.Size = New System.Drawing.Size(110, 20)
+        Me.lblBottomCaptionColor.Text = " "
         Me.lblBottomCaptionColor.Name = "lblBottomCaptionColor"
         Me.tpBottomCaption.Controls.Add(Me.lblBottomCaptionColor)
         Me.cmdCaptionFontBottom.Location = New System.Drawing.Point(150, 132)
