@@ -2,6 +2,30 @@ Public Class frmExternalDataEditor
 	Dim mLinkedData As LinkedData
 	Dim createdAInternalTable As Boolean
 
+    ''' <summary>
+    ''' With no document, the editor works on an embedded table of a data set of its own.
+    ''' </summary>
+    Public Sub New()
+        Me.New((New LinkedDataSet).LinkedData(1))
+    End Sub
+
+    ''' <summary>
+    ''' Edits the table of the linked data; one that has no table yet gets a new embedded table,
+    ''' which Cancel drops again.
+    ''' </summary>
+    Public Sub New(ByVal data As LinkedData)
+        InitializeComponent()
+        mLinkedData = data
+        If data.linkedDataTable Is Nothing Then
+            data.makeInternalDataTable()
+            createdAInternalTable = True
+        End If
+        tmpds = data.linkedDataTable
+        DataGrid1.DataSource = tmpds
+        Text = data.FriendlyName
+        fixColumnsWidths()
+    End Sub
+
     Private Sub butAddColumn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAddColumn.Click
         On Error GoTo Err_
         If DataGrid1.ReadOnly Then
@@ -79,7 +103,7 @@ Err_:
         On Error GoTo Err_
         SaveFileDialog1.Filter = "MidaDexDataFile(*.idf)|*.idf"
         SaveFileDialog1.FileName = "Datafile1.idf"
-        If SaveFileDialog1.ShowDialog(Me.ParentForm) = Windows.Forms.DialogResult.OK Then
+        If SaveFileDialog1.ShowDialog(Me.ParentForm) = System.Windows.Forms.DialogResult.OK Then
             Me.Cursor = Cursors.WaitCursor
             saveToFile(SaveFileDialog1.FileName)
             ' saveToFile traps its own errors, so the cursor is reset even when writing fails.
@@ -168,10 +192,10 @@ Err_:
             hti = DataGrid1.HitTest(e.X, e.Y)
 
             Select Case hti.Type
-                Case Windows.Forms.DataGrid.HitTestType.ColumnHeader
+                Case System.Windows.Forms.DataGrid.HitTestType.ColumnHeader
                     cmColRightClickOptions.Show(DataGrid1, New Point(e.X, e.Y))
 
-                Case Windows.Forms.DataGrid.HitTestType.RowHeader
+                Case System.Windows.Forms.DataGrid.HitTestType.RowHeader
                     DataGrid1.ForceSelectionReset()
                     ' Stepping down one row and back leaves the current cell where it was, but the
                     ' grid leaves the row once before Select(hti.Row).
