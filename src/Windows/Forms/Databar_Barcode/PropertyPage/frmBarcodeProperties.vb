@@ -1,4 +1,3 @@
-Imports UnitTypes = MidaDex.Windows.Forms.Databar_Barcode.PropertyPage
 Namespace Windows.Forms.Databar_Barcode.PropertyPage
 ''' <summary>
 ''' Edits one Databar barcode. ReInitializePropertyPageValues copies its values into the controls,
