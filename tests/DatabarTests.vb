@@ -66,6 +66,7 @@ Public Class DatabarTests
     <InlineData(S.DatabarExpanded, "(01)09521234543213(3103)000123(10)ABC-12/x", "(01)09521234543213(3103)000123(10)ABC-12/x")>
     <InlineData(S.DatabarExpanded, "(10)12345678(21)abc%(17)231231", "(10)12345678(21)abc%(17)231231")>
     <InlineData(S.PDF417, "PDF417 symbol", "PDF417 symbol")>
+    <InlineData(S.PDF417, "Lot: 12/ab-C;x {Q} a?B", "Lot: 12/ab-C;x {Q} a?B")>
     Public Sub DataBarIsReadBack(ByVal kind As S, ByVal data As String, ByVal expected As String)
         Assert.Equal(expected, Read(Make(kind, data)))
     End Sub

@@ -385,7 +385,7 @@ Partial Public Class DatabarEncoder
         Next
     End Sub
 
-    ''' <summary>A MicroPDF417 or PDF417 symbol of the data, byte compacted.</summary>
+    ''' <summary>A MicroPDF417 or PDF417 symbol of the data, text compacted when it can be and not binary.</summary>
     Friend Sub EncodeStandalone2D(ByVal data As String, ByVal micro As Boolean, ByVal columns As Integer, ByVal rows As Integer, ByVal ecLevel As Integer, ByVal binary As Boolean, ByVal truncate As Boolean, ByVal rowHeight As Integer)
         If data.Length = 0 Then
             SetError(1, "No data to encode.")
@@ -395,7 +395,8 @@ Partial Public Class DatabarEncoder
         For Each b As Byte In System.Text.Encoding.GetEncoding(28591).GetBytes(data)
             bytes.Add(b)
         Next
-        Dim cws As List(Of Integer) = PDF417.ByteCompaction(bytes)
+        Dim cws As List(Of Integer) = If(binary, Nothing, PDF417.TextCompaction(data))
+        If cws Is Nothing Then cws = PDF417.ByteCompaction(bytes)
         Dim result As List(Of String) = If(micro, MicroPDF417.Encode(cws, Math.Min(4, Math.Max(0, columns)), False), PDF417.Encode(cws, columns, rows, ecLevel, truncate))
         If result Is Nothing Then
             SetError(6, "Too much data for the symbol size chosen.")

@@ -266,6 +266,65 @@ Public Class PDF417
         Return cws
     End Function
 
+    ''' <summary>The Alpha, Lower, Mixed and Punctuation submodes of text compaction, values 0 to 28.</summary>
+    Private Shared ReadOnly TextSubmodes() As String = {
+        "ABCDEFGHIJKLMNOPQRSTUVWXYZ ",
+        "abcdefghijklmnopqrstuvwxyz ",
+        "0123456789&" & vbCr & vbTab & ",:#-.$/+%*=^" & ChrW(0) & " ",
+        ";<>@[\]_`~!" & vbCr & vbTab & ",:" & vbLf & "-.$/""|*()?{}'"}
+
+    ''' <summary>
+    ''' Text compaction (latch 900 first) of printable ASCII with CR, LF and tab: each pair of
+    ''' submode values becomes 30 * first + second, with latches between submodes and a shift for
+    ''' a lone punctuation mark. Returns Nothing for other characters.
+    ''' </summary>
+    Friend Shared Function TextCompaction(ByVal data As String) As List(Of Integer)
+        Dim values As New List(Of Integer)
+        Dim mode As Integer = 0
+        For i As Integer = 0 To data.Length - 1
+            Dim c As Char = data(i)
+            If c = ChrW(0) Then Return Nothing
+            If TextSubmodes(mode).IndexOf(c) >= 0 Then
+                values.Add(TextSubmodes(mode).IndexOf(c))
+                Continue For
+            End If
+            Dim target As Integer = -1
+            For m As Integer = 0 To 3
+                If TextSubmodes(m).IndexOf(c) >= 0 Then target = m : Exit For
+            Next
+            If target < 0 Then Return Nothing
+            Dim nextIsPunct As Boolean = i + 1 < data.Length AndAlso TextSubmodes(3).IndexOf(data(i + 1)) >= 0
+            If target = 3 AndAlso mode <> 3 AndAlso Not nextIsPunct Then
+                values.Add(29) : values.Add(TextSubmodes(3).IndexOf(c))
+                Continue For
+            End If
+            If target = 0 AndAlso mode = 1 AndAlso Not (i + 1 < data.Length AndAlso TextSubmodes(0).IndexOf(data(i + 1)) >= 0 AndAlso data(i + 1) <> " "c) Then
+                values.Add(27) : values.Add(TextSubmodes(0).IndexOf(c))
+                Continue For
+            End If
+            ' Latches: to Lower 27, to Mixed 28 (from Alpha or Lower), to Alpha 28 (from Mixed or
+            ' Lower, through Mixed), to Punctuation through Mixed with 25; Punctuation returns by 29.
+            If mode = 3 Then values.Add(29) : mode = 0
+            If TextSubmodes(mode).IndexOf(c) < 0 Then
+                Select Case target
+                    Case 0 : If mode = 1 Then values.Add(28) : values.Add(28) Else values.Add(28)
+                    Case 1 : values.Add(27)
+                    Case 2 : values.Add(28)
+                    Case 3 : If mode <> 2 Then values.Add(28)
+                        values.Add(25)
+                End Select
+                mode = target
+            End If
+            values.Add(TextSubmodes(mode).IndexOf(c))
+        Next
+        If values.Count Mod 2 = 1 Then values.Add(29)
+        Dim cws As New List(Of Integer)({900})
+        For i As Integer = 0 To values.Count - 1 Step 2
+            cws.Add(30 * values(i) + values(i + 1))
+        Next
+        Return cws
+    End Function
+
     ''' <summary>
     ''' The module rows of a PDF417 symbol holding the data codewords (without the length
     ''' descriptor), with the given columns (1 to 30) and, if not 0, rows (3 to 90). Returns Nothing
