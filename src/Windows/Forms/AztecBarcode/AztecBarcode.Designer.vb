@@ -18,5 +18,11 @@ Partial Public Class AztecBarcode
         MyBase.Dispose(disposing)
     End Sub
 
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container()
+        Me.Name = "AztecBarcode"
+    End Sub
+
 End Class
 End Namespace

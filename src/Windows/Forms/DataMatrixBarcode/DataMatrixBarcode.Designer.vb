@@ -19,6 +19,12 @@ Namespace Windows.Forms.DataMatrixBarcode
             MyBase.Dispose(disposing)
         End Sub
 
+        <System.Diagnostics.DebuggerStepThrough()> _
+        Private Sub InitializeComponent()
+            components = New System.ComponentModel.Container()
+            Me.Name = "DataMatrixBarcode"
+        End Sub
+
     End Class
 
 End Namespace

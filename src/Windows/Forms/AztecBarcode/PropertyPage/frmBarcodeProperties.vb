@@ -13,7 +13,7 @@ Partial Public Class frmBarcodeProperties
     Inherits System.Windows.Forms.Form
 
 #Region "Variables"
-    Dim mUnits As MidaDex.Windows.Forms.supportedUnits
+    Dim mUnits As supportedUnits
     Private blnShowCaptions As Boolean = True
     Private blnInvalidDataToEncode As Boolean = False 'Set to true if data is outside of specification for this symbology
 
@@ -132,7 +132,7 @@ Partial Public Class frmBarcodeProperties
                 Me.tmpBarBackColor = Me.colorDialog1.Color
             End If
         Catch ex As System.Exception
-            Debugger.errorOut("Error during butBackgroundColor_Click", ex)
+            Debugger.errorOut("Error during butBackgroundColor_Click", False, True, 0, ex)
         End Try
     End Sub
 
@@ -145,7 +145,7 @@ Partial Public Class frmBarcodeProperties
                 Me.tmpBarColor = Me.colorDialog1.Color
             End If
         Catch ex As System.Exception
-            Debugger.errorOut("Error during butBarCodeColor_Click", ex)
+            Debugger.errorOut("Error during butBarCodeColor_Click", False, True, 0, ex)
         End Try
     End Sub
 
@@ -158,7 +158,7 @@ Partial Public Class frmBarcodeProperties
                 Me.tmpTextColor = Me.colorDialog1.Color
             End If
         Catch ex As System.Exception
-            Debugger.errorOut("Error during butBarCodeColor_Click", ex)
+            Debugger.errorOut("Error during butBarCodeColor_Click", False, True, 0, ex)
         End Try
     End Sub
 
@@ -214,7 +214,7 @@ Partial Public Class frmBarcodeProperties
                 'Update value tab information
                 Me.txDataToEncode.Text = mBarcode.DataToEncode
 
-                If units = MidaDex.Windows.Forms.supportedUnits.inch Then
+                If units = supportedUnits.inch Then
                     ' In inches the X dimension is shown in mils, thousandths of an inch. Example:
                     ' 0.0254 cm is 0.01 in, shown as 10.
                     Me.nbAztecXDim.Text = CSng(CMToUnits(CSng(mBarcode.XDimensionCM), units) * 1000).ToString
@@ -224,7 +224,7 @@ Partial Public Class frmBarcodeProperties
                 Me.nbAztecLeftMargin.Text = CMToUnits(CSng(mBarcode.LeftMarginCM), units).ToString
                 Me.nbAztecTopMargin.Text = CMToUnits(CSng(mBarcode.TopMarginCM), units).ToString
 
-                If units = MidaDex.Windows.Forms.supportedUnits.inch Then
+                If units = supportedUnits.inch Then
                     Me.lblAztecXDimUnits.Text = "mils"
                 Else
                     Me.lblAztecXDimUnits.Text = UnitConverter.UnitsName(units)
@@ -274,7 +274,7 @@ Partial Public Class frmBarcodeProperties
 
             Me.lastAngle = Me.cmbAngle.Text
         Catch ex As Exception
-            Debugger.errorOut("Error ReInitializePropertyPageValues", ex)
+            Debugger.errorOut("Error ReInitializePropertyPageValues", False, True, 0, ex)
         End Try
     End Sub
 
@@ -375,7 +375,7 @@ Partial Public Class frmBarcodeProperties
         lblBottomCaptionSpaceUnit.Text = UnitConverter.UnitsName(units)
         lblTopCaptionSpaceUnit.Text = UnitConverter.UnitsName(units)
 
-        If units = MidaDex.Windows.Forms.supportedUnits.inch Then
+        If units = supportedUnits.inch Then
             Me.nbUpperSpace.Text = CMToUnits(CSng(mBarcode.CaptionTopSpace), units).ToString
             Me.nbBottomSpace.Text = CMToUnits(CSng(mBarcode.CaptionBottomSpace), units).ToString
         Else
@@ -429,7 +429,7 @@ Partial Public Class frmBarcodeProperties
 
     'Initialize the window with the settings from the drawing and then show the window
     Public Sub showPropertyDialogBox()
-        showPropertyDialogBox(MidaDex.Windows.Forms.supportedUnits.cm)
+        showPropertyDialogBox(supportedUnits.cm)
     End Sub
 
     'Initialize the window with the settings from the drawing and then show the window
@@ -517,7 +517,7 @@ Partial Public Class frmBarcodeProperties
         ' A zero or negative X dimension is refused with a message and the old value is kept. The
         ' margins below are still applied.
         If CSng(Me.nbAztecXDim.Value.Value) > 0 Then
-            If mUnits = MidaDex.Windows.Forms.supportedUnits.inch Then
+            If mUnits = supportedUnits.inch Then
                 ' Mils back to centimetres: 10 is converted as 10 in, which is 25.4 cm, and
                 ' dividing by 1000 gives 0.0254 cm.
                 mBarcode.XDimensionCM = UnitsToCM(CSng(Me.nbAztecXDim.Value.Value), mUnits) / 1000
@@ -598,7 +598,7 @@ Partial Public Class frmBarcodeProperties
 
     'Converts any unit of measure to centimeters
     Private Function UnitsToCM(ByVal unitsValue As Single, ByVal units As supportedUnits) As Single
-        Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(unitsValue), units), MidaDex.Windows.Forms.supportedUnits.cm)
+        Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(unitsValue), units), supportedUnits.cm)
 
     End Function
 
