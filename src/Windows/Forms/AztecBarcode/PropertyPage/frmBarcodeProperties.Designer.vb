@@ -118,7 +118,7 @@ Partial Class frmBarcodeProperties
         Me.TabControl1.Multiline = True
         Me.TabControl1.Name = "TabControl1"
         Me.TabControl1.SelectedIndex = 0
-        Me.TabControl1.Size = New System.Drawing.Size(328, 309)
+        Me.TabControl1.Size = New System.Drawing.Size(380, 309)
         Me.TabControl1.TabIndex = 0
         '
         'tpPositionAndValue
@@ -135,7 +135,7 @@ Partial Class frmBarcodeProperties
         Me.tpPositionAndValue.Controls.Add(Me.txDataToEncode)
         Me.tpPositionAndValue.Location = New System.Drawing.Point(4, 44)
         Me.tpPositionAndValue.Name = "tpPositionAndValue"
-        Me.tpPositionAndValue.Size = New System.Drawing.Size(320, 261)
+        Me.tpPositionAndValue.Size = New System.Drawing.Size(372, 261)
         Me.tpPositionAndValue.TabIndex = 0
         Me.tpPositionAndValue.Text = "Position and Value"
         Me.tpPositionAndValue.UseVisualStyleBackColor = True
@@ -160,6 +160,7 @@ Partial Class frmBarcodeProperties
         '
         'lblLeftUnits
         '
+        Me.lblLeftUnits.AutoSize = True
         Me.lblLeftUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblLeftUnits.Text = "units"
         Me.lblLeftUnits.Location = New System.Drawing.Point(248, 8)
@@ -187,6 +188,7 @@ Partial Class frmBarcodeProperties
         '
         'lblTopUnits
         '
+        Me.lblTopUnits.AutoSize = True
         Me.lblTopUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblTopUnits.Text = "units"
         Me.lblTopUnits.Location = New System.Drawing.Point(248, 40)
@@ -240,7 +242,7 @@ Partial Class frmBarcodeProperties
         Me.tbSize.Controls.Add(Me.lblAztecLeftMarginUnits)
         Me.tbSize.Location = New System.Drawing.Point(4, 44)
         Me.tbSize.Name = "tbSize"
-        Me.tbSize.Size = New System.Drawing.Size(320, 261)
+        Me.tbSize.Size = New System.Drawing.Size(372, 261)
         Me.tbSize.TabIndex = 1
         Me.tbSize.Text = "Size"
         Me.tbSize.UseVisualStyleBackColor = True
@@ -265,6 +267,7 @@ Partial Class frmBarcodeProperties
         '
         'lblAztecXDimUnits
         '
+        Me.lblAztecXDimUnits.AutoSize = True
         Me.lblAztecXDimUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblAztecXDimUnits.Text = "units"
         Me.lblAztecXDimUnits.Location = New System.Drawing.Point(248, 16)
@@ -292,6 +295,7 @@ Partial Class frmBarcodeProperties
         '
         'lblAztecTopMarginUnits
         '
+        Me.lblAztecTopMarginUnits.AutoSize = True
         Me.lblAztecTopMarginUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblAztecTopMarginUnits.Text = "units"
         Me.lblAztecTopMarginUnits.Location = New System.Drawing.Point(248, 48)
@@ -319,6 +323,7 @@ Partial Class frmBarcodeProperties
         '
         'lblAztecLeftMarginUnits
         '
+        Me.lblAztecLeftMarginUnits.AutoSize = True
         Me.lblAztecLeftMarginUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblAztecLeftMarginUnits.Text = "units"
         Me.lblAztecLeftMarginUnits.Location = New System.Drawing.Point(248, 80)
@@ -340,7 +345,7 @@ Partial Class frmBarcodeProperties
         Me.tpAZTEC.Controls.Add(Me.ckAztecApplyTilde)
         Me.tpAZTEC.Location = New System.Drawing.Point(4, 44)
         Me.tpAZTEC.Name = "tpAZTEC"
-        Me.tpAZTEC.Size = New System.Drawing.Size(320, 261)
+        Me.tpAZTEC.Size = New System.Drawing.Size(372, 261)
         Me.tpAZTEC.TabIndex = 2
         Me.tpAZTEC.Text = "Aztec"
         Me.tpAZTEC.UseVisualStyleBackColor = True
@@ -440,7 +445,7 @@ Partial Class frmBarcodeProperties
         Me.tpColor.Controls.Add(Me.PictureBox1)
         Me.tpColor.Location = New System.Drawing.Point(4, 44)
         Me.tpColor.Name = "tpColor"
-        Me.tpColor.Size = New System.Drawing.Size(320, 261)
+        Me.tpColor.Size = New System.Drawing.Size(372, 261)
         Me.tpColor.TabIndex = 3
         Me.tpColor.Text = "Color"
         Me.tpColor.UseVisualStyleBackColor = True
@@ -493,7 +498,7 @@ Partial Class frmBarcodeProperties
         Me.tpBottomCaption.Controls.Add(Me.cmdCaptionFontBottom)
         Me.tpBottomCaption.Location = New System.Drawing.Point(4, 44)
         Me.tpBottomCaption.Name = "tpBottomCaption"
-        Me.tpBottomCaption.Size = New System.Drawing.Size(320, 261)
+        Me.tpBottomCaption.Size = New System.Drawing.Size(372, 261)
         Me.tpBottomCaption.TabIndex = 4
         Me.tpBottomCaption.Text = "Bottom Caption"
         Me.tpBottomCaption.UseVisualStyleBackColor = True
@@ -617,7 +622,7 @@ Partial Class frmBarcodeProperties
         Me.tpTopCaption.Controls.Add(Me.cmdUpperCaptionFont)
         Me.tpTopCaption.Location = New System.Drawing.Point(4, 44)
         Me.tpTopCaption.Name = "tpTopCaption"
-        Me.tpTopCaption.Size = New System.Drawing.Size(320, 261)
+        Me.tpTopCaption.Size = New System.Drawing.Size(372, 261)
         Me.tpTopCaption.TabIndex = 5
         Me.tpTopCaption.Text = "Top Caption"
         Me.tpTopCaption.UseVisualStyleBackColor = True
@@ -727,7 +732,7 @@ Partial Class frmBarcodeProperties
         '
         'butOK
         '
-        Me.butOK.Location = New System.Drawing.Point(104, 330)
+        Me.butOK.Location = New System.Drawing.Point(158, 330)
         Me.butOK.Name = "butOK"
         Me.butOK.Size = New System.Drawing.Size(75, 23)
         Me.butOK.TabIndex = 1
@@ -735,7 +740,7 @@ Partial Class frmBarcodeProperties
         '
         'butCancel
         '
-        Me.butCancel.Location = New System.Drawing.Point(184, 330)
+        Me.butCancel.Location = New System.Drawing.Point(238, 330)
         Me.butCancel.Name = "butCancel"
         Me.butCancel.Size = New System.Drawing.Size(75, 23)
         Me.butCancel.TabIndex = 2
@@ -743,7 +748,7 @@ Partial Class frmBarcodeProperties
         '
         'butApply
         '
-        Me.butApply.Location = New System.Drawing.Point(264, 330)
+        Me.butApply.Location = New System.Drawing.Point(318, 330)
         Me.butApply.Name = "butApply"
         Me.butApply.Size = New System.Drawing.Size(75, 23)
         Me.butApply.TabIndex = 3
@@ -751,7 +756,7 @@ Partial Class frmBarcodeProperties
         '
         'frmBarcodeProperties
         '
-        Me.ClientSize = New System.Drawing.Size(354, 366)
+        Me.ClientSize = New System.Drawing.Size(406, 366)
         Me.Controls.Add(Me.TabControl1)
         Me.Controls.Add(Me.butOK)
         Me.Controls.Add(Me.butCancel)

@@ -596,9 +596,9 @@ Partial Public Class frmBarcodeProperties
         Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(cmValue), supportedUnits.cm), units)
     End Function
 
-    'Converts any unit of measure to centimeters
+    'Converts any unit of measure to centimeters, rounded to 4 places: the control truncates its sizes, so 0.19999 cm would stay 0.199
     Private Function UnitsToCM(ByVal unitsValue As Single, ByVal units As supportedUnits) As Single
-        Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(unitsValue), units), supportedUnits.cm)
+        Return CSng(Math.Round(UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(unitsValue), units), supportedUnits.cm), 4))
 
     End Function
 

@@ -179,7 +179,7 @@ Partial Class frmBarcodeProperties
         Me.TabControl1.Multiline = True
         Me.TabControl1.Name = "TabControl1"
         Me.TabControl1.SelectedIndex = 0
-        Me.TabControl1.Size = New System.Drawing.Size(328, 309)
+        Me.TabControl1.Size = New System.Drawing.Size(380, 309)
         Me.TabControl1.TabIndex = 0
         '
         'tpPositionAndValue
@@ -196,7 +196,7 @@ Partial Class frmBarcodeProperties
         Me.tpPositionAndValue.Controls.Add(Me.txDataToEncode)
         Me.tpPositionAndValue.Location = New System.Drawing.Point(4, 44)
         Me.tpPositionAndValue.Name = "tpPositionAndValue"
-        Me.tpPositionAndValue.Size = New System.Drawing.Size(320, 261)
+        Me.tpPositionAndValue.Size = New System.Drawing.Size(372, 261)
         Me.tpPositionAndValue.TabIndex = 0
         Me.tpPositionAndValue.Text = "Position and Value"
         Me.tpPositionAndValue.UseVisualStyleBackColor = True
@@ -221,6 +221,7 @@ Partial Class frmBarcodeProperties
         '
         'lblLeftUnits
         '
+        Me.lblLeftUnits.AutoSize = True
         Me.lblLeftUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblLeftUnits.Text = "units"
         Me.lblLeftUnits.Location = New System.Drawing.Point(248, 8)
@@ -248,6 +249,7 @@ Partial Class frmBarcodeProperties
         '
         'lblTopUnits
         '
+        Me.lblTopUnits.AutoSize = True
         Me.lblTopUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblTopUnits.Text = "units"
         Me.lblTopUnits.Location = New System.Drawing.Point(248, 40)
@@ -301,7 +303,7 @@ Partial Class frmBarcodeProperties
         Me.tbSize.Controls.Add(Me.lblDMLeftMarginUnits)
         Me.tbSize.Location = New System.Drawing.Point(4, 44)
         Me.tbSize.Name = "tbSize"
-        Me.tbSize.Size = New System.Drawing.Size(320, 261)
+        Me.tbSize.Size = New System.Drawing.Size(372, 261)
         Me.tbSize.TabIndex = 1
         Me.tbSize.Text = "Size"
         Me.tbSize.UseVisualStyleBackColor = True
@@ -326,6 +328,7 @@ Partial Class frmBarcodeProperties
         '
         'lblDMXDimUnits
         '
+        Me.lblDMXDimUnits.AutoSize = True
         Me.lblDMXDimUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblDMXDimUnits.Text = "units"
         Me.lblDMXDimUnits.Location = New System.Drawing.Point(248, 16)
@@ -353,6 +356,7 @@ Partial Class frmBarcodeProperties
         '
         'lblDMTopMarginUnits
         '
+        Me.lblDMTopMarginUnits.AutoSize = True
         Me.lblDMTopMarginUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblDMTopMarginUnits.Text = "units"
         Me.lblDMTopMarginUnits.Location = New System.Drawing.Point(248, 48)
@@ -380,6 +384,7 @@ Partial Class frmBarcodeProperties
         '
         'lblDMLeftMarginUnits
         '
+        Me.lblDMLeftMarginUnits.AutoSize = True
         Me.lblDMLeftMarginUnits.BackColor = System.Drawing.Color.Transparent
         Me.lblDMLeftMarginUnits.Text = "units"
         Me.lblDMLeftMarginUnits.Location = New System.Drawing.Point(248, 80)
@@ -401,7 +406,7 @@ Partial Class frmBarcodeProperties
         Me.tpDataMatrix.Controls.Add(Me.nbDMCustomDPI)
         Me.tpDataMatrix.Location = New System.Drawing.Point(4, 44)
         Me.tpDataMatrix.Name = "tpDataMatrix"
-        Me.tpDataMatrix.Size = New System.Drawing.Size(320, 261)
+        Me.tpDataMatrix.Size = New System.Drawing.Size(372, 261)
         Me.tpDataMatrix.TabIndex = 2
         Me.tpDataMatrix.Text = "Data Matrix"
         Me.tpDataMatrix.UseVisualStyleBackColor = True
@@ -502,7 +507,7 @@ Partial Class frmBarcodeProperties
         Me.tpColor.Controls.Add(Me.PictureBox1)
         Me.tpColor.Location = New System.Drawing.Point(4, 44)
         Me.tpColor.Name = "tpColor"
-        Me.tpColor.Size = New System.Drawing.Size(320, 261)
+        Me.tpColor.Size = New System.Drawing.Size(372, 261)
         Me.tpColor.TabIndex = 3
         Me.tpColor.Text = "Color"
         Me.tpColor.UseVisualStyleBackColor = True
@@ -555,7 +560,7 @@ Partial Class frmBarcodeProperties
         Me.tpBottomCaption.Controls.Add(Me.cmdCaptionFontBottom)
         Me.tpBottomCaption.Location = New System.Drawing.Point(4, 44)
         Me.tpBottomCaption.Name = "tpBottomCaption"
-        Me.tpBottomCaption.Size = New System.Drawing.Size(320, 261)
+        Me.tpBottomCaption.Size = New System.Drawing.Size(372, 261)
         Me.tpBottomCaption.TabIndex = 4
         Me.tpBottomCaption.Text = "Bottom Caption"
         Me.tpBottomCaption.UseVisualStyleBackColor = True
@@ -679,7 +684,7 @@ Partial Class frmBarcodeProperties
         Me.tpTopCaption.Controls.Add(Me.cmdUpperCaptionFont)
         Me.tpTopCaption.Location = New System.Drawing.Point(4, 44)
         Me.tpTopCaption.Name = "tpTopCaption"
-        Me.tpTopCaption.Size = New System.Drawing.Size(320, 261)
+        Me.tpTopCaption.Size = New System.Drawing.Size(372, 261)
         Me.tpTopCaption.TabIndex = 5
         Me.tpTopCaption.Text = "Top Caption"
         Me.tpTopCaption.UseVisualStyleBackColor = True
@@ -789,7 +794,7 @@ Partial Class frmBarcodeProperties
         '
         'butOK
         '
-        Me.butOK.Location = New System.Drawing.Point(104, 330)
+        Me.butOK.Location = New System.Drawing.Point(158, 330)
         Me.butOK.Name = "butOK"
         Me.butOK.Size = New System.Drawing.Size(75, 23)
         Me.butOK.TabIndex = 1
@@ -797,7 +802,7 @@ Partial Class frmBarcodeProperties
         '
         'butCancel
         '
-        Me.butCancel.Location = New System.Drawing.Point(184, 330)
+        Me.butCancel.Location = New System.Drawing.Point(238, 330)
         Me.butCancel.Name = "butCancel"
         Me.butCancel.Size = New System.Drawing.Size(75, 23)
         Me.butCancel.TabIndex = 2
@@ -805,7 +810,7 @@ Partial Class frmBarcodeProperties
         '
         'butApply
         '
-        Me.butApply.Location = New System.Drawing.Point(264, 330)
+        Me.butApply.Location = New System.Drawing.Point(318, 330)
         Me.butApply.Name = "butApply"
         Me.butApply.Size = New System.Drawing.Size(75, 23)
         Me.butApply.TabIndex = 3
@@ -813,7 +818,7 @@ Partial Class frmBarcodeProperties
         '
         'frmBarcodeProperties
         '
-        Me.ClientSize = New System.Drawing.Size(354, 366)
+        Me.ClientSize = New System.Drawing.Size(406, 366)
         Me.Controls.Add(Me.TabControl1)
         Me.Controls.Add(Me.butOK)
         Me.Controls.Add(Me.butCancel)

@@ -167,10 +167,11 @@ Partial Public Class frmBarcodeProperties
         Dim bmp As New Bitmap(PictureBox1.Width, PictureBox1.Height)
         Dim g As Graphics = Graphics.FromImage(bmp)
         Try
-            Dim emf As Imaging.Metafile = mBarcode.IndependentEMF
-            Dim scale As Single = Math.Min(CSng(PictureBox1.Width / emf.Width), CSng(PictureBox1.Height / emf.Height))
-            Dim w As Single = emf.Width * scale, h As Single = emf.Height * scale
-            g.DrawImage(emf, (PictureBox1.Width - w) / 2, (PictureBox1.Height - h) / 2, w, h)
+            Dim pic As Bitmap = mBarcode.BMPPicture
+            Dim scale As Single = Math.Min(CSng(PictureBox1.Width / pic.Width), CSng(PictureBox1.Height / pic.Height))
+            Dim w As Single = pic.Width * scale, h As Single = pic.Height * scale
+            g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
+            g.DrawImage(pic, (PictureBox1.Width - w) / 2, (PictureBox1.Height - h) / 2, w, h)
         Catch
             g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
         End Try
@@ -292,9 +293,9 @@ Partial Public Class frmBarcodeProperties
         Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(cmValue, supportedUnits.cm), units)
     End Function
 
-    'Converts any unit of measure to centimeters
+    'Converts any unit of measure to centimeters, rounded to 4 places: the control truncates its sizes, so 0.19999 cm would stay 0.199
     Private Function UnitsToCM(ByVal unitsValue As Single, ByVal units As supportedUnits) As Single
-        Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(unitsValue, units), supportedUnits.cm)
+        Return CSng(Math.Round(UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(unitsValue, units), supportedUnits.cm), 4))
     End Function
 
     Private Sub butBackgroundColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
