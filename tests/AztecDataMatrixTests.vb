@@ -40,13 +40,21 @@ Public Class AztecDataMatrixTests
         Return CType(f.Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>
+    ''' Every encoding mode, a square and a rectangular format. The C40/Text cases end in the ways
+    ''' those modes must close (one char alone, a shifted char after a full triple, a shifted char
+    ''' that would split) and hold the shift 2 punctuation.
+    ''' </summary>
     <Theory>
     <InlineData(DM.EncodingModes.Auto, PreferredFormats.Auto, "MidaDex 2026")>
     <InlineData(DM.EncodingModes.Base256, PreferredFormats.Auto, "MidaDex 2026")>
-    <InlineData(DM.EncodingModes.C40, PreferredFormats.Auto, "MIDADEX 2026")>
-    <InlineData(DM.EncodingModes.Text, PreferredFormats.Auto, "midadex 2026")>
     <InlineData(DM.EncodingModes.Ascii, PreferredFormats.Auto, "MidaDex 2026")>
-    <InlineData(DM.EncodingModes.Auto, PreferredFormats.C24X24, "MidaDex 2026")>
+    <InlineData(DM.EncodingModes.C40, PreferredFormats.Auto, "X")>
+    <InlineData(DM.EncodingModes.C40, PreferredFormats.Auto, "a^_d")>
+    <InlineData(DM.EncodingModes.C40, PreferredFormats.Auto, "brqlx")>
+    <InlineData(DM.EncodingModes.Text, PreferredFormats.Auto, "A^_D")>
+    <InlineData(DM.EncodingModes.Text, PreferredFormats.Auto, "BRQLX")>
+    <InlineData(DM.EncodingModes.Auto, PreferredFormats.C144X144, "MidaDex 2026")>
     <InlineData(DM.EncodingModes.C40, PreferredFormats.C16X48, "MIDADEX 2026")>
     Public Sub DataMatrixReadsBack(ByVal mode As DM.EncodingModes, ByVal format As PreferredFormats, ByVal data As String)
         Dim bc As DataMatrixBarcode = WithDemoReminderClosed(Function() New DataMatrixBarcode())

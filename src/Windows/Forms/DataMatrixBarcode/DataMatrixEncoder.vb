@@ -583,7 +583,7 @@ nextloop:
             Dim tmpDouble As Double
 
             'Shift 2 set (C40 and Text)
-            Dim strPunct As String = "!""#$%&'()*+,-./:;<=>?@[\]_"
+            Dim strPunct As String = "!""#$%&'()*+,-./:;<=>?@[\]^_"
 
             'C40
             Dim mptarr1 As String = " 0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ"
@@ -600,7 +600,7 @@ nextloop:
             ' size check after the loop rejects that.
             Do While (cpt < mvarTextLength) And (outVal < 1558)
 
-                If (mvarTextLength - cpt <= 1) And ((intMode = dmC40) Or (intMode = dmTXT) Or (intMode = dmBASE256)) Then
+                If (mvarTextLength - cpt <= 1) And (intMode = dmBASE256) Then
                     intMode = dmASCII
                 End If
 
@@ -632,6 +632,7 @@ nextloop:
                         Do
                             char1 = mvarDataToEncode(cpt)
                             cpt += 1
+                            Dim wBefore As Integer = W
                             '========= Shift Upper
                             If (Convert.ToInt32(char1) And &H80) <> 0 Then
                                 char1 = ChrW(Convert.ToInt32(char1) And &H7F)
@@ -684,6 +685,11 @@ nextloop:
                                     End If
                                 End If
                             End If
+
+                            ' A last char whose values would leave one value over after a triple is
+                            ' written whole in ASCII below, after the values before it.
+                            Dim asciiLast As Boolean = cpt = mvarTextLength AndAlso W = 4 AndAlso wBefore <> 1
+                            If asciiLast Then W = wBefore
 
                             ' Two values left at the end of the data: a shift 1 (value 0)
                             ' completes the triple.
@@ -765,16 +771,24 @@ nextloop:
                                     mvarCodeWords(outVal) = &HFE
 
                                     outVal += 1
+                                    intMode = dmASCII
 
                                 End If
 
-                            ElseIf W = 1 And mvarTextLength = cpt Then
+                            ElseIf (W = 1 Or asciiLast) And mvarTextLength = cpt Then
 
-                                ' One value left at the end: unlatch and write the last char as an
-                                ' ASCII codeword (code + 1). char1 has already lost its high bit
-                                ' here.
-                                mvarCodeWords(outVal) = &HFE
-                                outVal += 1
+                                ' One value left at the end: unlatch (if latched) and write the last
+                                ' char as an ASCII codeword (code + 1), after an upper shift (235)
+                                ' for a code above 127. char1 has already lost its high bit here.
+                                If intMode = dmC40 Or intMode = dmTXT Then
+                                    mvarCodeWords(outVal) = &HFE
+                                    outVal += 1
+                                End If
+                                intMode = dmASCII
+                                If Convert.ToInt32(mvarDataToEncode(cpt - 1)) > 127 Then
+                                    mvarCodeWords(outVal) = &HEB
+                                    outVal += 1
+                                End If
                                 mvarCodeWords(outVal) = Convert.ToInt32(char1) + 1
                                 outVal += 1
                             End If
@@ -1097,12 +1111,11 @@ nextloop:
                         Next j
                     Next i
 
-                    ' The error codewords of block b interleave the same way: positions
-                    ' totalDataCWCount + b, + nblocks, and so on.
-                    j = totalDataCWCount + b
-                    ' Sized to end at this block's last error codeword. The first block shrinks
-                    ' the array and the last one leaves exactly totalCWCount entries.
-                    Array.Resize(mvarCodeWords, j + (errorBlocks - 1) * nblocks + 1)
+                    ' The error codewords of block b interleave the same way: every nblocks-th
+                    ' position, at the positions whose index Mod nblocks is b. In 144x144 (1558
+                    ' data codewords, 10 blocks) the first error codeword so belongs to block 8.
+                    j = totalDataCWCount + (b - totalDataCWCount Mod nblocks + nblocks) Mod nblocks
+                    Array.Resize(mvarCodeWords, totalCWCount)
 
                     ' The highest remainder coefficient is written first.
                     For i = errorBlocks - 1 To 0 Step -1
