@@ -6,8 +6,9 @@ Imports AZ = MidaDex.Windows.Forms.AztecBarcode
 Public Class AztecDataMatrixTests
 
     ''' <summary>
-    ''' Draws and reads back. The demo mark covers the symbol in some seconds (never two running),
-    ''' so an unreadable drawing is redrawn in the next second.
+    ''' Draws and reads back. In some seconds (never two running) the demo adds DEMO and a line
+    ''' break to the data and marks the symbol: the mark often makes it unreadable, so such a
+    ''' drawing is redrawn in the next second, and a prefix read through the mark is dropped.
     ''' </summary>
     Private Shared Function DrawAndRead(ByVal draw As Func(Of Bitmap), ByVal format As String) As List(Of String)
         Dim texts As List(Of String) = Nothing
@@ -16,7 +17,7 @@ Public Class AztecDataMatrixTests
             If texts.Count > 0 Then Exit For
             Threading.Thread.Sleep(1001 - Date.Now.Millisecond)
         Next
-        Return texts
+        Return texts.Select(Function(t) If(t.StartsWith("DEMO<CR><LF>"), t.Substring(12), t)).ToList()
     End Function
 
     ''' <summary>
