@@ -1,45 +1,5 @@
 ' SCAFFOLDING ONLY: placeholder declarations of the classes that the open issues fill in, so that the
 ' rest of the first commit compiles meanwhile. Each one leaves this file when its issue lands.
-Namespace Windows.Forms.AztecBarcode.PropertyPage
-    Partial Class frmBarcodeProperties
-        Private Sub InitializeComponent()
-        End Sub
-    End Class
-    Public Class Debugger
-        Public Shared Sub errorOut(ByVal headerMesg As String, ByVal ex As Exception)
-        End Sub
-    End Class
-End Namespace
-Namespace Windows.Forms.AztecBarcode
-    Partial Public Class AztecBarcode
-        Private Sub InitializeComponent()
-        End Sub
-    End Class
-End Namespace
-Namespace Windows.Forms.DataMatrixBarcode
-    Partial Public Class DataMatrixBarcode
-        Private Sub InitializeComponent()
-        End Sub
-    End Class
-End Namespace
-Namespace Windows.Forms.DataMatrixBarcode.PropertyPage
-    Public Class frmBarcodeProperties : Inherits Form
-        Public Sub New(ParamArray a() As Object)
-        End Sub
-        Public Sub ReInitializePropertyPageValues(ParamArray a() As Object)
-        End Sub
-        Public Function showPropertyDialogBox(ParamArray a() As Object) As Object
-        End Function
-        Public Sub apply_SizeProperites()
-        End Sub
-        Public Sub apply_ColorProperites()
-        End Sub
-        Public Sub apply_PDF_Properties()
-        End Sub
-        Public Sub apply_QRCode_Properties()
-        End Sub
-    End Class
-End Namespace
 Public Class frmSplash : Inherits Form
 End Class
 Public Class frmDDSubComponent : Inherits frmRoundedDialog

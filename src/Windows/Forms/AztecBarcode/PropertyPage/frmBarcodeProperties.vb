@@ -132,7 +132,7 @@ Partial Public Class frmBarcodeProperties
                 Me.tmpBarBackColor = Me.colorDialog1.Color
             End If
         Catch ex As System.Exception
-            Debugger.errorOut("Error during butBackgroundColor_Click", ex)
+            Debugger.errorOut("Error during butBackgroundColor_Click", False, True, 0, ex)
         End Try
     End Sub
 
@@ -145,7 +145,7 @@ Partial Public Class frmBarcodeProperties
                 Me.tmpBarColor = Me.colorDialog1.Color
             End If
         Catch ex As System.Exception
-            Debugger.errorOut("Error during butBarCodeColor_Click", ex)
+            Debugger.errorOut("Error during butBarCodeColor_Click", False, True, 0, ex)
         End Try
     End Sub
 
@@ -158,7 +158,7 @@ Partial Public Class frmBarcodeProperties
                 Me.tmpTextColor = Me.colorDialog1.Color
             End If
         Catch ex As System.Exception
-            Debugger.errorOut("Error during butBarCodeColor_Click", ex)
+            Debugger.errorOut("Error during butBarCodeColor_Click", False, True, 0, ex)
         End Try
     End Sub
 
@@ -274,7 +274,7 @@ Partial Public Class frmBarcodeProperties
 
             Me.lastAngle = Me.cmbAngle.Text
         Catch ex As Exception
-            Debugger.errorOut("Error ReInitializePropertyPageValues", ex)
+            Debugger.errorOut("Error ReInitializePropertyPageValues", False, True, 0, ex)
         End Try
     End Sub
 
@@ -596,9 +596,9 @@ Partial Public Class frmBarcodeProperties
         Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(cmValue), supportedUnits.cm), units)
     End Function
 
-    'Converts any unit of measure to centimeters
+    'Converts any unit of measure to centimeters, rounded to 4 places: the control truncates its sizes, so 0.19999 cm would stay 0.199
     Private Function UnitsToCM(ByVal unitsValue As Single, ByVal units As supportedUnits) As Single
-        Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(unitsValue), units), MidaDex.supportedUnits.cm)
+        Return CSng(Math.Round(UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(unitsValue), units), MidaDex.supportedUnits.cm), 4))
 
     End Function
 
