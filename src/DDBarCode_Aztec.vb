@@ -13,6 +13,12 @@ Public Class DDBarCode_Aztec
     ''' </summary>
     Private propertyWindow_DDSubComponent As frmDDBarCode_Aztec
 
+    Public Sub New()
+        MyBase.New()
+        ' This call is required by the Windows Form Designer: it creates the barcode control.
+        InitializeComponent()
+    End Sub
+
     'Expose barcode control for this DDCOMPONENT to other DDCOMPONENTs
     Public ReadOnly Property Barcode() As AztecBarcode
         Get

@@ -7,6 +7,12 @@ Imports MidaDex.Windows.Forms
 ''' </summary>
 Public Class DDBarCode_Databar
 
+    Public Sub New()
+        MyBase.New()
+        ' This call is required by the Windows Form Designer: it creates the barcode control.
+        InitializeComponent()
+    End Sub
+
     ''' <summary>
     ''' This returns the live control. Changes made through it do not clear metaFileValid, so
     ''' the caller has to invalidate the metafile.
@@ -695,7 +701,7 @@ err_:
         Me.showPropertyWindow()
     End Sub
 
-    Private Sub DDBarcode_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DDBarcode_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo err_
         ParentDDComponent.isDraggable = True
         ParentDDComponent.isHorizontallyStretchable = False

@@ -2,6 +2,12 @@ Partial Public Class DDBarCode_QRCode
 	Inherits DDLinkedSubComponent
 #Region " Properties Used by Parent Class "
 
+    Public Sub New()
+        MyBase.New()
+        ' This call is required by the Windows Form Designer: it creates the barcode control.
+        InitializeComponent()
+    End Sub
+
     Public ReadOnly Property Barcode() As MidaDex.Windows.Forms.QRCodeBarcode.QRCodeBarcode
         Get
             Return Barcode1
@@ -480,7 +486,7 @@ errorHandler:
         ' Shows the property window for this object when the barcode is double clicked
         Me.showPropertyWindow()
     End Sub
-    Private Sub DDBarcode_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DDBarcode_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' initialize the object
         On Error GoTo ErrorHandler
         ' The size comes from the barcode image at the printer DPI, so the component can be moved

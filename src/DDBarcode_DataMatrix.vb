@@ -4,6 +4,12 @@ Imports System.Xml
 
 Partial Public Class DDBarcode_DataMatrix
 
+    Public Sub New()
+        MyBase.New()
+        ' This call is required by the Windows Form Designer: it creates the barcode control.
+        InitializeComponent()
+    End Sub
+
     Public ReadOnly Property Barcode() As MidaDex.Windows.Forms.DataMatrixBarcode.DataMatrixBarcode
         Get
             Return Me.Barcode1
@@ -522,7 +528,7 @@ errorOut:
         showPropertyWindow()
     End Sub
 
-    Private Sub DDBarcode_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DDBarcode_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo errorOut
 
         ' Size comes from the barcode and printer DPI, so the user may move the component but not

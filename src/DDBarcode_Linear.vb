@@ -30,6 +30,12 @@ Public Class DDBarcode_Linear
     Private mBarXDimension As Single
     Private mBarcodeTextMargins As Single
 
+    Public Sub New()
+        MyBase.New()
+        ' This call is required by the Windows Form Designer: it creates the barcode control.
+        InitializeComponent()
+    End Sub
+
     ''' <summary>
     ''' Returns the control itself. Changes made through it skip the metaFileValid reset the wrapper
     ''' properties perform.

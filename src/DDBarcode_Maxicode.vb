@@ -6,6 +6,12 @@ Partial Public Class DDBarcode_Maxicode
     Private Const mNodeName As String = "Barcode_Maxicode"
 
 #Region "Properties"
+    Public Sub New()
+        MyBase.New()
+        ' This call is required by the Windows Form Designer: it creates the barcode control.
+        InitializeComponent()
+    End Sub
+
     Public ReadOnly Property Barcode() As MidaDex.Windows.Forms.Maxicode.Maxicode
 		Get
 			Return Barcode1
@@ -403,7 +409,7 @@ errorHandler:    Debugger.errorOut("DDBarcode_Maxicode:bluePrint", False, True, 
         showPropertyWindow()
     End Sub
 
-    Private Sub DDBarcode_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DDBarcode_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo errorHandler
         ParentDDComponent.isDraggable = True
         ParentDDComponent.isHorizontallyStretchable = False

@@ -162,6 +162,12 @@ errorHandler:
         End Get
     End Property
 
+    Public Sub New()
+        MyBase.New()
+        ' This call is required by the Windows Form Designer: it creates the barcode control.
+        InitializeComponent()
+    End Sub
+
     Public ReadOnly Property Barcode() As MidaDex.Windows.Forms.PDF417Barcode.PDF417Barcode
         Get
             Return Barcode1

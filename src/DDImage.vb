@@ -32,6 +32,12 @@ Public Class DDImage
     End Property
     Private tryedToLoadButFailed As Boolean
 
+    Public Sub New()
+        MyBase.New()
+        ' This call is required by the Windows Form Designer: it creates the picture box.
+        InitializeComponent()
+    End Sub
+
 
 #Region "img"
     Private ReadOnly Property img(Optional ByVal skipResize As Boolean = False) As Image

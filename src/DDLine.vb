@@ -199,6 +199,15 @@ Public Class DDLine
 
 #Region "Methods"
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        ' A new line is black and one point thick. DDLine_Load holds the same colour but is not
+        ' joined to Load: Load comes after a saved line is read and would turn it black.
+        lineColor = Color.Black
+        lineThickness = 1
+    End Sub
+
     '*************************************************************************************************
     '* Procedure: nodeName 
     '* Written:   7/13/07*   

@@ -13,6 +13,7 @@ Public Class DDLinkedSubComponent
     Public AllowOneNonSilentError As Boolean = True
 
     Sub New()
+        InitializeComponent()
         ' Every instance starts with one entry, so LinkedDataValues(1) is always valid.
         Call mLinkedDataValue.Add(New LinkedDataValue(Me))
     End Sub
