@@ -377,93 +377,6 @@ Namespace Windows.Forms.DataMatrixBarcode.PropertyPage
 End Namespace
 Public Class frmSplash : Inherits Form
 End Class
-Public Class frmDDSubComponent : Inherits frmRoundedDialog
-    Friend WithEvents nbLeft As NumberBox = New NumberBox
-    Friend WithEvents nbTop As NumberBox = New NumberBox
-    Friend WithEvents nbWidth As NumberBox = New NumberBox
-    Friend WithEvents nbHeight As NumberBox = New NumberBox
-    Friend WithEvents lblLeft As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblTop As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblWidth As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblHeight As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblLeftUnits As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblTopUnits As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblWidthUnits As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblHeightUnits As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblAngle As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblAnchor As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents cmbAngle As System.Windows.Forms.ComboBox = New System.Windows.Forms.ComboBox
-    Friend WithEvents tpAnchor As System.Windows.Forms.TabPage = New System.Windows.Forms.TabPage
-    Friend WithEvents tpPosition As System.Windows.Forms.TabPage = New System.Windows.Forms.TabPage
-    Friend WithEvents butOK As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butApply As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butCancel As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butAnchorTopLeft As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butAnchorTopCenter As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butAnchorTopRight As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butAnchorMiddleLeft As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butAnchorMiddleCenter As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butAnchorMiddleRight As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butAnchorBottomLeft As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butAnchorBottomCenter As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents butAnchorBottomRight As System.Windows.Forms.Button = New System.Windows.Forms.Button
-    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl = New System.Windows.Forms.TabControl
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox = New System.Windows.Forms.PictureBox
-    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip = New System.Windows.Forms.ToolTip
-    Public myDDSubComponent As DDSubComponent
-    Public Sub New()
-    End Sub
-    Public Sub New(ByVal dd As DDSubComponent)
-        myDDSubComponent = dd
-    End Sub
-    Public Overridable Sub ReInitializePropertyPageValues(ByVal ParentPagesToo As Boolean)
-    End Sub
-    Protected Overridable Sub applyAll()
-    End Sub
-End Class
-Public Class frmDDLinkedSubComponent : Inherits frmDDSubComponent
-    Protected Sub applyDDLinkedSubComponentHelper(ByVal x As Object)
-    End Sub
-    Friend WithEvents tpValue As System.Windows.Forms.TabPage = New System.Windows.Forms.TabPage
-    Friend WithEvents cmboValueType As System.Windows.Forms.ComboBox = New System.Windows.Forms.ComboBox
-    Friend WithEvents cmboTableName As System.Windows.Forms.ComboBox = New System.Windows.Forms.ComboBox
-    Friend WithEvents gbStandardValue As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
-    Friend WithEvents gbIncrementedValue As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
-    Friend WithEvents gbformulaValue As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
-    Friend WithEvents gbLinkedValue As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
-    Friend WithEvents gbGlobalAppendValues As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
-    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox = New System.Windows.Forms.GroupBox
-    Friend WithEvents tx_SV_StandardValue As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
-    Friend WithEvents txPrefix As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
-    Friend WithEvents txSuffix As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
-    Friend WithEvents txExample As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
-    Friend WithEvents txValue As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox
-    Friend WithEvents nb_fv_StartValue As NumberBox = New NumberBox
-    Friend WithEvents nbStepValue As NumberBox = New NumberBox
-    Friend WithEvents FormulaControl1 As FormulaControl = New FormulaControl
-    Friend WithEvents nudSourceColumn As System.Windows.Forms.NumericUpDown = New System.Windows.Forms.NumericUpDown
-    Friend WithEvents nudStartIndex As System.Windows.Forms.NumericUpDown = New System.Windows.Forms.NumericUpDown
-    Friend WithEvents nudLength As System.Windows.Forms.NumericUpDown = New System.Windows.Forms.NumericUpDown
-    Friend WithEvents chFullLinkedCell As System.Windows.Forms.CheckBox = New System.Windows.Forms.CheckBox
-    Friend WithEvents DataGrid1 As System.Windows.Forms.DataGrid = New System.Windows.Forms.DataGrid
-    Friend WithEvents lblExample As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblFullLinkedCell As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblLength As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblPrefix As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblSourceColumn As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblStartIndex As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblStartValue As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblStepValue As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblSuffix As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblTableName As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblValue As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Friend WithEvents lblValueType As System.Windows.Forms.Label = New System.Windows.Forms.Label
-    Public Sub New()
-    End Sub
-    Public Sub New(ByVal dd As DDSubComponent)
-        MyBase.New(dd)
-    End Sub
-End Class
 Public Class frmDDText : Inherits frmDDLinkedSubComponent
     Public Sub New(ByVal dd As DDSubComponent)
     End Sub
@@ -528,45 +441,6 @@ End Class
 Partial Public Class DesignSpace
     Public Sub loadFromFile(ByVal fileName As String)
         Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmDDBarCode_Aztec
-    Public Sub New(ByVal dd As DDSubComponent)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmDDBarCode_QRCode
-    Public Sub New(ByVal dd As DDSubComponent)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmDDBarcode_Linear
-    Public Sub New(ByVal dd As DDSubComponent)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmDDBarcode_Maxicode
-    Public Sub New(ByVal dd As DDSubComponent)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmDDBarcode_PDF417
-    Public Sub New(ByVal dd As DDSubComponent)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmDDImage
-    Public Sub New(ByVal dd As DDSubComponent)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmDDMicr
-    Public Sub New(ByVal dd As DDSubComponent)
-        Throw New NotImplementedException()
-    End Sub
-End Class
-Partial Public Class frmDDMicr
-    Private Sub FillComboBoxFontName(ByVal x As String)
     End Sub
 End Class
 Namespace Windows.Forms.LinearBarCode.PropertyPage

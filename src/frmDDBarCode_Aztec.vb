@@ -11,6 +11,23 @@ Public Class frmDDBarCode_Aztec
 errorhandler:
         errorOut("frmDDBarcode_Aztec:New", False, True, 0, Nothing)
     End Sub
+
+    ''' <summary>
+    ''' The dialog of one DDBarCode_Aztec: its control's own property page is built for the element's
+    ''' barcode and its Aztec and colour tabs join this dialog before the values are loaded.
+    ''' </summary>
+    Public Sub New(ByVal srcControl As DDSubComponent)
+        Me.New()
+        On Error GoTo errorhandler
+
+        myDDSubComponent = srcControl
+        mBarcodeForm = New frmBarcodeProperties(CType(srcControl, DDBarCode_Aztec).Barcode, False)
+        addPropertyPageTabs(mBarcodeForm.get_AZTECTabPage, mBarcodeForm.get_ColorTabPage)
+        ReInitializePropertyPageValues(True)
+        Exit Sub
+errorhandler:
+        errorOut("frmDDBarcode_Aztec:New", False, True, 0, Nothing)
+    End Sub
     Public Overrides Sub ReInitializePropertyPageValues(ByVal ParentPagesToo As Boolean)
         If ParentPagesToo Then MyBase.ReInitializePropertyPageValues(ParentPagesToo)
         mBarcodeForm.ReInitializePropertyPageValues(Me.myDDSubComponent.Units)

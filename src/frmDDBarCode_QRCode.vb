@@ -21,6 +21,23 @@ errHandler:
         Debugger.errorOut("frmDDBarcode_QRCode:New", False, True, 0, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' The dialog of one DDBarCode_QRCode: its control's own property page is built for the element's
+    ''' barcode and its QR Code and colour tabs join this dialog before the values are loaded.
+    ''' </summary>
+    Public Sub New(ByVal srcControl As DDSubComponent)
+        Me.New()
+        On Error GoTo errHandler
+
+        myDDSubComponent = srcControl
+        mBarcodeForm = New frmBarcodeProperties(CType(srcControl, DDBarCode_QRCode).Barcode, False)
+        addPropertyPageTabs(mBarcodeForm.get_QRCodeTabPage, mBarcodeForm.get_ColorTabPage)
+        ReInitializePropertyPageValues(True)
+        Exit Sub
+errHandler:
+        Debugger.errorOut("frmDDBarcode_QRCode:New", False, True, 0, Nothing)
+    End Sub
+
     Public Overrides Sub ReInitializePropertyPageValues(ByVal ParentPagesToo As Boolean)
         If ParentPagesToo Then MyBase.ReInitializePropertyPageValues(ParentPagesToo)
 

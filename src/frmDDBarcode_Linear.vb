@@ -18,6 +18,23 @@ errorOut:
         Debugger.errorOut("frmDDBarcode_Linear:New", False, True, 0, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' The dialog of one DDBarcode_Linear: its control's own property page is built for the element's
+    ''' barcode and its size, encoding, text and colour tabs join this dialog before the values are loaded.
+    ''' </summary>
+    Public Sub New(ByVal srcControl As DDSubComponent)
+        Me.New()
+        On Error GoTo errorOut
+
+        myDDSubComponent = srcControl
+        mBarcodeForm = New Windows.Forms.LinearBarCode.PropertyPage.frmBarcodeProperties(CType(srcControl, DDBarcode_Linear).Barcode, False)
+        addPropertyPageTabs(mBarcodeForm.get_SizeTabPage, mBarcodeForm.get_EncodingTabPage, mBarcodeForm.get_TextTabPage, mBarcodeForm.get_ColorTabPage)
+        ReInitializePropertyPageValues(True)
+        Exit Sub
+errorOut:
+        Debugger.errorOut("frmDDBarcode_Linear:New", False, True, 0, Nothing)
+    End Sub
+
     Public Overrides Sub ReInitializePropertyPageValues(ByVal ParentPagesToo As Boolean)
         Dim cMethod As String = ""
         Dim cTime As Date = Now

@@ -12,6 +12,23 @@ Public Class frmDDBarcode_Maxicode
 errorHandle:
     errorOut("frmDDBarcode_Maxicode:New", False, True, 0, Nothing)
     End Sub
+
+    ''' <summary>
+    ''' The dialog of one DDBarcode_Maxicode: its control's own property page is built for the element's
+    ''' barcode and its Maxicode and colour tabs join this dialog before the values are loaded.
+    ''' </summary>
+    Public Sub New(ByVal srcControl As DDSubComponent)
+        Me.New()
+        On Error GoTo errorHandle
+
+        myDDSubComponent = srcControl
+        mBarcodeForm = New Windows.Forms.Maxicode.PropertyPage.frmBarcodeProperties(CType(srcControl, DDBarcode_Maxicode).Barcode, False)
+        addPropertyPageTabs(mBarcodeForm.get_MaxicodeTabPage, mBarcodeForm.get_ColorTabPage)
+        ReInitializePropertyPageValues(True)
+        Exit Sub
+errorHandle:
+        errorOut("frmDDBarcode_Maxicode:New", False, True, 0, Nothing)
+    End Sub
     Protected Overrides Sub applyAll()
         On Error GoTo errorHandle
         Dim thisDDSubComponent As DDBarcode_Maxicode = CType(myDDSubComponent, DDBarcode_Maxicode)

@@ -21,6 +21,23 @@ errHandler:
         Debugger.errorOut("frmDDBarcode_PDF417:New", False, True, 0, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' The dialog of one DDBarcode_PDF417: its control's own property page is built for the element's
+    ''' barcode and its PDF417, size and colour tabs join this dialog before the values are loaded.
+    ''' </summary>
+    Public Sub New(ByVal srcControl As DDSubComponent)
+        Me.New()
+        On Error GoTo errHandler
+
+        myDDSubComponent = srcControl
+        mBarcodeForm = New frmBarcodeProperties(CType(srcControl, DDBarcode_PDF417).Barcode, False)
+        addPropertyPageTabs(mBarcodeForm.tpPDF417, mBarcodeForm.tpSize, mBarcodeForm.tpColor)
+        ReInitializePropertyPageValues(True)
+        Exit Sub
+errHandler:
+        Debugger.errorOut("frmDDBarcode_PDF417:New", False, True, 0, Nothing)
+    End Sub
+
     Public Overrides Sub ReInitializePropertyPageValues(ByVal ParentPagesToo As Boolean)
         If ParentPagesToo Then MyBase.ReInitializePropertyPageValues(ParentPagesToo)
 

@@ -17,6 +17,18 @@ subError:
         Debugger.errorOut("frmDDImage:New", False, True, 0, Nothing)
     End Sub
 
+    Public Sub New(ByVal srcControl As DDSubComponent)
+        Me.New()
+        On Error GoTo subError
+
+        myDDSubComponent = srcControl
+        ReInitializePropertyPageValues(True)
+
+        Exit Sub
+subError:
+        Debugger.errorOut("frmDDImage:New", False, True, 0, Nothing)
+    End Sub
+
     Public Overrides Sub ReInitializePropertyPageValues(ByVal ParentPagesToo As Boolean)
         If ParentPagesToo Then
             MyBase.ReInitializePropertyPageValues(ParentPagesToo)

@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports MidaDex.Windows.Forms.LinearBarCode
+Imports System.Drawing.Text
 
 Partial Public Class frmDDMicr
     Inherits frmDDLinkedSubComponent
@@ -18,6 +19,36 @@ L0:
         debugger.errorOut("frmDDText:New", False, True, 0, Nothing)
         debugger.traceOut("OUT-frmDDText:New")
 	End Sub
+
+    Public Sub New(ByVal srcControl As DDSubComponent)
+        Me.New()
+        On Error GoTo L0
+
+        myDDSubComponent = srcControl
+        ReInitializePropertyPageValues(True)
+
+        Exit Sub
+L0:
+        debugger.errorOut("frmDDMicr:New", False, True, 0, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Lists the built-in E-13B drawing first, then the installed MICR fonts, and selects the
+    ''' font named, or the built-in drawing when the name is empty or not installed.
+    ''' </summary>
+    Private Sub FillComboBoxFontName(ByVal selectFontName As String)
+        cmboFontNames.Items.Clear()
+        cmboFontNames.Items.Add("MICR: E-13B")
+        Dim selectFont As Integer = 0
+        For Each ffamily As FontFamily In New InstalledFontCollection().Families
+            Dim name As String = ffamily.GetName(0)
+            If UCase(name).StartsWith("MIDADEXMIC") Or UCase(name).StartsWith("MIDADEXSMIC") Then
+                If name = selectFontName Then selectFont = cmboFontNames.Items.Count
+                cmboFontNames.Items.Add(name)
+            End If
+        Next
+        cmboFontNames.SelectedIndex = selectFont
+    End Sub
 
     Public Overrides Sub ReInitializePropertyPageValues(ByVal ParentPagesToo As Boolean)
         ' Base pages are refreshed first, and only when asked.
@@ -175,7 +206,7 @@ L0:
         DirectCast(DirectCast(sender, Control).Parent, Form).Close()
     End Sub
 
-    Private Sub cmboFontNames_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub cmboFontNames_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmboFontNames.SelectedIndexChanged
         On Error GoTo L0
         debugger.traceOut("IN-frmDDText:cmboFontNames_SelectedIndexChanged")
         updateExampleText()
@@ -265,7 +296,7 @@ L0:
     End Sub
 #End Region
 
-    Private Sub ckAutoSizeText_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ckAutoSizeText_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbAutoSizeHorizontally.CheckedChanged
         On Error GoTo L0
         debugger.traceOut("IN-frmDDText:ckAutoSizeText_CheckedChanged")
         gbTextAlignment.Visible = rbAutoSizeHorizontally.Checked
@@ -300,7 +331,7 @@ L0:
         nbFontSize.Text = CType(TrackBarSize.Value / 100, String)
     End Sub
 
-    Private Sub cmboIntensity_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub cmboIntensity_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmboIntensity.SelectedIndexChanged
         updateExampleText()
     End Sub
 
