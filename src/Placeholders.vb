@@ -333,6 +333,8 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
     Partial Class frmBarcodeProperties
         Private Sub InitializeComponent()
         End Sub
+        Public Sub New(ByVal srcBarCode As Databar, ByVal Captions As Boolean)
+        End Sub
     End Class
 End Namespace
 Namespace Windows.Forms.AztecBarcode.PropertyPage
@@ -373,29 +375,15 @@ Namespace Windows.Forms.DataMatrixBarcode.PropertyPage
         End Sub
         Public Sub apply_QRCode_Properties()
         End Sub
+        Public Sub apply_DataMatrix_Properties()
+        End Sub
+        Public Function get_DataMatrixTabPage() As TabPage
+        End Function
+        Public Function get_ColorTabPage() As TabPage
+        End Function
     End Class
 End Namespace
 Public Class frmSplash : Inherits Form
-End Class
-Public Class frmDDText : Inherits frmDDLinkedSubComponent
-    Public Sub New(ByVal dd As DDSubComponent)
-    End Sub
-End Class
-Public Class frmDDLine : Inherits frmDDSubComponent
-    Public Sub New(ByVal dd As DDSubComponent)
-    End Sub
-End Class
-Public Class frmDDShape : Inherits frmDDSubComponent
-    Public Sub New(ByVal dd As DDSubComponent)
-    End Sub
-End Class
-Public Class frmDDBarcode_DataMatrix : Inherits frmDDLinkedSubComponent
-    Public Sub New(ByVal dd As DDSubComponent)
-    End Sub
-End Class
-Public Class frmDDBarCode_Databar : Inherits frmDDLinkedSubComponent
-    Public Sub New(ByVal dd As DDSubComponent)
-    End Sub
 End Class
 Partial Public Class DDCanvas
     Public Function undo() As String
