@@ -21,6 +21,7 @@ Partial Public Class DDComponent
         AddHandler subComponent.KeyDown, AddressOf keyboardControl
         AddHandler Load, AddressOf DDComponent_Load
         If Not subComponent Is canvas Then
+            subComponent.OwnerLabelComponent = canvas.OwnerLabelComponent
             canvas.Controls.Add(Me)
             mOrderedID = canvas.addToLayeredList(Me)
         End If

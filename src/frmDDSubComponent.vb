@@ -122,10 +122,13 @@ errlabel:
 
     ''' <summary>
     ''' Records the element on the canvas' undo list, as the element's own edits do, then writes
-    ''' every tab and redraws the label. The state is saved before any tab is written, so one undo
-    ''' step takes back the whole dialog.
+    ''' every tab and redraws the label as the elements do after their dialog. The state is saved
+    ''' before any tab is written, so one undo step takes back the whole dialog. Errors are
+    ''' reported here, so OK still closes the dialog after a failed apply.
     ''' </summary>
     Private Sub applyWithUndo()
+        On Error GoTo errlabel
+
         Me.Cursor = Cursors.WaitCursor
         Dim canvas As DDCanvas = myDDSubComponent.getCanvas
         If Not canvas Is Nothing Then canvas.saveComponentState(myDDSubComponent)
@@ -133,14 +136,17 @@ errlabel:
         applyAll()
 
         If Not canvas Is Nothing Then
-            myDDSubComponent.validateSettings()
             canvas.metaFileValid = False
             canvas.validateSettings(True, False)
-            canvas.updateBackground(True, False)
             canvas.Refresh()
         End If
         updatePreview()
         Me.Cursor = Cursors.Default
+
+        Exit Sub
+errlabel:
+        Me.Cursor = Cursors.Default
+        errorOut("frmDDSubComponent:applyWithUndo", False, True, 0, Nothing)
     End Sub
 
     Private Sub butOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butOK.Click

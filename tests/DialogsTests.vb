@@ -1,0 +1,258 @@
+''' <summary>
+''' The element dialogs as a user meets them: an element is added to a label's canvas, its
+''' properties command opens its dialog, the dialog's controls are changed and OK or Cancel is
+''' pressed.
+''' </summary>
+Public Class DialogsTests
+
+    Private Shared host As Form
+    Private Shared canvas As DDCanvas
+    Private Shared pendingEdit As Action(Of Form)
+    Private Shared messages As New List(Of String)
+
+    ''' <summary>
+    ''' A label design on a shown window, as a document holds it; one for all tests, each adding
+    ''' its own elements. From here on a timer answers what pops up as a user would: demo reminders
+    ''' with OK, other boxes (messages, errors, the image file picker) by closing them; the texts of
+    ''' message boxes are kept.
+    ''' </summary>
+    Private Shared Function TheCanvas() As DDCanvas
+        If canvas Is Nothing Then
+            Dim closer As New Timer With {.Interval = 200}
+            AddHandler closer.Tick, AddressOf answerPopups
+            closer.Start()
+            host = New Form With {.Size = New Size(1000, 800)}
+            Dim ds As New DesignSpace() With {.Dock = DockStyle.Fill}
+            host.Controls.Add(ds)
+            host.Show()
+            canvas = FindCanvas(ds)
+        End If
+        messages.Clear()
+        Try
+            canvas.currentLabelNumber = 1
+        Catch ex As ArgumentException
+        End Try
+        Return canvas
+    End Function
+
+    Private Shared Sub answerPopups(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms
+            If Not f.Visible Or f Is host Then Continue For
+            If TypeOf f Is DemoForm.frmDemo Then
+                f.AcceptButton.PerformClick()
+            ElseIf TypeOf f Is frmDDSubComponent Then
+                If pendingEdit Is Nothing Then Continue For
+                Dim edit As Action(Of Form) = pendingEdit
+                pendingEdit = Nothing
+                ' Runs after this tick, so that boxes the edit opens are answered by later ticks.
+                f.BeginInvoke(edit, f)
+            ElseIf f.OwnedForms.Length = 0 Then
+                Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
+                f.Close()
+            Else
+                Continue For
+            End If
+            Exit For
+        Next
+    End Sub
+
+    Private Shared Function FindCanvas(ByVal c As Control) As DDCanvas
+        For Each child As Control In c.Controls
+            If TypeOf child Is DDCanvas Then Return CType(child, DDCanvas)
+            Dim found As DDCanvas = FindCanvas(child)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Opens the element's dialog through its properties command; edit runs on the dialog once it
+    ''' shows and ends with OK or Cancel.
+    ''' </summary>
+    Private Shared Sub WithDialog(ByVal element As DDSubComponent, ByVal edit As Action(Of Form))
+        pendingEdit = edit
+        element.showPropertyWindow()
+        Assert.Null(pendingEdit)
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal f As Form, ByVal name As String) As T
+        Return CType(f.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Sub SetText(ByVal f As Form, ByVal name As String, ByVal value As String)
+        Find(Of Control)(f, name).Text = value
+    End Sub
+
+    Private Shared Sub Press(ByVal f As Form, ByVal name As String)
+        Find(Of Button)(f, name).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub TextDialogShowsTheTextAndAppliesPlaceValueAndFontInOneUndoStep()
+        Dim c As DDCanvas = TheCanvas()
+        Dim text As DDText = c.addText()
+        Dim undoBefore As Integer = c.undoListCount
+        Dim shown As String = ""
+        WithDialog(text, Sub(f)
+                             shown = Find(Of Control)(f, "nbLeft").Text & " " & Find(Of Control)(f, "tx_SV_StandardValue").Text
+                             SetText(f, "nbLeft", "2")
+                             SetText(f, "nbTop", "1.5")
+                             SetText(f, "tx_SV_StandardValue", "Hello")
+                             SetText(f, "nbFontSize", "20")
+                             Press(f, "butOK")
+                         End Sub)
+        Assert.Equal("0 Text", shown)
+        Assert.Equal(2.0F, text.PointsToUnits(text.componentLeft), 3)
+        Assert.Equal(1.5F, text.PointsToUnits(text.componentTop), 3)
+        Assert.Equal("Hello", text.Value)
+        Assert.Equal(20.0F, text.mFont.Size)
+        Assert.Equal(undoBefore + 1, c.undoListCount)
+    End Sub
+
+    <Theory>
+    <InlineData("Line")>
+    <InlineData("Shape")>
+    <InlineData("Image")>
+    <InlineData("MICR")>
+    <InlineData("QRCode")>
+    <InlineData("PDF417")>
+    <InlineData("Maxicode")>
+    <InlineData("DataMatrix")>
+    Public Sub EachElementsDialogMovesIt(ByVal kind As String)
+        Dim c As DDCanvas = TheCanvas()
+        Dim element As DDSubComponent = TestSupport.WithDemoReminderClosed(Function() Add(c, kind))
+        WithDialog(element, Sub(f)
+                                SetText(f, "nbLeft", "1.25")
+                                SetText(f, "nbTop", "0.5")
+                                Press(f, "butOK")
+                            End Sub)
+        Assert.Equal(1.25F, element.PointsToUnits(element.componentLeft), 3)
+        Assert.Equal(0.5F, element.PointsToUnits(element.componentTop), 3)
+    End Sub
+
+    Private Shared Function Add(ByVal c As DDCanvas, ByVal kind As String) As DDSubComponent
+        Select Case kind
+            Case "Line" : Return c.addLine(RotationAngles.angle_0)
+            Case "Shape" : Return c.addShape()
+            Case "Image" : Return c.addImage()
+            Case "MICR" : Return c.addMICR()
+            Case "QRCode" : Return c.addBarcode_QRCode()
+            Case "PDF417" : Return c.addBarcode_PDF417()
+            Case "Maxicode" : Return c.addBarcode_Maxicode()
+            Case "Aztec" : Return c.addBarcode_Aztec()
+            Case "DataMatrix" : Return c.addBarcode_DataMatrix()
+            Case "Linear" : Return c.addBarcode_Linear()
+            Case Else : Return c.aDDBarCode_Databar()
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Both size boxes must hold numbers above zero, as in the label dialog; an emptied box reads
+    ''' 0 (the box takes no letters) and leaves the size as it was, with a message.
+    ''' </summary>
+    <Theory>
+    <InlineData("2.5", "1", True)>
+    <InlineData("", "1", False)>
+    <InlineData("2.5", "0", False)>
+    Public Sub SizeIsAppliedOnlyWhenBothValuesAreAboveZero(ByVal width As String, ByVal height As String, ByVal applied As Boolean)
+        Dim c As DDCanvas = TheCanvas()
+        Dim shape As DDShape = c.addShape()
+        Dim before As exactSize = shape.componentSize
+        WithDialog(shape, Sub(f)
+                              SetText(f, "nbWidth", width)
+                              SetText(f, "nbHeight", height)
+                              Press(f, "butOK")
+                          End Sub)
+        If applied Then
+            Assert.Equal(2.5F, shape.PointsToUnits(shape.componentWidth), 3)
+            Assert.Equal(1.0F, shape.PointsToUnits(shape.componentHeight), 3)
+            Assert.Empty(messages)
+        Else
+            Assert.Equal(before.width, shape.componentWidth)
+            Assert.Equal(before.height, shape.componentHeight)
+            Assert.Contains("Error: Bad input for either Width or Height value: Size not changed", messages)
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub CancelLeavesTheElementAsItWas()
+        Dim c As DDCanvas = TheCanvas()
+        Dim shape As DDShape = c.addShape()
+        Dim before As String = shape.fullBluePrint().OuterXml
+        Dim undoBefore As Integer = c.undoListCount
+        WithDialog(shape, Sub(f)
+                              SetText(f, "nbLeft", "3")
+                              SetText(f, "nbWidth", "3")
+                              Find(Of ComboBox)(f, "cmbAngle").SelectedItem = "90"
+                              Find(Of ComboBox)(f, "cmboShapeType").SelectedItem = "Ellipse"
+                              SetText(f, "nbBorderWidth", "4")
+                              Press(f, "butCancel")
+                          End Sub)
+        Assert.Equal(before, shape.fullBluePrint().OuterXml)
+        Assert.Equal(DDShapes.Rectangle, shape.shapeType)
+        Assert.Equal(undoBefore, c.undoListCount)
+    End Sub
+
+    ''' <summary>
+    ''' A quarter turn swaps width and height about the centre; the shape's own settings go with it.
+    ''' </summary>
+    <Fact>
+    Public Sub AngleTurnsTheShapeAndItsSettingsApply()
+        Dim c As DDCanvas = TheCanvas()
+        Dim shape As DDShape = c.addShape()
+        WithDialog(shape, Sub(f)
+                              SetText(f, "nbWidth", "2")
+                              SetText(f, "nbHeight", "1")
+                              Find(Of ComboBox)(f, "cmbAngle").SelectedItem = "90"
+                              Find(Of ComboBox)(f, "cmboShapeType").SelectedItem = "Ellipse"
+                              SetText(f, "nbBorderWidth", "4")
+                              Press(f, "butOK")
+                          End Sub)
+        Assert.Equal(RotationAngles.angle_90, shape.Angle)
+        Assert.Equal(1.0F, shape.PointsToUnits(shape.componentWidth), 3)
+        Assert.Equal(2.0F, shape.PointsToUnits(shape.componentHeight), 3)
+        Assert.Equal(DDShapes.Ellipse, shape.shapeType)
+        Assert.Equal(4.0F, shape.borderWidth)
+    End Sub
+
+    ''' <summary>
+    ''' An incremented value starts at the start value on label 1 and grows by the step per label,
+    ''' with the prefix and suffix around it.
+    ''' </summary>
+    <Fact>
+    Public Sub IncrementedValueFollowsTheLabelNumber()
+        Dim c As DDCanvas = TheCanvas()
+        Dim text As DDText = c.addText()
+        WithDialog(text, Sub(f)
+                             Find(Of ComboBox)(f, "cmboValueType").SelectedItem = "Incremented"
+                             SetText(f, "nb_fv_StartValue", "5")
+                             SetText(f, "nbStepValue", "2")
+                             SetText(f, "txPrefix", "N")
+                             Press(f, "butOK")
+                         End Sub)
+        Assert.Equal("N5", text.Value)
+        ' The label number is stored first; redrawing the canvas' background after it fails under
+        ' Mono's GDI+ for now, which does not concern the value.
+        Try
+            c.currentLabelNumber = 3
+        Catch ex As ArgumentException
+        End Try
+        Assert.Equal("N9", text.Value)
+    End Sub
+
+    ''' <summary>
+    ''' The QR Code page's tabs are part of the element's dialog, and OK writes them to the
+    ''' element's control.
+    ''' </summary>
+    <Fact>
+    Public Sub BarcodePageTabsInTheDialogReachTheElementsControl()
+        Dim c As DDCanvas = TheCanvas()
+        Dim qr As DDBarCode_QRCode = TestSupport.WithDemoReminderClosed(Function() c.addBarcode_QRCode())
+        WithDialog(qr, Sub(f)
+                           Find(Of ComboBox)(f, "cmboErrorCorrection").SelectedIndex = 3
+                           Press(f, "butOK")
+                       End Sub)
+        Assert.Equal(Windows.Forms.QRCodeBarcode.ErrorCorrectionLevels.H, qr.Barcode.ErrorCorrection)
+    End Sub
+End Class
