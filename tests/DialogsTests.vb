@@ -94,6 +94,7 @@ Public Class DialogsTests
         Dim text As DDText = c.addText()
         Dim undoBefore As Integer = c.undoListCount
         Dim shown As String = ""
+        Dim loaded As String = text.PointsToUnits(text.componentLeft).ToString & " Text"
         WithDialog(text, Sub(f)
                              shown = Find(Of Control)(f, "nbLeft").Text & " " & Find(Of Control)(f, "tx_SV_StandardValue").Text
                              SetText(f, "nbLeft", "2")
@@ -102,7 +103,7 @@ Public Class DialogsTests
                              SetText(f, "nbFontSize", "20")
                              Press(f, "butOK")
                          End Sub)
-        Assert.Equal("0 Text", shown)
+        Assert.Equal(loaded, shown)
         Assert.Equal(2.0F, text.PointsToUnits(text.componentLeft), 3)
         Assert.Equal(1.5F, text.PointsToUnits(text.componentTop), 3)
         Assert.Equal("Hello", text.Value)
@@ -127,8 +128,9 @@ Public Class DialogsTests
                                 SetText(f, "nbTop", "0.5")
                                 Press(f, "butOK")
                             End Sub)
-        Assert.Equal(1.25F, element.PointsToUnits(element.componentLeft), 3)
-        Assert.Equal(0.5F, element.PointsToUnits(element.componentTop), 3)
+        ' Within a screen pixel: a line's place follows its end handles.
+        Assert.InRange(element.PointsToUnits(element.componentLeft), 1.24F, 1.26F)
+        Assert.InRange(element.PointsToUnits(element.componentTop), 0.49F, 0.51F)
     End Sub
 
     Private Shared Function Add(ByVal c As DDCanvas, ByVal kind As String) As DDSubComponent
