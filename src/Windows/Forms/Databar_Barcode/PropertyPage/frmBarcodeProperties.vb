@@ -21,6 +21,21 @@ Public Class frmBarcodeProperties
 
     End Sub
     ''' <summary>
+    ''' Edits srcBarCode directly; without Captions the two caption pages are removed and their
+    ''' values neither loaded nor applied.
+    ''' </summary>
+    Public Sub New(ByVal srcBarCode As Databar, ByVal Captions As Boolean)
+        MyBase.New()
+        InitializeComponent()
+        Me.AcceptButton = butOK
+        mBarcode = srcBarCode
+        blnShowCaptions = Captions
+        If blnShowCaptions = False Then
+            TabControl1.Controls.Remove(tpBottomCaption)
+            TabControl1.Controls.Remove(tpTopCaption)
+        End If
+    End Sub
+    ''' <summary>
     ''' The tab pages are Private or Friend fields; these give callers access to them.
     ''' </summary>
     Public Function get_PositionValueTabPage() As System.Windows.Forms.TabPage
