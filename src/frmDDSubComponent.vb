@@ -220,8 +220,9 @@ errlabel:
     End Sub
 
     ''' <summary>
-    ''' Darkens the button of the pending anchor. Any value other than Right or None counts as the
-    ''' left edge, and any other than Bottom or None as the top, so a new element shows top left.
+    ''' Darkens the button of the pending anchor. None is the middle (a new element's anchor, so
+    ''' it shows the centre); any value other than Right or None counts as the left edge, and any
+    ''' other than Bottom or None as the top.
     ''' </summary>
     Private Sub showAnchor()
         Dim col As Integer = 0

@@ -94,8 +94,9 @@ Public Class DialogsTests
         Dim text As DDText = c.addText()
         Dim undoBefore As Integer = c.undoListCount
         Dim shown As String = ""
-        Dim loaded As String = text.PointsToUnits(text.componentLeft).ToString & " Text"
+        Dim loaded As String = ""
         WithDialog(text, Sub(f)
+                             loaded = text.PointsToUnits(text.componentLeft).ToString & " Text"
                              shown = Find(Of Control)(f, "nbLeft").Text & " " & Find(Of Control)(f, "tx_SV_StandardValue").Text
                              SetText(f, "nbLeft", "2")
                              SetText(f, "nbTop", "1.5")
@@ -119,7 +120,10 @@ Public Class DialogsTests
     <InlineData("QRCode")>
     <InlineData("PDF417")>
     <InlineData("Maxicode")>
+    <InlineData("Aztec")>
     <InlineData("DataMatrix")>
+    <InlineData("Linear")>
+    <InlineData("Databar")>
     Public Sub EachElementsDialogMovesIt(ByVal kind As String)
         Dim c As DDCanvas = TheCanvas()
         Dim element As DDSubComponent = TestSupport.WithDemoReminderClosed(Function() Add(c, kind))
