@@ -248,11 +248,15 @@ errlabel:
     ''' <summary>
     ''' Puts the tabs of a barcode's own property page in front of this dialog's tabs, in the order
     ''' given. The page form keeps its controls, so its apply_ methods read what is edited here. A
-    ''' page that has no such tab gives Nothing, which is left out.
+    ''' page that has no such tab gives Nothing, which is left out. The pages' text is black, as on
+    ''' this dialog's own pages, instead of the dialog's white.
     ''' </summary>
     Protected Sub addPropertyPageTabs(ByVal ParamArray pages() As TabPage)
         For i As Integer = pages.Length - 1 To 0 Step -1
-            If Not pages(i) Is Nothing Then TabControl1.TabPages.Insert(0, pages(i))
+            If Not pages(i) Is Nothing Then
+                pages(i).ForeColor = Color.Black
+                TabControl1.TabPages.Insert(0, pages(i))
+            End If
         Next
     End Sub
 
