@@ -4,34 +4,57 @@
 ''' pressed.
 ''' </summary>
 Public Class DialogsTests
+    Implements IDisposable
 
     Private Shared host As Form
     Private Shared canvas As DDCanvas
+    Private Shared closer As Timer
     Private Shared pendingEdit As Action(Of Form)
     Private Shared messages As New List(Of String)
 
     ''' <summary>
+    ''' While a test of this class runs, a timer answers what pops up as a user would: demo
+    ''' reminders with OK, other boxes (messages, errors, the image file picker) by closing them;
+    ''' the texts of message boxes are kept.
+    ''' </summary>
+    Public Sub New()
+        If closer Is Nothing Then
+            closer = New Timer With {.Interval = 200}
+            AddHandler closer.Tick, AddressOf answerPopups
+        End If
+        messages.Clear()
+        closer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' The label window is hidden between the tests of this class, so it does not paint (and
+    ''' report) while other tests run.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If host IsNot Nothing Then host.Hide()
+        Application.DoEvents()
+        closer.Stop()
+        pendingEdit = Nothing
+    End Sub
+
+    ''' <summary>
     ''' A label design on a shown window, as a document holds it; one for all tests, each adding
-    ''' its own elements. From here on a timer answers what pops up as a user would: demo reminders
-    ''' with OK, other boxes (messages, errors, the image file picker) by closing them; the texts of
-    ''' message boxes are kept.
+    ''' its own elements.
     ''' </summary>
     Private Shared Function TheCanvas() As DDCanvas
         If canvas Is Nothing Then
-            Dim closer As New Timer With {.Interval = 200}
-            AddHandler closer.Tick, AddressOf answerPopups
-            closer.Start()
             host = New Form With {.Size = New Size(1000, 800)}
             Dim ds As New DesignSpace() With {.Dock = DockStyle.Fill}
             host.Controls.Add(ds)
             host.Show()
             canvas = FindCanvas(ds)
         End If
-        messages.Clear()
+        host.Show()
         Try
             canvas.currentLabelNumber = 1
         Catch ex As ArgumentException
         End Try
+        messages.Clear()
         Return canvas
     End Function
 
