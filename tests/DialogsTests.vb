@@ -7,7 +7,6 @@ Public Class DialogsTests
     Implements IDisposable
 
     Private Shared host As Form
-    Private Shared canvas As DDCanvas
     Private Shared closer As Timer
     Private Shared pendingEdit As Action(Of Form)
     Private Shared messages As New List(Of String)
@@ -27,35 +26,27 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
-    ''' The label window is hidden between the tests of this class, so it does not paint (and
-    ''' report) while other tests run.
+    ''' Each test's label window is closed at its end, while the timer still answers what that
+    ''' brings up.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        If host IsNot Nothing Then host.Hide()
+        If host IsNot Nothing Then host.Close()
+        host = Nothing
         Application.DoEvents()
         closer.Stop()
         pendingEdit = Nothing
     End Sub
 
     ''' <summary>
-    ''' A label design on a shown window, as a document holds it; one for all tests, each adding
-    ''' its own elements.
+    ''' A label design on a shown window, as a document holds it.
     ''' </summary>
     Private Shared Function TheCanvas() As DDCanvas
-        If canvas Is Nothing Then
-            host = New Form With {.Size = New Size(1000, 800)}
-            Dim ds As New DesignSpace() With {.Dock = DockStyle.Fill}
-            host.Controls.Add(ds)
-            host.Show()
-            canvas = FindCanvas(ds)
-        End If
+        host = New Form With {.Size = New Size(1000, 800)}
+        Dim ds As New DesignSpace() With {.Dock = DockStyle.Fill}
+        host.Controls.Add(ds)
         host.Show()
-        Try
-            canvas.currentLabelNumber = 1
-        Catch ex As ArgumentException
-        End Try
         messages.Clear()
-        Return canvas
+        Return FindCanvas(ds)
     End Function
 
     Private Shared Sub answerPopups(ByVal sender As Object, ByVal e As EventArgs)
@@ -261,11 +252,11 @@ Public Class DialogsTests
                              Press(f, "butOK")
                          End Sub)
         Assert.Equal("N5", text.Value)
-        ' The label number is stored first; redrawing the canvas' background after it fails under
-        ' Mono's GDI+ for now, which does not concern the value.
+        ' The label number is stored first; redrawing the canvas' background after it can fail
+        ' under Mono's GDI+ for now, which does not concern the value.
         Try
             c.currentLabelNumber = 3
-        Catch ex As ArgumentException
+        Catch ex As Exception
         End Try
         Assert.Equal("N9", text.Value)
     End Sub
