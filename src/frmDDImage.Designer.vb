@@ -303,7 +303,7 @@ subError:
         '
         'TabControl1
         '
-        Me.TabControl1.Size = New System.Drawing.Size(396, 355)
+        Me.TabControl1.Size = New System.Drawing.Size(396, 325)
         Me.ToolTip1.SetToolTip(Me.TabControl1, "Place your cursor over the text for a detailed description of the property")
         '
         'butOK
