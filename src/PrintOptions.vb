@@ -824,12 +824,12 @@ exitForLoop:
             If Me.printPreviewing Then
                 Me.PrintPreviewDialog1.Visible = True
                 ' The page selector is reached by control index, so this depends on the dialog's
-                ' built-in layout. The version digit picks the ToolStrip layout of .NET 2 and
-                ' later over the older ToolBar layout.
-                If Left$(System.Environment.Version.ToString, 1) >= "2" Then
+                ' built-in layout: the ToolStrip of .NET 2 and later at index 1, or Mono's ToolBar
+                ' at index 0.
+                If TypeOf Me.PrintPreviewDialog1.Controls(1) Is ToolStrip Then
                     CType(Me.PrintPreviewDialog1.Controls(1).Controls(0), NumericUpDown).Value = 1
                 Else
-                    CType(CType(Me.PrintPreviewDialog1.Controls(1), ToolBar).Controls(1), NumericUpDown).Value = 1
+                    CType(CType(Me.PrintPreviewDialog1.Controls(0), ToolBar).Controls(1), NumericUpDown).Value = 1
                 End If
                 Me.printPreviewing = False
                 Me.LabelComponent1.DDCanvas1.currentLabelNumber = Me.currentLabelNumber
@@ -1078,17 +1078,17 @@ errorOut:
 
 
     ''' <summary>
-    ''' Hides the first item of the preview toolbar. Control index 1 is taken to be the toolbar, so
-    ''' this depends on the dialog's built-in layout.
+    ''' Hides the first item of the preview toolbar: the ToolStrip at control index 1 (.NET 2 and
+    ''' later) or Mono's ToolBar at index 0, so this depends on the dialog's built-in layout.
     ''' </summary>
     Private Sub PrintPreviewDialog1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPreviewDialog1.Activated
-        If Left$(System.Environment.Version.ToString, 1) >= "2" Then
+        If TypeOf Me.PrintPreviewDialog1.Controls(1) Is ToolStrip Then
             Dim mStrip As ToolStrip
             Dim mValue As String = ""
             mStrip = Me.PrintPreviewDialog1.Controls(1)
             mStrip.Items.Item(0).Visible = False
         Else
-            CType(Me.PrintPreviewDialog1.Controls(1), System.Windows.Forms.ToolBar).Buttons(0).Visible = False
+            CType(Me.PrintPreviewDialog1.Controls(0), System.Windows.Forms.ToolBar).Buttons(0).Visible = False
         End If
 
         ' The MDI parent's menus are refreshed only when the preview is an MDI child.
