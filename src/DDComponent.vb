@@ -12,6 +12,7 @@ Partial Public Class DDComponent
         mDDCanvas = canvas
         DdSubComponent1 = subComponent
         subComponent.ParentDDComponent = Me
+        subComponent.OwnerLabelComponent = canvas.OwnerLabelComponent
         subComponent.Location = New Point(ldd.Width, tdd.Height)
         Controls.Add(subComponent)
         AddHandler subComponent.MouseDown, AddressOf grab
@@ -21,6 +22,7 @@ Partial Public Class DDComponent
         AddHandler subComponent.KeyDown, AddressOf keyboardControl
         AddHandler Load, AddressOf DDComponent_Load
         If Not subComponent Is canvas Then
+            subComponent.OwnerLabelComponent = canvas.OwnerLabelComponent
             canvas.Controls.Add(Me)
             mOrderedID = canvas.addToLayeredList(Me)
         End If
