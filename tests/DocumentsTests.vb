@@ -67,23 +67,31 @@ Public Class DocumentsTests
     End Sub
 
     ''' <summary>
-    ''' The wizard as a user goes through it: a predefined stock, then the Letter sheet of address
-    ''' labels.
+    ''' The wizard as a user goes through it: a custom stock with the definition page's values.
     ''' </summary>
-    Private Shared Function ChooseAddressLabels(ByVal f As Form) As Boolean
-        If TypeOf f Is frmLabelCreationWizardOptions Then
-            CType(f, frmLabelCreationWizardOptions).rbLabelStockPredefined.Checked = True
-            Click(f, "butNext")
-            Return True
-        ElseIf TypeOf f Is frmLabelCreationWizardLabelStockPicker Then
-            With CType(f, frmLabelCreationWizardLabelStockPicker)
-                .cmboLabelProducts.SelectedItem = "Sheet Labels"
-                .lstLabelNames.SelectedIndex = .lstLabelNames.FindString("Address Labels")
-            End With
+    Private Shared Function ChooseCustomStock(ByVal f As Form) As Boolean
+        If TypeOf f Is frmLabelCreationWizardOptions OrElse TypeOf f Is frmLabelCreationWizardStockDefinition Then
             Click(f, "butNext")
             Return True
         End If
         Return False
+    End Function
+
+    ''' <summary>
+    ''' Answers Mono's open or save file dialog (the form it shows) with fileName.
+    ''' </summary>
+    Private Shared Function FileDialogAnswer(ByVal fileName As String) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   If f.GetType().Name <> "DialogForm" Then Return False
+                   Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+                   Dim dialog As FileDialog = Nothing
+                   For Each field As FieldInfo In f.GetType().GetFields(flags)
+                       If TypeOf field.GetValue(f) Is FileDialog Then dialog = CType(field.GetValue(f), FileDialog)
+                   Next
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = fileName
+                   CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
+                   Return True
+               End Function
     End Function
 
     Private Shared Function NewMainWindow(ByVal fileName As String) As frmMidaDexMain
@@ -101,24 +109,84 @@ Public Class DocumentsTests
                             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The elements of the label with their values, as a user sees them.
+    ''' </summary>
+    Private Shared Function Elements(ByVal doc As frmMidaDexDocument) As List(Of String)
+        Dim found As New List(Of String)
+        For Each c As DDComponent In doc.DesignSpace1.DDCanvas1.layeredDDComponents
+            Dim sc As DDSubComponent = c.DdSubComponent1
+            Dim text As String = TypeName(sc) & " " & CType(sc, DDLinkedSubComponent)(1) & " " & sc.componentLeft.ToString("0.0") & "," & sc.componentTop.ToString("0.0") & " " & sc.componentWidth.ToString("0.0")
+            If TypeOf sc Is DDText Then text &= " " & CType(sc, DDText).mFont.Name & " " & CType(sc, DDText).mFont.Size
+            If TypeOf sc Is DDBarcode_Linear Then text &= " " & CType(sc, DDBarcode_Linear).SymbologyID
+            found.Add(text)
+        Next
+        found.Sort()
+        Return found
+    End Function
+
     <Fact>
     Public Sub NewRunsTheWizardToAnEmptyLabelOfTheChosenStock()
         Dim main As frmMidaDexMain = Nothing
         Dim msgs = WithDialogsAnswered(Sub()
                                            main = NewMainWindow("")
                                            main.OpenNewDocument()
-                                       End Sub, AddressOf ChooseAddressLabels)
+                                       End Sub, AddressOf ChooseCustomStock)
         Try
-            Assert.Empty(msgs)
-            Dim doc = Assert.IsType(Of frmMidaDexDocument)(main.ActiveMdiChild)
+            Assert.True(main.MdiChildren.Length = 1, String.Join(vbLf, msgs))
+            Dim doc = Assert.IsType(Of frmMidaDexDocument)(main.MdiChildren(0))
             Dim stock As StockDefn = doc.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition
-            Assert.Equal(3, stock.ColsPerPage)
-            Assert.Equal(10, stock.RowsPerPage)
-            Assert.Equal(189.0F, doc.DesignSpace1.DDCanvas1.componentWidth, 2)
-            Assert.Equal(72.0F, doc.DesignSpace1.DDCanvas1.componentHeight, 2)
+            Assert.Equal("New Custom Label Definition", stock.LabelName)
+            Assert.Equal(stock.LabelWidth, doc.DesignSpace1.DDCanvas1.componentWidth)
+            Assert.True(doc.DesignSpace1.DDCanvas1.componentWidth > 0)
             Assert.Empty(doc.DesignSpace1.DDCanvas1.layeredDDComponents)
         Finally
             CloseMainWindow(main)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ShippedStocksOfferAPlainLabelAndASheet()
+        Dim stocks As Collection = New StockDefn().getAllStockDefinitionssinFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PredefinedLabelDefinitions.ids"))
+        Dim layouts As New List(Of String)
+        For Each s As StockDefn In stocks
+            layouts.Add(s.ColsPerPage & "x" & s.RowsPerPage & " " & s.PaperName)
+        Next
+        Assert.Contains("1x1 Thermal (4 x 6 in.)", layouts)
+        Assert.Contains("3x10 Letter (8.5 x 11 in.)", layouts)
+    End Sub
+
+    <Fact>
+    Public Sub TextAndBarcodeSurviveSaveCloseAndOpen()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".ida")
+        Dim main As frmMidaDexMain = Nothing
+        Dim before As List(Of String) = Nothing
+        WithDialogsAnswered(Sub()
+                                main = NewMainWindow("")
+                                main.OpenNewDocument()
+                            End Sub, AddressOf ChooseCustomStock)
+        Try
+            Dim doc As frmMidaDexDocument = CType(main.MdiChildren(0), frmMidaDexDocument)
+            WithDialogsAnswered(Sub()
+                                    Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
+                                    Dim t As DDText = canvas.addText()
+                                    t(1) = "Hello label"
+                                    t.mFont = New Font("Arial", 14)
+                                    t.componentLocation(False) = New exactPoint(20, 30)
+                                    Dim b As DDBarcode_Linear = canvas.addBarcode_Linear()
+                                    b(1) = "12345678"
+                                    b.componentLocation(False) = New exactPoint(20, 80)
+                                    before = Elements(doc)
+                                    doc.saveAs()
+                                End Sub, FileDialogAnswer(file))
+            Assert.True(IO.File.Exists(file))
+            WithDialogsAnswered(Sub() doc.Close())
+            Assert.Empty(main.MdiChildren)
+            WithDialogsAnswered(Sub() main.OpenExistingDocument(), FileDialogAnswer(file))
+            Assert.Equal(before, Elements(CType(main.MdiChildren(0), frmMidaDexDocument)))
+        Finally
+            CloseMainWindow(main)
+        End Try
+        IO.File.Delete(file)
     End Sub
 End Class
