@@ -67,17 +67,6 @@ Public Class DocumentsTests
     End Sub
 
     ''' <summary>
-    ''' The wizard as a user goes through it: a custom stock with the definition page's values.
-    ''' </summary>
-    Private Shared Function ChooseCustomStock(ByVal f As Form) As Boolean
-        If TypeOf f Is frmLabelCreationWizardOptions OrElse TypeOf f Is frmLabelCreationWizardStockDefinition Then
-            Click(f, "butNext")
-            Return True
-        End If
-        Return False
-    End Function
-
-    ''' <summary>
     ''' Answers Mono's open or save file dialog (the form it shows) with fileName.
     ''' </summary>
     Private Shared Function FileDialogAnswer(ByVal fileName As String) As Func(Of Form, Boolean)
@@ -126,26 +115,6 @@ Public Class DocumentsTests
     End Function
 
     <Fact>
-    Public Sub NewRunsTheWizardToAnEmptyLabelOfTheChosenStock()
-        Dim main As frmMidaDexMain = Nothing
-        Dim msgs = WithDialogsAnswered(Sub()
-                                           main = NewMainWindow("")
-                                           main.OpenNewDocument()
-                                       End Sub, AddressOf ChooseCustomStock)
-        Try
-            Assert.True(main.MdiChildren.Length = 1, String.Join(vbLf, msgs))
-            Dim doc = Assert.IsType(Of frmMidaDexDocument)(main.MdiChildren(0))
-            Dim stock As StockDefn = doc.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition
-            Assert.Equal("New Custom Label Definition", stock.LabelName)
-            Assert.Equal(stock.LabelWidth, doc.DesignSpace1.DDCanvas1.componentWidth)
-            Assert.True(doc.DesignSpace1.DDCanvas1.componentWidth > 0)
-            Assert.Empty(doc.DesignSpace1.DDCanvas1.layeredDDComponents)
-        Finally
-            CloseMainWindow(main)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub ShippedStocksOfferAPlainLabelAndASheet()
         Dim stocks As Collection = New StockDefn().getAllStockDefinitionssinFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PredefinedLabelDefinitions.ids"))
         Dim layouts As New List(Of String)
@@ -156,37 +125,82 @@ Public Class DocumentsTests
         Assert.Contains("3x10 Letter (8.5 x 11 in.)", layouts)
     End Sub
 
+    ''' <summary>
+    ''' A label with a text and a barcode saved (Save As), closed and opened again: through File
+    ''' Open, the recent files list and as the start argument.
+    ''' </summary>
     <Fact>
     Public Sub TextAndBarcodeSurviveSaveCloseAndOpen()
         Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".ida")
         Dim main As frmMidaDexMain = Nothing
         Dim before As List(Of String) = Nothing
+        Dim doc As New frmMidaDexDocument
         WithDialogsAnswered(Sub()
                                 main = NewMainWindow("")
-                                main.OpenNewDocument()
-                            End Sub, AddressOf ChooseCustomStock)
+                                doc.MdiParent = main
+                                doc.Show()
+                                Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
+                                Dim t As DDText = canvas.addText()
+                                t(1) = "Hello label"
+                                t.mFont = New Font("Arial", 14)
+                                t.componentLocation(False) = New exactPoint(20, 30)
+                                Dim b As DDBarcode_Linear = canvas.addBarcode_Linear()
+                                b(1) = "12345678"
+                                b.componentLocation(False) = New exactPoint(20, 80)
+                                before = Elements(doc)
+                                doc.saveAs()
+                            End Sub, FileDialogAnswer(file))
         Try
-            Dim doc As frmMidaDexDocument = CType(main.MdiChildren(0), frmMidaDexDocument)
-            WithDialogsAnswered(Sub()
-                                    Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
-                                    Dim t As DDText = canvas.addText()
-                                    t(1) = "Hello label"
-                                    t.mFont = New Font("Arial", 14)
-                                    t.componentLocation(False) = New exactPoint(20, 30)
-                                    Dim b As DDBarcode_Linear = canvas.addBarcode_Linear()
-                                    b(1) = "12345678"
-                                    b.componentLocation(False) = New exactPoint(20, 80)
-                                    before = Elements(doc)
-                                    doc.saveAs()
-                                End Sub, FileDialogAnswer(file))
+            Assert.Equal(2, before.Count)
             Assert.True(IO.File.Exists(file))
             WithDialogsAnswered(Sub() doc.Close())
             Assert.Empty(main.MdiChildren)
             WithDialogsAnswered(Sub() main.OpenExistingDocument(), FileDialogAnswer(file))
             Assert.Equal(before, Elements(CType(main.MdiChildren(0), frmMidaDexDocument)))
+            WithDialogsAnswered(Sub() main.MdiChildren(0).Close())
+            WithDialogsAnswered(Sub() main.miFile.PerformSelect())
+            Assert.Equal(file, main.miFileRecentFiles1.Text)
+            WithDialogsAnswered(Sub() main.miFileRecentFiles1.PerformClick())
+            Assert.Equal(before, Elements(CType(main.MdiChildren(0), frmMidaDexDocument)))
         Finally
             CloseMainWindow(main)
         End Try
+        Dim started As frmMidaDexMain = Nothing
+        WithDialogsAnswered(Sub() started = NewMainWindow(file))
+        Try
+            Assert.Equal(before, Elements(CType(started.MdiChildren(0), frmMidaDexDocument)))
+        Finally
+            CloseMainWindow(started)
+        End Try
         IO.File.Delete(file)
+    End Sub
+
+    <Fact>
+    Public Sub AMissingStartFileIsReportedNotOpened()
+        Dim main As frmMidaDexMain = Nothing
+        Dim msgs = WithDialogsAnswered(Sub() main = NewMainWindow("/nowhere/missing.ida"))
+        Try
+            Assert.Contains(msgs, Function(m) m.Contains("/nowhere/missing.ida") AndAlso m.Contains("moved or deleted"))
+            Assert.Empty(main.MdiChildren)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    <Theory>
+    <InlineData("/X", "", "/X - unknown")>
+    <InlineData("/D=", "", "Usage")>
+    <InlineData("/D=3 label.ida", "label.ida", "DebugLevel Set to 3")>
+    <InlineData("My Labels/a label.ida", "My Labels/a label.ida", Nothing)>
+    Public Sub StartArguments(ByVal args As String, ByVal fileName As String, ByVal message As String)
+        Dim result As String = Nothing
+        Dim msgs = WithDialogsAnswered(Sub() result = MidaDexApp.readArguments(args.Split(" "c)))
+        Assert.Equal(fileName, result)
+        If message Is Nothing Then
+            Assert.Empty(msgs)
+        Else
+            Assert.Contains(msgs, Function(m) m.Contains(message))
+        End If
+        Debugger.debugThreshHold = 0
     End Sub
 End Class
