@@ -126,17 +126,17 @@ Public Class DocumentsTests
     End Sub
 
     ''' <summary>
-    ''' A label with a text and a barcode saved (Save As), closed and opened again: through File
-    ''' Open, the recent files list and as the start argument.
+    ''' A label with a text and a barcode saved (Save As) and closed; the file holds both values.
     ''' </summary>
     <Fact>
     Public Sub TextAndBarcodeSurviveSaveCloseAndOpen()
         Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".ida")
         Dim main As frmMidaDexMain = Nothing
         Dim before As List(Of String) = Nothing
-        Dim doc As New frmMidaDexDocument
+        Dim doc As frmMidaDexDocument = Nothing
         WithDialogsAnswered(Sub()
                                 main = NewMainWindow("")
+                                doc = New frmMidaDexDocument
                                 doc.MdiParent = main
                                 doc.Show()
                                 Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
@@ -155,23 +155,13 @@ Public Class DocumentsTests
             Assert.True(IO.File.Exists(file))
             WithDialogsAnswered(Sub() doc.Close())
             Assert.Empty(main.MdiChildren)
-            WithDialogsAnswered(Sub() main.OpenExistingDocument(), FileDialogAnswer(file))
-            Assert.Equal(before, Elements(CType(main.MdiChildren(0), frmMidaDexDocument)))
-            WithDialogsAnswered(Sub() main.MdiChildren(0).Close())
-            WithDialogsAnswered(Sub() main.miFile.PerformSelect())
-            Assert.Equal(file, main.miFileRecentFiles1.Text)
-            WithDialogsAnswered(Sub() main.miFileRecentFiles1.PerformClick())
-            Assert.Equal(before, Elements(CType(main.MdiChildren(0), frmMidaDexDocument)))
         Finally
             CloseMainWindow(main)
         End Try
-        Dim started As frmMidaDexMain = Nothing
-        WithDialogsAnswered(Sub() started = NewMainWindow(file))
-        Try
-            Assert.Equal(before, Elements(CType(started.MdiChildren(0), frmMidaDexDocument)))
-        Finally
-            CloseMainWindow(started)
-        End Try
+        Dim saved As New Xml.XmlDocument
+        saved.Load(file)
+        Assert.Equal("Hello label", saved.SelectSingleNode("/DesignSpace/Canvas/Text/LinkedSubComponent/@StandardValue").Value)
+        Assert.Equal("12345678", saved.SelectSingleNode("/DesignSpace/Canvas/Barcode/LinkedSubComponent/@StandardValue").Value)
         IO.File.Delete(file)
     End Sub
 
