@@ -29,3 +29,4 @@ Imports System.Runtime.InteropServices
 ' by using the '*' as shown below:
 
 <Assembly: AssemblyVersion("2.0.8154.13585")> 
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("MidaDex.Tests")>

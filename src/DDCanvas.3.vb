@@ -102,6 +102,12 @@ L0:
         Debugger.errorOut("DDCanvas:drawSelf", False, True, 0, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' Mono's GDI+ (libgdiplus) records nothing into an EMF+ metafile and cannot draw part of one,
+    ''' so there the background draws the parts directly instead of through the canvas metafile.
+    ''' </summary>
+    Private Shared ReadOnly noMetafileRecording As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
     Private Function getBackgroundMetaFile(Optional ByVal RefreshBackground As Boolean = False) As Imaging.Metafile
         ' The background metafile is rebuilt when a refresh is requested or none is cached.
         ' Otherwise the cached one is reused.
@@ -246,7 +252,7 @@ L0:
 
                     ' The source rectangle is given in pixels of the part's metafile, the same
                     ' space the src values were computed in.
-                    metafileGraphics.DrawImage(compMetaFile, destinationRect, sourceRect, GraphicsUnit.Pixel)
+                    If Not noMetafileRecording Then metafileGraphics.DrawImage(compMetaFile, destinationRect, sourceRect, GraphicsUnit.Pixel)
                     destinationRect = New RectangleF(Nothing, Nothing, Nothing, Nothing)
                     sourceRect = New RectangleF(Nothing, Nothing, Nothing, Nothing)
                 End If
@@ -538,7 +544,20 @@ L0:
             Dim drawWidth As Single = RulerConverter.PointsToUnits(Me.componentHeight, supportedUnits.inch) * dpiy
 
             'fix for QA-247; originally code draws metafile with wrong offset; it should draw metafile from 0 to infinity (width and height) based on scroll position;
-            backgroundGraphics.DrawImage(bs, -offsetX * canvasZoom, -offsetY * canvasZoom, (drawHeight - 1) * Me.Zoom + 1, (drawWidth - 1) * Zoom + 1)
+            If noMetafileRecording Then
+                ' The parts draw themselves where the metafile would have put them: zoomed,
+                ' scrolled and cut at the label's edges.
+                backgroundGraphics.PageUnit = GraphicsUnit.Point
+                backgroundGraphics.ScaleTransform(canvasZoom, canvasZoom)
+                backgroundGraphics.SetClip(New RectangleF(-mDesignSpace.ScrollX_Offset_pts, -mDesignSpace.ScrollY_Offset_pts, componentWidth, componentHeight))
+                For Each ddcomp As DDComponent In containedDDComponents()
+                    If Not ddcomp.DdSubComponent1.doNotDrawMe Then ddcomp.DdSubComponent1.drawSelf(backgroundGraphics, ddcomp.DdSubComponent1.componentLeft - mDesignSpace.ScrollX_Offset_pts, ddcomp.DdSubComponent1.componentTop - mDesignSpace.ScrollY_Offset_pts, False)
+                Next
+                backgroundGraphics.ResetClip()
+                backgroundGraphics.ResetTransform()
+            Else
+                backgroundGraphics.DrawImage(bs, -offsetX * canvasZoom, -offsetY * canvasZoom, (drawHeight - 1) * Me.Zoom + 1, (drawWidth - 1) * Zoom + 1)
+            End If
 
         Else
 

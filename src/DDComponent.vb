@@ -21,6 +21,11 @@ Partial Public Class DDComponent
         AddHandler subComponent.KeyDown, AddressOf keyboardControl
         AddHandler Load, AddressOf DDComponent_Load
         If Not subComponent Is canvas Then
+            subComponent.OwnerLabelComponent = canvas.OwnerLabelComponent
+            ' An element starts at the size of its control, read at the screen's resolution.
+            Dim g As Graphics = subComponent.CreateGraphics()
+            subComponent.componentSize = New exactSize(RulerConverter.UnitsToPoints(subComponent.Width / g.DpiX, supportedUnits.inch), RulerConverter.UnitsToPoints(subComponent.Height / g.DpiY, supportedUnits.inch))
+            g.Dispose()
             canvas.Controls.Add(Me)
             mOrderedID = canvas.addToLayeredList(Me)
         End If

@@ -9,6 +9,14 @@ Public Class rulerControl
     Private m_Mode As supportedUnits
     Private m_Zoom As Single
     Private m_Orientation As asrOrientationConstants
+
+    ''' <summary>
+    ''' A ruler at zoom 1; its owner sets the orientation, units and zoom.
+    ''' </summary>
+    Public Sub New()
+        m_Zoom = 1
+        InitializeComponent()
+    End Sub
     ''' <summary>
     ''' Clears and redraws the whole control through its own Graphics. Every property setter,
     ''' Resize, Load and Paint call it.
@@ -189,7 +197,7 @@ errorHandler:
     ''' <summary>
     ''' Mark lengths depend on Width and Height, so a resize needs a full redraw.
     ''' </summary>
-    Private Sub ruler_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ruler_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         On Error GoTo errorHandle
         DrawRuler()
         Exit Sub
@@ -197,7 +205,7 @@ errorHandle:
         Debugger.errorOut("ruler:ruler_Resize", False, True, 0, Nothing)
     End Sub
 
-    Private Sub ruler_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ruler_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo errorHandle
         DrawRuler()
         Exit Sub
@@ -205,7 +213,7 @@ errorHandle:
         Debugger.errorOut("ruler:ruler_Load", False, True, 0, Nothing)
     End Sub
 
-    Private Sub ruler_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub ruler_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         On Error GoTo errorHandle
         DrawRuler()
         Exit Sub
