@@ -551,7 +551,10 @@ L0:
                 backgroundGraphics.ScaleTransform(canvasZoom, canvasZoom)
                 backgroundGraphics.SetClip(New RectangleF(-mDesignSpace.ScrollX_Offset_pts, -mDesignSpace.ScrollY_Offset_pts, componentWidth, componentHeight))
                 For Each ddcomp As DDComponent In containedDDComponents()
+                    ' Each part starts from the same graphics state, as it would in its own metafile.
+                    Dim partState As Drawing2D.GraphicsState = backgroundGraphics.Save()
                     If Not ddcomp.DdSubComponent1.doNotDrawMe Then ddcomp.DdSubComponent1.drawSelf(backgroundGraphics, ddcomp.DdSubComponent1.componentLeft - mDesignSpace.ScrollX_Offset_pts, ddcomp.DdSubComponent1.componentTop - mDesignSpace.ScrollY_Offset_pts, False)
+                    backgroundGraphics.Restore(partState)
                 Next
                 backgroundGraphics.ResetClip()
                 backgroundGraphics.ResetTransform()

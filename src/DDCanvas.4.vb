@@ -42,6 +42,100 @@ errorH:
         errorOut("DDCanvas:stateChange")
     End Sub
 
+    ''' <summary>
+    ''' Takes back the last recorded step and keeps its reverse on the redo list. Returns the
+    ''' description of the step for the status bar.
+    ''' </summary>
+    Public Function undo() As String
+        Return undoRedoStep(undoList, redoList, "Undo")
+    End Function
+
+    ''' <summary>
+    ''' Brings back the last step undone, keeping its reverse on the undo list.
+    ''' </summary>
+    Public Function redo() As String
+        Return undoRedoStep(redoList, undoList, "Redo")
+    End Function
+
+    Private Function undoRedoStep(ByVal fromList As Collection, ByVal toList As Collection, ByVal verb As String) As String
+        On Error GoTo errorH
+        If fromList.Count = 0 Then Return "Nothing to " & verb
+        Dim entry As undoRedoItem = CType(fromList(fromList.Count), undoRedoItem)
+        fromList.Remove(fromList.Count)
+        ' The recorders stay quiet while a step is replayed.
+        skipUndoAdditions = True
+        unSelectAll()
+        toList.Add(applyUndoRedoItem(entry))
+        skipUndoAdditions = False
+        metaFileValid = False
+        validateSettings(True)
+        updateBackground(True, False)
+        RaiseEvent CanvasStateChange()
+        RaiseEvent SelectedObjectChange()
+        Select Case entry.actionType
+            Case actionTypes.canvasRemoveDDComponent : Return verb & " Add Item"
+            Case actionTypes.canvasAddDDComponent : Return verb & " Delete Item"
+            Case actionTypes.canvasOrderChanged : Return verb & " Order Change"
+            Case actionTypes.canvasAddExternalData, actionTypes.canvasRemoveExternalData : Return verb & " Data Set Change"
+            Case Else : Return verb & " Change"
+        End Select
+errorH:
+        skipUndoAdditions = False
+        errorOut("DDCanvas:" & verb)
+    End Function
+
+    ''' <summary>
+    ''' Applies one undo or redo entry and returns the entry that reverses it: a removal for an
+    ''' addition and the reverse, the blueprint the element has now for a change, the present
+    ''' stacking for an order change, the present design space for a data set change.
+    ''' </summary>
+    Private Function applyUndoRedoItem(ByVal entry As undoRedoItem) As undoRedoItem
+        Dim reverse As New undoRedoItem
+        reverse.actionType = entry.actionType
+        reverse.componentID = entry.componentID
+        Dim dd As DDComponent = Item(entry.componentID)
+        Select Case entry.actionType
+            Case actionTypes.canvasRemoveDDComponent
+                reverse.actionType = actionTypes.canvasAddDDComponent
+                reverse.changeDefinition = dd.DdSubComponent1.fullBluePrint(False)
+                dd.deleteMe()
+            Case actionTypes.canvasAddDDComponent
+                reverse.actionType = actionTypes.canvasRemoveDDComponent
+                reverse.changeDefinition = entry.changeDefinition
+                addItem(entry.changeDefinition, False).componentID = entry.componentID
+            Case actionTypes.canvasChangeDDComponentState
+                reverse.changeDefinition = dd.DdSubComponent1.fullBluePrint(False)
+                dd.DdSubComponent1.bluePrint = entry.changeDefinition
+                dd.DdSubComponent1.metaFileValid = False
+            Case actionTypes.canvasChangeDDComponentsState
+                reverse.undoRedoItems = New Collection
+                For Each subItem As undoRedoItem In entry.undoRedoItems
+                    reverse.undoRedoItems.Add(applyUndoRedoItem(subItem))
+                Next
+            Case actionTypes.canvasOrderChanged
+                reverse.undoRedoItems = layeredDDComponents
+                ' The stacking is rebuilt from bottom to front, each element found by its ID first.
+                Dim stack As New Collection
+                For Each oldDD As DDComponent In entry.undoRedoItems
+                    stack.Add(Item(oldDD.DdSubComponent1.componentID))
+                Next
+                bottomDDComponent = Nothing
+                Dim top As LayeredDDComponent = Nothing
+                For Each dd In stack
+                    Dim layer As New LayeredDDComponent(dd)
+                    If top Is Nothing Then bottomDDComponent = layer Else top.nextComponentForward = layer
+                    top = layer
+                Next
+            Case actionTypes.canvasAddExternalData, actionTypes.canvasRemoveExternalData
+                If entry.actionType = actionTypes.canvasAddExternalData Then reverse.actionType = actionTypes.canvasRemoveExternalData Else reverse.actionType = actionTypes.canvasAddExternalData
+                saveComponentIDs = True
+                reverse.changeDefinition = DesignSpaceParent.bluePrint(New XmlDocument().CreateNode(XmlNodeType.Element, "Document", ""), True, "")
+                saveComponentIDs = False
+                DesignSpaceParent.blueprint = entry.changeDefinition
+        End Select
+        Return reverse
+    End Function
+
 #Region " addItems "
 
     ''' <summary>

@@ -20,6 +20,8 @@ Partial Public Class DDComponent
         AddHandler subComponent.KeyDown, AddressOf multiSelectTest
         AddHandler subComponent.KeyDown, AddressOf keyboardControl
         AddHandler Load, AddressOf DDComponent_Load
+        ' Frames are draggable, and so selectable, unless their owner says otherwise (the canvas's).
+        isDraggable = True
         If Not subComponent Is canvas Then
             subComponent.OwnerLabelComponent = canvas.OwnerLabelComponent
             ' An element starts at the size of its control, read at the screen's resolution.

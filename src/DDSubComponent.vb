@@ -795,11 +795,11 @@ L0:
         Set(ByVal Value As XmlNode)
             On Error GoTo L0
             With Value.Attributes
-                componentLocationAndSize(True) = New LocationAndSize(New exactPoint(Convert.ToSingle(.Item("left").Value, CI_US), Convert.ToSingle(.Item("top").Value, CI_US)), New exactSize(Convert.ToSingle(.Item("width").Value, CI_US), Convert.ToSingle(.Item("height").Value, CI_US)))
-                If Not .Item("angle") Is Nothing Then Angle = CInt(.Item("angle").Value)
-                If Not .Item("anchor_h") Is Nothing Then anchoring_h = CInt(.Item("anchor_h").Value)
-                If Not .Item("anchor_v") Is Nothing Then anchoring_v = CInt(.Item("anchor_v").Value)
-                If Not .Item("componentID") Is Nothing Then componentID = CInt(.Item("componentID").Value)
+                componentLocationAndSize(True) = New LocationAndSize(New exactPoint(Convert.ToSingle(.ItemOf("left").Value, CI_US), Convert.ToSingle(.ItemOf("top").Value, CI_US)), New exactSize(Convert.ToSingle(.ItemOf("width").Value, CI_US), Convert.ToSingle(.ItemOf("height").Value, CI_US)))
+                If Not .ItemOf("angle") Is Nothing Then Angle = CInt(.ItemOf("angle").Value)
+                If Not .ItemOf("anchor_h") Is Nothing Then anchoring_h = CInt(.ItemOf("anchor_h").Value)
+                If Not .ItemOf("anchor_v") Is Nothing Then anchoring_v = CInt(.ItemOf("anchor_v").Value)
+                If Not .ItemOf("componentID") Is Nothing Then componentID = CInt(.ItemOf("componentID").Value)
             End With
             Exit Property
 L0:

@@ -267,14 +267,6 @@ Public Class frmDDBarCode_Databar : Inherits frmDDLinkedSubComponent
     Public Sub New(ByVal dd As DDSubComponent)
     End Sub
 End Class
-Partial Public Class DDCanvas
-    Public Function undo() As String
-        Throw New NotImplementedException()
-    End Function
-    Public Function redo() As String
-        Throw New NotImplementedException()
-    End Function
-End Class
 Partial Public Class frmPrintOptions
     Public Sub New(ByVal options As PrintOptions)
         Throw New NotImplementedException()
