@@ -795,8 +795,9 @@ L0:
         Set(ByVal Value As XmlNode)
             On Error GoTo L0
             With Value.Attributes
-                componentLocationAndSize(True) = New LocationAndSize(New exactPoint(Convert.ToSingle(.ItemOf("left").Value, CI_US), Convert.ToSingle(.ItemOf("top").Value, CI_US)), New exactSize(Convert.ToSingle(.ItemOf("width").Value, CI_US), Convert.ToSingle(.ItemOf("height").Value, CI_US)))
+                ' The angle goes first: turning the element swaps its size, which the saved size then sets.
                 If Not .ItemOf("angle") Is Nothing Then Angle = CInt(.ItemOf("angle").Value)
+                componentLocationAndSize(True) = New LocationAndSize(New exactPoint(Convert.ToSingle(.ItemOf("left").Value, CI_US), Convert.ToSingle(.ItemOf("top").Value, CI_US)), New exactSize(Convert.ToSingle(.ItemOf("width").Value, CI_US), Convert.ToSingle(.ItemOf("height").Value, CI_US)))
                 If Not .ItemOf("anchor_h") Is Nothing Then anchoring_h = CInt(.ItemOf("anchor_h").Value)
                 If Not .ItemOf("anchor_v") Is Nothing Then anchoring_v = CInt(.ItemOf("anchor_v").Value)
                 If Not .ItemOf("componentID") Is Nothing Then componentID = CInt(.ItemOf("componentID").Value)

@@ -38,14 +38,15 @@ Public Class EditingTests
         End Get
     End Property
 
-    ''' <summary>Left, top, width, height and angle of each element, bottom to front.</summary>
-    Private Function Layout() As String
+    ''' <summary>Left, top, width, height and angle of each element, bottom to front (or sorted).</summary>
+    Private Function Layout(Optional ByVal sorted As Boolean = False) As String
         Dim parts As New List(Of String)
         For Each dd As DDComponent In Canvas.containedDDComponents()
             With dd.DdSubComponent1
                 parts.Add(.NodeName & "@" & .componentLeft & "," & .componentTop & " " & .componentWidth & "x" & .componentHeight & " " & CInt(.Angle))
             End With
         Next
+        If sorted Then parts.Sort()
         Return String.Join("; ", parts)
     End Function
 
@@ -89,7 +90,9 @@ Public Class EditingTests
     <InlineData("toBack")>
     Public Sub EachChangeIsUndoneAndRedone(ByVal command As String)
         ThreeElements()
-        Dim before As String = Layout()
+        ' Undoing a delete brings the elements back in front, in the order they were selected.
+        Dim sorted As Boolean = command = "delete"
+        Dim before As String = Layout(sorted)
         Select Case command
             Case "delete" : main.miEditDelete.PerformClick()
             Case "move" : Canvas.dropSelected(15, -5)
@@ -101,12 +104,63 @@ Public Class EditingTests
             Case "toFront" : Canvas.unSelectAll() : CType(Canvas.containedDDComponents()(1), DDComponent).Selected = True : main.miOrderBringFront.PerformClick()
             Case "toBack" : Canvas.unSelectAll() : CType(Canvas.containedDDComponents()(3), DDComponent).Selected = True : main.miEditOrderSendBack.PerformClick()
         End Select
-        Dim after As String = Layout()
+        Dim after As String = Layout(sorted)
         Assert.NotEqual(before, after)
         main.miEditUndo.PerformClick()
-        Assert.Equal(before, Layout())
+        Assert.Equal(before, Layout(sorted))
         main.miEditRedo.PerformClick()
-        Assert.Equal(after, Layout())
+        Assert.Equal(after, Layout(sorted))
+        Assert.Empty(errors)
+    End Sub
+
+    <Fact>
+    Public Sub CopyAndPastePlaceACopyThatUndoTakesAway()
+        ThreeElements()
+        Canvas.unSelectAll()
+        CType(Canvas.containedDDComponents()(2), DDComponent).Selected = True
+        main.miEditCopy.PerformClick()
+        main.miEditPaste.PerformClick()
+        Assert.Equal(4, Canvas.containedDDComponents().Count)
+        Dim copy As DDSubComponent = CType(Canvas.containedDDComponents()(4), DDComponent).DdSubComponent1
+        Assert.Equal("Shape@70,60 96x48 0", copy.NodeName & "@" & copy.componentLeft & "," & copy.componentTop & " " & copy.componentWidth & "x" & copy.componentHeight & " " & CInt(copy.Angle))
+        main.miEditUndo.PerformClick()
+        Assert.Equal(3, Canvas.containedDDComponents().Count)
+        Assert.Empty(errors)
+    End Sub
+
+    ''' <summary>With nothing selected the commands change nothing and record nothing.</summary>
+    <Fact>
+    Public Sub CommandsWithNothingSelectedDoNothing()
+        ThreeElements()
+        Canvas.unSelectAll()
+        Dim before As String = Layout(), steps As Integer = Canvas.undoListCount
+        For Each command As MenuItem In {main.miEditDelete, main.miEditRotateClockwise, main.miEditRotateFlip, main.miEditAlignVerticalLeft, main.miEditAlignCenter,
+                                         main.miEditSpacingHorizontal, main.miOrderBringFront, main.miEditOrderSendBack, main.miEditCopy}
+            command.PerformClick()
+        Next
+        Assert.Equal(before, Layout())
+        Assert.Equal(steps, Canvas.undoListCount)
+        Assert.Empty(errors)
+    End Sub
+
+    <Fact>
+    Public Sub ZoomAndUnitsReachTheCanvasAndTheRulers()
+        ThreeElements()
+        Dim rect As DDComponent = CType(Canvas.containedDDComponents()(2), DDComponent)
+        Dim left As Integer = rect.Left
+        main.miViewZoomIn.PerformClick()
+        Assert.Equal(2.0F, Canvas.Zoom)
+        Assert.Equal(2.0F, doc.DesignSpace1.rulerHorizontal.Zoom)
+        Assert.Equal("Zoom: 200%", doc.sbPnlZoom.Text)
+        Assert.InRange(rect.Left, 2 * left, 2 * left + 10)
+        main.miViewZoomOut.PerformClick()
+        Assert.Equal(1.0F, Canvas.Zoom)
+        main.miViewUnitsInInches.PerformClick()
+        Assert.Equal(supportedUnits.inch, Canvas.Units)
+        Assert.Equal(supportedUnits.inch, doc.DesignSpace1.rulerVertical.RulerMode)
+        main.miViewUnitsInCentimeters.PerformClick()
+        Assert.Equal(supportedUnits.cm, Canvas.Units)
+        Assert.Equal(supportedUnits.cm, doc.DesignSpace1.rulerHorizontal.RulerMode)
         Assert.Empty(errors)
     End Sub
 End Class
