@@ -514,6 +514,8 @@ hell:
         Next
         ' This ends the drag state and resets the snapshot flag, so the next drag starts clean.
         draggingItems = False
+        ' The label is drawn again with the parts at their new places.
+        metaFileValid = False
         Me.endFastRedrawBackground()
         haveSavedInitialState = False
     End Sub
