@@ -517,6 +517,7 @@ hell:
         ' The label is drawn again with the parts at their new places.
         metaFileValid = False
         Me.endFastRedrawBackground()
+        Me.Refresh()
         haveSavedInitialState = False
     End Sub
 
