@@ -4,6 +4,15 @@ Public Class frmDebug
 
     Dim mFrmDocument As frmMidaDexDocument
 
+    ''' <summary>
+    ''' The debug window of one document: its undo and redo lists, stacking and selection, and its
+    ''' canvas drawn again and again.
+    ''' </summary>
+    Public Sub New(ByVal document As frmMidaDexDocument)
+        InitializeComponent()
+        mFrmDocument = document
+    End Sub
+
     Private Sub butListUndo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butListUndo.Click
         On Error GoTo errorHandler
 
@@ -188,7 +197,7 @@ errorHandler:
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGetForms.Click
     End Sub
 
-    Private Sub frmDebug_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub frmDebug_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseClick
         Me.Timer1.Enabled = True
     End Sub
 

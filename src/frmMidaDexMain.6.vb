@@ -575,6 +575,8 @@ ErrorHandler:
 
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint, False)
         Me.Menu = Me.MainMenu1
+        ' The ribbon look takes the status bar off the form; the classic look shows it again.
+        Me.Controls.Add(StatusBar1)
         Me.Ribbon1.Visible = False
         Me.tbTopToolBar.Visible = True
         Me.tbTopToolBar.Dock = DockStyle.Top

@@ -465,7 +465,19 @@ Partial Public Class frmMidaDexMain
         If Ribbon1.Visible Then Ribbon1.Refresh()
     End Sub
 
+    ''' <summary>
+    ''' The documents that have their debug window already.
+    ''' </summary>
+    Private debugWindowDocuments As New List(Of Form)
+
     Private Sub frmMidaDexMain_MdiChildActivate(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' With a debug level set (/D=n), each document gets its debug window once, closed with it.
+        If Debugger.debugThreshHold > 0 AndAlso TypeOf ActiveMdiChild Is frmMidaDexDocument AndAlso Not debugWindowDocuments.Contains(ActiveMdiChild) Then
+            debugWindowDocuments.Add(ActiveMdiChild)
+            Dim debugWindow As New frmDebug(CType(ActiveMdiChild, frmMidaDexDocument))
+            CType(ActiveMdiChild, frmMidaDexDocument).AttachASpawedForm(debugWindow)
+            debugWindow.Show()
+        End If
         If Ribbon1.Visible Then
             If Not TypeOf ActiveMdiChild Is frmMidaDexDocument Then
                 ' Home is only for documents. When it is the current tab, the ribbon switches to
