@@ -102,8 +102,9 @@ Err:
         End If
         'rounds the dialog
         Dim r As Region = New Region(getRoundedPathForForm(10, regionWidth, regionHeight, True, True))
-        ' Refresh repaints the title bar and outline to match the new shape.
-        Me.Region = r : r.Dispose() : Refresh()
+        ' Refresh repaints the title bar and outline to match the new shape. The form keeps the
+        ' region it is given (Mono paints through it), so it is not disposed here.
+        Me.Region = r : Refresh()
         Exit Sub
 Err:
         errorOut("frmSplash:MAKE_Rounded", False, True, 0, Nothing)
