@@ -24,9 +24,10 @@ Partial Public Class DDComponent
         isDraggable = True
         If Not subComponent Is canvas Then
             subComponent.OwnerLabelComponent = canvas.OwnerLabelComponent
-            ' An element starts at the size of its control, read at the screen's resolution.
+            ' An element starts at the label's corner at the size of its control (read at the
+            ' screen's resolution); placing it so also lets a line place its end handles from now on.
             Dim g As Graphics = subComponent.CreateGraphics()
-            subComponent.componentSize = New exactSize(RulerConverter.UnitsToPoints(subComponent.Width / g.DpiX, supportedUnits.inch), RulerConverter.UnitsToPoints(subComponent.Height / g.DpiY, supportedUnits.inch))
+            subComponent.componentLocationAndSize(True) = New DDSubComponent.LocationAndSize(New exactPoint(0, 0), New exactSize(RulerConverter.UnitsToPoints(subComponent.Width / g.DpiX, supportedUnits.inch), RulerConverter.UnitsToPoints(subComponent.Height / g.DpiY, supportedUnits.inch)))
             g.Dispose()
             canvas.Controls.Add(Me)
             mOrderedID = canvas.addToLayeredList(Me)
