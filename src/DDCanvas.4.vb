@@ -72,7 +72,16 @@ errorH:
         updateBackground(True, False)
         RaiseEvent CanvasStateChange()
         RaiseEvent SelectedObjectChange()
-        Select Case entry.actionType
+        ' A group is described by its parts (the elements of a delete are re-added together).
+        Dim kind As actionTypes = entry.actionType
+        If kind = actionTypes.canvasChangeDDComponentsState AndAlso entry.undoRedoItems.Count > 0 Then kind = CType(entry.undoRedoItems(1), undoRedoItem).actionType
+        ' A redo entry holds the reverse of the step it brings back.
+        If verb = "Redo" And kind = actionTypes.canvasAddDDComponent Then
+            kind = actionTypes.canvasRemoveDDComponent
+        ElseIf verb = "Redo" And kind = actionTypes.canvasRemoveDDComponent Then
+            kind = actionTypes.canvasAddDDComponent
+        End If
+        Select Case kind
             Case actionTypes.canvasRemoveDDComponent : Return verb & " Add Item"
             Case actionTypes.canvasAddDDComponent : Return verb & " Delete Item"
             Case actionTypes.canvasOrderChanged : Return verb & " Order Change"
