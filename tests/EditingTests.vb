@@ -7,17 +7,8 @@ Public Class EditingTests
 
     Private ReadOnly main As frmMidaDexMain
     Private ReadOnly doc As frmMidaDexDocument
-    Private ReadOnly errors As New List(Of String)
-    Private ReadOnly closer As New Timer With {.Interval = 200}
 
     Public Sub New()
-        ' An error report (frmErrorDisplay) is closed and counted instead of waiting for a user.
-        AddHandler closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms
-                                        If TypeOf f Is frmErrorDisplay Then errors.Add(f.Text) : f.Close() : Exit For
-                                    Next
-                                End Sub
-        closer.Start()
         main = New frmMidaDexMain("")
         main.Show()
         doc = New frmMidaDexDocument()
@@ -29,7 +20,6 @@ Public Class EditingTests
     Public Sub Dispose() Implements IDisposable.Dispose
         doc.bAllDesignChangesSaved = True
         main.Dispose()
-        closer.Dispose()
     End Sub
 
     Private ReadOnly Property Canvas As DDCanvas
@@ -63,19 +53,20 @@ Public Class EditingTests
 
     <Fact>
     Public Sub AddedElementsGoWithUndoAndComeBackWithRedo()
-        ThreeElements()
-        Dim full As String = Layout()
-        Assert.Equal(3, Canvas.containedDDComponents().Count)
-        main.miEditUndo.PerformClick()
-        Assert.Equal(2, Canvas.containedDDComponents().Count)
-        main.miEditUndo.PerformClick()
-        Assert.Equal(1, Canvas.containedDDComponents().Count)
-        Assert.Equal("Undo Add Item", doc.ParentMidaDexMain.StatusBar1.Panels(0).Text)
-        main.miEditRedo.PerformClick()
-        main.miEditRedo.PerformClick()
-        Assert.Equal(3, Canvas.containedDDComponents().Count)
-        Assert.Equal("Nothing to Redo", Canvas.redo())
-        Assert.Empty(errors)
+        ' Any error report or message box is answered as a user would, and must not come.
+        Assert.Empty(AnsweringDialogs(Sub()
+            ThreeElements()
+            Assert.Equal(3, Canvas.containedDDComponents().Count)
+            main.miEditUndo.PerformClick()
+            Assert.Equal(2, Canvas.containedDDComponents().Count)
+            main.miEditUndo.PerformClick()
+            Assert.Equal(1, Canvas.containedDDComponents().Count)
+            Assert.Equal("Undo Add Item", doc.ParentMidaDexMain.StatusBar1.Panels(0).Text)
+            main.miEditRedo.PerformClick()
+            main.miEditRedo.PerformClick()
+            Assert.Equal(3, Canvas.containedDDComponents().Count)
+            Assert.Equal("Nothing to Redo", Canvas.redo())
+                                      End Sub))
     End Sub
 
     <Theory>
@@ -89,78 +80,86 @@ Public Class EditingTests
     <InlineData("toFront")>
     <InlineData("toBack")>
     Public Sub EachChangeIsUndoneAndRedone(ByVal command As String)
-        ThreeElements()
-        ' Undoing a delete brings the elements back in front, in the order they were selected.
-        Dim sorted As Boolean = command = "delete"
-        Dim before As String = Layout(sorted)
-        Select Case command
-            Case "delete" : main.miEditDelete.PerformClick()
-            Case "move" : Canvas.dropSelected(15, -5)
-            Case "rotate" : main.miEditRotateClockwise.PerformClick()
-            Case "alignLeft" : main.miEditAlignVerticalLeft.PerformClick()
-            Case "alignBottom" : main.miEditAlignHorizontalBottom.PerformClick()
-            Case "spaceHorizontal" : main.miEditSpacingHorizontal.PerformClick()
-            Case "spaceVertical" : main.miEditSpacingVertical.PerformClick()
-            Case "toFront" : Canvas.unSelectAll() : CType(Canvas.containedDDComponents()(1), DDComponent).Selected = True : main.miOrderBringFront.PerformClick()
-            Case "toBack" : Canvas.unSelectAll() : CType(Canvas.containedDDComponents()(3), DDComponent).Selected = True : main.miEditOrderSendBack.PerformClick()
-        End Select
-        Dim after As String = Layout(sorted)
-        Assert.NotEqual(before, after)
-        main.miEditUndo.PerformClick()
-        Assert.Equal(before, Layout(sorted))
-        main.miEditRedo.PerformClick()
-        Assert.Equal(after, Layout(sorted))
-        Assert.Empty(errors)
+        ' Any error report or message box is answered as a user would, and must not come.
+        Assert.Empty(AnsweringDialogs(Sub()
+            ThreeElements()
+            ' Undoing a delete brings the elements back in front, in the order they were selected.
+            Dim sorted As Boolean = command = "delete"
+            Dim before As String = Layout(sorted)
+            Select Case command
+                Case "delete" : main.miEditDelete.PerformClick()
+                Case "move" : Canvas.dropSelected(15, -5)
+                Case "rotate" : main.miEditRotateClockwise.PerformClick()
+                Case "alignLeft" : main.miEditAlignVerticalLeft.PerformClick()
+                Case "alignBottom" : main.miEditAlignHorizontalBottom.PerformClick()
+                Case "spaceHorizontal" : main.miEditSpacingHorizontal.PerformClick()
+                Case "spaceVertical" : main.miEditSpacingVertical.PerformClick()
+                Case "toFront" : Canvas.unSelectAll() : CType(Canvas.containedDDComponents()(1), DDComponent).Selected = True : main.miOrderBringFront.PerformClick()
+                Case "toBack" : Canvas.unSelectAll() : CType(Canvas.containedDDComponents()(3), DDComponent).Selected = True : main.miEditOrderSendBack.PerformClick()
+            End Select
+            Dim after As String = Layout(sorted)
+            Assert.NotEqual(before, after)
+            main.miEditUndo.PerformClick()
+            Assert.Equal(before, Layout(sorted))
+            main.miEditRedo.PerformClick()
+            Assert.Equal(after, Layout(sorted))
+                                      End Sub))
     End Sub
 
     <Fact>
     Public Sub CopyAndPastePlaceACopyThatUndoTakesAway()
-        ThreeElements()
-        Canvas.unSelectAll()
-        CType(Canvas.containedDDComponents()(2), DDComponent).Selected = True
-        main.miEditCopy.PerformClick()
-        main.miEditPaste.PerformClick()
-        Assert.Equal(4, Canvas.containedDDComponents().Count)
-        Dim copy As DDSubComponent = CType(Canvas.containedDDComponents()(4), DDComponent).DdSubComponent1
-        Assert.Equal("Shape@70,60 96x48 0", copy.NodeName & "@" & copy.componentLeft & "," & copy.componentTop & " " & copy.componentWidth & "x" & copy.componentHeight & " " & CInt(copy.Angle))
-        main.miEditUndo.PerformClick()
-        Assert.Equal(3, Canvas.containedDDComponents().Count)
-        Assert.Empty(errors)
+        ' Any error report or message box is answered as a user would, and must not come.
+        Assert.Empty(AnsweringDialogs(Sub()
+            ThreeElements()
+            Canvas.unSelectAll()
+            CType(Canvas.containedDDComponents()(2), DDComponent).Selected = True
+            main.miEditCopy.PerformClick()
+            main.miEditPaste.PerformClick()
+            Assert.Equal(4, Canvas.containedDDComponents().Count)
+            Dim copy As DDSubComponent = CType(Canvas.containedDDComponents()(4), DDComponent).DdSubComponent1
+            Assert.Equal("Shape@70,60 96x48 0", copy.NodeName & "@" & copy.componentLeft & "," & copy.componentTop & " " & copy.componentWidth & "x" & copy.componentHeight & " " & CInt(copy.Angle))
+            main.miEditUndo.PerformClick()
+            Assert.Equal(3, Canvas.containedDDComponents().Count)
+                                      End Sub))
     End Sub
 
     ''' <summary>With nothing selected the commands change nothing and record nothing.</summary>
     <Fact>
     Public Sub CommandsWithNothingSelectedDoNothing()
-        ThreeElements()
-        Canvas.unSelectAll()
-        Dim before As String = Layout(), steps As Integer = Canvas.undoListCount
-        For Each command As MenuItem In {main.miEditDelete, main.miEditRotateClockwise, main.miEditRotateFlip, main.miEditAlignVerticalLeft, main.miEditAlignCenter,
-                                         main.miEditSpacingHorizontal, main.miOrderBringFront, main.miEditOrderSendBack, main.miEditCopy}
-            command.PerformClick()
-        Next
-        Assert.Equal(before, Layout())
-        Assert.Equal(steps, Canvas.undoListCount)
-        Assert.Empty(errors)
+        ' Any error report or message box is answered as a user would, and must not come.
+        Assert.Empty(AnsweringDialogs(Sub()
+            ThreeElements()
+            Canvas.unSelectAll()
+            Dim before As String = Layout(), steps As Integer = Canvas.undoListCount
+            For Each command As MenuItem In {main.miEditDelete, main.miEditRotateClockwise, main.miEditRotateFlip, main.miEditAlignVerticalLeft, main.miEditAlignCenter,
+                                             main.miEditSpacingHorizontal, main.miOrderBringFront, main.miEditOrderSendBack, main.miEditCopy}
+                command.PerformClick()
+            Next
+            Assert.Equal(before, Layout())
+            Assert.Equal(steps, Canvas.undoListCount)
+                                      End Sub))
     End Sub
 
     <Fact>
     Public Sub ZoomAndUnitsReachTheCanvasAndTheRulers()
-        ThreeElements()
-        Dim rect As DDComponent = CType(Canvas.containedDDComponents()(2), DDComponent)
-        Dim left As Integer = rect.Left
-        main.miViewZoomIn.PerformClick()
-        Assert.Equal(2.0F, Canvas.Zoom)
-        Assert.Equal(2.0F, doc.DesignSpace1.rulerHorizontal.Zoom)
-        Assert.Equal("Zoom: 200%", doc.sbPnlZoom.Text)
-        Assert.InRange(rect.Left, 2 * left, 2 * left + 10)
-        main.miViewZoomOut.PerformClick()
-        Assert.Equal(1.0F, Canvas.Zoom)
-        main.miViewUnitsInInches.PerformClick()
-        Assert.Equal(supportedUnits.inch, Canvas.Units)
-        Assert.Equal(supportedUnits.inch, doc.DesignSpace1.rulerVertical.RulerMode)
-        main.miViewUnitsInCentimeters.PerformClick()
-        Assert.Equal(supportedUnits.cm, Canvas.Units)
-        Assert.Equal(supportedUnits.cm, doc.DesignSpace1.rulerHorizontal.RulerMode)
-        Assert.Empty(errors)
+        ' Any error report or message box is answered as a user would, and must not come.
+        Assert.Empty(AnsweringDialogs(Sub()
+            ThreeElements()
+            Dim rect As DDComponent = CType(Canvas.containedDDComponents()(2), DDComponent)
+            Dim left As Integer = rect.Left
+            main.miViewZoomIn.PerformClick()
+            Assert.Equal(2.0F, Canvas.Zoom)
+            Assert.Equal(2.0F, doc.DesignSpace1.rulerHorizontal.Zoom)
+            Assert.Equal("Zoom: 200%", doc.sbPnlZoom.Text)
+            Assert.InRange(rect.Left, 2 * left, 2 * left + 10)
+            main.miViewZoomOut.PerformClick()
+            Assert.Equal(1.0F, Canvas.Zoom)
+            main.miViewUnitsInInches.PerformClick()
+            Assert.Equal(supportedUnits.inch, Canvas.Units)
+            Assert.Equal(supportedUnits.inch, doc.DesignSpace1.rulerVertical.RulerMode)
+            main.miViewUnitsInCentimeters.PerformClick()
+            Assert.Equal(supportedUnits.cm, Canvas.Units)
+            Assert.Equal(supportedUnits.cm, doc.DesignSpace1.rulerHorizontal.RulerMode)
+                                      End Sub))
     End Sub
 End Class
