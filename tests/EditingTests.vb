@@ -19,7 +19,7 @@ Public Class EditingTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         doc.bAllDesignChangesSaved = True
-        main.Dispose()
+        AnsweringDialogs(Sub() main.Dispose())
     End Sub
 
     Private ReadOnly Property Canvas As DDCanvas
