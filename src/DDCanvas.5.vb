@@ -223,7 +223,10 @@ Partial Public Class DDCanvas
         Next
         Me.skipPaint = False
 
+        ' The label is drawn again with the parts at their new sizes.
+        metaFileValid = False
         Me.endFastRedrawBackground()
+        Me.Refresh()
         Me.haveSavedInitialState = False
         Me.Cursor = Cursors.Default
     End Sub
