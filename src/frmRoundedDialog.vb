@@ -102,8 +102,8 @@ Err:
         End If
         'rounds the dialog
         Dim r As Region = New Region(getRoundedPathForForm(10, regionWidth, regionHeight, True, True))
-        ' Refresh repaints the title bar and outline to match the new shape. The form keeps the
-        ' region it is given (Mono paints through it), so it is not disposed here.
+        ' Refresh repaints the title bar and outline to match the new shape. The form keeps using
+        ' the region it is given (Mono paints through it), so it is not disposed here.
         Me.Region = r : Refresh()
         Exit Sub
 Err:
