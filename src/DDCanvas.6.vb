@@ -514,7 +514,10 @@ hell:
         Next
         ' This ends the drag state and resets the snapshot flag, so the next drag starts clean.
         draggingItems = False
+        ' The label is drawn again with the parts at their new places.
+        metaFileValid = False
         Me.endFastRedrawBackground()
+        Me.Refresh()
         haveSavedInitialState = False
     End Sub
 

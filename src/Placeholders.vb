@@ -2,14 +2,6 @@
 ' rest of the first commit compiles meanwhile. Each one leaves this file when its issue lands.
 Public Class frmSplash : Inherits Form
 End Class
-Partial Public Class DDCanvas
-    Public Function undo() As String
-        Throw New NotImplementedException()
-    End Function
-    Public Function redo() As String
-        Throw New NotImplementedException()
-    End Function
-End Class
 Partial Public Class frmLabelCreationWizardOptions
     Public Sub New(ByVal options As PrintOptions)
         Throw New NotImplementedException()
