@@ -21,8 +21,15 @@ Partial Public Class DDComponent
         AddHandler subComponent.KeyDown, AddressOf multiSelectTest
         AddHandler subComponent.KeyDown, AddressOf keyboardControl
         AddHandler Load, AddressOf DDComponent_Load
+        ' Frames are draggable, and so selectable, unless their owner says otherwise (the canvas's).
+        isDraggable = True
         If Not subComponent Is canvas Then
             subComponent.OwnerLabelComponent = canvas.OwnerLabelComponent
+            ' An element starts at the label's corner at the size of its control (read at the
+            ' screen's resolution); placing it so also lets a line place its end handles from now on.
+            Dim g As Graphics = subComponent.CreateGraphics()
+            subComponent.componentLocationAndSize(True) = New DDSubComponent.LocationAndSize(New exactPoint(0, 0), New exactSize(RulerConverter.UnitsToPoints(subComponent.Width / g.DpiX, supportedUnits.inch), RulerConverter.UnitsToPoints(subComponent.Height / g.DpiY, supportedUnits.inch)))
+            g.Dispose()
             canvas.Controls.Add(Me)
             mOrderedID = canvas.addToLayeredList(Me)
         End If
