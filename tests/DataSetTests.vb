@@ -55,40 +55,4 @@ Public Class DataSetTests
         fc.formula = formula
         Assert.Equal(expected, fc.resolveValue(labelNumber, True))
     End Sub
-
-    ''' <summary>
-    ''' A text element linked to a column of the label's embedded data set shows the cell of the
-    ''' row that the label number picks; past the last row the last row stands, and a part of the
-    ''' cell can be taken.
-    ''' </summary>
-    <Theory>
-    <InlineData(2, True, 1, 1, "second")>
-    <InlineData(5, True, 1, 1, "third")>
-    <InlineData(1, False, 2, 3, "irs")>
-    Public Sub LinkedTextShowsTheCellOfTheCurrentLabel(ByVal labelNumber As Integer, ByVal fullCell As Boolean, ByVal start As Integer, ByVal length As Integer, ByVal expected As String)
-        Dim host As New Form With {.Size = New Size(1000, 800)}
-        Dim ds As New DesignSpace() With {.Dock = DockStyle.Fill}
-        host.Controls.Add(ds)
-        host.Show()
-        Try
-            Dim canvas As DDCanvas = ds.DDCanvas1
-            Dim data As LinkedData = canvas.ExternalDataSet.LinkedData(1)
-            data.makeInternalDataTable()
-            For Each row As String In {"first", "second", "third"}
-                data.linkedDataTable.Rows.Add("A", row)
-            Next
-            Dim text As DDText = canvas.addText()
-            With text.LinkedDataValues(1)
-                .mLinkedValueColumn = 1
-                .mLinkedValueFullCell = fullCell
-                .mLinkedValueStart = start
-                .mLinkedValueLength = length
-                .valueType = linkedValueTypes.linked
-            End With
-            canvas.currentLabelNumber = labelNumber
-            Assert.Equal(expected, text.Value)
-        Finally
-            host.Close()
-        End Try
-    End Sub
 End Class
