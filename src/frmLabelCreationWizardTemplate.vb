@@ -90,10 +90,10 @@ errorHandler:
 
         Dim r As Region
         ' The window is clipped to this outline, so anything outside the rounded corners is
-        ' neither drawn nor clickable.
+        ' neither drawn nor clickable. The form keeps using the region it is given, so it is not
+        ' disposed here.
         r = New Region(getRoundedPathForForm(10, Me.Width, Me.Height, True, True))
         Me.Region = r
-        r.Dispose()
 
         Exit Sub
 errorHandler:

@@ -126,10 +126,14 @@ Public Class DocumentsTests
     End Sub
 
     ''' <summary>
-    ''' A label with a text and a barcode saved (Save As) and closed; the file holds both values.
+    ''' A label with a text and a barcode saved (Save As) and closed, then opened again from File Open,
+    ''' from the File menu's recent files or as the start argument: the same elements with the same values.
     ''' </summary>
-    <Fact>
-    Public Sub TextAndBarcodeSurviveSaveCloseAndOpen()
+    <Theory>
+    <InlineData("Open")>
+    <InlineData("Recent")>
+    <InlineData("Start")>
+    Public Sub TextAndBarcodeSurviveSaveCloseAndOpen(ByVal openWith As String)
         Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".ida")
         Dim main As frmMidaDexMain = Nothing
         Dim before As List(Of String) = Nothing
@@ -155,14 +159,54 @@ Public Class DocumentsTests
             Assert.True(IO.File.Exists(file))
             WithDialogsAnswered(Sub() doc.Close())
             Assert.Empty(main.MdiChildren)
+            Select Case openWith
+                Case "Open" : WithDialogsAnswered(Sub() main.OpenExistingDocument(), FileDialogAnswer(file))
+                Case "Recent"
+                    WithDialogsAnswered(Sub()
+                                            main.miFile.PerformSelect()
+                                            Assert.Equal(file, main.miFileRecentFiles1.Text)
+                                            main.miFileRecentFiles1.PerformClick()
+                                        End Sub)
+                Case Else
+                    CloseMainWindow(main)
+                    main = NewMainWindow(file)
+            End Select
+            Assert.Equal(before, Elements(CType(main.MdiChildren.Single(), frmMidaDexDocument)))
         Finally
             CloseMainWindow(main)
         End Try
-        Dim saved As New Xml.XmlDocument
-        saved.Load(file)
-        Assert.Equal("Hello label", saved.SelectSingleNode("/DesignSpace/Canvas/Text/LinkedSubComponent/@StandardValue").Value)
-        Assert.Equal("12345678", saved.SelectSingleNode("/DesignSpace/Canvas/Barcode/LinkedSubComponent/@StandardValue").Value)
         IO.File.Delete(file)
+    End Sub
+
+    ''' <summary>
+    ''' New runs the wizard: its options (a custom stock, inches) and the stock definition (one 3 x 2 in.
+    ''' label a page) make an empty label document of that stock.
+    ''' </summary>
+    <Fact>
+    Public Sub NewRunsTheWizardToAnEmptyLabelOfTheChosenStock()
+        Dim main As frmMidaDexMain = Nothing
+        WithDialogsAnswered(Sub()
+                                main = NewMainWindow("")
+                                main.OpenNewDocument()
+                            End Sub,
+                            Function(f As Form)
+                                If TypeOf f Is frmLabelCreationWizardStockDefinition Then
+                                    CType(f.Controls.Find("ckLabelSizeAutomatic", True)(0), CheckBox).Checked = False
+                                    f.Controls.Find("nbLabelWidth", True)(0).Text = "3"
+                                    f.Controls.Find("nbLabelHeight", True)(0).Text = "2"
+                                End If
+                                If Not TypeOf f Is frmLabelCreationWizardTemplate Then Return False
+                                Click(f, "butNext")
+                                Return True
+                            End Function)
+        Try
+            Dim doc As frmMidaDexDocument = CType(main.MdiChildren.Single(), frmMidaDexDocument)
+            Dim stock As StockDefn = doc.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition
+            Assert.Equal("216x144", stock.LabelWidth & "x" & stock.LabelHeight)
+            Assert.Empty(doc.DesignSpace1.DDCanvas1.layeredDDComponents)
+        Finally
+            CloseMainWindow(main)
+        End Try
     End Sub
 
     <Fact>
