@@ -644,6 +644,8 @@ WriteError:
 
             Me.nbHorizontalSpacing.Text = RulerConverter.PointsToUnits(Me.mStockValue.horizontalSpacing, Me.mUnits)
             Me.nbVerticalSpacing.Text = RulerConverter.PointsToUnits(Me.mStockValue.verticalSpacing, Me.mUnits)
+            Me.nudRowsPerPage.Text = CStr(Me.mStockValue.RowsPerPage)
+            Me.nudColsPerPage.Text = CStr(Me.mStockValue.ColsPerPage)
             ' A stored label width of zero switches the size to automatic.
             If Me.nbLabelWidth.Text = "0" Then
                 Me.ckLabelSizeAutomatic.Checked = True

@@ -179,8 +179,9 @@ Public Class DocumentsTests
     End Sub
 
     ''' <summary>
-    ''' New runs the wizard: its options (a custom stock, inches) and the stock definition (one 3 x 2 in.
-    ''' label a page) make an empty label document of that stock.
+    ''' New runs the wizard: its options (a custom stock, inches) and the stock definition (2.5 x 1 in.
+    ''' labels, 3 across and 10 down) make an empty label document of that stock, which the File menu's
+    ''' Label Stock Properties show and keep on OK.
     ''' </summary>
     <Fact>
     Public Sub NewRunsTheWizardToAnEmptyLabelOfTheChosenStock()
@@ -192,8 +193,10 @@ Public Class DocumentsTests
                             Function(f As Form)
                                 If TypeOf f Is frmLabelCreationWizardStockDefinition Then
                                     CType(f.Controls.Find("ckLabelSizeAutomatic", True)(0), CheckBox).Checked = False
-                                    f.Controls.Find("nbLabelWidth", True)(0).Text = "3"
-                                    f.Controls.Find("nbLabelHeight", True)(0).Text = "2"
+                                    f.Controls.Find("nudColsPerPage", True)(0).Text = "3"
+                                    f.Controls.Find("nudRowsPerPage", True)(0).Text = "10"
+                                    f.Controls.Find("nbLabelWidth", True)(0).Text = "2.5"
+                                    f.Controls.Find("nbLabelHeight", True)(0).Text = "1"
                                 End If
                                 If Not TypeOf f Is frmLabelCreationWizardTemplate Then Return False
                                 Click(f, "butNext")
@@ -202,8 +205,16 @@ Public Class DocumentsTests
         Try
             Dim doc As frmMidaDexDocument = CType(main.MdiChildren.Single(), frmMidaDexDocument)
             Dim stock As StockDefn = doc.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition
-            Assert.Equal("216x144", stock.LabelWidth & "x" & stock.LabelHeight)
+            Assert.Equal("180x72 3x10", stock.LabelWidth & "x" & stock.LabelHeight & " " & stock.ColsPerPage & "x" & stock.RowsPerPage)
             Assert.Empty(doc.DesignSpace1.DDCanvas1.layeredDDComponents)
+            WithDialogsAnswered(Sub() main.miFileLabelStockProperties.PerformClick(),
+                                Function(f As Form)
+                                    If Not TypeOf f Is frmLabelCreationWizardStockDefinition Then Return False
+                                    Click(f, "butNext")
+                                    Return True
+                                End Function)
+            stock = doc.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition
+            Assert.Equal("180x72 3x10", stock.LabelWidth & "x" & stock.LabelHeight & " " & stock.ColsPerPage & "x" & stock.RowsPerPage)
         Finally
             CloseMainWindow(main)
         End Try
