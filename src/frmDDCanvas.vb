@@ -23,7 +23,7 @@ Partial Public Class frmDDCanvas : Inherits frmRoundedDialog
 	''' Pending field names, one per label field. Index i matches LabelFields.Item(i). Renames land
 	''' here and are written to the canvas only by Apply.
 	''' </summary>
-	Public namesArray As ArrayList
+	Public namesArray As New ArrayList
 #End Region
 
     ''' <summary>

@@ -54,7 +54,7 @@ Public Class DialogsTests
             If Not f.Visible Or f Is host Then Continue For
             If TypeOf f Is DemoForm.frmDemo Then
                 f.AcceptButton.PerformClick()
-            ElseIf TypeOf f Is frmDDSubComponent Then
+            ElseIf TypeOf f Is frmDDSubComponent OrElse TypeOf f Is frmDDCanvas Then
                 If pendingEdit Is Nothing Then Continue For
                 Dim edit As Action(Of Form) = pendingEdit
                 pendingEdit = Nothing
@@ -193,6 +193,23 @@ Public Class DialogsTests
             Assert.Equal(before.height, shape.componentHeight)
             Assert.Contains("Error: Bad input for either Width or Height value: Size not changed", messages)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The label's own properties (Properties with no element under the mouse) show its size, and a
+    ''' label field made a constant there reaches the label's fields on OK.
+    ''' </summary>
+    <Fact>
+    Public Sub LabelPropertiesShowTheSizeAndApplyALabelField()
+        Dim c As DDCanvas = TheCanvas()
+        WithDialog(c, Sub(f)
+                          Assert.Equal(CStr(c.PointsToUnits(c.componentWidth)), Find(Of Control)(f, "txWidth").Text)
+                          Find(Of RadioButton)(f, "rbConstant1").Checked = True
+                          SetText(f, "txLabelField1", "LOT-7")
+                          Press(f, "butOK")
+                      End Sub)
+        Assert.False(c.LabelFields.Item(0).isSerialNumber)
+        Assert.Equal("LOT-7", c.LabelFields.Item(0).Constant_Value)
     End Sub
 
     <Fact>
