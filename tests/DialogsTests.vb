@@ -60,7 +60,7 @@ Public Class DialogsTests
                 pendingEdit = Nothing
                 ' Runs after this tick, so that boxes the edit opens are answered by later ticks.
                 f.BeginInvoke(edit, f)
-            ElseIf f.OwnedForms.Length = 0 Then
+            ElseIf f.Modal AndAlso f.OwnedForms.Length = 0 Then
                 Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
                 f.Close()

@@ -34,7 +34,10 @@ Public Class DocumentsTests
                                             f.Close()
                                             Exit For
                                         ElseIf answer IsNot Nothing AndAlso Not answered.Contains(f) Then
-                                            ' Answered outside the tick, which a modal dialog opened by the answer would block.
+                                            ' Answered once it has been shown a few ticks (Mono fills a file dialog after
+                                            ' showing it), outside the tick, which a modal dialog opened by the answer would block.
+                                            waiting(f) = If(waiting.ContainsKey(f), waiting(f), 0) + 1
+                                            If waiting(f) < 3 Then Continue For
                                             answered.Add(f)
                                             Dim form As Form = f
                                             f.BeginInvoke(Sub() answer(form))
