@@ -1,11 +1,116 @@
 Imports System.Data
 Imports System.Data.Odbc
+Imports System.Reflection
 
 ''' <summary>
 ''' Data sets linked from outside: an ODBC DSN table (.ci/run sets up the DSN MidaDexTest on a
 ''' MariaDB server of this machine).
 ''' </summary>
 Public Class DataSetTests
+
+    ''' <summary>
+    ''' Runs act while a timer answers what opens as a user would: message boxes get No (to saving
+    ''' changes) or OK, error displays are closed, answer gets each other dialog or window once,
+    ''' and a modal form left unanswered is closed after some seconds; returns the messages' texts.
+    ''' </summary>
+    Private Shared Function AsUser(ByVal act As Action, Optional ByVal answer As Action(Of Form) = Nothing) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim answered As New HashSet(Of Form)
+        Dim waiting As New Dictionary(Of Form, Integer)
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In New ArrayList(Application.OpenForms)
+                                        If Not f.Visible OrElse TypeOf f Is DemoForm.frmDemo OrElse TypeOf f Is frmMidaDexMain OrElse TypeOf f Is frmMidaDexDocument Then Continue For
+                                        If f.GetType().Name = "MessageBoxForm" Then
+                                            seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                            Dim no As Control = Nothing
+                                            For Each c As Control In f.Controls
+                                                If c.Text.Replace("&", "") = "No" Then no = c
+                                            Next
+                                            If no Is Nothing Then f.Close() Else CType(no, Button).PerformClick()
+                                        ElseIf TypeOf f Is frmErrorDisplay Then
+                                            seen.Add(f.Controls.Find("txDescr", True)(0).Text)
+                                            f.Close()
+                                        ElseIf answer IsNot Nothing AndAlso Not answered.Contains(f) Then
+                                            ' Answered after this tick, so that what the answer opens is answered too.
+                                            answered.Add(f)
+                                            Dim form As Form = f
+                                            f.BeginInvoke(Sub() answer(form))
+                                        ElseIf f.Modal Then
+                                            waiting(f) = If(waiting.ContainsKey(f), waiting(f), 0) + 1
+                                            If waiting(f) <= 25 Then Continue For
+                                            seen.Add("unanswered " & f.Text)
+                                            f.Close()
+                                        Else
+                                            Continue For
+                                        End If
+                                        Exit For
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            TestSupport.WithDemoReminderClosed(Function()
+                                                   act()
+                                                   Return True
+                                               End Function)
+        Finally
+            closer.Stop()
+            closer.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal f As Form, ByVal name As String) As T
+        Return CType(f.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>A label document in a main window, as File New gives it.</summary>
+    Private Shared Function NewDocument(ByRef main As frmMidaDexMain) As frmMidaDexDocument
+        Dim doc As frmMidaDexDocument = Nothing
+        Dim m As frmMidaDexMain = Nothing
+        AsUser(Sub()
+                   MidaDexApp.registryUseRibbonsTheme = False
+                   m = New frmMidaDexMain("")
+                   m.Show()
+                   doc = New frmMidaDexDocument With {.MdiParent = m}
+                   doc.Show()
+                   Application.DoEvents()
+               End Sub)
+        main = m
+        Return doc
+    End Function
+
+    ''' <summary>Closes the documents (not saving them) and the main window.</summary>
+    Private Shared Sub CloseAll(ByVal main As frmMidaDexMain)
+        AsUser(Sub()
+                   For Each child As Form In main.MdiChildren
+                       child.Close()
+                   Next
+                   main.Close()
+                   main.Dispose()
+               End Sub)
+    End Sub
+
+    ''' <summary>The label's embedded data set, one row per name: code AB00n, name.</summary>
+    Private Shared Function FillDataSet(ByVal canvas As DDCanvas, ByVal ParamArray names As String()) As LinkedData
+        Dim data As LinkedData = canvas.ExternalDataSet.LinkedData(1)
+        data.makeInternalDataTable()
+        For i As Integer = 0 To names.Length - 1
+            data.linkedDataTable.Rows.Add("AB00" & (i + 1), names(i))
+        Next
+        Return data
+    End Function
+
+    Private Shared Sub LinkTo(ByVal element As DDLinkedSubComponent, ByVal data As LinkedData, ByVal column As Integer, Optional ByVal fullCell As Boolean = True, Optional ByVal start As Integer = 1, Optional ByVal length As Integer = 1)
+        With element.LinkedDataValues(1)
+            .tableKey = data.LinkedDataID
+            .mLinkedValueColumn = column
+            .mLinkedValueFullCell = fullCell
+            .mLinkedValueStart = start
+            .mLinkedValueLength = length
+            .valueType = linkedValueTypes.linked
+        End With
+    End Sub
     <Fact>
     Public Sub OdbcDsnTableLinksWithItsRows()
         Dim table As String = "labels_" & Guid.NewGuid().ToString("N").Substring(0, 8)
@@ -54,5 +159,36 @@ Public Class DataSetTests
         Dim fc As New FormulaControl()
         fc.formula = formula
         Assert.Equal(expected, fc.resolveValue(labelNumber, True))
+    End Sub
+
+    ''' <summary>
+    ''' A data set saved in a document (DesignSpace.saveToFile) comes back on open (loadFromFile)
+    ''' with its rows, and the text linked to it shows the row of the label number again.
+    ''' </summary>
+    <Fact>
+    Public Sub DataSetSavedInTheDocumentComesBackOnOpen()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".ida")
+        Dim main As frmMidaDexMain = Nothing
+        Dim doc As frmMidaDexDocument = NewDocument(main)
+        Dim value As String = Nothing, rows As Integer, shown As List(Of String)
+        Try
+            shown = AsUser(Sub()
+                               Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
+                               LinkTo(canvas.addText(), FillDataSet(canvas, "first", "second", "third"), 1)
+                               GetType(DesignSpace).GetMethod("saveToFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc.DesignSpace1, New Object() {file})
+                               Dim opened As New frmMidaDexDocument With {.MdiParent = main}
+                               opened.Show()
+                               opened.DesignSpace1.loadFromFile(file)
+                               rows = opened.DesignSpace1.DDCanvas1.ExternalDataSet.LinkedData(1).linkedDataTable.Rows.Count
+                               opened.nudCurrentLabelNumber.Value = 3
+                               value = CType(CType(opened.DesignSpace1.DDCanvas1.layeredDDComponents(1), DDComponent).DdSubComponent1, DDText).Value
+                           End Sub)
+        Finally
+            CloseAll(main)
+            IO.File.Delete(file)
+        End Try
+        Assert.Empty(shown)
+        Assert.Equal(3, rows)
+        Assert.Equal("third", value)
     End Sub
 End Class
