@@ -162,6 +162,33 @@ Public Class DataSetTests
     End Sub
 
     ''' <summary>
+    ''' A text linked to a column of the label's data set shows the cell of the row that the
+    ''' document's label number picks, whole or a part of it.
+    ''' </summary>
+    <Theory>
+    <InlineData(2, True, 1, 1, "second")>
+    <InlineData(3, True, 1, 1, "third")>
+    <InlineData(1, False, 2, 3, "irs")>
+    Public Sub LinkedTextShowsTheCellOfTheCurrentLabel(ByVal labelNumber As Integer, ByVal fullCell As Boolean, ByVal start As Integer, ByVal length As Integer, ByVal expected As String)
+        Dim main As frmMidaDexMain = Nothing
+        Dim doc As frmMidaDexDocument = NewDocument(main)
+        Dim value As String = Nothing, shown As List(Of String)
+        Try
+            shown = AsUser(Sub()
+                               Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
+                               Dim text As DDText = canvas.addText()
+                               LinkTo(text, FillDataSet(canvas, "first", "second", "third"), 1, fullCell, start, length)
+                               doc.nudCurrentLabelNumber.Value = labelNumber
+                               value = text.Value
+                           End Sub)
+        Finally
+            CloseAll(main)
+        End Try
+        Assert.Empty(shown)
+        Assert.Equal(expected, value)
+    End Sub
+
+    ''' <summary>
     ''' A data set saved in a document (DesignSpace.saveToFile) comes back on open (loadFromFile)
     ''' with its rows, and the text linked to it shows the row of the label number again.
     ''' </summary>
