@@ -189,6 +189,63 @@ Public Class DataSetTests
     End Sub
 
     ''' <summary>
+    ''' As a user: the main window's data set command opens the editor, whose rows and OK make the
+    ''' label's data set; a text and a barcode added from the Edit menu are linked to its columns in
+    ''' their dialogs; each label number shows its row, and the print preview of labels 1 to 3
+    ''' draws barcodes that read back each row's code.
+    ''' </summary>
+    <Fact>
+    Public Sub DataSetMadeInTheEditorGivesOneLabelPerRow()
+        Dim main As frmMidaDexMain = Nothing
+        Dim doc As frmMidaDexDocument = NewDocument(main)
+        Dim values As New List(Of String), read As New List(Of String), shown As List(Of String)
+        Dim link As Action(Of Form) = Sub(f)
+                                          If Not TypeOf f Is frmDDSubComponent Then Return
+                                          Find(Of ComboBox)(f, "cmboValueType").SelectedItem = "Linked"
+                                          Find(Of NumericUpDown)(f, "nudSourceColumn").Value = If(TypeOf f Is frmDDText, 1, 0)
+                                          If Not TypeOf f Is frmDDText Then Find(Of Control)(f, "nbTop").Text = "0.4"
+                                          Find(Of Button)(f, "butOK").PerformClick()
+                                      End Sub
+        Try
+            shown = AsUser(Sub()
+                               main.miToolsDataSetsCreateExternalData.PerformClick()
+                               Dim editor As frmExternalDataEditor = main.MdiChildren.OfType(Of frmExternalDataEditor)().Single()
+                               Dim table As DataTable = CType(editor.DataGrid1.DataSource, DataTable)
+                               For Each name As String In {"first", "second", "third"}
+                                   table.Rows.Add("AB00" & (table.Rows.Count + 1), name)
+                               Next
+                               Find(Of Button)(editor, "butOK").PerformClick()
+                               main.miEditAddItemText.PerformClick()
+                               main.miEditProperties.PerformClick()
+                               main.miEditAddItemBarcodeLinear.PerformClick()
+                               main.miEditProperties.PerformClick()
+                               Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
+                               For n As Integer = 1 To 3
+                                   doc.nudCurrentLabelNumber.Value = n
+                                   For Each c As DDComponent In canvas.layeredDDComponents
+                                       values.Add(CType(c.DdSubComponent1, DDLinkedSubComponent).Value)
+                                   Next
+                               Next
+                               Dim layout As PrintOptions = doc.DesignSpace1.LabelComponent1.PrintingLayout
+                               layout.PrintRangeDefinition.setPrintRange(1, 3)
+                               Dim preview As New Printing.PreviewPrintController
+                               layout.PrintDocument1.PrintController = preview
+                               layout.Print(True)
+                               For Each page As Printing.PreviewPageInfo In preview.GetPreviewPageInfo()
+                                   read.AddRange(TestSupport.ReadBack(New Bitmap(page.Image), "Code39"))
+                               Next
+                           End Sub, link)
+        Finally
+            CloseAll(main)
+        End Try
+        Assert.Empty(shown)
+        values.Sort()
+        Assert.Equal({"AB001", "AB002", "AB003", "first", "second", "third"}, values)
+        read.Sort()
+        Assert.Equal({"AB001", "AB002", "AB003"}, read.Select(Function(t) t.Substring(0, 5)))
+    End Sub
+
+    ''' <summary>
     ''' A data set saved in a document (DesignSpace.saveToFile) comes back on open (loadFromFile)
     ''' with its rows, and the text linked to it shows the row of the label number again.
     ''' </summary>
