@@ -9,8 +9,8 @@ Imports System.Reflection
 Public Class DataSetTests
 
     ''' <summary>
-    ''' Runs act while a timer answers what opens as a user would: message boxes get No (to saving
-    ''' changes) or OK, error displays are closed, answer gets each other dialog or window once,
+    ''' Runs act while a timer answers what opens as a user would: message boxes get Yes or OK (No
+    ''' to saving changes), error displays are closed, answer gets each other dialog or window once,
     ''' and a modal form left unanswered is closed after some seconds; returns the messages' texts.
     ''' </summary>
     Private Shared Function AsUser(ByVal act As Action, Optional ByVal answer As Action(Of Form) = Nothing) As List(Of String)
@@ -22,12 +22,13 @@ Public Class DataSetTests
                                     For Each f As Form In New ArrayList(Application.OpenForms)
                                         If Not f.Visible OrElse TypeOf f Is DemoForm.frmDemo OrElse TypeOf f Is frmMidaDexMain OrElse TypeOf f Is frmMidaDexDocument Then Continue For
                                         If f.GetType().Name = "MessageBoxForm" Then
-                                            seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                            Dim no As Control = Nothing
+                                            Dim text As String = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                                            seen.Add(text)
+                                            Dim reply As Control = Nothing
                                             For Each c As Control In f.Controls
-                                                If c.Text.Replace("&", "") = "No" Then no = c
+                                                If c.Text.Replace("&", "") = If(text.Contains("save"), "No", "Yes") Then reply = c
                                             Next
-                                            If no Is Nothing Then f.Close() Else CType(no, Button).PerformClick()
+                                            If reply Is Nothing Then f.Close() Else CType(reply, Button).PerformClick()
                                         ElseIf TypeOf f Is frmErrorDisplay Then
                                             seen.Add(f.Controls.Find("txDescr", True)(0).Text)
                                             f.Close()
@@ -243,6 +244,40 @@ Public Class DataSetTests
         Assert.Equal({"AB001", "AB002", "AB003", "first", "second", "third"}, values)
         read.Sort()
         Assert.Equal({"AB001", "AB002", "AB003"}, read.Select(Function(t) t.Substring(0, 5)))
+    End Sub
+
+    ''' <summary>
+    ''' The main window's Manage Data Sets lists the label's data set; Remove, confirmed, takes it
+    ''' away and sets the text linked to it back to its standard value, with the program's notice.
+    ''' </summary>
+    <Fact>
+    Public Sub DataSetManagerRemovesTheDataSet()
+        Dim main As frmMidaDexMain = Nothing
+        Dim doc As frmMidaDexDocument = NewDocument(main)
+        Dim listed As New List(Of String), text As DDText = Nothing, shown As List(Of String)
+        Dim remove As Action(Of Form) = Sub(f)
+                                            If Not TypeOf f Is frmDataSetManager Then Return
+                                            Dim tables As ComboBox = Find(Of ComboBox)(f, "cbdataTables")
+                                            listed.AddRange(tables.Items.Cast(Of String)())
+                                            tables.SelectedIndex = 0
+                                            Find(Of Button)(f, "butRemove").PerformClick()
+                                            f.Close()
+                                        End Sub
+        Try
+            shown = AsUser(Sub()
+                               Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
+                               text = canvas.addText()
+                               LinkTo(text, FillDataSet(canvas, "first", "second"), 1)
+                               main.miToolsDataSetsManageDataSets.PerformClick()
+                           End Sub, remove)
+            Assert.Equal({"Embedded -1"}, listed)
+            Assert.Equal(0, doc.DesignSpace1.DDCanvas1.ExternalDataSet.AllLinkedData.Count)
+            Assert.Equal(linkedValueTypes.standard, text.LinkedDataValues(1).valueType)
+            Assert.Equal("Text", text.Value)
+        Finally
+            CloseAll(main)
+        End Try
+        Assert.Equal({"Are you sure you want to remove Embedded -1 from this project?", "There was 1 item linked to Table 1." & vbCrLf & "It has been set back to a constant 'standard' value."}, shown)
     End Sub
 
     ''' <summary>
