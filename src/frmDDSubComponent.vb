@@ -138,6 +138,7 @@ errlabel:
         If Not canvas Is Nothing Then
             canvas.metaFileValid = False
             canvas.validateSettings(True, False)
+            canvas.updateBackground(False, False)
             canvas.Refresh()
         End If
         updatePreview()
