@@ -3,8 +3,10 @@ Imports System.Data.Odbc
 Imports System.Reflection
 
 ''' <summary>
-''' Data sets linked from outside: an ODBC DSN table (.ci/run sets up the DSN MidaDexTest on a
-''' MariaDB server of this machine).
+''' Element values and data sets: the value rules, a label's own data set made, linked, stepped
+''' through by label number, previewed, saved and opened, and removed from the main window; and
+''' data linked from outside: an ODBC DSN table (.ci/run sets up the DSN MidaDexTest on a MariaDB
+''' server of this machine) and a CSV file.
 ''' </summary>
 Public Class DataSetTests
 
