@@ -26,9 +26,9 @@ Public Class PrintingTests
     ''' <summary>
     ''' Runs act as a user meets the dialogs: message boxes and error displays are read and closed,
     ''' the demo reminder is closed with OK, and each print options dialog that opens is handed to
-    ''' fillOptions (the n-th dialog gets n). Returns the texts of the messages.
+    ''' fillOptions (the n-th dialog gets n), a file dialog is given saveAs. Returns the texts of the messages.
     ''' </summary>
-    Private Shared Function AsUser(ByVal act As Action, Optional ByVal fillOptions As Action(Of Form, Integer) = Nothing) As List(Of String)
+    Private Shared Function AsUser(ByVal act As Action, Optional ByVal fillOptions As Action(Of Form, Integer) = Nothing, Optional ByVal saveAs As String = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim handled As New List(Of Form)
         Dim closer As New Timer With {.Interval = 200}
@@ -47,6 +47,14 @@ Public Class PrintingTests
                                             Dim n As Integer = handled.Count, dialog As Form = f
                                             ' After this tick, so the timer goes on answering what the dialog opens.
                                             f.BeginInvoke(New MethodInvoker(Sub() fillOptions(dialog, n)))
+                                            Exit For
+                                        ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Not handled.Contains(f) Then
+                                            handled.Add(f) ' Mono's file dialog: its name box and Save button, as a user fills them
+                                            Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+                                            Dim dialog As FileDialog = f.GetType().GetFields(flags).Select(Function(x) TryCast(x.GetValue(f), FileDialog)).First(Function(d) d IsNot Nothing)
+                                            CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = saveAs
+                                            Dim save As Button = CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button)
+                                            f.BeginInvoke(New MethodInvoker(AddressOf save.PerformClick))
                                             Exit For
                                         End If
                                     Next
@@ -229,6 +237,34 @@ Public Class PrintingTests
             End Using
         Next
         Assert.Contains("MIDADEX-PRINT", read)
+    End Sub
+
+    ' Export Label (Tools menu) writes the label, blue, with its QR code at the corner, as the image
+    ' file named in its save dialog, at the screen's resolution. The control marks some seconds'
+    ' drawings DEMO, never two seconds running, so the user exports twice, a second apart.
+    <Fact>
+    Public Sub ExportLabelWritesTheLabelAsAnImage()
+        Dim layout As PrintOptions = NewDocument()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-export-" & Guid.NewGuid().ToString("N") & ".png")
+        Dim read As New List(Of String)
+        For i As Integer = 1 To 2
+            Dim seen = AsUser(Sub()
+                                  If i = 1 Then
+                                      Dim qr As DDBarCode_QRCode = layout.LabelComponent1.DDCanvas1.addBarcode_QRCode()
+                                      qr.Barcode.ErrorCorrection = Windows.Forms.QRCodeBarcode.ErrorCorrectionLevels.H
+                                      qr.Value = "MIDADEX-EXPORT"
+                                  End If
+                                  CType(Inner(layout.LabelComponent1.DDCanvas1.ParentForm.MdiParent, "miToolsExportLabel"), MenuItem).PerformClick()
+                              End Sub, saveAs:=file)
+            Assert.Empty(seen)
+            Dim image As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(file)))
+            IO.File.Delete(file)
+            Assert.Equal({240, 192}, {image.Width, image.Height})
+            Assert.Equal(Color.Blue.ToArgb(), image.GetPixel(200, 150).ToArgb())
+            read.AddRange(TestSupport.ReadBack(image.Clone(New Rectangle(0, 0, 120, 120), image.PixelFormat), "QRCode"))
+            Threading.Thread.Sleep(1100)
+        Next
+        Assert.Contains("MIDADEX-EXPORT", read)
     End Sub
 
     Private Shared Function Run(ByVal file As String, ByVal args As String) As String
