@@ -248,8 +248,9 @@ Public Class PrintingTests
         Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-export-" & Guid.NewGuid().ToString("N") & ".png")
         Dim read As New List(Of String)
         For i As Integer = 1 To 2
+            Dim first As Boolean = i = 1
             Dim seen = AsUser(Sub()
-                                  If i = 1 Then
+                                  If first Then
                                       Dim qr As DDBarCode_QRCode = layout.LabelComponent1.DDCanvas1.addBarcode_QRCode()
                                       qr.Barcode.ErrorCorrection = Windows.Forms.QRCodeBarcode.ErrorCorrectionLevels.H
                                       qr.Value = "MIDADEX-EXPORT"
