@@ -187,6 +187,33 @@ Public Class PrintingTests
         Assert.Equal(pages, String.Join(",", PreviewPages(layout).Select(Function(b) Places(b))))
     End Sub
 
+    ' Print Preview from the main window's orb menu (enabled while the spooler check keeps Print off):
+    ' after the options, the preview window shows labels 1 to 5 from place 2 on, as they print.
+    <Fact>
+    Public Sub ThePreviewFromTheOrbMenuShowsThePages()
+        Dim layout As PrintOptions = NewDocument()
+        Dim preview As PrintPreviewDialog = CType(Inner(layout, "PrintPreviewDialog1"), PrintPreviewDialog)
+        Dim pages As New List(Of String)
+        Dim seen = AsUser(Sub()
+                              Dim item As RibbonButton = CType(Inner(layout.LabelComponent1.DDCanvas1.ParentForm.MdiParent, "ribOrbMenuItemPrintPreview"), RibbonButton)
+                              item.PerformClick(New RibbonItem() {}, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                              Dim control As PrintPreviewControl = preview.Controls.OfType(Of PrintPreviewControl)().Single()
+                              Dim infos As Reflection.FieldInfo = GetType(PrintPreviewControl).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Single(Function(f) f.FieldType Is GetType(Printing.PreviewPageInfo()))
+                              For i As Integer = 1 To 50
+                                  Application.DoEvents()
+                                  If infos.GetValue(control) IsNot Nothing Then Exit For
+                                  Threading.Thread.Sleep(100)
+                              Next
+                              For Each page As Printing.PreviewPageInfo In CType(infos.GetValue(control), Printing.PreviewPageInfo())
+                                  pages.Add(Places(New Bitmap(page.Image)))
+                              Next
+                              preview.Close()
+                          End Sub, Options("1", "5", 1, 2))
+        Assert.Empty(seen)
+        Assert.Equal({"011111000000"}, pages)
+        Assert.Equal(1, layout.LabelComponent1.DDCanvas1.currentLabelNumber)
+    End Sub
+
     ' Printed from the main window's print command path (Print with its options dialog) to the PDF
     ' queue: the job carries the copies, the PDF page shows labels 1 to 5 from place 2 on, as the
     ' preview does, and the QR code on them reads back.
@@ -241,13 +268,13 @@ Public Class PrintingTests
 
     ' Export Label (Tools menu) writes the label, blue, with its QR code at the corner, as the image
     ' file named in its save dialog, at the screen's resolution. The control marks some seconds'
-    ' drawings DEMO, never two seconds running, so the user exports twice, a second apart.
+    ' drawings DEMO, never two seconds running, so the user exports again until one reads.
     <Fact>
     Public Sub ExportLabelWritesTheLabelAsAnImage()
         Dim layout As PrintOptions = NewDocument()
         Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-export-" & Guid.NewGuid().ToString("N") & ".png")
         Dim read As New List(Of String)
-        For i As Integer = 1 To 2
+        For i As Integer = 1 To 6
             Dim first As Boolean = i = 1
             Dim seen = AsUser(Sub()
                                   If first Then
@@ -263,7 +290,8 @@ Public Class PrintingTests
             Assert.Equal({240, 192}, {image.Width, image.Height})
             Assert.Equal(Color.Blue.ToArgb(), image.GetPixel(200, 150).ToArgb())
             read.AddRange(TestSupport.ReadBack(image.Clone(New Rectangle(0, 0, 120, 120), image.PixelFormat), "QRCode"))
-            Threading.Thread.Sleep(1100)
+            If read.Count > 0 Then Exit For
+            Threading.Thread.Sleep(400)
         Next
         Assert.Contains("MIDADEX-EXPORT", read)
     End Sub
