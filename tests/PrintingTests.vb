@@ -8,6 +8,17 @@ Imports System.Reflection
 ''' PDF (cups-pdf writes each job as a PDF into ~/PDF). Labels are filled blue so their places show.
 ''' </summary>
 Public Class PrintingTests
+    Implements IDisposable
+
+    ''' <summary>The main windows a test opened close at its end (their labels unsaved), so later tests meet none.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AsUser(Sub()
+                   For Each main As Form In Application.OpenForms.OfType(Of frmMidaDexMain)().ToList()
+                       main.Close()
+                       main.Dispose()
+                   Next
+               End Sub)
+    End Sub
 
     ''' <summary>Reads a Friend field or property (DesignSpace1, LabelComponent1, PrintingLayout, DDCanvas1).</summary>
     Private Shared Function Inner(ByVal o As Object, ByVal name As String) As Object
@@ -36,7 +47,8 @@ Public Class PrintingTests
                                     For Each f As Form In Application.OpenForms
                                         If f.GetType().Name = "MessageBoxForm" Then
                                             seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                            f.Close()
+                                            Dim no As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "No")
+                                            If no Is Nothing Then f.Close() Else no.PerformClick() ' not saving a test's label
                                             Exit For
                                         ElseIf TypeOf f Is frmErrorDisplay Then
                                             seen.Add(f.Controls.Find("txDescr", True)(0).Text)
