@@ -8,6 +8,17 @@ Imports System.Reflection
 ''' PDF (cups-pdf writes each job as a PDF into ~/PDF). Labels are filled blue so their places show.
 ''' </summary>
 Public Class PrintingTests
+    Implements IDisposable
+
+    ''' <summary>The main windows a test opened close at its end (their labels unsaved), so later tests meet none.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AsUser(Sub()
+                   For Each main As Form In Application.OpenForms.OfType(Of frmMidaDexMain)().ToList()
+                       main.Close()
+                       main.Dispose()
+                   Next
+               End Sub)
+    End Sub
 
     ''' <summary>Reads a Friend field or property (DesignSpace1, LabelComponent1, PrintingLayout, DDCanvas1).</summary>
     Private Shared Function Inner(ByVal o As Object, ByVal name As String) As Object
@@ -26,9 +37,9 @@ Public Class PrintingTests
     ''' <summary>
     ''' Runs act as a user meets the dialogs: message boxes and error displays are read and closed,
     ''' the demo reminder is closed with OK, and each print options dialog that opens is handed to
-    ''' fillOptions (the n-th dialog gets n). Returns the texts of the messages.
+    ''' fillOptions (the n-th dialog gets n), a file dialog is given saveAs. Returns the texts of the messages.
     ''' </summary>
-    Private Shared Function AsUser(ByVal act As Action, Optional ByVal fillOptions As Action(Of Form, Integer) = Nothing) As List(Of String)
+    Private Shared Function AsUser(ByVal act As Action, Optional ByVal fillOptions As Action(Of Form, Integer) = Nothing, Optional ByVal saveAs As String = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim handled As New List(Of Form)
         Dim closer As New Timer With {.Interval = 200}
@@ -36,7 +47,8 @@ Public Class PrintingTests
                                     For Each f As Form In Application.OpenForms
                                         If f.GetType().Name = "MessageBoxForm" Then
                                             seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                            f.Close()
+                                            Dim no As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "No")
+                                            If no Is Nothing Then f.Close() Else no.PerformClick() ' not saving a test's label
                                             Exit For
                                         ElseIf TypeOf f Is frmErrorDisplay Then
                                             seen.Add(f.Controls.Find("txDescr", True)(0).Text)
@@ -47,6 +59,14 @@ Public Class PrintingTests
                                             Dim n As Integer = handled.Count, dialog As Form = f
                                             ' After this tick, so the timer goes on answering what the dialog opens.
                                             f.BeginInvoke(New MethodInvoker(Sub() fillOptions(dialog, n)))
+                                            Exit For
+                                        ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Not handled.Contains(f) Then
+                                            handled.Add(f) ' Mono's file dialog: its name box and Save button, as a user fills them
+                                            Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+                                            Dim dialog As FileDialog = f.GetType().GetFields(flags).Select(Function(x) TryCast(x.GetValue(f), FileDialog)).First(Function(d) d IsNot Nothing)
+                                            CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = saveAs
+                                            Dim save As Button = CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button)
+                                            f.BeginInvoke(New MethodInvoker(AddressOf save.PerformClick))
                                             Exit For
                                         End If
                                     Next
@@ -179,6 +199,33 @@ Public Class PrintingTests
         Assert.Equal(pages, String.Join(",", PreviewPages(layout).Select(Function(b) Places(b))))
     End Sub
 
+    ' Print Preview from the main window's orb menu (enabled while the spooler check keeps Print off):
+    ' after the options, the preview window shows labels 1 to 5 from place 2 on, as they print.
+    <Fact>
+    Public Sub ThePreviewFromTheOrbMenuShowsThePages()
+        Dim layout As PrintOptions = NewDocument()
+        Dim preview As PrintPreviewDialog = CType(Inner(layout, "PrintPreviewDialog1"), PrintPreviewDialog)
+        Dim pages As New List(Of String)
+        Dim seen = AsUser(Sub()
+                              Dim item As RibbonButton = CType(Inner(layout.LabelComponent1.DDCanvas1.ParentForm.MdiParent, "ribOrbMenuItemPrintPreview"), RibbonButton)
+                              item.PerformClick(New RibbonItem() {}, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                              Dim control As PrintPreviewControl = preview.Controls.OfType(Of PrintPreviewControl)().Single()
+                              Dim infos As Reflection.FieldInfo = GetType(PrintPreviewControl).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Single(Function(f) f.FieldType Is GetType(Printing.PreviewPageInfo()))
+                              For i As Integer = 1 To 50
+                                  Application.DoEvents()
+                                  If infos.GetValue(control) IsNot Nothing Then Exit For
+                                  Threading.Thread.Sleep(100)
+                              Next
+                              For Each page As Printing.PreviewPageInfo In CType(infos.GetValue(control), Printing.PreviewPageInfo())
+                                  pages.Add(Places(New Bitmap(page.Image)))
+                              Next
+                              preview.Close()
+                          End Sub, Options("1", "5", 1, 2))
+        Assert.Empty(seen)
+        Assert.Equal({"011111000000"}, pages)
+        Assert.Equal(1, layout.LabelComponent1.DDCanvas1.currentLabelNumber)
+    End Sub
+
     ' Printed from the main window's print command path (Print with its options dialog) to the PDF
     ' queue: the job carries the copies, the PDF page shows labels 1 to 5 from place 2 on, as the
     ' preview does, and the QR code on them reads back.
@@ -229,6 +276,36 @@ Public Class PrintingTests
             End Using
         Next
         Assert.Contains("MIDADEX-PRINT", read)
+    End Sub
+
+    ' Export Label (Tools menu) writes the label, blue, with its QR code at the corner, as the image
+    ' file named in its save dialog, at the screen's resolution. The control marks some seconds'
+    ' drawings DEMO, never two seconds running, so the user exports again until one reads.
+    <Fact>
+    Public Sub ExportLabelWritesTheLabelAsAnImage()
+        Dim layout As PrintOptions = NewDocument()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-export-" & Guid.NewGuid().ToString("N") & ".png")
+        Dim read As New List(Of String)
+        For i As Integer = 1 To 6
+            Dim first As Boolean = i = 1
+            Dim seen = AsUser(Sub()
+                                  If first Then
+                                      Dim qr As DDBarCode_QRCode = layout.LabelComponent1.DDCanvas1.addBarcode_QRCode()
+                                      qr.Barcode.ErrorCorrection = Windows.Forms.QRCodeBarcode.ErrorCorrectionLevels.H
+                                      qr.Value = "MIDADEX-EXPORT"
+                                  End If
+                                  CType(Inner(layout.LabelComponent1.DDCanvas1.ParentForm.MdiParent, "miToolsExportLabel"), MenuItem).PerformClick()
+                              End Sub, saveAs:=file)
+            Assert.Empty(seen)
+            Dim image As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(file)))
+            IO.File.Delete(file)
+            Assert.Equal({240, 192}, {image.Width, image.Height})
+            Assert.Equal(Color.Blue.ToArgb(), image.GetPixel(200, 150).ToArgb())
+            read.AddRange(TestSupport.ReadBack(image.Clone(New Rectangle(0, 0, 120, 120), image.PixelFormat), "QRCode"))
+            If read.Count > 0 Then Exit For
+            Threading.Thread.Sleep(400)
+        Next
+        Assert.Contains("MIDADEX-EXPORT", read)
     End Sub
 
     Private Shared Function Run(ByVal file As String, ByVal args As String) As String
