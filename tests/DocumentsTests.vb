@@ -34,10 +34,7 @@ Public Class DocumentsTests
                                             f.Close()
                                             Exit For
                                         ElseIf answer IsNot Nothing AndAlso Not answered.Contains(f) Then
-                                            ' Answered once it has been shown a few ticks (Mono fills a file dialog after
-                                            ' showing it), outside the tick, which a modal dialog opened by the answer would block.
-                                            waiting(f) = If(waiting.ContainsKey(f), waiting(f), 0) + 1
-                                            If waiting(f) < 3 Then Continue For
+                                            ' Answered outside the tick, which a modal dialog opened by the answer would block.
                                             answered.Add(f)
                                             Dim form As Form = f
                                             f.BeginInvoke(Sub() answer(form))
@@ -137,7 +134,8 @@ Public Class DocumentsTests
     <InlineData("Recent")>
     <InlineData("Start")>
     Public Sub TextAndBarcodeSurviveSaveCloseAndOpen(ByVal openWith As String)
-        Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".ida")
+        ' A folder of its own: Mono's file dialog lists the folder, and a crowded temp folder can fail it.
+        Dim file As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "midadex-documents")).FullName, Guid.NewGuid().ToString("N") & ".ida")
         Dim main As frmMidaDexMain = Nothing
         Dim before As List(Of String) = Nothing
         Dim doc As frmMidaDexDocument = Nothing
