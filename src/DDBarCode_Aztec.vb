@@ -373,8 +373,8 @@ errorHandler:
 
                 ' Picture size is in printer pixels, so dividing by the DPI gives inches before
                 ' the conversion to points. For example, 600 pixels at 300 DPI is 2 inches.
-                Dim fitWidth As Single = RulerConverter.UnitsToPoints(Barcode1.Picture.Width / (Barcode1.ResolutionCustomDPI), supportedUnits.inch)
-                Dim fitHeight As Single = RulerConverter.UnitsToPoints(Barcode1.Picture.Height / (Barcode1.ResolutionCustomDPI), supportedUnits.inch)
+                Dim fitWidth As Single = RulerConverter.UnitsToPoints(Barcode1.BMPPicture.Width / (Barcode1.ResolutionCustomDPI), supportedUnits.inch)
+                Dim fitHeight As Single = RulerConverter.UnitsToPoints(Barcode1.BMPPicture.Height / (Barcode1.ResolutionCustomDPI), supportedUnits.inch)
 
                 thisG.Dispose()
 

@@ -11,6 +11,8 @@ Public Class DDBarCode_Databar
         MyBase.New()
         ' This call is required by the Windows Form Designer: it creates the barcode control.
         InitializeComponent()
+        ' Me(2) holds the composite data.
+        setValuesRequired(2)
     End Sub
 
     ''' <summary>

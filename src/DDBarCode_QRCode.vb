@@ -455,8 +455,8 @@ errorHandler:
 
                 ' Picture pixels are converted to inches at the printer DPI, then to points. For
                 ' example, 600 pixels at 300 dpi is 2 inches, which is 144 points.
-                widthSize = RulerConverter.UnitsToPoints(Me.Barcode1.Picture.Width / Me.Barcode1.ResolutionCustomDPI, supportedUnits.inch)
-                heightSize = RulerConverter.UnitsToPoints(Me.Barcode1.Picture.Height / Me.Barcode1.ResolutionCustomDPI, supportedUnits.inch)
+                widthSize = RulerConverter.UnitsToPoints(Me.Barcode1.BMPPicture.Width / Me.Barcode1.ResolutionCustomDPI, supportedUnits.inch)
+                heightSize = RulerConverter.UnitsToPoints(Me.Barcode1.BMPPicture.Height / Me.Barcode1.ResolutionCustomDPI, supportedUnits.inch)
                 g.Dispose()
 
                 ' The size is reset only on a change, because setting it also moves the rulers.

@@ -496,8 +496,8 @@ errorOut:
                 Dim g As Graphics = Me.CreateGraphics
                 ' Printed size follows from pixels at the printer DPI; e.g. a 150 px wide picture
                 ' at 300 DPI is 0.5 in, which is 36 pt.
-                Dim newWidth As Single = UnitsToPoints(Me.Barcode1.Picture.Width / Me.Barcode1.ResolutionCustomDPI, supportedUnits.inch)
-                Dim newHeight As Single = UnitsToPoints(Me.Barcode1.Picture.Height / Me.Barcode1.ResolutionCustomDPI, supportedUnits.inch)
+                Dim newWidth As Single = UnitsToPoints(Me.Barcode1.BMPPicture.Width / Me.Barcode1.ResolutionCustomDPI, supportedUnits.inch)
+                Dim newHeight As Single = UnitsToPoints(Me.Barcode1.BMPPicture.Height / Me.Barcode1.ResolutionCustomDPI, supportedUnits.inch)
 
                 'dispose of the graphics
                 g.Dispose()

@@ -886,8 +886,8 @@ errorHandler:
                 Dim g As Graphics = Me.CreateGraphics
                 ' Size comes from the control's rendered bitmap divided by the custom DPI. For
                 ' example, 600 px wide at 300 DPI is 2 inches, which is then converted to points.
-                Dim newW As Single = RulerConverter.UnitsToPoints((Barcode1.Picture.Width / Barcode1.ResolutionCustomDPI), supportedUnits.inch)
-                Dim newH As Single = RulerConverter.UnitsToPoints((Barcode1.Picture.Height / Barcode1.ResolutionCustomDPI), supportedUnits.inch)
+                Dim newW As Single = RulerConverter.UnitsToPoints((Barcode1.BMPPicture.Width / Barcode1.ResolutionCustomDPI), supportedUnits.inch)
+                Dim newH As Single = RulerConverter.UnitsToPoints((Barcode1.BMPPicture.Height / Barcode1.ResolutionCustomDPI), supportedUnits.inch)
                 g.Dispose()
                 ' componentSize is reassigned only when the size actually changes.
                 If componentWidth <> newW Or componentHeight <> newH Then

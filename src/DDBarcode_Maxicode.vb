@@ -384,8 +384,8 @@ errorHandler:    Debugger.errorOut("DDBarcode_Maxicode:bluePrint", False, True, 
                 ' Width in points comes from image pixels divided by dots per inch, then inches to
                 ' points. For example, 200 px at 203 DPI is about 0.985 in, or about 70.9 pt at 72
                 ' points per inch.
-                Dim newBarcodeWidth As Single = RulerConverter.UnitsToPoints(Barcode1.Picture.Width / Barcode1.ResolutionCustomDPI, supportedUnits.inch)
-                Dim newBarcodeHeight As Single = RulerConverter.UnitsToPoints(Barcode1.Picture.Height / Barcode1.ResolutionCustomDPI, supportedUnits.inch)
+                Dim newBarcodeWidth As Single = RulerConverter.UnitsToPoints(Barcode1.BMPPicture.Width / Barcode1.ResolutionCustomDPI, supportedUnits.inch)
+                Dim newBarcodeHeight As Single = RulerConverter.UnitsToPoints(Barcode1.BMPPicture.Height / Barcode1.ResolutionCustomDPI, supportedUnits.inch)
                 barcodeCanvas.Dispose()
                 ' The component size always follows the generated image, which is why the load
                 ' handler turns off stretching.

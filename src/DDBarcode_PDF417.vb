@@ -361,8 +361,8 @@ errorHandler:
                 Dim newGraphics As System.Drawing.Graphics = Me.CreateGraphics
                 ' Picture is in pixels at ResolutionCustomDPI, so dividing gives inches. For
                 ' example, 600 pixels at 600 DPI is 1 inch, which converts to 72 points.
-                Dim newWidth As Single = RulerConverter.UnitsToPoints(Barcode1.Picture.Width / Barcode1.ResolutionCustomDPI, supportedUnits.inch)
-                Dim newHeight As Single = RulerConverter.UnitsToPoints(Barcode1.Picture.Height / Barcode1.ResolutionCustomDPI, supportedUnits.inch)
+                Dim newWidth As Single = RulerConverter.UnitsToPoints(Barcode1.BMPPicture.Width / Barcode1.ResolutionCustomDPI, supportedUnits.inch)
+                Dim newHeight As Single = RulerConverter.UnitsToPoints(Barcode1.BMPPicture.Height / Barcode1.ResolutionCustomDPI, supportedUnits.inch)
                 newGraphics.Dispose()
 
                 ' componentSize is assigned only on a real change.

@@ -162,4 +162,46 @@ Public Class EditingTests
             Assert.Equal(supportedUnits.cm, doc.DesignSpace1.rulerHorizontal.RulerMode)
                                       End Sub))
     End Sub
+
+    ''' <summary>
+    ''' Each barcode inserted from the Edit menu gets the size of its symbol and draws it as the
+    ''' canvas does (under Mono, DDCanvas.3.vb has each part draw itself); zxing reads it back.
+    ''' The linear default (Code 39) can't take the lower case of the default value and draws its
+    ''' message instead. A symbol the demo marks is drawn again in the next second.
+    ''' </summary>
+    <Theory>
+    <InlineData("Aztec", "Text")>
+    <InlineData("QRCode", "Text")>
+    <InlineData("PDF417", "Text")>
+    <InlineData("Maxicode", "Text")>
+    <InlineData("DataMatrix", "Text")>
+    <InlineData("DataBar", "Text")>
+    <InlineData("Linear", Nothing)>
+    Public Sub InsertedBarcodeHasItsSizeAndIsDrawn(ByVal kind As String, ByVal expected As String)
+        Dim items As New Dictionary(Of String, MenuItem) From {{"Aztec", main.miEditAddItemBarcodeAztec}, {"QRCode", main.miEditAddItemBarcodeQRCode},
+            {"PDF417", main.miEditAddItemBarcodePDF417}, {"Maxicode", main.miEditAddItemBarcodeMaxicode}, {"DataMatrix", main.miEditAddItemBarcodeDataMatrix},
+            {"DataBar", main.miEditAddItemBarcodeRSS}, {"Linear", main.miEditAddItemBarcodeLinear}}
+        Dim texts As New List(Of String)
+        ' Any error report or message box is answered as a user would, and must not come.
+        Assert.Empty(AnsweringDialogs(Sub()
+            items(kind).PerformClick()
+            Dim element As DDSubComponent = Canvas.getPrimarySelectedComponent().DdSubComponent1
+            Assert.True(element.componentWidth > 0 And element.componentHeight > 0, element.componentWidth & "x" & element.componentHeight)
+            Assert.False(element.doNotDrawMe)
+            For attempt As Integer = 1 To 3
+                ' At the screen's 96 dpi, as on the canvas.
+                Dim picture As New Bitmap(CInt(element.componentWidth * 96 / 72), CInt(element.componentHeight * 96 / 72))
+                picture.SetResolution(96, 96)
+                Using g As Graphics = Graphics.FromImage(picture)
+                    g.Clear(Color.White)
+                    g.PageUnit = GraphicsUnit.Point
+                    element.drawSelf(g, 0, 0, False)
+                End Using
+                texts = ReadBack(picture)
+                If expected Is Nothing OrElse texts.Count > 0 Then Exit For
+                Threading.Thread.Sleep(1001 - Date.Now.Millisecond)
+            Next
+                                      End Sub))
+        If expected Is Nothing Then Assert.Empty(texts) Else Assert.EndsWith(expected, Assert.Single(texts))
+    End Sub
 End Class
