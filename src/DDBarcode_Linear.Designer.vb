@@ -50,7 +50,7 @@ errorHandler:
         Me.Barcode1.CODABARStopChar = "B"
         Me.Barcode1.Code128Set = MidaDex.Windows.Forms.LinearBarCode.Code128CharacterSets.Auto
         Me.Barcode1.DataToEncode = "123456789012"
-        Me.Barcode1.DoPaint = False
+        Me.Barcode1.DoPaint = True
         Me.Barcode1.FitControlToBarcode = True
         Dim fnt_con1 As New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Barcode1.Font = CType(fnt_con1, System.Drawing.Font)
