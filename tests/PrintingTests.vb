@@ -237,43 +237,48 @@ Public Class PrintingTests
                    qr.Barcode.ErrorCorrection = Windows.Forms.QRCodeBarcode.ErrorCorrectionLevels.H
                    qr.Value = "MIDADEX-PRINT"
                End Sub)
-        Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As String() = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {})
-
-        AsUser(Sub() layout.Print(False), Options("1", "5", 2, 2))
-
-        Dim pdf As String = Nothing
-        For i As Integer = 1 To 60
-            pdf = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf").Except(before).FirstOrDefault(), Nothing)
-            If pdf IsNot Nothing AndAlso New FileInfo(pdf).Length > 0 Then Exit For
-            Threading.Thread.Sleep(500)
-        Next
-        Assert.NotNull(pdf)
-        Threading.Thread.Sleep(1000)
-
-        ' cups-pdf writes one copy; the copies are the job's, as CUPS holds them (job_N in the name).
-        Dim job As String = Text.RegularExpressions.Regex.Match(pdf, "job_(\d+)\.pdf$").Groups(1).Value
-        Dim query As String = Path.GetTempFileName()
-        File.WriteAllText(query, "{ OPERATION Get-Job-Attributes GROUP operation-attributes-tag ATTR charset attributes-charset utf-8 ATTR naturalLanguage attributes-natural-language en ATTR uri printer-uri $uri ATTR integer job-id $job ATTR keyword requested-attributes copies DISPLAY copies }")
-        Assert.Equal("2", Run("ipptool", "-d job=" & job & " ipp://localhost/printers/PDF " & query).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Last().Trim())
-        IO.File.Delete(query)
-
-        Dim prefix As String = Path.Combine(Path.GetTempPath(), "midadex-print-" & job)
-        Run("pdftoppm", "-r 200 -png """ & pdf & """ """ & prefix & """")
-        Dim pages As String() = Directory.GetFiles(Path.GetTempPath(), "midadex-print-" & job & "-*.png")
-        Assert.Single(pages)
-        Dim page As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(pages(0))))
-        IO.File.Delete(pages(0))
-        Assert.Equal(1700, page.Width) ' Letter, as the stock says
-        Assert.Equal("011111000000", Places(page))
-        Assert.Equal({"011111000000"}, PreviewPages(layout).Select(Function(b) Places(b)))
-
-        ' The QR codes sit at each label's top left corner.
+        ' The QR control's DEMO mark covers its symbol in some seconds (never two in a row), so a
+        ' print whose codes don't read is printed again.
         Dim read As New List(Of String)
-        For Each c As Integer In {1, 2}
-            Using label As Bitmap = page.Clone(New Rectangle(CInt((0.25 + c * 2.75) * 200), CInt(0.5 * 200), 200, 200), page.PixelFormat)
-                read.AddRange(TestSupport.ReadBack(label, "QRCode"))
-            End Using
+        For attempt As Integer = 1 To 3
+            Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+            Dim before As String() = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {})
+
+            AsUser(Sub() layout.Print(False), Options("1", "5", 2, 2))
+
+            Dim pdf As String = Nothing
+            For i As Integer = 1 To 60
+                pdf = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf").Except(before).FirstOrDefault(), Nothing)
+                If pdf IsNot Nothing AndAlso New FileInfo(pdf).Length > 0 Then Exit For
+                Threading.Thread.Sleep(500)
+            Next
+            Assert.NotNull(pdf)
+            Threading.Thread.Sleep(1000)
+
+            ' cups-pdf writes one copy; the copies are the job's, as CUPS holds them (job_N in the name).
+            Dim job As String = Text.RegularExpressions.Regex.Match(pdf, "job_(\d+)\.pdf$").Groups(1).Value
+            Dim query As String = Path.GetTempFileName()
+            File.WriteAllText(query, "{ OPERATION Get-Job-Attributes GROUP operation-attributes-tag ATTR charset attributes-charset utf-8 ATTR naturalLanguage attributes-natural-language en ATTR uri printer-uri $uri ATTR integer job-id $job ATTR keyword requested-attributes copies DISPLAY copies }")
+            Assert.Equal("2", Run("ipptool", "-d job=" & job & " ipp://localhost/printers/PDF " & query).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Last().Trim())
+            IO.File.Delete(query)
+
+            Dim prefix As String = Path.Combine(Path.GetTempPath(), "midadex-print-" & job)
+            Run("pdftoppm", "-r 200 -png """ & pdf & """ """ & prefix & """")
+            Dim pages As String() = Directory.GetFiles(Path.GetTempPath(), "midadex-print-" & job & "-*.png")
+            Assert.Single(pages)
+            Dim page As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(pages(0))))
+            IO.File.Delete(pages(0))
+            Assert.Equal(1700, page.Width) ' Letter, as the stock says
+            Assert.Equal("011111000000", Places(page))
+            Assert.Equal({"011111000000"}, PreviewPages(layout).Select(Function(b) Places(b)))
+
+            ' The QR codes sit at each label's top left corner.
+            For Each c As Integer In {1, 2}
+                Using label As Bitmap = page.Clone(New Rectangle(CInt((0.25 + c * 2.75) * 200), CInt(0.5 * 200), 200, 200), page.PixelFormat)
+                    read.AddRange(TestSupport.ReadBack(label, "QRCode"))
+                End Using
+            Next
+            If read.Contains("MIDADEX-PRINT") Then Exit For
         Next
         Assert.Contains("MIDADEX-PRINT", read)
     End Sub
