@@ -107,7 +107,19 @@ L0:
     ''' Mono's GDI+ (libgdiplus) records nothing into an EMF+ metafile and cannot draw part of one,
     ''' so there the background draws the parts directly instead of through the canvas metafile.
     ''' </summary>
-    Private Shared ReadOnly noMetafileRecording As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+    Friend Shared ReadOnly noMetafileRecording As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
+    ''' <summary>
+    ''' Where no metafile is recorded: each part draws itself on g (in points), moved by dx and dy,
+    ''' each from the same graphics state, as it would in its own metafile.
+    ''' </summary>
+    Friend Sub drawPartsDirectly(ByVal g As Graphics, ByVal dx As Single, ByVal dy As Single)
+        For Each ddcomp As DDComponent In containedDDComponents()
+            Dim partState As Drawing2D.GraphicsState = g.Save()
+            If Not ddcomp.DdSubComponent1.doNotDrawMe Then ddcomp.DdSubComponent1.drawSelf(g, ddcomp.DdSubComponent1.componentLeft + dx, ddcomp.DdSubComponent1.componentTop + dy, False)
+            g.Restore(partState)
+        Next
+    End Sub
 
     Private Function getBackgroundMetaFile(Optional ByVal RefreshBackground As Boolean = False) As Imaging.Metafile
         ' The background metafile is rebuilt when a refresh is requested or none is cached.
@@ -551,12 +563,7 @@ L0:
                 backgroundGraphics.PageUnit = GraphicsUnit.Point
                 backgroundGraphics.ScaleTransform(canvasZoom, canvasZoom)
                 backgroundGraphics.SetClip(New RectangleF(-mDesignSpace.ScrollX_Offset_pts, -mDesignSpace.ScrollY_Offset_pts, componentWidth, componentHeight))
-                For Each ddcomp As DDComponent In containedDDComponents()
-                    ' Each part starts from the same graphics state, as it would in its own metafile.
-                    Dim partState As Drawing2D.GraphicsState = backgroundGraphics.Save()
-                    If Not ddcomp.DdSubComponent1.doNotDrawMe Then ddcomp.DdSubComponent1.drawSelf(backgroundGraphics, ddcomp.DdSubComponent1.componentLeft - mDesignSpace.ScrollX_Offset_pts, ddcomp.DdSubComponent1.componentTop - mDesignSpace.ScrollY_Offset_pts, False)
-                    backgroundGraphics.Restore(partState)
-                Next
+                drawPartsDirectly(backgroundGraphics, -mDesignSpace.ScrollX_Offset_pts, -mDesignSpace.ScrollY_Offset_pts)
                 backgroundGraphics.ResetClip()
                 backgroundGraphics.ResetTransform()
             Else

@@ -606,13 +606,11 @@ ErrorHandler:
 
         ' The canvas metafile is stretched to fill the whole bitmap over the label colour. Mono
         ' records no metafile (DDCanvas.3.vb), so there the parts draw themselves, in points.
-        If Type.GetType("Mono.Runtime") Is Nothing Then
+        If Not DDCanvas.noMetafileRecording Then
           bg.DrawImage(DDCanvas1.getMetafile, 0, 0, myBitmap.Width, myBitmap.Height)
         Else
           bg.PageUnit = GraphicsUnit.Point
-          For Each ddcomp As DDComponent In DDCanvas1.containedDDComponents()
-            If Not ddcomp.DdSubComponent1.doNotDrawMe Then ddcomp.DdSubComponent1.drawSelf(bg, ddcomp.DdSubComponent1.componentLeft, ddcomp.DdSubComponent1.componentTop, False)
-          Next
+          DDCanvas1.drawPartsDirectly(bg, 0, 0)
         End If
         bg.Dispose()
         ' The format comes from the last three characters, so "jpeg", "tiff" and "icon" also
