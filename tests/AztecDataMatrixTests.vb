@@ -58,7 +58,7 @@ Public Class AztecDataMatrixTests
     <InlineData(DM.EncodingModes.Auto, PreferredFormats.C144X144, "MidaDex 2026")>
     <InlineData(DM.EncodingModes.C40, PreferredFormats.C16X48, "MIDADEX 2026")>
     Public Sub DataMatrixReadsBack(ByVal mode As DM.EncodingModes, ByVal format As PreferredFormats, ByVal data As String)
-        Dim bc As DataMatrixBarcode = WithDemoReminderClosed(Function() New DataMatrixBarcode())
+        Dim bc As DataMatrixBarcode = New DataMatrixBarcode()
         bc.EncodingMode = mode
         bc.PreferredFormat = format
         Dim texts As List(Of String) = DrawAndRead(Function()
@@ -74,7 +74,7 @@ Public Class AztecDataMatrixTests
     <InlineData(700)>
     Public Sub AztecReadsBack(ByVal length As Integer)
         Dim data As String = String.Join("", Enumerable.Range(0, length).Select(Function(i) Chr(32 + i Mod 95)))
-        Dim bc As AztecBarcode = WithDemoReminderClosed(Function() New AztecBarcode())
+        Dim bc As AztecBarcode = New AztecBarcode()
         Dim texts As List(Of String) = DrawAndRead(Function()
                                                        bc.DataToEncode = data
                                                        Return bc.BMPPicture
@@ -84,7 +84,7 @@ Public Class AztecDataMatrixTests
 
     <Fact>
     Public Sub DataMatrixPageChangesReachTheControl()
-        Dim bc As DataMatrixBarcode = WithDemoReminderClosed(Function() New DataMatrixBarcode())
+        Dim bc As DataMatrixBarcode = New DataMatrixBarcode()
         bc.DataToEncode = "before"
         Dim shown As String = Nothing
         OnPropertyPage(Sub(f)
@@ -105,7 +105,7 @@ Public Class AztecDataMatrixTests
 
     <Fact>
     Public Sub AztecPageChangesReachTheControl()
-        Dim bc As AztecBarcode = WithDemoReminderClosed(Function() New AztecBarcode())
+        Dim bc As AztecBarcode = New AztecBarcode()
         OnPropertyPage(Sub(f)
                            Find(Of TextBox)(f, "txDataToEncode").Text = "after"
                            Find(Of ComboBox)(f, "cmboAztecEncodingMode").SelectedItem = "Text"
@@ -132,12 +132,12 @@ Public Class AztecDataMatrixTests
         OnPropertyPage(Sub(f) Find(Of Button)(f, "butOK").PerformClick())
         Dim sizes As Single()
         If aztec Then
-            Dim bc As AztecBarcode = WithDemoReminderClosed(Function() New AztecBarcode())
+            Dim bc As AztecBarcode = New AztecBarcode()
             bc.XDimensionCM = 0.06 : bc.LeftMarginCM = 0.2 : bc.TopMarginCM = 0.3 : bc.CaptionTopSpace = 0.1
             bc.ShowPropertiesDialogBox(CType(units, AZ.PropertyPage.supportedUnits))
             sizes = {bc.XDimensionCM, bc.LeftMarginCM, bc.TopMarginCM, bc.CaptionTopSpace}
         Else
-            Dim bc As DataMatrixBarcode = WithDemoReminderClosed(Function() New DataMatrixBarcode())
+            Dim bc As DataMatrixBarcode = New DataMatrixBarcode()
             bc.XDimensionCM = 0.06 : bc.LeftMarginCM = 0.2 : bc.TopMarginCM = 0.3 : bc.CaptionTopSpace = 0.1
             bc.ShowPropertiesDialogBox(units)
             sizes = {bc.XDimensionCM, bc.LeftMarginCM, bc.TopMarginCM, bc.CaptionTopSpace}

@@ -52,10 +52,7 @@ Public Class DataSetTests
                                 End Sub
         closer.Start()
         Try
-            TestSupport.WithDemoReminderClosed(Function()
-                                                   act()
-                                                   Return True
-                                               End Function)
+            act()
         Finally
             closer.Stop()
             closer.Dispose()

@@ -8,9 +8,9 @@ Imports S = MidaDex.Windows.Forms.Databar_Barcode.Databar.Symbologies
 Public Class DatabarTests
 
     Private Shared Function Make(ByVal kind As S, ByVal data As String, Optional ByVal composite As String = "", Optional ByVal segments As Integer = 0) As Databar
-        Return WithDemoReminderClosed(Function() New Databar With {.SymbologyID = kind, .DataToEncode = data, .CompositeData = composite,
-                                                                    .IsComposite = composite <> "", .ExpandedStackedSegments = segments,
-                                                                    .DataBarSuggestedHeight = True, .XDimensionCM = 0.08F})
+        Return New Databar With {.SymbologyID = kind, .DataToEncode = data, .CompositeData = composite,
+                                 .IsComposite = composite <> "", .ExpandedStackedSegments = segments,
+                                 .DataBarSuggestedHeight = True, .XDimensionCM = 0.08F}
     End Function
 
     ''' <summary>Draws the control as the elements do, through PaintOnGraphics, at 96 dpi (X = 3 px).</summary>

@@ -140,7 +140,7 @@ Public Class DialogsTests
     <InlineData("Databar")>
     Public Sub EachElementsDialogMovesIt(ByVal kind As String)
         Dim c As DDCanvas = TheCanvas()
-        Dim element As DDSubComponent = TestSupport.WithDemoReminderClosed(Function() Add(c, kind))
+        Dim element As DDSubComponent = Add(c, kind)
         WithDialog(element, Sub(f)
                                 SetText(f, "nbLeft", "1.25")
                                 SetText(f, "nbTop", "0.5")
@@ -285,7 +285,7 @@ Public Class DialogsTests
     <Fact>
     Public Sub BarcodePageTabsInTheDialogReachTheElementsControl()
         Dim c As DDCanvas = TheCanvas()
-        Dim qr As DDBarCode_QRCode = TestSupport.WithDemoReminderClosed(Function() c.addBarcode_QRCode())
+        Dim qr As DDBarCode_QRCode = c.addBarcode_QRCode()
         WithDialog(qr, Sub(f)
                            Find(Of ComboBox)(f, "cmboErrorCorrection").SelectedIndex = 3
                            Press(f, "butOK")

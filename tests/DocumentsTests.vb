@@ -51,10 +51,7 @@ Public Class DocumentsTests
                                 End Sub
         closer.Start()
         Try
-            TestSupport.WithDemoReminderClosed(Function()
-                                                   act()
-                                                   Return True
-                                               End Function)
+            act()
         Finally
             closer.Stop()
             closer.Dispose()
@@ -71,14 +68,9 @@ Public Class DocumentsTests
     ''' </summary>
     Private Shared Function FileDialogAnswer(ByVal fileName As String) As Func(Of Form, Boolean)
         Return Function(f As Form)
-                   If f.GetType().Name <> "DialogForm" Then Return False
-                   Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-                   Dim dialog As FileDialog = Nothing
-                   For Each field As FieldInfo In f.GetType().GetFields(flags)
-                       If TypeOf field.GetValue(f) Is FileDialog Then dialog = CType(field.GetValue(f), FileDialog)
-                   Next
-                   CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = fileName
-                   CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
+                   Dim openOrSave As Button = TestSupport.FillFileDialog(f, fileName)
+                   If openOrSave Is Nothing Then Return False
+                   openOrSave.PerformClick()
                    Return True
                End Function
     End Function

@@ -13,7 +13,7 @@ Public Class LinearBarcodeTests
     ''' The control as a user makes it (the demo reminder closed with OK), set up by "Property=value;..."
     ''' </summary>
     Private Shared Function NewBarcode(ByVal symbology As Symbologies, ByVal data As String, ByVal settings As String) As Barcode
-        Dim bc As Barcode = WithDemoReminderClosed(Function() New Barcode())
+        Dim bc As Barcode = New Barcode()
         bc.SymbologyID = symbology
         bc.Resolution = Resolutions.Custom
         bc.ResolutionCustomDPI = 300
@@ -80,7 +80,7 @@ Public Class LinearBarcodeTests
     ''' </summary>
     <Fact>
     Public Sub PaintedControlReadsBack()
-        Dim bc As Barcode = WithDemoReminderClosed(Function() New Barcode())
+        Dim bc As Barcode = New Barcode()
         bc.XDimensionCM = 0.06F
         bc.DataToEncode = "MidaDex 2024"
         Dim bmp As New Bitmap(600, 200)

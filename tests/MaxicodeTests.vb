@@ -3,7 +3,7 @@ Imports MidaDex.Windows.Forms.Maxicode
 Public Class MaxicodeTests
 
     Private Shared Function NewMaxicode() As Maxicode
-        Dim m As Maxicode = WithDemoReminderClosed(Function() New Maxicode())
+        Dim m As Maxicode = New Maxicode()
         m.Resolution = Resolutions.Custom
         m.ResolutionCustomDPI = 300
         m.CountryCode = "840"

@@ -44,7 +44,7 @@ Public Class MicrTests
     End Function
 
     Private Shared Function NewControl() As MICRControl
-        Return TestSupport.WithDemoReminderClosed(Function() New MICRControl())
+        Return New MICRControl()
     End Function
 
     ' The demo mark drops every 5; "-", "t", "a", "o" and "d" become the symbols, the rest goes:
@@ -65,7 +65,7 @@ Public Class MicrTests
     <InlineData(96)>
     <InlineData(600)>
     Public Sub TheElementDrawsE13BGlyphs(ByVal dpi As Integer)
-        Dim element As DDMicr = TestSupport.WithDemoReminderClosed(Function() New DDMicr())
+        Dim element As DDMicr = New DDMicr()
         element.Value = "C101C  A123456789A 123456C"
         Dim bmp As New Bitmap(4 * dpi, dpi \ 2)
         bmp.SetResolution(dpi, dpi)

@@ -8,7 +8,7 @@ Imports Angles = MidaDex.Windows.Forms.PDF417Barcode.RotationAngles
 Public Class PDF417Tests
 
     Private Shared Function NewBarcode() As PDF417Barcode
-        Dim b As PDF417Barcode = WithDemoReminderClosed(Function() New PDF417Barcode())
+        Dim b As PDF417Barcode = New PDF417Barcode()
         ' Modules of 8 px and rows of 32 px keep every row readable beside the DEMO stamp.
         b.Resolution = Resolutions.Custom
         b.ResolutionCustomDPI = 96

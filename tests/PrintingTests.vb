@@ -61,11 +61,8 @@ Public Class PrintingTests
                                             f.BeginInvoke(New MethodInvoker(Sub() fillOptions(dialog, n)))
                                             Exit For
                                         ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Not handled.Contains(f) Then
-                                            handled.Add(f) ' Mono's file dialog: its name box and Save button, as a user fills them
-                                            Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-                                            Dim dialog As FileDialog = f.GetType().GetFields(flags).Select(Function(x) TryCast(x.GetValue(f), FileDialog)).First(Function(d) d IsNot Nothing)
-                                            CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = saveAs
-                                            Dim save As Button = CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button)
+                                            handled.Add(f)
+                                            Dim save As Button = TestSupport.FillFileDialog(f, saveAs)
                                             f.BeginInvoke(New MethodInvoker(AddressOf save.PerformClick))
                                             Exit For
                                         End If
@@ -73,10 +70,7 @@ Public Class PrintingTests
                                 End Sub
         closer.Start()
         Try
-            TestSupport.WithDemoReminderClosed(Function()
-                                                   act()
-                                                   Return True
-                                               End Function)
+            act()
         Finally
             closer.Stop()
             closer.Dispose()

@@ -6,7 +6,7 @@ Imports MidaDex.Windows.Forms.QRCodeBarcode
 Public Class QRCodeTests
 
     Private Shared Function NewBarcode(ByVal data As String) As QRCodeBarcode
-        Dim bc As QRCodeBarcode = WithDemoReminderClosed(Function() New QRCodeBarcode())
+        Dim bc As QRCodeBarcode = New QRCodeBarcode()
         bc.Resolution = Resolutions.Custom
         bc.ResolutionCustomDPI = 254 ' 100 pixels per cm: 10 px modules, 20 px margins
         bc.XDimensionCM = 0.1
