@@ -121,6 +121,25 @@ L0:
         Next
     End Sub
 
+    ''' <summary>
+    ''' Draws the label stretched into x, y, w, h (the stock previews): its metafile, or where none
+    ''' is recorded a picture of its parts drawn directly (DDText resets the transform, so they
+    ''' draw unscaled into the picture).
+    ''' </summary>
+    Friend Sub drawLabel(ByVal g As Graphics, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single)
+        If Not noMetafileRecording Then
+            g.DrawImage(getMetafile(), x, y, w, h)
+            Exit Sub
+        End If
+        Using picture As New Bitmap(CInt(componentWidth * 96 / 72), CInt(componentHeight * 96 / 72))
+            Using pg As Graphics = Graphics.FromImage(picture)
+                pg.PageUnit = GraphicsUnit.Point
+                drawPartsDirectly(pg, 0, 0)
+            End Using
+            g.DrawImage(picture, x, y, w, h)
+        End Using
+    End Sub
+
     Private Function getBackgroundMetaFile(Optional ByVal RefreshBackground As Boolean = False) As Imaging.Metafile
         ' The background metafile is rebuilt when a refresh is requested or none is cached.
         ' Otherwise the cached one is reused.

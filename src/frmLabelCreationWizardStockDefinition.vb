@@ -445,7 +445,7 @@ WriteError:
                 ' Without them, each label is a numbered grey placeholder.
                 If mPrintOptions Is Nothing = False Then
                     'draw the picture
-                    bGrafx.DrawImage(mPrintOptions.LabelComponent1.DDCanvas1.getMetafile(), xPos, yPos, ThisLabelWidth, ThisLabelHeight)
+                    mPrintOptions.LabelComponent1.DDCanvas1.drawLabel(bGrafx, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
                     bGrafx.DrawRectangle(New Drawing.Pen(Drawing.Color.Gray), xPos, yPos, ThisLabelWidth, ThisLabelHeight)
                 Else
                     bGrafx.FillRectangle(New SolidBrush(Drawing.Color.LightGray), xPos, yPos, ThisLabelWidth, ThisLabelHeight)

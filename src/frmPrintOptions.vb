@@ -147,7 +147,7 @@ ErrorHandler:
                 ' example, first 3 with count 4 marks positions 3 to 6, and only position 3 gets
                 ' the red border.
                 If labelNum >= Convert.ToSingle(Me.nudFirstLabelPositionToPrintOn.Value) And labelNum <= Convert.ToSingle(Me.nudFirstLabelPositionToPrintOn.Value + Me.nudLabelsToPrintPerPage.Value - 1) Then
-                    g.DrawImage(mPrintOptions.LabelComponent1.DDCanvas1.getMetafile, newX, newY, newW, newH)
+                    mPrintOptions.LabelComponent1.DDCanvas1.drawLabel(g, newX, newY, newW, newH)
 
                     If labelNum = Convert.ToSingle(Me.nudFirstLabelPositionToPrintOn.Value) Then
                         g.DrawRectangle(New Pen(Color.Red), newX, newY, newW, newH)

@@ -147,6 +147,32 @@ Public Class PrintingTests
         Return s
     End Function
 
+    ' The print options' sheet preview draws the label's design in each place to print and marks
+    ' the first place red (a design drawn through Mono's empty metafile left it blank).
+    <Fact>
+    Public Sub ThePrintOptionsPreviewShowsTheDesignInItsPlaces()
+        Dim layout As PrintOptions = NewDocument()
+        Dim sheet As Bitmap = Nothing
+        AsUser(Sub()
+                   layout.LabelComponent1.DDCanvas1.addText().Value = "WWWWWWWW"
+                   Dim dialog As New frmPrintOptions(layout)
+                   dialog.Show()
+                   Application.DoEvents()
+                   dialog.updateExample()
+                   sheet = New Bitmap(CType(Inner(dialog, "mBackGroundBMP"), Bitmap))
+                   dialog.Close()
+               End Sub)
+        Dim ratio As Double = sheet.Width / 8.5
+        Dim dark As Integer = 0
+        For x As Integer = CInt(0.3 * ratio) To CInt(2.7 * ratio)
+            For y As Integer = CInt(0.55 * ratio) To CInt(2.45 * ratio)
+                If sheet.GetPixel(x, y).GetBrightness() < 0.6 Then dark += 1
+            Next
+        Next
+        Assert.True(dark > 0)
+        Assert.Equal(Color.Red.ToArgb(), sheet.GetPixel(CInt(ratio), CInt(0.5 * sheet.Height / 11)).ToArgb())
+    End Sub
+
     ' setPrintRange refuses a reversed range before a start below 1, and this demo copy more than 10
     ' labels at a time; a refused range leaves the stored one as it was.
     <Theory>
