@@ -480,16 +480,8 @@ Public Class LinearEncoder
         Const ALPHABET As String = "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ-. $/+%"
         Dim symbols As String = data
         If fullAscii Then
-            Dim sb As New StringBuilder
-            For Each c As Char In data
-                Dim code As Integer = AscW(c)
-                If code > 127 Then
-                    SetError(2, SymbologyName() & " cannot encode the character '" & c & "' (code " & code & ").")
-                    Return
-                End If
-                sb.Append(FullAsciiPair(code, "$", "%", "/", "+", ""))
-            Next
-            symbols = sb.ToString
+            symbols = FullAsciiSymbols(data, "$", "%", "/", "+", "")
+            If symbols Is Nothing Then Return
         ElseIf BadCharacter(data, ALPHABET) Then
             Return
         End If
@@ -506,10 +498,24 @@ Public Class LinearEncoder
     End Sub
 
     ''' <summary>
-    ''' The full-ASCII pair of one character code for Code 39 and Code 93, given the four shift
+    ''' The full-ASCII symbols of data for Code 39 and Code 93 (Nothing, with the error set, for a
+    ''' character past code 127), each character's pair given the four shift
     ''' characters and the signs that stand for themselves besides space, - . 0-9 and A-Z (in
     ''' Code 93 also $ % / +, whose shift characters are separate ones).
     ''' </summary>
+    Private Function FullAsciiSymbols(ByVal data As String, ByVal dollar As String, ByVal percent As String, ByVal slash As String, ByVal plus As String, ByVal plain As String) As String
+        Dim sb As New StringBuilder
+        For Each c As Char In data
+            Dim code As Integer = AscW(c)
+            If code > 127 Then
+                SetError(2, SymbologyName() & " cannot encode the character '" & c & "' (code " & code & ").")
+                Return Nothing
+            End If
+            sb.Append(FullAsciiPair(code, dollar, percent, slash, plus, plain))
+        Next
+        Return sb.ToString
+    End Function
+
     Private Shared Function FullAsciiPair(ByVal code As Integer, ByVal dollar As String, ByVal percent As String, ByVal slash As String, ByVal plus As String, ByVal plain As String) As String
         Dim c As Char = ChrW(code)
         If code = 0 Then Return percent & "U"
@@ -539,16 +545,8 @@ Public Class LinearEncoder
         Const ALPHABET As String = "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ-. $/+%!#&@"
         Dim symbols As String = data
         If fullAscii Then
-            Dim sb As New StringBuilder
-            For Each c As Char In data
-                Dim code As Integer = AscW(c)
-                If code > 127 Then
-                    SetError(2, SymbologyName() & " cannot encode the character '" & c & "' (code " & code & ").")
-                    Return
-                End If
-                sb.Append(FullAsciiPair(code, "!", "#", "&", "@", "$%+/"))
-            Next
-            symbols = sb.ToString
+            symbols = FullAsciiSymbols(data, "!", "#", "&", "@", "$%+/")
+            If symbols Is Nothing Then Return
         ElseIf BadCharacter(data, ALPHABET.Substring(0, 43)) Then
             Return
         End If
