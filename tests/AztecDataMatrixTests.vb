@@ -20,23 +20,6 @@ Public Class AztecDataMatrixTests
         Return texts.Select(Function(t) If(t.StartsWith("DEMO<CR><LF>"), t.Substring(12), t)).ToList()
     End Function
 
-    ''' <summary>
-    ''' Runs act on the property page once it is open (the page is modal).
-    ''' </summary>
-    Private Shared Sub OnPropertyPage(ByVal act As Action(Of Form))
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Name = "frmBarcodeProperties" AndAlso f.Visible Then
-                                       t.Stop()
-                                       act(f)
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
     Private Shared Function Find(Of T As Control)(ByVal f As Form, ByVal name As String) As T
         Return CType(f.Controls.Find(name, True)(0), T)
     End Function
@@ -155,19 +138,16 @@ Public Class AztecDataMatrixTests
         Dim last As Date = Date.FromFileTime(If(key Is Nothing, 0L, CLng(Fix(Convert.ToDouble(key.GetValue("Demo Version"))))))
         Dim due As Boolean = last.AddHours(1) <= Date.Now OrElse last >= Date.Now
         Dim shown As Boolean = False
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If TypeOf f Is DemoForm.frmDemo Then
-                                       shown = True
-                                       CType(f, DemoForm.frmDemo).butOK.PerformClick()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Dim bc As New DataMatrixBarcode()
-        t.Stop()
+        Dim bc As DataMatrixBarcode = Nothing
+        WhileTicking(Sub()
+                         For Each f As Form In Application.OpenForms
+                             If TypeOf f Is DemoForm.frmDemo Then
+                                 shown = True
+                                 CType(f, DemoForm.frmDemo).butOK.PerformClick()
+                                 Exit For
+                             End If
+                         Next
+                     End Sub, Sub() bc = New DataMatrixBarcode())
         Assert.Equal(due, shown)
         Assert.True(bc.IsDemo)
     End Sub

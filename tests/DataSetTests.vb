@@ -19,8 +19,7 @@ Public Class DataSetTests
         Dim seen As New List(Of String)
         Dim answered As New HashSet(Of Form)
         Dim waiting As New Dictionary(Of Form, Integer)
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
+        TestSupport.WhileTicking(Sub()
                                     For Each f As Form In New ArrayList(Application.OpenForms)
                                         If Not f.Visible OrElse TypeOf f Is DemoForm.frmDemo OrElse TypeOf f Is frmMidaDexMain OrElse TypeOf f Is frmMidaDexDocument Then Continue For
                                         If f.GetType().Name = "MessageBoxForm" Then
@@ -49,14 +48,7 @@ Public Class DataSetTests
                                         End If
                                         Exit For
                                     Next
-                                End Sub
-        closer.Start()
-        Try
-            act()
-        Finally
-            closer.Stop()
-            closer.Dispose()
-        End Try
+                                End Sub, act)
         Return seen
     End Function
 

@@ -129,18 +129,17 @@ Public Class DatabarTests
     Public Sub PropertyPageAppliesValuesBack()
         Dim bc As Databar = Make(S.DatabarExpanded, "(01)09521234543213(10)AB", "(21)X1")
         Dim boxes As Integer = 0
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms
-                                        If Not TypeOf f Is PropertyPage.frmBarcodeProperties Then boxes += 1 : f.Close() : Exit For
-                                    Next
-                                End Sub
-        closer.Start()
-        Dim page As New PropertyPage.frmBarcodeProperties(bc, True)
-        page.ReInitializePropertyPageValues(PropertyPage.supportedUnits.inch)
-        page.apply_SizeProperites() : page.apply_EncodingProperites() : page.apply_TextProperites()
-        page.apply_PositionAndValueProperites() : page.apply_CaptionProperties() : page.apply_PDF_Properties()
-        closer.Stop()
+        WhileTicking(Sub()
+                         For Each f As Form In Application.OpenForms
+                             If Not TypeOf f Is PropertyPage.frmBarcodeProperties Then boxes += 1 : f.Close() : Exit For
+                         Next
+                     End Sub,
+                     Sub()
+                         Dim page As New PropertyPage.frmBarcodeProperties(bc, True)
+                         page.ReInitializePropertyPageValues(PropertyPage.supportedUnits.inch)
+                         page.apply_SizeProperites() : page.apply_EncodingProperites() : page.apply_TextProperites()
+                         page.apply_PositionAndValueProperites() : page.apply_CaptionProperties() : page.apply_PDF_Properties()
+                     End Sub)
         Assert.Equal(0, boxes)
         Assert.Equal(S.DatabarExpanded, bc.SymbologyID)
         Assert.Equal(0.08F, bc.XDimensionCM, 3)

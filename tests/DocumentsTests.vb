@@ -16,8 +16,7 @@ Public Class DocumentsTests
         Dim seen As New List(Of String)
         Dim waiting As New Dictionary(Of Form, Integer)
         Dim answered As New HashSet(Of Form)
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
+        TestSupport.WhileTicking(Sub()
                                     For Each f As Form In Application.OpenForms
                                         If Not f.Visible Then Continue For
                                         If f.GetType().Name = "MessageBoxForm" Then
@@ -48,14 +47,7 @@ Public Class DocumentsTests
                                             End If
                                         End If
                                     Next
-                                End Sub
-        closer.Start()
-        Try
-            act()
-        Finally
-            closer.Stop()
-            closer.Dispose()
-        End Try
+                                End Sub, act)
         Return seen
     End Function
 

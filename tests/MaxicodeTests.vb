@@ -59,22 +59,12 @@ Public Class MaxicodeTests
         Using m As Maxicode = NewMaxicode()
             m.EncodingMode = EncodingModes.Mode4
             m.DataToEncode = "Parcel 7"
-            Dim user As New Timer With {.Interval = 200}
-            AddHandler user.Tick, Sub()
-                                      For Each f As Form In Application.OpenForms
-                                          Dim page As PropertyPage.frmBarcodeProperties = TryCast(f, PropertyPage.frmBarcodeProperties)
-                                          If page IsNot Nothing AndAlso page.Visible Then
-                                              user.Stop()
-                                              CType(page.Controls.Find("cboMXEncodingMode", True)(0), ComboBox).SelectedItem = "Mode3"
-                                              page.Controls.Find("txtZipCode", True)(0).Text = "B1050"
-                                              page.AcceptButton.PerformClick()
-                                              Exit For
-                                          End If
-                                      Next
-                                  End Sub
-            user.Start()
+            OnPropertyPage(Sub(page)
+                               CType(page.Controls.Find("cboMXEncodingMode", True)(0), ComboBox).SelectedItem = "Mode3"
+                               page.Controls.Find("txtZipCode", True)(0).Text = "B1050"
+                               page.AcceptButton.PerformClick()
+                           End Sub)
             m.ShowPropertiesDialogBox()
-            user.Dispose()
             Assert.Equal("B1050 <GS>840<GS>001<GS>Parcel 7", ReadDrawn(m))
         End Using
     End Sub

@@ -165,23 +165,14 @@ Public Class PDF417Tests
         Dim b As PDF417Barcode = NewBarcode()
         b.PDFErrorCorrectionLevel = 3
         Dim shown As String = Nothing
-        Dim editor As New Timer With {.Interval = 200}
-        AddHandler editor.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms
-                                        If TypeOf f Is PropertyPage.frmBarcodeProperties AndAlso f.Visible Then
-                                            editor.Stop()
-                                            Dim level As ComboBox = CType(f.Controls.Find("cmboPDFErrorCorrectionLevel", True)(0), ComboBox)
-                                            shown = level.Text
-                                            level.SelectedIndex = 6
-                                            f.Controls.Find("txDataToEncode", True)(0).Text = "Changed in the property page"
-                                            CType(f.Controls.Find("butOK", True)(0), Button).PerformClick()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        editor.Start()
+        OnPropertyPage(Sub(f)
+                           Dim level As ComboBox = CType(f.Controls.Find("cmboPDFErrorCorrectionLevel", True)(0), ComboBox)
+                           shown = level.Text
+                           level.SelectedIndex = 6
+                           f.Controls.Find("txDataToEncode", True)(0).Text = "Changed in the property page"
+                           CType(f.Controls.Find("butOK", True)(0), Button).PerformClick()
+                       End Sub)
         b.ShowPropertiesDialogBox()
-        editor.Dispose()
         Assert.Equal("3", shown)
         Assert.Equal(6, b.PDFErrorCorrectionLevel)
         Assert.Equal({"Changed in the property page"}, Read(b))

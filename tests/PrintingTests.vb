@@ -42,8 +42,7 @@ Public Class PrintingTests
     Private Shared Function AsUser(ByVal act As Action, Optional ByVal fillOptions As Action(Of Form, Integer) = Nothing, Optional ByVal saveAs As String = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim handled As New List(Of Form)
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
+        TestSupport.WhileTicking(Sub()
                                     For Each f As Form In Application.OpenForms
                                         If f.GetType().Name = "MessageBoxForm" Then
                                             seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
@@ -67,14 +66,7 @@ Public Class PrintingTests
                                             Exit For
                                         End If
                                     Next
-                                End Sub
-        closer.Start()
-        Try
-            act()
-        Finally
-            closer.Stop()
-            closer.Dispose()
-        End Try
+                                End Sub, act)
         Return seen
     End Function
 

@@ -93,22 +93,13 @@ Public Class QRCodeTests
         Dim bc As QRCodeBarcode = NewBarcode("before")
         bc.ErrorCorrection = ErrorCorrectionLevels.L
         bc.Version = Versions.AUTO
-        Dim editor As New Timer With {.Interval = 300}
-        AddHandler editor.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms
-                                        If TypeOf f Is PropertyPage.frmBarcodeProperties AndAlso f.Visible Then
-                                            editor.Stop()
-                                            CType(f.Controls.Find("cmboErrorCorrection", True)(0), ComboBox).SelectedIndex = 3
-                                            CType(f.Controls.Find("cmboVersion", True)(0), ComboBox).SelectedItem = "V05"
-                                            f.Controls.Find("txDataToEncode", True)(0).Text = "after"
-                                            CType(f.Controls.Find("butOK", True)(0), Button).PerformClick()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        editor.Start()
+        OnPropertyPage(Sub(f)
+                           CType(f.Controls.Find("cmboErrorCorrection", True)(0), ComboBox).SelectedIndex = 3
+                           CType(f.Controls.Find("cmboVersion", True)(0), ComboBox).SelectedItem = "V05"
+                           f.Controls.Find("txDataToEncode", True)(0).Text = "after"
+                           CType(f.Controls.Find("butOK", True)(0), Button).PerformClick()
+                       End Sub)
         bc.ShowPropertiesDialogBox()
-        editor.Dispose()
 
         Assert.Equal(ErrorCorrectionLevels.H, bc.ErrorCorrection)
         Assert.Equal(Versions.V05, bc.Version)
