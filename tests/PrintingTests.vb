@@ -36,8 +36,9 @@ Public Class PrintingTests
 
     ''' <summary>
     ''' Runs act as a user meets the dialogs: message boxes and error displays are read and closed,
-    ''' the demo reminder is closed with OK, and each print options dialog that opens is handed to
-    ''' fillOptions (the n-th dialog gets n), a file dialog is given saveAs. Returns the texts of the messages.
+    ''' the demo reminder is left to the assembly-wide watcher, and each print options dialog that
+    ''' opens is handed to fillOptions where one is given (the n-th dialog gets n), a file dialog is
+    ''' given saveAs. Returns the texts of the messages.
     ''' </summary>
     Private Shared Function AsUser(ByVal act As Action, Optional ByVal fillOptions As Action(Of Form, Integer) = Nothing, Optional ByVal saveAs As String = Nothing) As List(Of String)
         Dim seen As New List(Of String)
@@ -53,7 +54,7 @@ Public Class PrintingTests
                                             seen.Add(f.Controls.Find("txDescr", True)(0).Text)
                                             f.Close()
                                             Exit For
-                                        ElseIf TypeOf f Is frmPrintOptions AndAlso f.Visible AndAlso Not handled.Contains(f) Then
+                                        ElseIf fillOptions IsNot Nothing AndAlso TypeOf f Is frmPrintOptions AndAlso f.Visible AndAlso Not handled.Contains(f) Then
                                             handled.Add(f)
                                             Dim n As Integer = handled.Count, dialog As Form = f
                                             ' After this tick, so the timer goes on answering what the dialog opens.
