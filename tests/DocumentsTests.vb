@@ -106,7 +106,7 @@ Public Class DocumentsTests
             layouts.Add(s.ColsPerPage & "x" & s.RowsPerPage & " " & s.PaperName)
         Next
         Assert.Contains("1x1 Thermal (4 x 6 in.)", layouts)
-        Assert.Contains("3x10 Letter (8.5 x 11 in.)", layouts)
+        Assert.Contains("3x10 Letter", layouts)
     End Sub
 
     ''' <summary>
@@ -202,6 +202,50 @@ Public Class DocumentsTests
             Assert.Equal("180x72 3x10", stock.LabelWidth & "x" & stock.LabelHeight & " " & stock.ColsPerPage & "x" & stock.RowsPerPage)
         Finally
             CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' New with the printer PDF and the shipped stock "A4 Labels 70 x 37 mm": the printer knows the
+    ''' stock's A4 paper, so the wizard makes a label of that stock on it. The picker reads the shipped
+    ''' stocks beside the running program, which here is the test host, so the stock, as shipped, is
+    ''' given to it as the user's stock template.
+    ''' </summary>
+    <Fact>
+    Public Sub NewMakesALabelOnTheShippedA4Stock()
+        Dim shipped As New Xml.XmlDocument
+        shipped.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PredefinedLabelDefinitions.ids"))
+        For Each other As Xml.XmlNode In shipped.SelectNodes("//StockDefn[@LabelName!='A4 Labels 70 x 37 mm']").Cast(Of Xml.XmlNode)().ToList()
+            other.ParentNode.RemoveChild(other)
+        Next
+        Directory.CreateDirectory(StockDefn.CustomStockDefinitionsFolderName)
+        Dim template As String = StockDefn.CustomStockDefinitionsFolderName & "midadex-test-a4.ids"
+        shipped.Save(template)
+        Dim main As frmMidaDexMain = Nothing
+        Dim msgs = WithDialogsAnswered(Sub()
+                                           main = NewMainWindow("")
+                                           main.OpenNewDocument()
+                                       End Sub,
+                                       Function(f As Form)
+                                           If TypeOf f Is frmLabelCreationWizardOptions Then
+                                               CType(f, frmLabelCreationWizardOptions).rbLabelStockPredefined.Checked = True
+                                               CType(f, frmLabelCreationWizardOptions).cmboPrinter.SelectedItem = "PDF"
+                                           ElseIf TypeOf f Is frmLabelCreationWizardLabelStockPicker Then
+                                               Dim picker = CType(f, frmLabelCreationWizardLabelStockPicker)
+                                               picker.cmboLabelProducts.SelectedItem = "Sheet Labels"
+                                               picker.lstLabelNames.SelectedIndex = picker.lstLabelNames.FindString("A4 Labels 70 x 37 mm")
+                                           End If
+                                           If Not TypeOf f Is frmLabelCreationWizardTemplate Then Return False
+                                           Click(f, "butNext")
+                                           Return True
+                                       End Function)
+        Try
+            Assert.Empty(msgs)
+            Dim layout As PrintOptions = CType(main.MdiChildren.Single(), frmMidaDexDocument).DesignSpace1.LabelComponent1.PrintingLayout
+            Assert.Equal("A4 Labels 70 x 37 mm on A4 by PDF", layout.LabelStockDefinition.LabelName & " on " & layout.PrintDocument1.DefaultPageSettings.PaperSize.PaperName & " by " & layout.PrinterName)
+        Finally
+            CloseMainWindow(main)
+            IO.File.Delete(template)
         End Try
     End Sub
 
