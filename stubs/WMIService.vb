@@ -3,7 +3,6 @@
 ' service Spooler is "Running" when `lpstat -r` answers that the scheduler is running, else "Stopped".
 Friend Class WMIService
     Public Class Win32_Service
-        Public Name As String
         Public State As String
     End Class
 
@@ -16,7 +15,7 @@ Friend Class WMIService
             Using p As Process = Process.Start(info)
                 Dim answer As String = p.StandardOutput.ReadToEnd()
                 p.WaitForExit()
-                services.Add(New Win32_Service With {.Name = "Spooler", .State = If(answer.Contains("scheduler is running"), "Running", "Stopped")})
+                services.Add(New Win32_Service With {.State = If(answer.Contains("scheduler is running"), "Running", "Stopped")})
             End Using
         End If
         Return services

@@ -249,6 +249,22 @@ Public Class DocumentsTests
         End Try
     End Sub
 
+    ' The program's start asks for the print spooler: while CUPS runs, the stand-in for WMI finds it
+    ' running, and the start shows no spooler message before the main window (which the user closes).
+    <Fact>
+    Public Sub TheStartFindsThePrintSpoolerRunning()
+        Dim started As Boolean = False
+        Dim msgs = WithDialogsAnswered(Sub() MidaDexApp.Main(New String() {}),
+                                       Function(f As Form)
+                                           If Not TypeOf f Is frmMidaDexMain Then Return False
+                                           started = True
+                                           f.Close()
+                                           Return True
+                                       End Function)
+        Assert.True(started)
+        Assert.DoesNotContain(msgs, Function(m) m.Contains("Print Spooler"))
+    End Sub
+
     <Fact>
     Public Sub AMissingStartFileIsReportedNotOpened()
         Dim main As frmMidaDexMain = Nothing

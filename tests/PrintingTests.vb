@@ -212,7 +212,7 @@ Public Class PrintingTests
         Assert.Equal(pages, String.Join(",", PreviewPages(layout).Select(Function(b) Places(b))))
     End Sub
 
-    ' Print Preview from the main window's orb menu (enabled while the spooler check keeps Print off):
+    ' Print Preview from the main window's orb menu:
     ' after the options, the preview window shows labels 1 to 5 from place 2 on, as they print.
     <Fact>
     Public Sub ThePreviewFromTheOrbMenuShowsThePages()
@@ -239,12 +239,14 @@ Public Class PrintingTests
         Assert.Equal(1, layout.LabelComponent1.DDCanvas1.currentLabelNumber)
     End Sub
 
-    ' Printed from the main window's print command path (Print with its options dialog) to the PDF
-    ' queue: the job carries the copies, the PDF page shows labels 1 to 5 from place 2 on, as the
-    ' preview does, and the QR code on them reads back.
+    ' Printed from the main window's File > Print (enabled, as are the toolbar's and the orb's Print,
+    ' while CUPS runs), through its options dialog, to the PDF queue: the job carries the copies,
+    ' the PDF page shows labels 1 to 5 from place 2 on, as the preview does, and the QR code on them
+    ' reads back.
     <Fact>
     Public Sub PrintsToThePdfQueue()
         Dim layout As PrintOptions = NewDocument()
+        Dim main As frmMidaDexMain = CType(layout.LabelComponent1.DDCanvas1.ParentForm.MdiParent, frmMidaDexMain)
         AsUser(Sub()
                    Dim qr As DDBarCode_QRCode = layout.LabelComponent1.DDCanvas1.addBarcode_QRCode()
                    qr.Barcode.ErrorCorrection = Windows.Forms.QRCodeBarcode.ErrorCorrectionLevels.H
@@ -257,7 +259,11 @@ Public Class PrintingTests
             Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
             Dim before As String() = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {})
 
-            AsUser(Sub() layout.Print(False), Options("1", "5", 2, 2))
+            AsUser(Sub()
+                       main.miFile.PerformSelect()
+                       Assert.True(main.miFilePrint.Enabled And main.tbPrint.Enabled And main.ribOrbMenuItemPrint.Enabled)
+                       main.miFilePrint.PerformClick()
+                   End Sub, Options("1", "5", 2, 2))
 
             Dim pdf As String = Nothing
             For i As Integer = 1 To 60
@@ -294,6 +300,22 @@ Public Class PrintingTests
             If read.Contains("MIDADEX-PRINT") Then Exit For
         Next
         Assert.Contains("MIDADEX-PRINT", read)
+    End Sub
+
+    ' File > Printer Selection opens the print options as the printer dialog, on the queue PDF.
+    <Fact>
+    Public Sub PrinterSelectionOpensThePrinterDialog()
+        Dim main As frmMidaDexMain = CType(NewDocument().LabelComponent1.DDCanvas1.ParentForm.MdiParent, frmMidaDexMain)
+        Dim shown As String = Nothing
+        AsUser(Sub()
+                   main.miFile.PerformSelect()
+                   Assert.True(main.miFilePrinterSelection.Enabled)
+                   main.miFilePrinterSelection.PerformClick()
+               End Sub, Sub(f, n)
+                            shown = f.Text & ": " & CType(f, frmPrintOptions).cmboPrinter.Text
+                            CType(f, frmPrintOptions).butCancel.PerformClick()
+                        End Sub)
+        Assert.Equal("Printer Selection: PDF", shown)
     End Sub
 
     ' Export Label (Tools menu) writes the label, blue, with its QR code at the corner, as the image
