@@ -674,7 +674,9 @@ Err_Renamed:
         Dim myMetafile As New Imaging.Metafile(thehdc, System.Drawing.Imaging.EmfType.EmfPlusOnly)
 
         MWGraphics = Graphics.FromImage(myMetafile)
-        drawSelf(MWGraphics, 0, 0, False)
+        ' Mono records nothing into a metafile and its metafile graphics have no DPI (DpiX 0), so
+        ' there the text is not drawn into it: the canvas has it draw itself (DDCanvas.3.vb).
+        If Not DDCanvas.noMetafileRecording Then drawSelf(MWGraphics, 0, 0, False)
 
         MWGraphics.Dispose()
         ' The HDC must be released before its Graphics is disposed. The metafile Graphics is

@@ -204,4 +204,29 @@ Public Class EditingTests
                                       End Sub))
         If expected Is Nothing Then Assert.Empty(texts) Else Assert.EndsWith(expected, Assert.Single(texts))
     End Sub
+
+    ''' <summary>Runs act while each dialog that opens is handed to answer once, after the tick that found it.</summary>
+    Private Shared Sub WithDialog(ByVal answer As Action(Of Form), ByVal act As Action)
+        Dim answered As New HashSet(Of Form)
+        WhileTicking(Sub()
+                         For Each f As Form In New ArrayList(Application.OpenForms)
+                             If f.Visible AndAlso f.Modal AndAlso Not TypeOf f Is DemoForm.frmDemo AndAlso answered.Add(f) Then f.BeginInvoke(answer, f)
+                         Next
+                     End Sub, act)
+    End Sub
+
+    <Fact>
+    Public Sub TextResizedHorizontallyFitsItsText()
+        WithDialog(Sub(f)
+                       CType(f.Controls.Find("rbAutoSizeHorizontally", True)(0), RadioButton).Checked = True
+                       CType(f.Controls.Find("butOK", True)(0), Button).PerformClick()
+                   End Sub, Sub()
+                                main.miEditAddItemText.PerformClick()
+                                main.miEditProperties.PerformClick()
+                                doc.Refresh()
+                                Application.DoEvents()
+                            End Sub)
+        Dim text As DDSubComponent = Canvas.getPrimarySelectedComponent().DdSubComponent1
+        Assert.InRange(text.componentWidth, 10, 100)
+    End Sub
 End Class
