@@ -63,6 +63,7 @@ Partial Public Class DDCanvas
         AddHandler Load, AddressOf DDCanvas_Load
         AddHandler Resize, AddressOf DDCanvas_Resize
         AddHandler MouseUp, AddressOf DDCanvas_MouseUp
+        AddHandler MouseDown, Sub(sender As Object, e As MouseEventArgs) lastMouseDownLocation = e.Location
         AddHandler MouseWheel, AddressOf DDCanvas_MouseWheel
         AddHandler MouseHover, AddressOf DDCanvas_MouseHover
     End Sub

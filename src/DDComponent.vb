@@ -1977,6 +1977,8 @@ errorHandler:
         End If
 
         clickedItem = getCanvas.getComponentOverLocation(OffsetForCanvas_x + e.X, OffsetForCanvas_y + e.Y)
+        ' A double click on the canvas opens the dialog of the element found here.
+        getCanvas.lastMouseOverVirtualControl = clickedItem
         grabbedComponent = clickedItem.ClickControl
 
         If e.Button = MouseButtons.Right Then

@@ -1114,7 +1114,7 @@ L0:
     End Sub
 
     Private Sub DDSubComponent_DoubleClick(ByVal sender As System.Object, _
-                                           ByVal e As System.EventArgs)
+                                           ByVal e As System.EventArgs) Handles MyBase.DoubleClick
         On Error GoTo L0
         ' On the canvas, a double click opens the dialog of the element under the mouse, or the
         ' canvas's own dialog when there is none.

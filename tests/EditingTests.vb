@@ -229,4 +229,27 @@ Public Class EditingTests
         Dim text As DDSubComponent = Canvas.getPrimarySelectedComponent().DdSubComponent1
         Assert.InRange(text.componentWidth, 10, 100)
     End Sub
+
+    ''' <summary>A double click of the left button at x, y on the canvas, as the window system sends it.</summary>
+    Private Sub DoubleClickCanvas(ByVal x As Integer, ByVal y As Integer)
+        Dim wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each msg As Integer In {&H201, &H202, &H203, &H202}
+            wndProc.Invoke(Canvas, {Message.Create(Canvas.Handle, msg, New IntPtr(If(msg = &H202, 0, 1)), New IntPtr(y << 16 Or x))})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickOpensTheDialogOfTheElementUnderTheMouse()
+        Dim shown As New List(Of String)
+        WithDialog(Sub(f)
+                       shown.Add(f.GetType().Name)
+                       f.Close()
+                   End Sub, Sub()
+                                main.miEditAddItemShapeRectangle.PerformClick()
+                                Dim element As DDComponent = Canvas.getPrimarySelectedComponent()
+                                DoubleClickCanvas(element.Left + element.Width \ 2, element.Top + element.Height \ 2)
+                                DoubleClickCanvas(element.Left + element.Width + 30, element.Top + element.Height + 30)
+                            End Sub)
+        Assert.Equal({"frmDDShape", "frmDDCanvas"}, shown)
+    End Sub
 End Class
