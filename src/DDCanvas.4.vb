@@ -565,10 +565,10 @@ errorH:
         RaiseEvent NewComponentAdded(mI)
 
 
-        ' With no blueprint the user is asked for a file when none is set yet, and the image is
-        ' then sized to its original dimensions.
+        ' With no blueprint the user is asked for a file (the new element's value is still the
+        ' standard "Text"), and the image is then sized to its original dimensions.
         If mblueprint Is Nothing Then
-            If mI.imagePath = "" Then mI.imagePath = frmDDImage.getImagePath(mI)
+            mI.imagePath = frmDDImage.getImagePath(mI)
             mI.scaleOriginalDimensions()
         Else
             mI.bluePrint = mblueprint

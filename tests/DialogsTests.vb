@@ -10,11 +10,12 @@ Public Class DialogsTests
     Private Shared closer As Timer
     Private Shared pendingEdit As Action(Of Form)
     Private Shared messages As New List(Of String)
+    Private Shared ReadOnly picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "midadex-dialogs.png")
 
     ''' <summary>
     ''' While a test of this class runs, a timer answers what pops up as a user would: demo
-    ''' reminders with OK, other boxes (messages, errors, the image file picker) by closing them;
-    ''' the texts of message boxes are kept.
+    ''' reminders with OK, the image's file dialog with a picture, other boxes (messages, errors) by
+    ''' closing them; the texts of message boxes are kept.
     ''' </summary>
     Public Sub New()
         If closer Is Nothing Then
@@ -60,6 +61,8 @@ Public Class DialogsTests
                 pendingEdit = Nothing
                 ' Runs after this tick, so that boxes the edit opens are answered by later ticks.
                 f.BeginInvoke(edit, f)
+            ElseIf f.GetType().Name = "DialogForm" Then
+                FillFileDialog(f, picture).PerformClick()
             ElseIf f.Modal AndAlso f.OwnedForms.Length = 0 Then
                 Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
@@ -155,7 +158,9 @@ Public Class DialogsTests
         Select Case kind
             Case "Line" : Return c.addLine(RotationAngles.angle_0)
             Case "Shape" : Return c.addShape()
-            Case "Image" : Return c.addImage()
+            Case "Image"
+                Call New Bitmap(20, 10).Save(picture)
+                Return c.addImage()
             Case "MICR" : Return c.addMICR()
             Case "QRCode" : Return c.addBarcode_QRCode()
             Case "PDF417" : Return c.addBarcode_PDF417()

@@ -205,12 +205,20 @@ Public Class EditingTests
         If expected Is Nothing Then Assert.Empty(texts) Else Assert.EndsWith(expected, Assert.Single(texts))
     End Sub
 
-    ''' <summary>Runs act while each dialog that opens is handed to answer once, after the tick that found it.</summary>
+    ''' <summary>
+    ''' Runs act while each dialog that opens is handed to answer, after the tick that found it
+    ''' (again only once answer has returned: the image's file dialog is shown again).
+    ''' </summary>
     Private Shared Sub WithDialog(ByVal answer As Action(Of Form), ByVal act As Action)
-        Dim answered As New HashSet(Of Form)
+        Dim answering As New HashSet(Of Form)
         WhileTicking(Sub()
                          For Each f As Form In New ArrayList(Application.OpenForms)
-                             If f.Visible AndAlso f.Modal AndAlso Not TypeOf f Is DemoForm.frmDemo AndAlso answered.Add(f) Then f.BeginInvoke(answer, f)
+                             If f.Visible AndAlso f.Modal AndAlso Not TypeOf f Is DemoForm.frmDemo AndAlso answering.Add(f) Then
+                                 f.BeginInvoke(New MethodInvoker(Sub()
+                                                                     answer(f)
+                                                                     answering.Remove(f)
+                                                                 End Sub))
+                             End If
                          Next
                      End Sub, act)
     End Sub
@@ -251,5 +259,27 @@ Public Class EditingTests
                                 DoubleClickCanvas(element.Left + element.Width + 30, element.Top + element.Height + 30)
                             End Sub)
         Assert.Equal({"frmDDShape", "frmDDCanvas"}, shown)
+    End Sub
+
+    <Fact>
+    Public Sub InsertedImageAsksForItsFileAndGoesWhenCancelled()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".png")
+        Using picture As New Bitmap(200, 100)
+            picture.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        ' The first file dialog gets the picture, the second is cancelled.
+        Dim answers As New Queue(Of String)({file, Nothing})
+        WithDialog(Sub(f)
+                       Dim name As String = answers.Dequeue()
+                       If name Is Nothing Then f.Close() Else FillFileDialog(f, name).PerformClick()
+                   End Sub, Sub()
+                                main.miEditAddItemImage.PerformClick()
+                                main.miEditAddItemImage.PerformClick()
+                            End Sub)
+        IO.File.Delete(file)
+        Assert.Equal(1, Canvas.containedDDComponents().Count)
+        Dim image As DDImage = CType(CType(Canvas.containedDDComponents()(1), DDComponent).DdSubComponent1, DDImage)
+        Assert.Equal(file, image.imagePath)
+        Assert.Equal(2 * image.componentHeight, image.componentWidth)
     End Sub
 End Class
