@@ -138,7 +138,9 @@ errlabel:
         If Not canvas Is Nothing Then
             canvas.metaFileValid = False
             canvas.validateSettings(True, False)
-            canvas.updateBackground(False, False)
+            ' Forced: validateSettings has just made the canvas metafile valid again, and the
+            ' background would otherwise keep the element's old drawing.
+            canvas.updateBackground(True, False)
             canvas.Refresh()
         End If
         updatePreview()

@@ -282,4 +282,20 @@ Public Class EditingTests
         Assert.Equal(file, image.imagePath)
         Assert.Equal(2 * image.componentHeight, image.componentWidth)
     End Sub
+
+    <Fact>
+    Public Sub CanvasShowsTheBarcodeAsItsDialogLeftIt()
+        Dim texts As New List(Of String)
+        WithDialog(Sub(f)
+                       f.Controls.Find("tx_SV_StandardValue", True)(0).Text = "AB12"
+                       CType(f.Controls.Find("butOK", True)(0), Button).PerformClick()
+                   End Sub, Sub()
+                                main.miEditAddItemBarcodeLinear.PerformClick()
+                                main.miEditProperties.PerformClick()
+                                Dim shown As New Bitmap(Canvas.Width, Canvas.Height)
+                                Canvas.DrawToBitmap(shown, Canvas.ClientRectangle)
+                                texts = ReadBack(shown, "Code39")
+                            End Sub)
+        Assert.StartsWith("AB12", Assert.Single(texts))
+    End Sub
 End Class
