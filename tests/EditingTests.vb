@@ -223,6 +223,10 @@ Public Class EditingTests
                      End Sub, act)
     End Sub
 
+    ''' <summary>
+    ''' Resize Horizontally fits the text's width to its text, and the canvas paints it (under Mono
+    ''' the width was Infinity, and the paint of its handles ended the program).
+    ''' </summary>
     <Fact>
     Public Sub TextResizedHorizontallyFitsItsText()
         WithDialog(Sub(f)
@@ -246,6 +250,7 @@ Public Class EditingTests
         Next
     End Sub
 
+    ''' <summary>A double click opens the dialog of the element under the mouse, or else the label's.</summary>
     <Fact>
     Public Sub DoubleClickOpensTheDialogOfTheElementUnderTheMouse()
         Dim shown As New List(Of String)
@@ -261,6 +266,10 @@ Public Class EditingTests
         Assert.Equal({"frmDDShape", "frmDDCanvas"}, shown)
     End Sub
 
+    ''' <summary>
+    ''' Edit > Add Item > Image asks for the picture's file and takes the picture's proportions; a
+    ''' cancelled one is removed again.
+    ''' </summary>
     <Fact>
     Public Sub InsertedImageAsksForItsFileAndGoesWhenCancelled()
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".png")
@@ -283,6 +292,10 @@ Public Class EditingTests
         Assert.Equal(2 * image.componentHeight, image.componentWidth)
     End Sub
 
+    ''' <summary>
+    ''' After the dialog's OK the canvas shows the new symbol, not the first drawing (Code 39 can't
+    ''' take the default value's lower case).
+    ''' </summary>
     <Fact>
     Public Sub CanvasShowsTheBarcodeAsItsDialogLeftIt()
         Dim texts As New List(Of String)
