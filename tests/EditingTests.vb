@@ -204,4 +204,111 @@ Public Class EditingTests
                                       End Sub))
         If expected Is Nothing Then Assert.Empty(texts) Else Assert.EndsWith(expected, Assert.Single(texts))
     End Sub
+
+    ''' <summary>
+    ''' Runs act while each dialog that opens is handed to answer, after the tick that found it
+    ''' (again only once answer has returned: the image's file dialog is shown again).
+    ''' </summary>
+    Private Shared Sub WithDialog(ByVal answer As Action(Of Form), ByVal act As Action)
+        Dim answering As New HashSet(Of Form)
+        WhileTicking(Sub()
+                         For Each f As Form In New ArrayList(Application.OpenForms)
+                             If f.Visible AndAlso f.Modal AndAlso Not TypeOf f Is DemoForm.frmDemo AndAlso answering.Add(f) Then
+                                 f.BeginInvoke(New MethodInvoker(Sub()
+                                                                     answer(f)
+                                                                     answering.Remove(f)
+                                                                 End Sub))
+                             End If
+                         Next
+                     End Sub, act)
+    End Sub
+
+    ''' <summary>
+    ''' Resize Horizontally fits the text's width to its text, and the canvas paints it (under Mono
+    ''' the width was Infinity, and the paint of its handles ended the program).
+    ''' </summary>
+    <Fact>
+    Public Sub TextResizedHorizontallyFitsItsText()
+        WithDialog(Sub(f)
+                       CType(f.Controls.Find("rbAutoSizeHorizontally", True)(0), RadioButton).Checked = True
+                       CType(f.Controls.Find("butOK", True)(0), Button).PerformClick()
+                   End Sub, Sub()
+                                main.miEditAddItemText.PerformClick()
+                                main.miEditProperties.PerformClick()
+                                doc.Refresh()
+                                Application.DoEvents()
+                            End Sub)
+        Dim text As DDSubComponent = Canvas.getPrimarySelectedComponent().DdSubComponent1
+        Assert.InRange(text.componentWidth, 10, 100)
+    End Sub
+
+    ''' <summary>A double click of the left button at x, y on the canvas, as the window system sends it.</summary>
+    Private Sub DoubleClickCanvas(ByVal x As Integer, ByVal y As Integer)
+        Dim wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each msg As Integer In {&H201, &H202, &H203, &H202}
+            wndProc.Invoke(Canvas, {Message.Create(Canvas.Handle, msg, New IntPtr(If(msg = &H202, 0, 1)), New IntPtr(y << 16 Or x))})
+        Next
+    End Sub
+
+    ''' <summary>A double click opens the dialog of the element under the mouse, or else the label's.</summary>
+    <Fact>
+    Public Sub DoubleClickOpensTheDialogOfTheElementUnderTheMouse()
+        Dim shown As New List(Of String)
+        WithDialog(Sub(f)
+                       shown.Add(f.GetType().Name)
+                       f.Close()
+                   End Sub, Sub()
+                                main.miEditAddItemShapeRectangle.PerformClick()
+                                Dim element As DDComponent = Canvas.getPrimarySelectedComponent()
+                                DoubleClickCanvas(element.Left + element.Width \ 2, element.Top + element.Height \ 2)
+                                DoubleClickCanvas(element.Left + element.Width + 30, element.Top + element.Height + 30)
+                            End Sub)
+        Assert.Equal({"frmDDShape", "frmDDCanvas"}, shown)
+    End Sub
+
+    ''' <summary>
+    ''' Edit > Add Item > Image asks for the picture's file and takes the picture's proportions; a
+    ''' cancelled one is removed again.
+    ''' </summary>
+    <Fact>
+    Public Sub InsertedImageAsksForItsFileAndGoesWhenCancelled()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".png")
+        Using picture As New Bitmap(200, 100)
+            picture.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        ' The first file dialog gets the picture, the second is cancelled.
+        Dim answers As New Queue(Of String)({file, Nothing})
+        WithDialog(Sub(f)
+                       Dim name As String = answers.Dequeue()
+                       If name Is Nothing Then f.Close() Else FillFileDialog(f, name).PerformClick()
+                   End Sub, Sub()
+                                main.miEditAddItemImage.PerformClick()
+                                main.miEditAddItemImage.PerformClick()
+                            End Sub)
+        IO.File.Delete(file)
+        Assert.Equal(1, Canvas.containedDDComponents().Count)
+        Dim image As DDImage = CType(CType(Canvas.containedDDComponents()(1), DDComponent).DdSubComponent1, DDImage)
+        Assert.Equal(file, image.imagePath)
+        Assert.Equal(2 * image.componentHeight, image.componentWidth)
+    End Sub
+
+    ''' <summary>
+    ''' After the dialog's OK the canvas shows the new symbol, not the first drawing (Code 39 can't
+    ''' take the default value's lower case).
+    ''' </summary>
+    <Fact>
+    Public Sub CanvasShowsTheBarcodeAsItsDialogLeftIt()
+        Dim texts As New List(Of String)
+        WithDialog(Sub(f)
+                       f.Controls.Find("tx_SV_StandardValue", True)(0).Text = "AB12"
+                       CType(f.Controls.Find("butOK", True)(0), Button).PerformClick()
+                   End Sub, Sub()
+                                main.miEditAddItemBarcodeLinear.PerformClick()
+                                main.miEditProperties.PerformClick()
+                                Dim shown As New Bitmap(Canvas.Width, Canvas.Height)
+                                Canvas.DrawToBitmap(shown, Canvas.ClientRectangle)
+                                texts = ReadBack(shown, "Code39")
+                            End Sub)
+        Assert.StartsWith("AB12", Assert.Single(texts))
+    End Sub
 End Class
