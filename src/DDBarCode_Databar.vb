@@ -11,8 +11,9 @@ Public Class DDBarCode_Databar
         MyBase.New()
         ' This call is required by the Windows Form Designer: it creates the barcode control.
         InitializeComponent()
-        ' Me(2) holds the composite data.
+        ' Me(2) holds the composite data, none until the Composites tab gives some.
         setValuesRequired(2)
+        LinkedDataValues(2).mStandardValue = ""
     End Sub
 
     ''' <summary>

@@ -54,6 +54,8 @@ errorhandler:
             Me.mBarcodeForm.apply_ColorProperites()
             Me.mBarcodeForm.apply_PDF_Properties()
             Me.mBarcodeForm.apply_DATABAR_Properties()
+            ' The Composites tab's data is the element's composite value, Me(2).
+            CType(myDDSubComponent, DDLinkedSubComponent).LinkedDataValues(2).mStandardValue = Me.mBarcodeForm.txtCompositeData.Text
         End If
         MyBase.applyAll()
         Exit Sub
