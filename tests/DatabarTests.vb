@@ -146,6 +146,63 @@ Public Class DatabarTests
         Assert.Equal("(01)09521234543213(10)AB", Read(bc, bottomX:=34))
     End Sub
 
+    ''' <summary>
+    ''' Issue 22: a DataBar added from the Edit menu takes its value in its dialog, and the Composites
+    ''' tab's data when the user gives some; Copy and Paste (the blueprint a saved label holds) keep
+    ''' them. The copy draws its DataBar, linked (ZXingReader's leading 1) when composite. A symbol
+    ''' the demo marks is drawn again in the next second.
+    ''' </summary>
+    <Theory>
+    <InlineData("", "01234567890128")>
+    <InlineData("(10)ABC123", "101234567890127")>
+    Public Sub ElementDialogGivesTheDataBarAndItsComposite(ByVal composite As String, ByVal expected As String)
+        Dim main As New frmMidaDexMain("")
+        main.Show()
+        Dim doc As New frmMidaDexDocument With {.MdiParent = main}
+        doc.Show()
+        Dim seen As New List(Of String), texts As New List(Of String)
+        Try
+            WhileTicking(Sub()
+                             For Each f As Form In Application.OpenForms
+                                 If Not f.Modal OrElse Not f.Visible OrElse TypeOf f Is DemoForm.frmDemo OrElse f.Tag IsNot Nothing Then Continue For
+                                 f.Tag = "answered"
+                                 If TypeOf f Is frmDDBarCode_Databar Then
+                                     f.Controls.Find("tx_SV_StandardValue", True)(0).Text = "0123456789012"
+                                     f.Controls.Find("cmboEncoding", True)(0).Text = "DataBar"
+                                     If composite <> "" Then f.Controls.Find("txtCompositeData", True)(0).Text = composite
+                                     f.BeginInvoke(New MethodInvoker(AddressOf CType(f.Controls.Find("butOK", True)(0), Button).PerformClick))
+                                 Else
+                                     seen.Add(f.Text) : f.Close()
+                                 End If
+                                 Exit For
+                             Next
+                         End Sub, Sub()
+                                      main.miEditAddItemBarcodeRSS.PerformClick()
+                                      main.miEditProperties.PerformClick()
+                                      main.miEditCopy.PerformClick()
+                                      main.miEditPaste.PerformClick()
+                                  End Sub)
+            Dim copy As DDSubComponent = CType(doc.DesignSpace1.DDCanvas1.containedDDComponents()(2), DDComponent).DdSubComponent1
+            For attempt As Integer = 1 To 3
+                Dim picture As New Bitmap(CInt(copy.componentWidth * 96 / 72), CInt(copy.componentHeight * 96 / 72))
+                picture.SetResolution(96, 96)
+                Using g As Graphics = Graphics.FromImage(picture)
+                    g.Clear(Color.White)
+                    g.PageUnit = GraphicsUnit.Point
+                    copy.drawSelf(g, 0, 0, False)
+                End Using
+                texts = ReadBack(picture, "DataBar")
+                If texts.Count > 0 Then Exit For
+                Threading.Thread.Sleep(1001 - Date.Now.Millisecond)
+            Next
+        Finally
+            doc.bAllDesignChangesSaved = True
+            AnsweringDialogs(Sub() main.Dispose())
+        End Try
+        Assert.Empty(seen)
+        Assert.Equal(expected, String.Join("|", texts))
+    End Sub
+
     <Theory>
     <InlineData(S.Databar, "12345", "", "GS1 DataBar needs a GTIN of 13 digits, or 14 digits with its check digit.")>
     <InlineData(S.DatabarTruncated, "09521234543214", "", "Invalid check digit: the GTIN's check digit should be 3.")>
