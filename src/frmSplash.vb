@@ -21,11 +21,13 @@ errorHandler:
     End Sub
 
     ''' <summary>
-    ''' Closes the splash once a main window is visible, and hands it the focus.
+    ''' Closes the splash once a main window is visible and enabled, and hands it the focus. A modal
+    ''' dialog (such as the controls' reminder while a start document loads) disables both windows,
+    ''' and Mono ignores Close on a disabled form, so the timer waits until the dialog has gone.
     ''' </summary>
     Private Sub tmrClose_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
         For Each f As Form In Application.OpenForms
-            If TypeOf f Is frmMidaDexMain AndAlso f.Visible Then
+            If TypeOf f Is frmMidaDexMain AndAlso f.Visible AndAlso f.Enabled Then
                 tmrClose.Stop()
                 Close()
                 f.Activate()
