@@ -291,7 +291,7 @@ ErrorHandler:
     ''' commands are refreshed together.
     ''' </summary>
     Private Sub miFile_Select(ByVal sender As Object, ByVal e As System.EventArgs) _
-        Handles miFile.Select, Ribbon1.OrbClicked
+        Handles miFile.Select, miFile.Popup, Ribbon1.OrbClicked
 
         ' All ten slots in both the classic menu and the orb are reset first. Without this,
         ' entries from an earlier, longer list would stay visible.
@@ -445,7 +445,25 @@ ErrorHandler:
             ribButQuickAccessPrint.Enabled = False
             ribButQuickAccessPrintPreview.Enabled = False
         End If
+        showMenuState(sender, miFile)
+    End Sub
 
+    ''' <summary>
+    ''' Mono raises Popup, not Select, as a menu of the menu bar opens, and with a document
+    ''' maximized its menu bar holds copies of the main menu's items, made once: the copy that opens
+    ''' (shown) takes the text and state the handler has just set on the original item's entries.
+    ''' </summary>
+    Private Sub showMenuState(ByVal shown As Object, ByVal original As MenuItem)
+        If Not TypeOf shown Is MenuItem OrElse shown Is original Then Exit Sub
+        For i As Integer = 0 To original.MenuItems.Count - 1
+            With CType(shown, MenuItem).MenuItems(i)
+                .Text = original.MenuItems(i).Text
+                .Visible = original.MenuItems(i).Visible
+                .Enabled = original.MenuItems(i).Enabled
+                .Checked = original.MenuItems(i).Checked
+            End With
+            showMenuState(CType(shown, MenuItem).MenuItems(i), original.MenuItems(i))
+        Next
     End Sub
 
     ''' <summary>
@@ -832,10 +850,11 @@ ContinueWithUserDefinedDoc:
 
     End Sub
 
-    Private Sub miEdit_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles miEdit.Select
+    Private Sub miEdit_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles miEdit.Select, miEdit.Popup
         On Error GoTo ErrorHandler
         ' Refreshes the Edit items each time the menu opens, so they match the current selection.
         UpdateMainMenuItemsAndToolBarButtons()
+        showMenuState(sender, miEdit)
         Return
 
 ErrorHandler:

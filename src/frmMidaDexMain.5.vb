@@ -354,7 +354,7 @@ L0:
 #End Region
 
 #Region "View"
-    Private Sub miView_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles miView.Select
+    Private Sub miView_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles miView.Select, miView.Popup
         On Error GoTo L0
         ' The measurement and zoom panels are hidden first and shown again only when a document is
         ' active, so they never stay visible for another kind of window.
@@ -403,6 +403,7 @@ L0:
                 ribCbShowGridLines.Checked = False
             End If
         End If
+        showMenuState(sender, miView)
         Exit Sub
 L0:
         Call Debugger.errorOut("frmMidaDexMain:miView_Select", False, True, 0, Nothing)
@@ -514,8 +515,9 @@ L0:
 #End Region
 
 #Region "Tools"
-    Private Sub miToolsDataSets_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles miToolsDataSets.Select
+    Private Sub miToolsDataSets_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles miToolsDataSets.Select, miToolsDataSets.Popup
         updateContextDependentDataSetOptions()
+        showMenuState(sender, miToolsDataSets)
     End Sub
 #End Region
 
