@@ -575,6 +575,7 @@ ErrorHandler:
 
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint, False)
         Me.Menu = Me.MainMenu1
+        dropMaximizedDocumentMenus()
         ' The ribbon look takes the status bar off the form; the classic look shows it again.
         Me.Controls.Add(StatusBar1)
         Me.Ribbon1.Visible = False
@@ -600,6 +601,18 @@ ErrorHandler:
         setGlass()
 
         Me.ResumeLayout()
+    End Sub
+
+    ''' <summary>
+    ''' Mono builds the menu bar of a maximized document once, from the main window's menu of that
+    ''' time, and keeps it; dropping it makes Mono build it again from the menu of the view now set.
+    ''' </summary>
+    Private Sub dropMaximizedDocumentMenus()
+        Const flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        For Each child As Form In MdiChildren
+            Dim manager As Object = GetType(Form).GetProperty("WindowManager", flags)?.GetValue(child)
+            manager?.GetType().GetField("maximized_menu", flags).SetValue(manager, Nothing)
+        Next
     End Sub
 	
     ''' <summary>

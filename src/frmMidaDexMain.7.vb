@@ -18,6 +18,7 @@ Partial Public Class frmMidaDexMain
         If Not Helper Is Nothing Then Helper.Ribbon = Ribbon1
 
         Me.Menu = Nothing
+        dropMaximizedDocumentMenus()
 
 
         ' Fonts are fixed only on the first switch to the ribbon look. Later switches reuse them.
