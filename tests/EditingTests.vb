@@ -9,6 +9,7 @@ Public Class EditingTests
     Private ReadOnly doc As frmMidaDexDocument
 
     Public Sub New()
+        MidaDexApp.registryUseRibbonsTheme = False
         main = New frmMidaDexMain("")
         main.Show()
         doc = New frmMidaDexDocument()
@@ -161,6 +162,23 @@ Public Class EditingTests
             Assert.Equal(supportedUnits.cm, Canvas.Units)
             Assert.Equal(supportedUnits.cm, doc.DesignSpace1.rulerHorizontal.RulerMode)
                                       End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' The classic menus opened from the menu bar of the maximized document show its state: Edit
+    ''' the commands for the three elements selected, View the label's units and grid lines.
+    ''' </summary>
+    <Fact>
+    Public Sub MenusShowTheDocumentAsTheyOpen()
+        doc.WindowState = FormWindowState.Maximized
+        MenuBar(main) ' shown as the document is maximized
+        ThreeElements()
+        main.miViewUnitsInCentimeters.PerformClick()
+        Canvas.showGridLines = False
+        Dim edit As Dictionary(Of String, MenuItem) = OpenMenu(main, "&Edit")
+        Dim view As Dictionary(Of String, MenuItem) = OpenMenu(main, "&View")
+        Assert.All({"Copy", "&Delete", "Rotate", "Order", "Align", "Spacing"}, Sub(t) Assert.True(edit(t).Enabled, t))
+        Assert.Equal({False, True, False}, {view("Units in Inches").Checked, view("Units in Centimeters").Checked, view("Show Gridlines").Checked})
     End Sub
 
     ''' <summary>
