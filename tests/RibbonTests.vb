@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The ribbon's mouse routing, with tabs, panels and items built as frmMidaDexMain's designer
-''' code builds them and clicked where the ribbon painted them.
+''' code builds them and clicked where the ribbon painted them; and the main window's switch
+''' between the ribbon and the classic view.
 ''' </summary>
 Public Class RibbonTests
 
@@ -124,5 +125,28 @@ Public Class RibbonTests
         Assert.Equal({"New", "", "/tmp/label.ida", "", "Exit"}, texts)
         Assert.Equal("/tmp/label.ida", opened)
         ribbon.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' With a label document open (maximized), View > Turn Off Classic View leaves no classic menu
+    ''' on the menu bar, and the ribbon's View > Classic View brings them all back.
+    ''' </summary>
+    <Fact>
+    Public Sub ViewSwitchWithADocumentOpenShowsTheChosenViewsMenus()
+        MidaDexApp.registryUseRibbonsTheme = False
+        Dim main As New frmMidaDexMain("")
+        main.Show()
+        Dim doc As New frmMidaDexDocument With {.MdiParent = main}
+        doc.Show()
+        doc.WindowState = FormWindowState.Maximized
+        Dim bar As Func(Of String) = Function() String.Join(" ", MenuBar(main).MenuItems.Cast(Of MenuItem)().Select(Function(i) i.Text)).Trim()
+        Dim classic As String = bar()
+        OpenMenu(main, "&View")("Turn Off Classic View").PerformClick()
+        Dim ribbonView As String = bar()
+        main.ribButClassicView.PerformClick({}, Nothing)
+        Dim classicAgain As String = bar()
+        doc.bAllDesignChangesSaved = True
+        AnsweringDialogs(Sub() main.Dispose())
+        Assert.Equal({"&File &Edit &View &Tools &Window &Help", "", "&File &Edit &View &Tools &Window &Help"}, {classic, ribbonView, classicAgain})
     End Sub
 End Class
