@@ -367,7 +367,7 @@ ErrorHandler:
         Debugger.errorOut("frmMidaDexMain:updateDB_RefreshIcon", False, True, 0, Nothing)
     End Sub
     
-    Private Sub toolbarDBRefesh()
+    Private Sub toolbarDBRefesh() Handles ribButDataSetsSync.Click
         On Error GoTo ErrorHandler
         If ActiveMdiChild Is Nothing Then Exit Sub
         If Not TypeOf Me.ActiveMdiChild Is frmMidaDexDocument Then Exit Sub
