@@ -785,10 +785,11 @@ WriteError:
             Exit Sub
         End If
         ' Not reachable in wizard mode. The form hides, hands over to the stock chooser, and is
-        ' disposed when the chooser returns.
+        ' closed when the chooser returns, which ends its ShowDialog; the caller disposes it (Mono
+        ' never ends the dialog of a form disposed while it is shown).
         Me.Hide()
         Me.mPrintOptions.LabelStockDefinition.choose(False)
-        Me.Dispose()
+        Me.Close()
     End Sub
 
 
