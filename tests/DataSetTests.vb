@@ -133,6 +133,33 @@ Public Class DataSetTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' With a DSN table linked to the label, the ribbon's Sync reads the table again: a row added
+    ''' to it since shows in the label's data set.
+    ''' </summary>
+    <Fact>
+    Public Sub RibbonSyncReadsTheLinkedTableAgain()
+        Dim table As String = "labels_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim main As frmMidaDexMain = Nothing
+        Dim doc As frmMidaDexDocument = NewDocument(main)
+        Using conn As New OdbcConnection("DSN=MidaDexTest")
+            conn.Open()
+            Call New OdbcCommand("CREATE TABLE " & table & " (code VARCHAR(20))", conn).ExecuteNonQuery()
+            Try
+                Dim data As LinkedData = doc.DesignSpace1.DDCanvas1.ExternalDataSet.LinkedData(1)
+                data.linkExternalODBC_DSN("MidaDexTest", table, False)
+                Dim insert As New OdbcCommand("INSERT INTO " & table & " VALUES (?)", conn)
+                insert.Parameters.AddWithValue("code", "A1")
+                insert.ExecuteNonQuery()
+                Assert.Empty(AsUser(Sub() main.ribButDataSetsSync.PerformClick({}, Nothing)))
+                Assert.Equal({"A1"}, data.linkedDataTable.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
+            Finally
+                Call New OdbcCommand("DROP TABLE " & table, conn).ExecuteNonQuery()
+                CloseAll(main)
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CsvFileWithoutItsOleDbProviderEndsInTheProgramsMessage()
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "midadex-" & Guid.NewGuid().ToString("N") & ".csv")
