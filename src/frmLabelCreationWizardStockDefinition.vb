@@ -784,12 +784,12 @@ WriteError:
             MsgBox("This should not be seen is wizard mode")
             Exit Sub
         End If
-        ' Not reachable in wizard mode. The form hides, hands over to the stock chooser, and is
-        ' closed when the chooser returns, which ends its ShowDialog; the caller disposes it (Mono
-        ' never ends the dialog of a form disposed while it is shown).
+        ' Not reachable in wizard mode. The form hides, hands over to the stock chooser, and ends
+        ' its dialog with Cancel when the chooser returns; the caller disposes it. (Disposed here,
+        ' under Mono it never raised the closing that enables the windows its dialog disabled.)
         Me.Hide()
         Me.mPrintOptions.LabelStockDefinition.choose(False)
-        Me.Close()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
 
