@@ -205,6 +205,53 @@ Public Class DocumentsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Edit > Properties with nothing selected opens Label Properties; its Change Label Size >
+    ''' Browse picks Address Labels 2.625 x 1 in: the label takes that stock, and Label Properties,
+    ''' usable again, closes on OK.
+    ''' </summary>
+    <Fact>
+    Public Sub LabelPropertiesBrowseToAPredefinedStock()
+        ' The stock is offered as a stock template of the user's (the shipped stocks lie beside the
+        ' program, not beside the test host).
+        Dim stocks As New Xml.XmlDocument, template As String = StockDefn.CustomStockDefinitionsFolderName & "address.ids"
+        stocks.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PredefinedLabelDefinitions.ids"))
+        stocks.DocumentElement.PrependChild(stocks.SelectSingleNode("//StockDefn[@LabelName='Address Labels 2.625 x 1 in']"))
+        Directory.CreateDirectory(StockDefn.CustomStockDefinitionsFolderName)
+        stocks.Save(template)
+        Dim main As frmMidaDexMain = NewMainWindow("")
+        Dim doc As New frmMidaDexDocument With {.MdiParent = main}
+        doc.Show()
+        Dim disabled As Boolean = False
+        Try
+            WithDialogsAnswered(Sub() main.miEditProperties.PerformClick(),
+                                Function(f As Form)
+                                    If TypeOf f Is frmDDCanvas Then
+                                        Click(f, "butChangeLabelSize")
+                                        ' Enabled again by the test if the stock dialog left it disabled, so that it closes.
+                                        disabled = Not f.Enabled
+                                        f.Enabled = True
+                                        Click(f, "butOK")
+                                    ElseIf TypeOf f Is frmLabelCreationWizardStockDefinition Then
+                                        Click(f, "butPickAPredefinedLabel")
+                                    ElseIf TypeOf f Is frmLabelCreationWizardLabelStockPicker Then
+                                        CType(f.Controls.Find("cmboLabelProducts", True)(0), ComboBox).SelectedItem = "Sheet Labels"
+                                        CType(f.Controls.Find("lstLabelNames", True)(0), ListBox).SelectedItem = "Address Labels 2.625 x 1 in - 30 per Letter sheet, 3 across 10 down"
+                                        Click(f, "butNext")
+                                    Else
+                                        Return False
+                                    End If
+                                    Return True
+                                End Function)
+            Dim stock As StockDefn = doc.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition
+            Assert.False(disabled, "Label Properties stayed disabled after Browse")
+            Assert.Equal("189x72 3x10", stock.LabelWidth & "x" & stock.LabelHeight & " " & stock.ColsPerPage & "x" & stock.RowsPerPage)
+        Finally
+            CloseMainWindow(main)
+            File.Delete(template)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AMissingStartFileIsReportedNotOpened()
         Dim main As frmMidaDexMain = Nothing
