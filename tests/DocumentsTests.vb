@@ -112,6 +112,7 @@ Public Class DocumentsTests
     ''' <summary>
     ''' A label with a text and a barcode saved (Save As) and closed, then opened again from File Open,
     ''' from the File menu's recent files or as the start argument: the same elements with the same values.
+    ''' At the start the splash closes once the window is up, also after the controls' reminder.
     ''' </summary>
     <Theory>
     <InlineData("Open")>
@@ -154,7 +155,21 @@ Public Class DocumentsTests
                                         End Sub)
                 Case Else
                     CloseMainWindow(main)
+                    ' As the program starts: the splash shows, and the controls' reminder is due as
+                    ' the document's barcode loads; the splash must close once the window is up.
+                    Dim splash As New frmSplash
+                    splash.Show()
+                    ' Its close timer ticks often, so that a tick comes while the reminder is up.
+                    splash.tmrClose.Interval = 10
+                    Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\MidaDex.com\FormsControl").SetValue("Demo Version", 0)
                     main = NewMainWindow(file)
+                    Dim waited As Date = Date.Now
+                    While Not splash.IsDisposed AndAlso Date.Now < waited.AddSeconds(5)
+                        Application.DoEvents() : Threading.Thread.Sleep(20)
+                    End While
+                    Dim closed As Boolean = splash.IsDisposed
+                    splash.Dispose()
+                    Assert.True(closed, "The splash stayed")
             End Select
             Assert.Equal(before, Elements(CType(main.MdiChildren.Single(), frmMidaDexDocument)))
         Finally
