@@ -784,11 +784,12 @@ WriteError:
             MsgBox("This should not be seen is wizard mode")
             Exit Sub
         End If
-        ' Not reachable in wizard mode. The form hides, hands over to the stock chooser, and is
-        ' disposed when the chooser returns.
+        ' Not reachable in wizard mode. The form hides, hands over to the stock chooser, and ends
+        ' its dialog with Cancel when the chooser returns; the caller disposes it. (Disposed here,
+        ' under Mono it never raised the closing that enables the windows its dialog disabled.)
         Me.Hide()
         Me.mPrintOptions.LabelStockDefinition.choose(False)
-        Me.Dispose()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
 
