@@ -221,21 +221,29 @@ Public Class DocumentsTests
     End Sub
 
     ''' <summary>
-    ''' New with the printer PDF and the shipped stock "A4 Labels 70 x 37 mm": the printer knows the
-    ''' stock's A4 paper, so the wizard makes a label of that stock on it. The picker reads the shipped
-    ''' stocks beside the running program, which here is the test host, so the stock, as shipped, is
-    ''' given to it as the user's stock template.
+    ''' The shipped stock labelName, as shipped, offered as the user's stock template (the picker
+    ''' reads the shipped stocks beside the running program, which here is the test host); returns
+    ''' the template's file.
     ''' </summary>
-    <Fact>
-    Public Sub NewMakesALabelOnTheShippedA4Stock()
+    Private Shared Function OfferedAsUserStock(ByVal labelName As String) As String
         Dim shipped As New Xml.XmlDocument
         shipped.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PredefinedLabelDefinitions.ids"))
-        For Each other As Xml.XmlNode In shipped.SelectNodes("//StockDefn[@LabelName!='A4 Labels 70 x 37 mm']").Cast(Of Xml.XmlNode)().ToList()
+        For Each other As Xml.XmlNode In shipped.SelectNodes("//StockDefn[@LabelName!='" & labelName & "']").Cast(Of Xml.XmlNode)().ToList()
             other.ParentNode.RemoveChild(other)
         Next
         Directory.CreateDirectory(StockDefn.CustomStockDefinitionsFolderName)
-        Dim template As String = StockDefn.CustomStockDefinitionsFolderName & "midadex-test-a4.ids"
+        Dim template As String = StockDefn.CustomStockDefinitionsFolderName & "midadex-test.ids"
         shipped.Save(template)
+        Return template
+    End Function
+
+    ''' <summary>
+    ''' New with the printer PDF and the shipped stock "A4 Labels 70 x 37 mm": the printer knows the
+    ''' stock's A4 paper, so the wizard makes a label of that stock on it.
+    ''' </summary>
+    <Fact>
+    Public Sub NewMakesALabelOnTheShippedA4Stock()
+        Dim template As String = OfferedAsUserStock("A4 Labels 70 x 37 mm")
         Dim main As frmMidaDexMain = Nothing
         Dim msgs = WithDialogsAnswered(Sub()
                                            main = NewMainWindow("")
@@ -287,13 +295,7 @@ Public Class DocumentsTests
     ''' </summary>
     <Fact>
     Public Sub LabelPropertiesBrowseToAPredefinedStock()
-        ' The stock is offered as a stock template of the user's (the shipped stocks lie beside the
-        ' program, not beside the test host).
-        Dim stocks As New Xml.XmlDocument, template As String = StockDefn.CustomStockDefinitionsFolderName & "address.ids"
-        stocks.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PredefinedLabelDefinitions.ids"))
-        stocks.DocumentElement.PrependChild(stocks.SelectSingleNode("//StockDefn[@LabelName='Address Labels 2.625 x 1 in']"))
-        Directory.CreateDirectory(StockDefn.CustomStockDefinitionsFolderName)
-        stocks.Save(template)
+        Dim template As String = OfferedAsUserStock("Address Labels 2.625 x 1 in")
         Dim main As frmMidaDexMain = NewMainWindow("")
         Dim doc As New frmMidaDexDocument With {.MdiParent = main}
         doc.Show()
