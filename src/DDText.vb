@@ -447,6 +447,10 @@ Err_Renamed:
                 Exit Sub
             End If
         End If
+        ' Mono's GDI+ sizes a font in points for 96 dpi whatever the graphics' dpi, so there the
+        ' text is drawn with the font in the graphics' pixels (on a 300 dpi printer it was a third).
+        Dim pointsFont As Font = mFont
+        If DDCanvas.noMetafileRecording Then mFont = New Font(mFont.FontFamily, mFont.SizeInPoints * g.DpiY / 72, mFont.Style, GraphicsUnit.Pixel)
         textBrush = New SolidBrush(FontColor)
         g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         g.TextContrast = 3
@@ -655,8 +659,10 @@ Err_Renamed:
         g.ResetTransform()
         g.PageUnit = oldPageUnit
         stopResize = False
+        mFont = pointsFont
         Exit Sub
 Err_Renamed:
+        If pointsFont IsNot Nothing Then mFont = pointsFont
         errorOut("DDText:drawSelf", False, True, 0, Nothing)
     End Sub
 

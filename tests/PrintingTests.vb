@@ -302,6 +302,29 @@ Public Class PrintingTests
         Assert.Contains("MIDADEX-PRINT", read)
     End Sub
 
+    ' A text prints at its size: its ink on the page (here the preview's) is about as wide as the
+    ' element (Mono's GDI+ sized a font in points for 96 dpi whatever the page's dpi, so the
+    ' printer's 300 dpi printed it at a third, and the preview drew it a third too large).
+    <Fact>
+    Public Sub TextPrintsAtItsSize()
+        Dim layout As PrintOptions = NewDocument()
+        Dim text As DDText = Nothing
+        AsUser(Sub()
+                   text = layout.LabelComponent1.DDCanvas1.addText()
+                   text(1) = "MMMMMMMM"
+                   text.validateSettings()
+               End Sub)
+        Dim page As Bitmap = PreviewPages(layout)(0)
+        Dim dpi As Double = page.Width / 8.5, left As Integer = page.Width, right As Integer = 0
+        For x As Integer = CInt(0.25 * dpi) To CInt(2.75 * dpi)
+            For y As Integer = CInt(0.5 * dpi) To CInt((0.5 + text.componentHeight / 72) * dpi)
+                Dim p As Color = page.GetPixel(x, y)
+                If p.R < 60 And p.G < 60 And p.B < 60 Then left = Math.Min(left, x) : right = Math.Max(right, x)
+            Next
+        Next
+        Assert.InRange((right - left) / dpi * 72, 0.85 * text.componentWidth, text.componentWidth)
+    End Sub
+
     ' File > Printer Selection opens the print options as the printer dialog, on the queue PDF.
     <Fact>
     Public Sub PrinterSelectionOpensThePrinterDialog()
