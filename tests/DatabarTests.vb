@@ -147,10 +147,9 @@ Public Class DatabarTests
     End Sub
 
     ''' <summary>
-    ''' Issue 22: a DataBar added from the Edit menu takes its value in its dialog, and the Composites
+    ''' A DataBar added from the Edit menu takes its value in its dialog, and the Composites
     ''' tab's data when the user gives some; Copy and Paste (the blueprint a saved label holds) keep
-    ''' them. The copy draws its DataBar, linked (ZXingReader's leading 1) when composite. A symbol
-    ''' the demo marks is drawn again in the next second.
+    ''' them. The copy draws its DataBar, linked (ZXingReader's leading 1) when composite.
     ''' </summary>
     <Theory>
     <InlineData("", "01234567890128")>
@@ -183,18 +182,7 @@ Public Class DatabarTests
                                       main.miEditPaste.PerformClick()
                                   End Sub)
             Dim copy As DDSubComponent = CType(doc.DesignSpace1.DDCanvas1.containedDDComponents()(2), DDComponent).DdSubComponent1
-            For attempt As Integer = 1 To 3
-                Dim picture As New Bitmap(CInt(copy.componentWidth * 96 / 72), CInt(copy.componentHeight * 96 / 72))
-                picture.SetResolution(96, 96)
-                Using g As Graphics = Graphics.FromImage(picture)
-                    g.Clear(Color.White)
-                    g.PageUnit = GraphicsUnit.Point
-                    copy.drawSelf(g, 0, 0, False)
-                End Using
-                texts = ReadBack(picture, "DataBar")
-                If texts.Count > 0 Then Exit For
-                Threading.Thread.Sleep(1001 - Date.Now.Millisecond)
-            Next
+            texts = ReadElementBack(copy, "DataBar")
         Finally
             doc.bAllDesignChangesSaved = True
             AnsweringDialogs(Sub() main.Dispose())

@@ -206,19 +206,7 @@ Public Class EditingTests
             Dim element As DDSubComponent = Canvas.getPrimarySelectedComponent().DdSubComponent1
             Assert.True(element.componentWidth > 0 And element.componentHeight > 0, element.componentWidth & "x" & element.componentHeight)
             Assert.False(element.doNotDrawMe)
-            For attempt As Integer = 1 To 3
-                ' At the screen's 96 dpi, as on the canvas.
-                Dim picture As New Bitmap(CInt(element.componentWidth * 96 / 72), CInt(element.componentHeight * 96 / 72))
-                picture.SetResolution(96, 96)
-                Using g As Graphics = Graphics.FromImage(picture)
-                    g.Clear(Color.White)
-                    g.PageUnit = GraphicsUnit.Point
-                    element.drawSelf(g, 0, 0, False)
-                End Using
-                texts = ReadBack(picture)
-                If expected Is Nothing OrElse texts.Count > 0 Then Exit For
-                Threading.Thread.Sleep(1001 - Date.Now.Millisecond)
-            Next
+            texts = ReadElementBack(element, once:=expected Is Nothing)
                                       End Sub))
         If expected Is Nothing Then Assert.Empty(texts) Else Assert.EndsWith(expected, Assert.Single(texts))
     End Sub
