@@ -659,10 +659,10 @@ Err_Renamed:
         g.ResetTransform()
         g.PageUnit = oldPageUnit
         stopResize = False
-        mFont = pointsFont
+        If mFont IsNot pointsFont Then mFont.Dispose() : mFont = pointsFont
         Exit Sub
 Err_Renamed:
-        If pointsFont IsNot Nothing Then mFont = pointsFont
+        If pointsFont IsNot Nothing AndAlso mFont IsNot pointsFont Then mFont.Dispose() : mFont = pointsFont
         errorOut("DDText:drawSelf", False, True, 0, Nothing)
     End Sub
 
