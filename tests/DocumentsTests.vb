@@ -67,6 +67,26 @@ Public Class DocumentsTests
                End Function
     End Function
 
+    ''' <summary>
+    ''' File > New from a new main window (main): fill sets each form that opens as the user does,
+    ''' and each page of the wizard then goes on with Next. Returns the messages shown.
+    ''' </summary>
+    Private Shared Function NewThroughTheWizard(ByRef main As frmMidaDexMain, ByVal fill As Action(Of Form)) As List(Of String)
+        Dim made As frmMidaDexMain = Nothing
+        Dim msgs = WithDialogsAnswered(Sub()
+                                           made = NewMainWindow("")
+                                           made.OpenNewDocument()
+                                       End Sub,
+                                       Function(f As Form)
+                                           fill(f)
+                                           If Not TypeOf f Is frmLabelCreationWizardTemplate Then Return False
+                                           Click(f, "butNext")
+                                           Return True
+                                       End Function)
+        main = made
+        Return msgs
+    End Function
+
     Private Shared Function NewMainWindow(ByVal fileName As String) As frmMidaDexMain
         MidaDexApp.registryUseRibbonsTheme = False
         Dim main As New frmMidaDexMain(fileName)
@@ -186,22 +206,15 @@ Public Class DocumentsTests
     <Fact>
     Public Sub NewRunsTheWizardToAnEmptyLabelOfTheChosenStock()
         Dim main As frmMidaDexMain = Nothing
-        WithDialogsAnswered(Sub()
-                                main = NewMainWindow("")
-                                main.OpenNewDocument()
-                            End Sub,
-                            Function(f As Form)
-                                If TypeOf f Is frmLabelCreationWizardStockDefinition Then
-                                    CType(f.Controls.Find("ckLabelSizeAutomatic", True)(0), CheckBox).Checked = False
-                                    f.Controls.Find("nudColsPerPage", True)(0).Text = "3"
-                                    f.Controls.Find("nudRowsPerPage", True)(0).Text = "10"
-                                    f.Controls.Find("nbLabelWidth", True)(0).Text = "2.5"
-                                    f.Controls.Find("nbLabelHeight", True)(0).Text = "1"
-                                End If
-                                If Not TypeOf f Is frmLabelCreationWizardTemplate Then Return False
-                                Click(f, "butNext")
-                                Return True
-                            End Function)
+        NewThroughTheWizard(main, Sub(f As Form)
+                                      If TypeOf f Is frmLabelCreationWizardStockDefinition Then
+                                          CType(f.Controls.Find("ckLabelSizeAutomatic", True)(0), CheckBox).Checked = False
+                                          f.Controls.Find("nudColsPerPage", True)(0).Text = "3"
+                                          f.Controls.Find("nudRowsPerPage", True)(0).Text = "10"
+                                          f.Controls.Find("nbLabelWidth", True)(0).Text = "2.5"
+                                          f.Controls.Find("nbLabelHeight", True)(0).Text = "1"
+                                      End If
+                                  End Sub)
         Try
             Dim doc As frmMidaDexDocument = CType(main.MdiChildren.Single(), frmMidaDexDocument)
             Dim stock As StockDefn = doc.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition
@@ -245,23 +258,16 @@ Public Class DocumentsTests
     Public Sub NewMakesALabelOnTheShippedA4Stock()
         Dim template As String = OfferedAsUserStock("A4 Labels 70 x 37 mm")
         Dim main As frmMidaDexMain = Nothing
-        Dim msgs = WithDialogsAnswered(Sub()
-                                           main = NewMainWindow("")
-                                           main.OpenNewDocument()
-                                       End Sub,
-                                       Function(f As Form)
-                                           If TypeOf f Is frmLabelCreationWizardOptions Then
-                                               CType(f, frmLabelCreationWizardOptions).rbLabelStockPredefined.Checked = True
-                                               CType(f, frmLabelCreationWizardOptions).cmboPrinter.SelectedItem = "PDF"
-                                           ElseIf TypeOf f Is frmLabelCreationWizardLabelStockPicker Then
-                                               Dim picker = CType(f, frmLabelCreationWizardLabelStockPicker)
-                                               picker.cmboLabelProducts.SelectedItem = "Sheet Labels"
-                                               picker.lstLabelNames.SelectedIndex = picker.lstLabelNames.FindString("A4 Labels 70 x 37 mm")
-                                           End If
-                                           If Not TypeOf f Is frmLabelCreationWizardTemplate Then Return False
-                                           Click(f, "butNext")
-                                           Return True
-                                       End Function)
+        Dim msgs = NewThroughTheWizard(main, Sub(f As Form)
+                                                 If TypeOf f Is frmLabelCreationWizardOptions Then
+                                                     CType(f, frmLabelCreationWizardOptions).rbLabelStockPredefined.Checked = True
+                                                     CType(f, frmLabelCreationWizardOptions).cmboPrinter.SelectedItem = "PDF"
+                                                 ElseIf TypeOf f Is frmLabelCreationWizardLabelStockPicker Then
+                                                     Dim picker = CType(f, frmLabelCreationWizardLabelStockPicker)
+                                                     picker.cmboLabelProducts.SelectedItem = "Sheet Labels"
+                                                     picker.lstLabelNames.SelectedIndex = picker.lstLabelNames.FindString("A4 Labels 70 x 37 mm")
+                                                 End If
+                                             End Sub)
         Try
             Assert.Empty(msgs)
             Dim layout As PrintOptions = CType(main.MdiChildren.Single(), frmMidaDexDocument).DesignSpace1.LabelComponent1.PrintingLayout
