@@ -578,10 +578,12 @@ L0:
             'fix for QA-247; originally code draws metafile with wrong offset; it should draw metafile from 0 to infinity (width and height) based on scroll position;
             If noMetafileRecording Then
                 ' The parts draw themselves where the metafile would have put them: zoomed,
-                ' scrolled and cut at the label's edges.
+                ' scrolled and cut at the label's edges. The cut is set in pixels before the
+                ' zoom, as libgdiplus works a clip out again in the page unit of the moment when
+                ' a part changes the transform, and the parts draw in pixels.
+                backgroundGraphics.SetClip(New RectangleF(-offsetX * canvasZoom, -offsetY * canvasZoom, drawHeight * canvasZoom, drawWidth * canvasZoom))
                 backgroundGraphics.PageUnit = GraphicsUnit.Point
                 backgroundGraphics.ScaleTransform(canvasZoom, canvasZoom)
-                backgroundGraphics.SetClip(New RectangleF(-mDesignSpace.ScrollX_Offset_pts, -mDesignSpace.ScrollY_Offset_pts, componentWidth, componentHeight))
                 drawPartsDirectly(backgroundGraphics, -mDesignSpace.ScrollX_Offset_pts, -mDesignSpace.ScrollY_Offset_pts)
                 backgroundGraphics.ResetClip()
                 backgroundGraphics.ResetTransform()

@@ -317,4 +317,34 @@ Public Class EditingTests
                             End Sub)
         Assert.StartsWith("AB12", Assert.Single(texts))
     End Sub
+
+    ''' <summary>
+    ''' A DataBar in the label's lower right corner shows on the canvas scrolled to it, at 100 % and
+    ''' 200 % (under Mono the canvas cut the label at three quarters of its width and height once a
+    ''' part changed the transform). A symbol the demo marks is drawn again in the next second.
+    ''' </summary>
+    <Fact>
+    Public Sub CanvasShowsTheLabelsLowerRightCorner()
+        main.miEditAddItemBarcodeRSS.PerformClick()
+        Dim b As DDSubComponent = Canvas.getPrimarySelectedComponent().DdSubComponent1
+        b.componentLocation(False) = New exactPoint(Canvas.componentWidth - b.componentWidth, Canvas.componentHeight - b.componentHeight)
+        For Each zoomed As Boolean In {False, True}
+            If zoomed Then main.miViewZoomIn.PerformClick()
+            ' Scrolled to the end as a user drags each scroll bar there.
+            For Each bar As ScrollBar In {doc.DesignSpace1.HScrollBar1, doc.DesignSpace1.VScrollBar1}
+                bar.Value = bar.Maximum - bar.LargeChange + 1
+                GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, {New ScrollEventArgs(ScrollEventType.EndScroll, bar.Value)})
+            Next
+            Dim texts As New List(Of String)
+            For attempt As Integer = 1 To 3
+                Dim shown As New Bitmap(Canvas.Width, Canvas.Height)
+                Canvas.DrawToBitmap(shown, Canvas.ClientRectangle)
+                texts = ReadBack(shown)
+                If texts.Count > 0 Then Exit For
+                Threading.Thread.Sleep(1001 - Date.Now.Millisecond)
+                Canvas.updateBackground(True)
+            Next
+            Assert.EndsWith("Text", Assert.Single(texts))
+        Next
+    End Sub
 End Class
