@@ -49,8 +49,9 @@ Partial Public Class DDCanvas
         ComponentGraphics.PageUnit = GraphicsUnit.Point
 
 
-        ' The label color is filled first so that transparent areas of the parts show it.
-        ComponentGraphics.FillRectangle(New SolidBrush(labelColor), New Rectangle(0, 0, CInt(componentWidth), CInt(componentHeight)))
+        ' The label color is filled first, over the whole label, so that transparent areas of the
+        ' parts show it (a strip left transparent printed the label black under Mono).
+        ComponentGraphics.FillRectangle(New SolidBrush(labelColor), New RectangleF(0, 0, componentWidth, componentHeight))
 
         Dim ddcomp As DDComponent
         Dim drawFont As New Font("Arial", 10, FontStyle.Italic, GraphicsUnit.Pixel)

@@ -239,6 +239,37 @@ Public Class PrintingTests
         Assert.Equal(1, layout.LabelComponent1.DDCanvas1.currentLabelNumber)
     End Sub
 
+    ''' <summary>
+    ''' Prints from main's File > Print (enabled, as are the toolbar's and the orb's Print, while CUPS
+    ''' runs) through the options fill gives, to the PDF queue; returns cups-pdf's single page at dpi
+    ''' and the job's number (job_N in the PDF's name).
+    ''' </summary>
+    Private Shared Function PrintedPage(ByVal main As frmMidaDexMain, ByVal fill As Action(Of Form, Integer), ByVal dpi As Integer, ByRef job As String) As Bitmap
+        Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As String() = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {})
+        AsUser(Sub()
+                   main.miFile.PerformSelect()
+                   Assert.True(main.miFilePrint.Enabled And main.tbPrint.Enabled And main.ribOrbMenuItemPrint.Enabled)
+                   main.miFilePrint.PerformClick()
+               End Sub, fill)
+        Dim pdf As String = Nothing
+        For i As Integer = 1 To 60
+            pdf = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf").Except(before).FirstOrDefault(), Nothing)
+            If pdf IsNot Nothing AndAlso New FileInfo(pdf).Length > 0 Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.NotNull(pdf)
+        Threading.Thread.Sleep(1000)
+        job = Text.RegularExpressions.Regex.Match(pdf, "job_(\d+)\.pdf$").Groups(1).Value
+        Dim prefix As String = Path.Combine(Path.GetTempPath(), "midadex-print-" & job)
+        Run("pdftoppm", "-r " & dpi & " -png """ & pdf & """ """ & prefix & """")
+        Dim pages As String() = Directory.GetFiles(Path.GetTempPath(), "midadex-print-" & job & "-*.png")
+        Assert.Single(pages)
+        Dim page As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(pages(0))))
+        IO.File.Delete(pages(0))
+        Return page
+    End Function
+
     ' Printed from the main window's File > Print (enabled, as are the toolbar's and the orb's Print,
     ' while CUPS runs), through its options dialog, to the PDF queue: the job carries the copies,
     ' the PDF page shows labels 1 to 5 from place 2 on, as the preview does, and the QR code on them
@@ -256,37 +287,15 @@ Public Class PrintingTests
         ' print whose codes don't read is printed again.
         Dim read As New List(Of String)
         For attempt As Integer = 1 To 3
-            Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-            Dim before As String() = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {})
+            Dim job As String = Nothing
+            Dim page As Bitmap = PrintedPage(main, Options("1", "5", 2, 2), 200, job)
 
-            AsUser(Sub()
-                       main.miFile.PerformSelect()
-                       Assert.True(main.miFilePrint.Enabled And main.tbPrint.Enabled And main.ribOrbMenuItemPrint.Enabled)
-                       main.miFilePrint.PerformClick()
-                   End Sub, Options("1", "5", 2, 2))
-
-            Dim pdf As String = Nothing
-            For i As Integer = 1 To 60
-                pdf = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf").Except(before).FirstOrDefault(), Nothing)
-                If pdf IsNot Nothing AndAlso New FileInfo(pdf).Length > 0 Then Exit For
-                Threading.Thread.Sleep(500)
-            Next
-            Assert.NotNull(pdf)
-            Threading.Thread.Sleep(1000)
-
-            ' cups-pdf writes one copy; the copies are the job's, as CUPS holds them (job_N in the name).
-            Dim job As String = Text.RegularExpressions.Regex.Match(pdf, "job_(\d+)\.pdf$").Groups(1).Value
+            ' cups-pdf writes one copy; the copies are the job's, as CUPS holds them.
             Dim query As String = Path.GetTempFileName()
             File.WriteAllText(query, "{ OPERATION Get-Job-Attributes GROUP operation-attributes-tag ATTR charset attributes-charset utf-8 ATTR naturalLanguage attributes-natural-language en ATTR uri printer-uri $uri ATTR integer job-id $job ATTR keyword requested-attributes copies DISPLAY copies }")
             Assert.Equal("2", Run("ipptool", "-d job=" & job & " ipp://localhost/printers/PDF " & query).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Last().Trim())
             IO.File.Delete(query)
 
-            Dim prefix As String = Path.Combine(Path.GetTempPath(), "midadex-print-" & job)
-            Run("pdftoppm", "-r 200 -png """ & pdf & """ """ & prefix & """")
-            Dim pages As String() = Directory.GetFiles(Path.GetTempPath(), "midadex-print-" & job & "-*.png")
-            Assert.Single(pages)
-            Dim page As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(pages(0))))
-            IO.File.Delete(pages(0))
             Assert.Equal(1700, page.Width) ' Letter, as the stock says
             Assert.Equal("011111000000", Places(page))
             Assert.Equal({"011111000000"}, PreviewPages(layout).Select(Function(b) Places(b)))
@@ -300,6 +309,64 @@ Public Class PrintingTests
             If read.Contains("MIDADEX-PRINT") Then Exit For
         Next
         Assert.Contains("MIDADEX-PRINT", read)
+    End Sub
+
+    ' Labels that hold only matrix symbols print as drawn: labels 1 and 2 of an A4 sheet of 70 x 37 mm
+    ' labels, two symbols side by side on each, printed from File > Print at least three times, are
+    ' never black, and each symbol reads back from one of the PDF pages (the controls and the
+    ' printed label mark some drawings DEMO, which a symbol need not survive). Under Mono a label
+    ' whose colour left a strip of its picture transparent printed as a black rectangle.
+    <Theory>
+    <InlineData("Aztec", "Aztec")>
+    <InlineData("Maxicode", "MaxiCode -ispure")>
+    <InlineData("DataMatrix", "DataMatrix")>
+    Public Sub MatrixSymbolsPrintAsDrawn(ByVal kind As String, ByVal format As String)
+        Dim layout As PrintOptions = NewDocument()
+        Dim canvas As DDCanvas = layout.LabelComponent1.DDCanvas1
+        Dim main As frmMidaDexMain = CType(canvas.ParentForm.MdiParent, frmMidaDexMain)
+        Dim symbols As New List(Of DDSubComponent)
+        AsUser(Sub()
+                   Assert.True(layout.LabelStockDefinition.setDimensions(3, 8, 7, 3.7, 0, 0.04, 0, 0.04, 0, 0, 21, 29.7, "A4", supportedUnits.cm, False))
+                   Assert.True(layout.attemptToSetPageSizeForCurrentPrinter(layout.LabelStockDefinition.PaperSize))
+                   canvas.labelColor = Color.White
+                   For Each half As String In {"left", "right"}
+                       CType(Inner(main, "miEditAddItemBarcode" & kind), MenuItem).PerformClick()
+                       Dim symbol As DDSubComponent = canvas.getPrimarySelectedComponent().DdSubComponent1
+                       CType(symbol, DDLinkedSubComponent)(1) = kind & " " & half
+                       If half = "right" Then symbol.componentLocation(False) = New exactPoint(canvas.componentWidth / 2, 0)
+                       symbols.Add(symbol)
+                   Next
+               End Sub)
+        Dim unread As New HashSet(Of String)
+        For Each label As Integer In {0, 1}
+            For Each symbol As DDSubComponent In symbols
+                unread.Add(label & " " & CType(symbol, DDLinkedSubComponent)(1))
+            Next
+        Next
+        For attempt As Integer = 1 To 6
+            Dim page As Bitmap = PrintedPage(main, Options("1", "2"), 300, Nothing)
+            For Each label As Integer In {0, 1}
+                Dim dark As Integer = 0
+                For i As Integer = 1 To 19
+                    For j As Integer = 1 To 9
+                        If page.GetPixel(CInt((label * 7 + 7 * i / 20) / 2.54 * 300), CInt((0.04 + 3.7 * j / 10) / 2.54 * 300)).GetBrightness() < 0.5 Then dark += 1
+                    Next
+                Next
+                Assert.True(dark < 150, "label " & (label + 1) & " of print " & attempt & " is black")
+                For Each symbol As DDSubComponent In symbols
+                    ' The element's place and 20 px more: the controls draw a little right of and below its corner.
+                    Dim place As New Rectangle(CInt((label * 7 / 2.54 + symbol.componentLeft / 72) * 300), CInt((0.04 / 2.54 + symbol.componentTop / 72) * 300), CInt(symbol.componentWidth / 72 * 300) + 20, CInt(symbol.componentHeight / 72 * 300) + 20)
+                    Using picture As Bitmap = page.Clone(place, page.PixelFormat)
+                        Dim text As String = TestSupport.ReadBack(picture, format).FirstOrDefault()
+                        If text IsNot Nothing Then unread.Remove(label & " " & text.Substring(text.LastIndexOf(kind)))
+                    End Using
+                Next
+            Next
+            If unread.Count = 0 AndAlso attempt >= 3 Then Exit For
+            ' The next print in another second.
+            Threading.Thread.Sleep(1001 - Date.Now.Millisecond)
+        Next
+        Assert.Empty(unread)
     End Sub
 
     ' A text prints at its size: its ink on the page (here the preview's) is about as wide as the
