@@ -298,6 +298,13 @@ Public Class EditingTests
         Assert.Equal(2 * image.componentHeight, image.componentWidth)
     End Sub
 
+    ''' <summary>The canvas's drawing, as the screen shows it.</summary>
+    Private Function CanvasShown() As Bitmap
+        Dim shown As New Bitmap(Canvas.Width, Canvas.Height)
+        Canvas.DrawToBitmap(shown, Canvas.ClientRectangle)
+        Return shown
+    End Function
+
     ''' <summary>
     ''' After the dialog's OK the canvas shows the new symbol, not the first drawing (Code 39 can't
     ''' take the default value's lower case).
@@ -311,9 +318,7 @@ Public Class EditingTests
                    End Sub, Sub()
                                 main.miEditAddItemBarcodeLinear.PerformClick()
                                 main.miEditProperties.PerformClick()
-                                Dim shown As New Bitmap(Canvas.Width, Canvas.Height)
-                                Canvas.DrawToBitmap(shown, Canvas.ClientRectangle)
-                                texts = ReadBack(shown, "Code39")
+                                texts = ReadBack(CanvasShown(), "Code39")
                             End Sub)
         Assert.StartsWith("AB12", Assert.Single(texts))
     End Sub
@@ -321,7 +326,7 @@ Public Class EditingTests
     ''' <summary>
     ''' A DataBar in the label's lower right corner shows on the canvas scrolled to it, at 100 % and
     ''' 200 % (under Mono the canvas cut the label at three quarters of its width and height once a
-    ''' part changed the transform). A symbol the demo marks is drawn again in the next second.
+    ''' part changed the transform).
     ''' </summary>
     <Fact>
     Public Sub CanvasShowsTheLabelsLowerRightCorner()
@@ -335,16 +340,10 @@ Public Class EditingTests
                 bar.Value = bar.Maximum - bar.LargeChange + 1
                 GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, {New ScrollEventArgs(ScrollEventType.EndScroll, bar.Value)})
             Next
-            Dim texts As New List(Of String)
-            For attempt As Integer = 1 To 3
-                Dim shown As New Bitmap(Canvas.Width, Canvas.Height)
-                Canvas.DrawToBitmap(shown, Canvas.ClientRectangle)
-                texts = ReadBack(shown)
-                If texts.Count > 0 Then Exit For
-                Threading.Thread.Sleep(1001 - Date.Now.Millisecond)
-                Canvas.updateBackground(True)
-            Next
-            Assert.EndsWith("Text", Assert.Single(texts))
+            Assert.EndsWith("Text", Assert.Single(ReadDrawnBack(Function()
+                                                                    Canvas.updateBackground(True)
+                                                                    Return CanvasShown()
+                                                                End Function)))
         Next
     End Sub
 End Class
