@@ -173,11 +173,11 @@ errorHandler:
     ''' the graphics switched to Pixel and the offsets converted to device pixels.
     ''' </summary>
     Public Overrides Sub drawSelf(ByVal g As System.Drawing.Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
+        Dim oldPageUnit As GraphicsUnit = g.PageUnit
         Try
 
             ' The value "NULL" means there is no data, and nothing is drawn.
             If Me.Value(1) = "NULL" Then Exit Sub
-            Dim oldPageUnit As GraphicsUnit = g.PageUnit
             If g.PageUnit <> GraphicsUnit.Pixel Then
                 If g.PageUnit = GraphicsUnit.Point Then
                     g.PageUnit = GraphicsUnit.Pixel
@@ -202,7 +202,10 @@ errorHandler:
             g.PageUnit = oldPageUnit
         Catch ex As Exception
             ' When painting fails, the error text is drawn where the barcode would be.
-            g.DrawString(ex.Message, New System.Drawing.Font("ARIAL", 12), New SolidBrush(Color.Black), xOffset, yOffset)
+            Using errFont As New System.Drawing.Font("ARIAL", 12), errBrush As New SolidBrush(Color.Black)
+                g.DrawString(ex.Message, errFont, errBrush, xOffset, yOffset)
+            End Using
+            g.PageUnit = oldPageUnit
 
         End Try
 
@@ -388,6 +391,7 @@ errorHandler:
             stopPaint = False
 
         Catch ex As Exception
+            stopPaint = False
             errorOut("DDBarcode_Aztec:validateSettings", False, True, 0, Nothing)
         End Try
     End Sub
@@ -412,6 +416,7 @@ errorHandler:
     Public Overrides Sub showPropertyWindow()
         On Error GoTo errorHandler
         ' A new dialog is created on every call. The field keeps it so Dispose can release it.
+        If propertyWindow_DDSubComponent IsNot Nothing Then propertyWindow_DDSubComponent.Dispose()
         propertyWindow_DDSubComponent = New frmDDBarCode_Aztec(Me)
 
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)

@@ -176,10 +176,10 @@ errorHandler:
 
     Public Overrides Sub drawSelf(ByVal g As System.Drawing.Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
         'all distances should be adjusted by xOffset and yOffset
+        Dim originalUnit As System.Drawing.GraphicsUnit = g.PageUnit
         Try
             ' A value of "NULL" draws nothing.
             If Value = "NULL" Then Exit Sub
-            Dim originalUnit As System.Drawing.GraphicsUnit = g.PageUnit
 
             Select Case g.PageUnit
                 'all distances are translated to pixel units
@@ -210,7 +210,10 @@ errorHandler:
         Catch ex As Exception
             ' On failure, the message is drawn where the barcode would be, at the offsets as
             ' converted so far.
-            g.DrawString(ex.Message, New Font("ARIAL", 12), New SolidBrush(Color.Black), xOffset, yOffset)
+            Using errFont As New Font("ARIAL", 12), errBrush As New SolidBrush(Color.Black)
+                g.DrawString(ex.Message, errFont, errBrush, xOffset, yOffset)
+            End Using
+            g.PageUnit = originalUnit
         End Try
     End Sub
 
