@@ -487,12 +487,11 @@ err_:
 #End Region
 
     Public Overrides Sub drawSelf(ByVal g As Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
+        Dim oldUnit As System.Drawing.GraphicsUnit = g.PageUnit
         Try
             ' Me(1) equal to "NULL" means there is no data, so nothing is drawn.
             If Me(1) = "NULL" Then Exit Sub
 
-            Dim oldUnit As System.Drawing.GraphicsUnit
-            oldUnit = g.PageUnit
             If g.PageUnit = Drawing.GraphicsUnit.Pixel Then
             ElseIf g.PageUnit = Drawing.GraphicsUnit.Point Then
                 g.PageUnit = Drawing.GraphicsUnit.Pixel
@@ -513,10 +512,13 @@ err_:
 
 
             Barcode1.PaintOnGraphics(g, xOffset, yOffset)
-            ' The caller's page unit is put back only after a successful paint.
+            ' The caller's page unit is put back here, or in the Catch once the error text is drawn.
             g.PageUnit = oldUnit
         Catch exp As Exception
-            g.DrawString(exp.Message, New Drawing.Font("ARIAL", 12), New SolidBrush(System.Drawing.Color.Black), xOffset, yOffset)
+            Using errFont As New Drawing.Font("ARIAL", 12), errBrush As New SolidBrush(System.Drawing.Color.Black)
+                g.DrawString(exp.Message, errFont, errBrush, xOffset, yOffset)
+            End Using
+            g.PageUnit = oldUnit
         End Try
     End Sub
     Protected Overrides Function updateMetaFile() As Metafile
@@ -725,6 +727,7 @@ err_:
         propertyWindow_DDSubComponent = New frmDDBarCode_Databar(Me)    'show the property window
 
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
         'force the component to update
         getCanvas.metaFileValid = False
         getCanvas.validateSettings(True, True)
