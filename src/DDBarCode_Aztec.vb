@@ -164,6 +164,7 @@ errorHandler:
             End If
             Exit Property
 errorHandler:
+            Barcode1.DoPaint = True
             errorOut("DDBarcode_Aztec:bluePrint", False, True, 0, Nothing)
         End Set
     End Property

@@ -139,7 +139,6 @@ Public Class DDBarCode_Databar
     Public Overrides WriteOnly Property bluePrint() As System.Xml.XmlNode
         Set(ByVal Value As System.Xml.XmlNode)
             ' Any failed conversion jumps to err_ and the remaining attributes are not read.
-            ' DoPaint is then not turned back on by this setter.
             On Error GoTo err_
             ' A node without child nodes is ignored, its attributes included.
             If Value.HasChildNodes Then
@@ -285,6 +284,7 @@ Public Class DDBarCode_Databar
             End If
             Exit Property
 err_:
+            Barcode1.DoPaint = True
             errorOut("DDBarCode_Databar:bluePrint", False, True, 0, Nothing)
         End Set
     End Property

@@ -132,6 +132,7 @@ Partial Public Class DDBarCode_QRCode
             End If
             Exit Property
 errorHandler:
+            Me.Barcode1.DoPaint = True
             Debugger.errorOut("DDBarcode_QRCode:bluePrint", False, True, 0, Nothing)
         End Set
     End Property
@@ -248,11 +249,11 @@ errorHandler:
     End Property
 
     Public Overrides Sub drawSelf(ByVal g As System.Drawing.Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
+        Dim originalPageUnit As GraphicsUnit = g.PageUnit
         Try
             ' A value of "NULL" means there is nothing to draw.
             If Me(1) = "NULL" Then Exit Sub
 
-            Dim originalPageUnit As GraphicsUnit
             ' The caller's page unit is put back at the end, after painting in pixels.
             originalPageUnit = g.PageUnit
             ' Do not allow this routine to function when the page unit is not set to pixels
@@ -293,7 +294,10 @@ errorHandler:
         Catch ex As Exception
             ' A failure is drawn as text where the barcode would be, instead of stopping the rest
             ' of the page from drawing.
-            g.DrawString(ex.Message, New Font("ARIAL", 12), New SolidBrush(Color.Black), xOffset, yOffset)
+            Using errorFont As New Font("ARIAL", 12), errorBrush As New SolidBrush(Color.Black)
+                g.DrawString(ex.Message, errorFont, errorBrush, xOffset, yOffset)
+            End Using
+            g.PageUnit = originalPageUnit
         End Try
 
     End Sub
@@ -515,6 +519,7 @@ ErrorHandler:
 
 
         ' Each call replaces the field with a new form. Dispose releases the last one.
+        If propertyWindow_DDSubComponent IsNot Nothing Then propertyWindow_DDSubComponent.Dispose()
         propertyWindow_DDSubComponent = New frmDDBarCode_QRCode(Me)
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
 

@@ -209,7 +209,8 @@ errorHandler:    Debugger.errorOut("DDBarcode_Maxicode:bluePrint", False, True, 
                 End With
             End If
             Exit Property
-errorHandler:    Debugger.errorOut("DDBarcode_Maxicode:bluePrint", False, True, 0, Nothing)
+errorHandler:    barcode1.DoPaint = True
+            Debugger.errorOut("DDBarcode_Maxicode:bluePrint", False, True, 0, Nothing)
         End Set
     End Property
 

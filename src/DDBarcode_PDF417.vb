@@ -147,6 +147,7 @@ errorHandler:
             End With
             Exit Property
 errorHandler:
+            Me.Barcode1.DoPaint = True
             errorOut("DDBarcode_PDF417:bluePrint")
         End Set
     End Property
