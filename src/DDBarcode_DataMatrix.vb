@@ -145,6 +145,7 @@ Partial Public Class DDBarcode_DataMatrix
 
             Exit Property
 errorOut:
+            Me.Barcode1.DoPaint = True
             errorOut("DDBarcode_DataMatrix:bluePrint", False, True, 0, Nothing)
         End Set
     End Property
@@ -262,12 +263,12 @@ errorOut:
     End Property
 
     Public Overrides Sub drawSelf(ByVal g As Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
+        Dim originalPageUnit As System.Drawing.GraphicsUnit = g.PageUnit
         Try
             ' The "NULL" value draws nothing at all.
             If Me.Value(1) = "NULL" Then
                 Exit Sub
             End If
-            Dim originalPageUnit As System.Drawing.GraphicsUnit = g.PageUnit
 
             If g.PageUnit = System.Drawing.GraphicsUnit.Pixel Then
                 'everything is fine
@@ -296,7 +297,11 @@ errorOut:
         Catch ex As Exception
             ' Rendering errors are drawn as text at the component's position instead of the
             ' barcode.
-            g.DrawString(ex.Message, New Font("ARIAL", 12), New System.Drawing.SolidBrush(Color.Black), xOffset, yOffset)
+            Using errFont As New Font("ARIAL", 12), errBrush As New System.Drawing.SolidBrush(Color.Black)
+                g.DrawString(ex.Message, errFont, errBrush, xOffset, yOffset)
+            End Using
+        Finally
+            g.PageUnit = originalPageUnit
         End Try
     End Sub
 
@@ -548,8 +553,11 @@ errorOut:
     Public Overrides Sub showPropertyWindow()
         On Error GoTo errorOut
 
-        ' A new dialog is created each time, replacing the last one; Dispose releases whichever is
-        ' held last.
+        ' A new dialog is created each time, disposing and replacing the last one; Dispose releases
+        ' whichever is held last.
+        If propertyWindow_DDSubComponent IsNot Nothing Then
+            propertyWindow_DDSubComponent.Dispose()
+        End If
         propertyWindow_DDSubComponent = New frmDDBarcode_DataMatrix(Me)
 
         ' The dialog is modal; the canvas is revalidated and redrawn only after it closes.
