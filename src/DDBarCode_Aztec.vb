@@ -309,6 +309,7 @@ errorHandler:
                     Me.metaFileValid = False
 
                     updateMetaFile()
+                    metaFileValid = False
 
                 Else
                     doNotDrawMe = False

@@ -617,6 +617,7 @@ err_:
                     Barcode1.CompositeData = Me(2)
                     metaFileValid = False
                     Me.updateMetaFile()
+                    Me.metaFileValid = False
                 Else
                     doNotDrawMe = False
                 End If

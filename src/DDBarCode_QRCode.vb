@@ -386,6 +386,7 @@ errorHandler:
                     Me.Barcode1.DataToEncode = Me(1)
                     Me.metaFileValid = False
                     Me.updateMetaFile()
+                    Me.metaFileValid = False
                     GoTo [continue]
                 Else
                     doNotDrawMe = False

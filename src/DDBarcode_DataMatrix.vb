@@ -414,6 +414,7 @@ errorOut:
                     Me.Barcode1.DataToEncode = Me.Value(1)
                     Me.metaFileValid = False
                     Me.updateMetaFile()
+                    Me.metaFileValid = False
                 Else
                     Me.doNotDrawMe = False
 

@@ -360,6 +360,7 @@ Public Class DDBarcode_Linear
                     Exit For
                 End If
             Next
+            minFont.Dispose()
 
             If fFontName = True Then
                 If Barcode1.Font.FontFamily.Name <> Value Then
@@ -432,8 +433,8 @@ Public Class DDBarcode_Linear
 
     Public Overrides WriteOnly Property bluePrint() As System.Xml.XmlNode
         Set(ByVal Value As System.Xml.XmlNode)
-            ' On any failure, parsing stops at that attribute. Attributes already applied stay
-            ' applied, and the error goes to Debugger.errorOut.
+            ' On any failure, the error goes to Debugger.errorOut and parsing resumes with the
+            ' next statement, so the remaining attributes and base settings are still applied.
             On Error GoTo errorHandler
             ' Attributes are applied only when the element has at least one child node. An element
             ' carrying attributes alone changes nothing.
@@ -473,9 +474,9 @@ Public Class DDBarcode_Linear
                                 Me.Barcode1.Resolution = CType(currXMLNode.Attributes(x).Value, MidaDex.Windows.Forms.LinearBarCode.Resolutions)
 
                             Case UCase("BarcodeWhiteBarIncrease")
-                                ' Unlike the other numbers, this one is parsed with the current
-                                ' culture, matching the writer below.
-                                Me.BarcodeWhiteBarIncrease = Convert.ToSingle(currXMLNode.Attributes(x).Value)
+                                ' The writer below uses the current culture, so either decimal mark
+                                ' is accepted here and the value is read with CI_US.
+                                Me.BarcodeWhiteBarIncrease = Convert.ToSingle(currXMLNode.Attributes(x).Value.Replace(",", "."), CI_US)
 
                             Case UCase("BarcodeColor")
                                 ' Colours are stored as the signed integer from ToArgb. Opaque
@@ -562,6 +563,7 @@ Public Class DDBarcode_Linear
             Return
 errorHandler:
             Debugger.errorOut("DDBarcode_Linear:bluePrint", False, True, 0, Nothing)
+            Resume Next
         End Set
     End Property
 
@@ -607,7 +609,7 @@ errorHandler:
             childNode.Attributes.Append(currXMLAttribute)
 
             currXMLAttribute = currXMLDoc.CreateAttribute("BarcodeWhiteBarIncrease")
-            ' Written with the current culture, the same as the loader parses it.
+            ' Written with the current culture. The loader accepts either decimal mark.
             currXMLAttribute.Value = Me.BarcodeWhiteBarIncrease.ToString
             childNode.Attributes.Append(currXMLAttribute)
 
@@ -699,10 +701,10 @@ errorHandler:
 #End Region
 
     Public Overrides Sub drawSelf(ByVal g As System.Drawing.Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
+        Dim ptOriginal As GraphicsUnit = g.PageUnit
         Try
             ' A value of "NULL" draws nothing.
             If Me.Value = "NULL" Then Exit Sub
-            Dim ptOriginal As GraphicsUnit = g.PageUnit
             ' With a Pixel page unit, the offsets are already in pixels and are used as given.
             If g.PageUnit = GraphicsUnit.Pixel Then
             ElseIf g.PageUnit = GraphicsUnit.Point Then
@@ -725,7 +727,11 @@ errorHandler:
             ' unit still switched to Pixel.
             g.PageUnit = ptOriginal
         Catch ex As Exception
-            g.DrawString(ex.Message, New Font("ARIAL", 12), New SolidBrush(Color.Black), xOffset, yOffset)
+            Using errFont As New Font("ARIAL", 12), errBrush As New SolidBrush(Color.Black)
+                g.DrawString(ex.Message, errFont, errBrush, xOffset, yOffset)
+            End Using
+        Finally
+            g.PageUnit = ptOriginal
         End Try
     End Sub
     ''' <summary>
@@ -824,6 +830,7 @@ errorHandler:
                     Barcode1.DataToEncode = Me.Value
                     Me.metaFileValid = False
                     Me.updateMetaFile()
+                    Me.metaFileValid = False
                 Else
                     Me.doNotDrawMe = False
                 End If
@@ -945,9 +952,10 @@ errorHandler:
     Dim propertyWindow_DDSubComponent As frmDDBarcode_Linear
     Public Overrides Sub showPropertyWindow()
         On Error GoTo errorHandler
-        ' Each call creates a new form. Dispose only releases the most recent one.
+        ' Each call creates a new form, which is disposed once the dialog closes.
         propertyWindow_DDSubComponent = New frmDDBarcode_Linear(Me)
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
         ' Runs after the modal dialog closes, however it was closed, and invalidates and redraws
         ' the whole canvas.
         getCanvas.metaFileValid = False

@@ -301,6 +301,7 @@ errorHandler:
                     Barcode1.DataToEncode = Me.Value 'by changing the data to encode i set meta file invalid
                     metaFileValid = False
                     updateMetaFile()
+                    metaFileValid = False
                 Else
                     doNotDrawMe = False
                 End If

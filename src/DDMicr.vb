@@ -237,6 +237,7 @@ errorOut:
                     MICRControl1.DataToEncode = Value
                     metaFileValid = False
                     updateMetaFile()
+                    metaFileValid = False
                     GoTo JUSTWARMTHEROOM
                 Else
                     doNotDrawMe = False

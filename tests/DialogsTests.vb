@@ -173,6 +173,32 @@ Public Class DialogsTests
     End Function
 
     ''' <summary>
+    ''' An element whose value turns "NULL" (drawn as nothing) and back to data takes the size of
+    ''' the new data, as a new element of that value has.
+    ''' </summary>
+    <Theory>
+    <InlineData("Linear")>
+    <InlineData("Aztec")>
+    <InlineData("QRCode")>
+    <InlineData("DataMatrix")>
+    <InlineData("PDF417")>
+    <InlineData("MICR")>
+    Public Sub ElementBackFromNullTakesTheSizeOfItsData(ByVal kind As String)
+        Dim c As DDCanvas = TheCanvas()
+        Dim data As New String("7"c, 60)
+        Dim element As DDLinkedSubComponent = CType(Add(c, kind), DDLinkedSubComponent)
+        Dim fresh As DDLinkedSubComponent = CType(Add(c, kind), DDLinkedSubComponent)
+        For Each value As String In {"12", "NULL", data}
+            element(1) = value
+            element.validateSettings()
+        Next
+        fresh(1) = data
+        fresh.validateSettings()
+        Assert.Equal(fresh.componentWidth, element.componentWidth)
+        Assert.Equal(fresh.componentHeight, element.componentHeight)
+    End Sub
+
+    ''' <summary>
     ''' Both size boxes must hold numbers above zero, as in the label dialog; an emptied box reads
     ''' 0 (the box takes no letters) and leaves the size as it was, with a message.
     ''' </summary>
