@@ -215,10 +215,10 @@ errorHandler:    barcode1.DoPaint = True
     End Property
 
 	Public Overrides Sub drawSelf(ByVal g As System.Drawing.Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
+		Dim saveMeasureType As GraphicsUnit = g.PageUnit
 		Try
 			' A value of "NULL" means nothing is drawn.
 			If Me.Value = "NULL" Then Exit Sub
-			Dim saveMeasureType As GraphicsUnit = g.PageUnit
 			If g.PageUnit = GraphicsUnit.Pixel Then
                 'no need to adjust offset, they are already set to screen units
             ElseIf g.PageUnit = GraphicsUnit.Point Then
@@ -240,7 +240,11 @@ errorHandler:    barcode1.DoPaint = True
             g.PageUnit = saveMeasureType
         Catch ex As Exception
             ' If drawing fails, the error text is drawn where the barcode would be.
-            g.DrawString(ex.Message, New Font("ARIAL", 12), New SolidBrush(Color.Black), xOffset, yOffset)
+            Using errorFont As New Font("ARIAL", 12), errorBrush As New SolidBrush(Color.Black)
+                g.DrawString(ex.Message, errorFont, errorBrush, xOffset, yOffset)
+            End Using
+        Finally
+            g.PageUnit = saveMeasureType
         End Try
     End Sub
 
@@ -436,8 +440,9 @@ errorHandler:    Debugger.errorOut("DDImage:DDBarcode_Resize", False, True, 0, N
 
     Public Overrides Sub showPropertyWindow()
         On Error GoTo errorHandler
-        ' A new dialog is created on every call and replaces the previous reference. Dispose
+        ' A new dialog is created on every call; the previous one is disposed first. Dispose
         ' releases the last one.
+        If propertyWindow_DDSubComponent IsNot Nothing Then propertyWindow_DDSubComponent.Dispose()
         propertyWindow_DDSubComponent = New frmDDBarcode_Maxicode(Me)
         propertyWindow_DDSubComponent.ShowDialog(ParentForm)
 		' After the dialog closes, the canvas metafile is invalidated and rebuilt so edited
