@@ -465,7 +465,7 @@ errorOut:
                 ' Same shape as the right bound, but it uses rows per page and takes off the
                 ' printer's bottom margin.
                 maxBottomInRange = componentHeight + LandScapeHeight - RulerConverter.UnitsToPoints(printLayout.minBottomMargin / 1000.0F, supportedUnits.inch) - _
-                                printLayout.LabelStockDefinition.horizontalSpacing * (printLayout.LabelStockDefinition.RowsPerPage - 1) _
+                                printLayout.LabelStockDefinition.verticalSpacing * (printLayout.LabelStockDefinition.RowsPerPage - 1) _
                                     - componentHeight * printLayout.LabelStockDefinition.RowsPerPage - printLayout.LabelStockDefinition.MarginTop
             Else
                 maxBottomInRange = componentHeight
