@@ -341,6 +341,7 @@ errorout:
 
 
         If Me.xmlClipboard Is Nothing And mXmlClipboard Is Nothing Then
+            Me.SuspendBackgroundUpdates = False
             Exit Sub
         End If
         ' The selection is cleared first, so the loop below offsets and brings to the front only
@@ -368,6 +369,7 @@ errorout:
         Exit Sub
 errorout:
         Debugger.errorOut("DDCanvas:paste", False, True, 0, Nothing)
+        If Me.SuspendBackgroundUpdates Then Me.SuspendBackgroundUpdates = False
     End Sub
     Public Sub alignVerticalLeftto(ByVal setter As DDComponent)
         On Error GoTo errorout
@@ -435,7 +437,7 @@ errorout:
         On Error GoTo errorout
         Dim dt As Single
         If setter.DdSubComponent1 Is Me Then
-            dt = (setter.Top) / Me.Zoom
+            dt = (setter.Left) / Me.Zoom
         End If
         Dim colc As New Collection
         For Each dc As DDComponent In Me.selectedDDComponents()
@@ -466,7 +468,7 @@ errorout:
         On Error GoTo errorout
         Dim dl As Single
         If setter.DdSubComponent1 Is Me Then
-            dl = (setter.Left) / Me.Zoom
+            dl = (setter.Top) / Me.Zoom
         End If
         Dim colc As New Collection
         For Each dc As DDComponent In Me.selectedDDComponents()
@@ -551,8 +553,10 @@ errorout:
     Public Sub alignCenterto(ByVal setter As DDComponent)
         On Error GoTo errorout
         Dim dl As Single
+        Dim dt As Single
         If setter.DdSubComponent1 Is Me Then
             dl = (setter.Left) / Me.Zoom
+            dt = (setter.Top) / Me.Zoom
         End If
         Dim colc As New Collection
         For Each dc As DDComponent In Me.selectedDDComponents()
@@ -564,7 +568,7 @@ errorout:
             saveComponentsState(colc, actionTypes.canvasChangeDDComponentState)
         End If
         For Each dc As DDSubComponent In colc
-            dc.componentLocation(False) = New exactPoint(setter.DdSubComponent1.componentLeft + (setter.DdSubComponent1.componentWidth / 2) - (dc.componentWidth / 2) - dl, setter.DdSubComponent1.componentTop + (setter.DdSubComponent1.componentHeight / 2) - (dc.componentHeight / 2) - dl)
+            dc.componentLocation(False) = New exactPoint(setter.DdSubComponent1.componentLeft + (setter.DdSubComponent1.componentWidth / 2) - (dc.componentWidth / 2) - dl, setter.DdSubComponent1.componentTop + (setter.DdSubComponent1.componentHeight / 2) - (dc.componentHeight / 2) - dt)
         Next
         For i As Integer = 1 To colc.Count
             colc.Remove(1)
