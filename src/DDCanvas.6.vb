@@ -596,6 +596,7 @@ hell:
                     'No point in wasting the users time with effort that isn't going to get them thier desired result
                     tSelectedComponents.Clear()
                     tSelectedComponents = Nothing
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
             End If
@@ -631,6 +632,7 @@ hell:
                 ' If any selected element is the bottom one, nothing moves. Otherwise the selected
                 ' elements step back in layered order.
                 If tThisComponent.orderedID = bottomDDComponent.component.orderedID Then
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 Else
                     tAtTop = True
@@ -675,6 +677,7 @@ hell:
                 ' The last position in layeredDDComponents is the front. If any selected element
                 ' is already there, the command does nothing.
                 If tComponentCount = tSelectedComponents.Count Then
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 Else
                     tAtTop = True
@@ -716,6 +719,7 @@ hell:
                 If tCounter = tContainer.Count Then
                     tSelectedComponents.Clear()
                     tSelectedComponents = Nothing
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
             End If

@@ -141,6 +141,26 @@ Public Class EditingTests
                                       End Sub))
     End Sub
 
+    ''' <summary>
+    ''' Bring to Front on the front element and Send Back on the bottom one move nothing and leave
+    ''' the canvas with the arrow cursor.
+    ''' </summary>
+    <Fact>
+    Public Sub OrderingWithNothingToMoveLeavesTheArrowCursor()
+        Dim shown As New List(Of Cursor)
+        Assert.Empty(AnsweringDialogs(Sub()
+                                          main.miEditAddItemShapeRectangle.PerformClick()
+                                          main.miEditAddItemShapeEllipse.PerformClick()
+                                          main.miOrderBringFront.PerformClick()
+                                          shown.Add(Canvas.Cursor)
+                                          Canvas.unSelectAll()
+                                          CType(Canvas.containedDDComponents()(1), DDComponent).Selected = True
+                                          main.miEditOrderSendBack.PerformClick()
+                                          shown.Add(Canvas.Cursor)
+                                      End Sub))
+        Assert.Equal({Cursors.Default, Cursors.Default}, shown)
+    End Sub
+
     <Fact>
     Public Sub ZoomAndUnitsReachTheCanvasAndTheRulers()
         ' Any error report or message box is answered as a user would, and must not come.
