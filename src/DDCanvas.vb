@@ -206,6 +206,14 @@ Partial Public Class DDCanvas
                 canvasGraphicsGDI.Dispose()
                 canvasGraphicsGDI = Nothing
             End If
+            If Not (canvasOffscreenGraphicsGDI Is Nothing) Then
+                canvasOffscreenGraphicsGDI.Dispose()
+                canvasOffscreenGraphicsGDI = Nothing
+            End If
+            If Not (mDoubleBackGroundBMP Is Nothing) Then
+                mDoubleBackGroundBMP.Dispose()
+                mDoubleBackGroundBMP = Nothing
+            End If
             If Not (miAddItem Is Nothing) Then miAddItem.Dispose()
             If Not (miAddText Is Nothing) Then miAddText.Dispose()
             If Not (miAddImage Is Nothing) Then miAddImage.Dispose()
