@@ -270,10 +270,10 @@ errorHandler:
 
             Dim rect As Rectangle
 
+            iLeft = iLeft + scrollX_Offset_pix
+            iTop = iTop + scrollY_Offset_pix
             ' With no pending size, handles keep their designer positions relative to the control.
             If DdSubComponent1.sizeToUpdateOnNextDrawing Is Nothing Then
-                iLeft = iLeft + scrollX_Offset_pix
-                iTop = iTop + scrollY_Offset_pix
 
                 width = 0
                 height = 0
@@ -625,6 +625,7 @@ errorHandler:
         getCanvas.StretchComponents(False, Nothing)
 
         dd = Nothing
+        cGraphics.Dispose()
     End Sub
 
     ''' <summary>
@@ -1852,7 +1853,7 @@ errorHandler:
             mSetter = value
             If Value Then
                 ' The previous holder's setter runs with False, which does not call back here.
-                If Not DDComponent.ddsetter Is Nothing Then DDComponent.ddsetter.setter = False
+                If Not DDComponent.ddsetter Is Nothing AndAlso Not DDComponent.ddsetter Is Me Then DDComponent.ddsetter.setter = False
                 DDComponent.ddsetter = Me
             End If
             rdd.isMultiSelectHandle = value
