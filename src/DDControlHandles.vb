@@ -46,7 +46,9 @@ Public Class DDControlHandles
         If isSelected = True Then
             ' The circle is inset one pixel, so the 8 by 8 handle draws a 6 by 6 circle at (x+1,
             ' y+1).
-            g.FillEllipse(New SolidBrush(drawColor), x + 1, y + 1, Me.Width - 2, Me.Height - 2)
+            Using fillBrush As New SolidBrush(drawColor)
+                g.FillEllipse(fillBrush, x + 1, y + 1, Me.Width - 2, Me.Height - 2)
+            End Using
             g.DrawEllipse(Drawing.Pens.Black, x + 1, y + 1, Me.Width - 2, Me.Height - 2)
         End If
     End Sub
