@@ -46,7 +46,7 @@ Public Class DDImage
             ' With an empty or missing path, a standard value keeps the last loaded picture, while
             ' a linked value drops it. The path is recorded here, so the file is not loaded until
             ' the path changes again.
-            If checkPictureOK(Me(1)) = False Then
+            If checkPictureOK(trimPicturePath(Me(1))) = False Then
                 tryedToLoadButFailed = True
                 mpictureLocation = Me(1)
                 If Me.LinkedDataValues(1).valueType <> linkedValueTypes.standard Then mimg = Nothing
@@ -56,6 +56,9 @@ Public Class DDImage
             If Not mpictureLocation = Me(1) Then
 
                 mpictureLocation = Me(1)
+                ' The old picture goes first, so a file that fails to load shows as not loaded.
+                If Not mimg Is Nothing Then mimg.Dispose()
+                mimg = Nothing
 
                 ' Surrounding spaces and trailing backslashes are removed before loading, so
                 ' "C:\a.png \ " loads "C:\a.png".
@@ -150,7 +153,7 @@ Public Class DDImage
                         Me.img.Save(sr1, ImageFormat.Bmp)
                 End Select
 
-                NodeImage.InnerXml = Convert.ToBase64String(sr1.GetBuffer)
+                NodeImage.InnerXml = Convert.ToBase64String(sr1.ToArray)
             End If
 
             ' The node is attached first so the base class adds its own children under this Image
@@ -197,7 +200,7 @@ errHandler:
                 End If
             Next
             For Each child As XmlNode In Value.ChildNodes
-                If child.NodeType = XmlNodeType.Text AndAlso embedded AndAlso Not checkPictureOK(Me(1)) Then
+                If child.NodeType = XmlNodeType.Text AndAlso embedded AndAlso Not checkPictureOK(trimPicturePath(Me(1))) Then
                     mimg = Image.FromStream(New MemoryStream(Convert.FromBase64String(child.Value)))
                     mpictureLocation = Me(1)
                     originalHeight = mimg.GetBounds(GraphicsUnit.Point).Height
@@ -222,7 +225,7 @@ errHandler:
         drawSelf(g, xOffset, yOffset, False)
         tmpZoom = 1.0
     End Sub
-    Dim tmpZoom As Single = Me.Zoom
+    Dim tmpZoom As Single = 1.0
     Dim mBMP As Bitmap
     ''' <summary>
     ''' The bitmap is cached and cleared only by updateMetaFile. Its size is points to inches times
@@ -243,7 +246,9 @@ errHandler:
             End If
             b1 = New Bitmap(CInt(g1 * zoom), CInt(h1 * zoom))
 
-            Me.drawSelfZoomed(Graphics.FromImage(b1), 0, 0)
+            Using gb As Graphics = Graphics.FromImage(b1)
+                Me.drawSelfZoomed(gb, 0, 0)
+            End Using
             mBMP = b1
         End If
         Return mBMP
@@ -304,11 +309,11 @@ errHandler:
                 Case RotationAngles.angle_90
                     ' Each shift moves the rotated picture back into the componentWidth by
                     ' componentHeight box.
-                    g.TranslateTransform(componentWidth, 0)
+                    g.TranslateTransform(componentWidth * tmpZoom, 0)
                 Case RotationAngles.angle_180
-                    g.TranslateTransform(componentWidth, componentHeight)
+                    g.TranslateTransform(componentWidth * tmpZoom, componentHeight * tmpZoom)
                 Case RotationAngles.angle_270
-                    g.TranslateTransform(0, componentHeight)
+                    g.TranslateTransform(0, componentHeight * tmpZoom)
             End Select
 
             ' RotationAngles values are used directly as degrees, so each member's value must
@@ -335,9 +340,14 @@ errHandler:
             g.TextContrast = 3
 
             Dim sf As StringFormat = New StringFormat(System.Drawing.StringFormatFlags.FitBlackBox)
+            sf.Dispose()
             sf = System.Drawing.StringFormat.GenericTypographic
             sf.Alignment = StringAlignment.Near
-            g.DrawString("Image file cannot be loaded: '" & Me(1) & "'", New Font("Arial", 10), b, ddd * tmpZoom, xxx * tmpZoom, sf)
+            Dim f As Font = New Font("Arial", 10)
+            g.DrawString("Image file cannot be loaded: '" & Me(1) & "'", f, b, ddd * tmpZoom, xxx * tmpZoom, sf)
+            f.Dispose()
+            sf.Dispose()
+            b.Dispose()
         End If
         g.ResetTransform()
         g.PageUnit = pageUnits
@@ -454,6 +464,7 @@ errHandler:
             stopPaint = False
 
         Catch ex As Exception
+            stopPaint = False
             errorOut("DDImage:validateSettings", False, True, 0, ex)
         End Try
 
@@ -564,6 +575,7 @@ errHandler:
 
         propertyWindow_DDSubComponent = New frmDDImage(Me)
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
 
         ' The element is rescaled only if the dialog left a picture with different natural
         ' dimensions. A same-sized replacement keeps the current size.
@@ -599,6 +611,14 @@ errHandler:
 errHandler:
         errorOut("DDImage:checkPictureOK", False, True, 0, Nothing)
 
+    End Function
+
+    Private Function trimPicturePath(ByVal value As String) As String
+        Dim mTmp As String = Trim(value)
+        While mTmp.EndsWith("\")
+            mTmp = mTmp.Substring(0, mTmp.Length - 1).Trim
+        End While
+        Return mTmp
     End Function
 
 
