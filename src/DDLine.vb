@@ -352,7 +352,11 @@ errorHandler:
             Dim rightBottom As DDControlHandles     'This is the control point that is furthest from the leftmost edge of the component bounding rectangle
 
             ' Without both handles there is nothing to draw.
-            If .originPoint Is Nothing Or .endPoint Is Nothing Then Return
+            If .originPoint Is Nothing Or .endPoint Is Nothing Then
+                g.SmoothingMode = tmpSmoothMode
+                g.PageUnit = tmpPageUnit
+                Return
+            End If
 
             If isVertical() Then
                 'This means we can simply use the left or right edges
@@ -405,13 +409,15 @@ errorHandler:
             If xOffsetEnd > getCanvas.Width Then xOffsetEnd = getCanvas.Width
             If xOffsetStart < 0 Then xOffsetStart = 0
             If xOffsetEnd < 0 Then xOffsetEnd = 0
-            If yOffsetStart > getCanvas.Width Then yOffsetStart = getCanvas.Width
-            If yOffsetEnd > getCanvas.Width Then yOffsetEnd = getCanvas.Width
+            If yOffsetStart > getCanvas.Height Then yOffsetStart = getCanvas.Height
+            If yOffsetEnd > getCanvas.Height Then yOffsetEnd = getCanvas.Height
             If yOffsetStart < 0 Then yOffsetStart = 0
             If yOffsetEnd < 0 Then yOffsetEnd = 0
         End If
         'draw the line
-        g.DrawLine(New Pen(lineColor, thickness), xOffset + xOffsetStart, yOffset + yOffsetStart, xOffset + xOffsetEnd, yOffset + yOffsetEnd)
+        Dim linePen As New Pen(lineColor, thickness)
+        g.DrawLine(linePen, xOffset + xOffsetStart, yOffset + yOffsetStart, xOffset + xOffsetEnd, yOffset + yOffsetEnd)
+        linePen.Dispose()
 
         'restore original smoothing mode
         g.SmoothingMode = tmpSmoothMode
@@ -638,6 +644,7 @@ errorHandler:
         ' A new dialog is created for each call. It is shown modally, owned by ParentForm.
         propertyWindow_DDSubComponent = New frmDDLine(Me)
         propertyWindow_DDSubComponent.ShowDialog(ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
         Exit Sub
 
 errorHandler:
