@@ -28,7 +28,7 @@ Public Class DDLinkedSubComponent
             'Don't need to do anything
         Else
             Dim lp As Integer
-            For lp = 0 To ValuesRequried
+            For lp = 2 To ValuesRequried
                 Call mLinkedDataValue.Add(New LinkedDataValue(Me))
             Next
         End If
@@ -160,6 +160,7 @@ Public Class DDLinkedSubComponent
                         If LDV.lastFormulaValue <> LDV.mFormulaValue Or LDV.cachedFormulaValueForLabelNumber <> getCanvas.currentLabelNumber Or LDV.forceReloadValue = True Then
                             LDV.forceReloadValue = False
                             Dim FC As New FormulaControl(getCanvas)
+                            Try
                             ' These flags are set on the FormulaControl type, not on FC, so
                             ' they reach every FormulaControl.
                             FormulaControl.displaySyntaxError = True
@@ -182,7 +183,9 @@ Public Class DDLinkedSubComponent
                             End If
                             AllowOneNonSilentError = False
                             rtn = LDV.cachedFormulaResolvedValue
-                            FC.Dispose()
+                            Finally
+                                FC.Dispose()
+                            End Try
                         Else
                             rtn = LDV.cachedFormulaResolvedValue
                         End If
