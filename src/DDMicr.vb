@@ -123,6 +123,7 @@ errorOut:
 
     Public Overrides Sub drawSelf(ByVal g As System.Drawing.Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
 
+        Dim oldPageUnit As GraphicsUnit = g.PageUnit
         Try
             ' The literal value "NULL" means the element draws nothing.
             If Value = "NULL" Then Exit Sub
@@ -135,7 +136,6 @@ errorOut:
             ' The control is given pixel offsets. The graphics is switched to pixels, and the
             ' offsets are converted through inches using the device DPI. For example, 36 pt at 96
             ' dpi is half an inch, or 48 pixels.
-            Dim oldPageUnit As GraphicsUnit = g.PageUnit
             Select Case g.PageUnit
                 Case GraphicsUnit.Pixel
                 Case GraphicsUnit.Point
@@ -159,7 +159,10 @@ errorOut:
         Catch ex As Exception
             ' On failure the exception text is drawn where the line would be, so the problem shows
             ' on the canvas.
-            g.DrawString(ex.Message, New System.Drawing.Font("ARIAL", 12), New SolidBrush(Color.Black), xOffset, yOffset)
+            Using errFont As New System.Drawing.Font("ARIAL", 12), errBrush As New SolidBrush(Color.Black)
+                g.DrawString(ex.Message, errFont, errBrush, xOffset, yOffset)
+            End Using
+            g.PageUnit = oldPageUnit
         End Try
     End Sub
 
@@ -326,6 +329,7 @@ JUSTWARMTHEROOM:
         getCanvas.validateSettings(True, True)
         propertyWindow_DDSubComponent = New frmDDMicr(Me)
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
         traceOut("Exit OUT-DDMicr:showPropertyWindow")
         Exit Sub
 errorOut:

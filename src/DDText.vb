@@ -421,6 +421,7 @@ Err_Renamed:
     ''' </summary>
     Public Overrides Sub drawSelf(ByVal g As Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean)
         On Error GoTo Err_Renamed
+        Dim oldPageUnit As GraphicsUnit = g.PageUnit
 
         ' The value "NULL" means nothing is drawn.
         If ValueToDraw = "NULL" Then
@@ -430,7 +431,6 @@ Err_Renamed:
 
         Dim measuredHeight, measuredWidth, componentHeightInPixels, componentWidthInPixels As Single
         Dim textBrush As SolidBrush
-        Dim oldPageUnit As GraphicsUnit = g.PageUnit
         If g.PageUnit <> GraphicsUnit.Pixel Then
             If g.PageUnit = GraphicsUnit.Point Then
                 g.PageUnit = GraphicsUnit.Pixel
@@ -663,6 +663,7 @@ Err_Renamed:
         Exit Sub
 Err_Renamed:
         If pointsFont IsNot Nothing AndAlso mFont IsNot pointsFont Then mFont.Dispose() : mFont = pointsFont
+        g.PageUnit = oldPageUnit
         errorOut("DDText:drawSelf", False, True, 0, Nothing)
     End Sub
 
