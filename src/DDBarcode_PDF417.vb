@@ -407,6 +407,7 @@ errorHandler:
         On Error GoTo errorHandler
         propertyWindow_DDSubComponent = New frmDDBarcode_PDF417(Me)
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
         Me.getCanvas.metaFileValid = False
         Me.getCanvas.validateSettings(True)
         Me.getCanvas.Refresh()

@@ -250,6 +250,7 @@ ErrorHandler:
 
         propertyWindow_DDSubComponent = New frmDDCanvas(Me)
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
 
         Exit Sub
 ErrorHandler:

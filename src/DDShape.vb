@@ -198,11 +198,15 @@ errorOut:
                     'outer ellipsoid
                     mPath.AddEllipse(xOffset, yOffset, gWidth, gHeight)
                     ' The whole outer shape is filled with shapeColor first.
-                    .FillPath(New SolidBrush(shapeColor), mPath)
+                    Dim fillBrush As New SolidBrush(shapeColor)
+                    .FillPath(fillBrush, mPath)
+                    fillBrush.Dispose()
 
                     ' draw internal ellipse
                     mPath.AddEllipse(xOffset + bWidth, yOffset + bHeight, gWidth - bWidth * 2, gHeight - bHeight * 2)
-                    .FillPath(New System.Drawing.SolidBrush(borderColor), mPath)
+                    Dim borderBrush As New System.Drawing.SolidBrush(borderColor)
+                    .FillPath(borderBrush, mPath)
+                    borderBrush.Dispose()
 
                 Case DDShapes.Rectangle
                     Dim smode2 As System.Drawing.Drawing2D.SmoothingMode = g.SmoothingMode
@@ -215,13 +219,17 @@ errorOut:
 
                     Dim innerRectangle As New System.Drawing.RectangleF(xOffset, yOffset, gWidth, gHeight)
                     mPath.AddRectangle(innerRectangle)
-                    .FillPath(New System.Drawing.SolidBrush(shapeColor), mPath)
+                    Dim fillBrush As New System.Drawing.SolidBrush(shapeColor)
+                    .FillPath(fillBrush, mPath)
+                    fillBrush.Dispose()
 
                     innerRectangle = New System.Drawing.RectangleF(xOffset + bWidth, yOffset + bHeight, gWidth - bWidth * 2, gHeight - bHeight * 2)
                     ' This works the same as the ellipse: the second rectangle turns the second
                     ' fill into a border ring.
                     mPath.AddRectangle(innerRectangle)
-                    .FillPath(New System.Drawing.SolidBrush(borderColor), mPath)
+                    Dim borderBrush As New System.Drawing.SolidBrush(borderColor)
+                    .FillPath(borderBrush, mPath)
+                    borderBrush.Dispose()
                     innerRectangle = Nothing
                     g.SmoothingMode = smode2
                 Case Else
@@ -308,6 +316,7 @@ errorOut:
         On Error GoTo errorOut
         propertyWindow_DDSubComponent = New frmDDShape(Me)
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
         Exit Sub
 errorOut:
         errorOut("DDShape:showPropertyWindow", False, True, 0, Nothing)

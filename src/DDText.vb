@@ -908,6 +908,7 @@ Err_Renamed:
         getCanvas.validateSettings(True, True)
         propertyWindow_DDSubComponent = New frmDDText(Me)
         propertyWindow_DDSubComponent.ShowDialog(ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
         Exit Sub
 Err_Renamed:
         errorOut("DDText:showPropertyWindow", False, True, 0, Nothing)
