@@ -152,7 +152,7 @@ Public Class DDSubComponent
     Public ReadOnly Property maxHeightUnits() As Double
         Get
             Dim g As Graphics = CreateGraphics()
-            Dim out = RulerConverter.PointsToUnitsDbl(RulerConverter.UnitsToPointsDbl(maxHeightPixels / g.DpiX, supportedUnits.inch), Units) / 20
+            Dim out = RulerConverter.PointsToUnitsDbl(RulerConverter.UnitsToPointsDbl(maxHeightPixels / g.DpiY, supportedUnits.inch), Units) / 20
             g.Dispose()
             Return out
         End Get
@@ -964,6 +964,7 @@ L0:
                 g.DrawRectangle(g_rectPen, New Rectangle(d1X2, d1Y2, d2X2, d2Y2))
             End If
         End If
+        g_rectPen.Dispose()
 
         ' draws new current image or copy
 
