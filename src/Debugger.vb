@@ -56,6 +56,7 @@ Public Class Debugger
         If level = (level And debugThreshHold) Then
             If debugFile Is Nothing Then
                 debugFile = File.CreateText(Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\" & VersionInfo.name & " debug.log")
+                debugFile.AutoFlush = True
             End If
             debugFile.WriteLine(level & "-" & mesg)
         End If
@@ -207,7 +208,7 @@ Public Class Debugger
                     Dim filePath As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\" & VersionInfo.name & "error(" & firstErrorTime & ").jpg"
 
                     Dim fs As New FileStream(filePath, FileMode.CreateNew)
-                    fs.Write(ms.GetBuffer, 0, ms.GetBuffer.Length)
+                    fs.Write(ms.GetBuffer, 0, CInt(ms.Length))
                     fs.Close()
                 End If
             Catch ex As Exception
@@ -225,12 +226,13 @@ Public Class Debugger
                     'same info, but url readable and passed along to our outlook thing.
                     Dim assemblyInfo As System.Reflection.AssemblyFileVersionAttribute
                     assemblyInfo = Attribute.GetCustomAttribute(System.Reflection.Assembly.GetExecutingAssembly(), GetType(System.Reflection.AssemblyFileVersionAttribute))
-                    Dim reportAddress As String = bugTrackerLocation & "?" & "ApplicationName=" & VersionInfo.name & "&" & "ApplicationVersion=" & Application.ProductVersion & " (" & assemblyInfo.Version & ")" & "&" & "OperatingSystem=" & Environment.OSVersion.ToString & "&" & "dotNetFramework=" & Environment.Version.ToString & "&" & "Source=" & mainError & "&" & "ErrorNumber=" & errNum & "&" & "ErrorDescription=" & basicMessage & "&" & "Method=" & headerMesg & "&" & "StaceTrace=" & Replace(stackTrace, Chr(10), Chr(13)) & "&" & "ErrorsDuringReporing=" & errorString & "&" & "EmailAddress=" & usersEmailAddress
+                    Dim reportAddress As String = bugTrackerLocation & "?" & "ApplicationName=" & Uri.EscapeDataString(VersionInfo.name & "") & "&" & "ApplicationVersion=" & Uri.EscapeDataString(Application.ProductVersion & " (" & assemblyInfo.Version & ")") & "&" & "OperatingSystem=" & Uri.EscapeDataString(Environment.OSVersion.ToString) & "&" & "dotNetFramework=" & Uri.EscapeDataString(Environment.Version.ToString) & "&" & "Source=" & Uri.EscapeDataString(mainError & "") & "&" & "ErrorNumber=" & Uri.EscapeDataString(errNum & "") & "&" & "ErrorDescription=" & Uri.EscapeDataString(basicMessage & "") & "&" & "Method=" & Uri.EscapeDataString(headerMesg & "") & "&" & "StaceTrace=" & Uri.EscapeDataString(Replace(stackTrace, Chr(10), Chr(13)) & "") & "&" & "ErrorsDuringReporing=" & Uri.EscapeDataString(errorString & "") & "&" & "EmailAddress=" & Uri.EscapeDataString(usersEmailAddress & "")
 
                     If Not canSS Then
                         Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(reportAddress)
                         request.Method = "POST"
                         request.GetRequestStream.Close()
+                        request.GetResponse().Close()
                     Else
                         ' Set some reference to our online database 
                         Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(reportAddress)
@@ -248,7 +250,7 @@ Public Class Debugger
                         writer.Write("Content-Type: image/jpeg " & vbNewLine & vbNewLine)
                         writer.Flush()
 
-                        memStream.Write(ms.GetBuffer, 0, ms.GetBuffer.Length)
+                        memStream.Write(ms.GetBuffer, 0, CInt(ms.Length))
                         writer.Write(vbNewLine)
                         writer.Write("--" & boundary & "--" & vbNewLine)
                         writer.Flush()
@@ -258,7 +260,9 @@ Public Class Debugger
                         request.ContentLength = memStream.Length
                         Dim responseStream As System.IO.Stream = request.GetRequestStream() 'As Stream 
                         memStream.WriteTo(responseStream)
+                        responseStream.Close()
                         memStream.Close()
+                        request.GetResponse().Close()
                     End If
                 End If
             Catch ex As Exception
