@@ -229,8 +229,9 @@ ErrorHandler:
     ' bluePrint appends the DesignSpace element to a detached Document node and returns that
     ' element. So the file's root is DesignSpace, preceded by a hand-written declaration.
     myNode = bluePrint(myDom.CreateNode(Xml.XmlNodeType.Element, "Document", ""), True, fileName)
+    Dim myText As String = "<?xml version=""1.0""?>" + myNode.OuterXml
     Dim myStream As New StreamWriter(fileName)
-    myStream.Write("<?xml version=""1.0""?>" + myNode.OuterXml)
+    myStream.Write(myText)
     myStream.Flush()
 
     myStream.Close()
@@ -240,6 +241,7 @@ ErrorHandler:
     RaiseEvent ActionOccured(fileName & " Saved")
     Exit Sub
 ErrorHandler:
+    If myStream IsNot Nothing Then myStream.Close()
     errorOut("DesignSpace:saveToFile", False, True, 0, Nothing)
   End Sub
 
@@ -635,11 +637,13 @@ ErrorHandler:
           Case Else '"bmp" 'Bmp
             myBitmap.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
         End Select
+        myBitmap.Dispose()
         RaiseEvent ActionOccured("Image of label exported")
       Else
         RaiseEvent ActionOccured("")
       End If
     End If
+    SaveFileDialog1.Dispose()
 
   End Sub
 
