@@ -63,7 +63,7 @@ Partial Public Class FormulaControl
             ' ahead using Mid. A letter that starts no known keyword is appended to
             ' tempExpression as plain text.
             Select Case elementString
-                Case "s$"
+                Case "$"
                     If exitLoop = False Then
                         If UCase(Mid(expression, charIndex, 2)) = "$(" Then
                             makeColor(colorOffset + charIndex - 1, 1, EntityColor_ReservedWord)
@@ -264,8 +264,8 @@ Partial Public Class FormulaControl
                     End If
                 ' Outside a string these characters become operator nodes. Two-character forms
                 ' are read first, so "<=" is not split into "<" and "=".
-                Case "/", "*", "-", "+", "&", "=", ">", "<"
-                    If exitLoop Then
+                Case "/", "*", "-", "+", "&", "=", ">", "<", "!"
+                    If exitLoop Or (elementString = "!" And Mid(expression, charIndex, 2) <> "!=") Then
                         tempExpression = tempExpression & elementString
                     Else
                         ' "==" is the only spelling the comparison pass accepts for equality.
@@ -373,9 +373,7 @@ Partial Public Class FormulaControl
                         If UCase(Mid(expression, charIndex, 6)) = "AMPM()" Then
                             makeColor(colorOffset + charIndex - 1, 4, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim tempint As Integer = Now.Hour + 1
-                            If tempint > 12 Then tempint = tempint - 12
-                            returnNode.value = tempint.ToString
+                            If Now.Hour < 12 Then returnNode.value = "AM" Else returnNode.value = "PM"
                             expressionCollection.Add((returnNode))
                             tempExpression = ""
                             charIndex = charIndex + 5
@@ -484,8 +482,9 @@ Partial Public Class FormulaControl
                         If UCase(Mid(expression, charIndex, 6)) = "HOUR()" Then
                             makeColor(colorOffset + charIndex - 1, 4, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim tempint As Integer = Now.Hour + 1
+                            Dim tempint As Integer = Now.Hour
                             If tempint > 12 Then tempint = tempint - 12
+                            If tempint = 0 Then tempint = 12
                             returnNode.value = tempint.ToString
                             expressionCollection.Add((returnNode))
                             tempExpression = ""
@@ -493,8 +492,9 @@ Partial Public Class FormulaControl
                         ElseIf UCase(Mid(expression, charIndex, 8)) = "HOUR_2()" Then
                             makeColor(colorOffset + charIndex - 1, 6, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim tempint As Integer = Now.Hour + 1
+                            Dim tempint As Integer = Now.Hour
                             If tempint > 12 Then tempint = tempint - 12
+                            If tempint = 0 Then tempint = 12
                             If tempint.ToString.Length = 1 Then returnNode.value = "0" & tempint.ToString Else returnNode.value = tempint.ToString
 
                             expressionCollection.Add((returnNode))
@@ -503,8 +503,9 @@ Partial Public Class FormulaControl
                         ElseIf UCase(Mid(expression, charIndex, 8)) = "HOUR12()" Then
                             makeColor(colorOffset + charIndex - 1, 6, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim tempint As Integer = Now.Hour + 1
+                            Dim tempint As Integer = Now.Hour
                             If tempint > 12 Then tempint = tempint - 12
+                            If tempint = 0 Then tempint = 12
                             returnNode.value = tempint.ToString
                             expressionCollection.Add((returnNode))
                             tempExpression = ""
@@ -512,8 +513,9 @@ Partial Public Class FormulaControl
                         ElseIf UCase(Mid(expression, charIndex, 10)) = "HOUR12_2()" Then
                             makeColor(colorOffset + charIndex - 1, 8, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim tempint As Integer = Now.Hour + 1
+                            Dim tempint As Integer = Now.Hour
                             If tempint > 12 Then tempint = tempint - 12
+                            If tempint = 0 Then tempint = 12
                             If tempint.ToString.Length = 1 Then returnNode.value = "0" & tempint.ToString Else returnNode.value = tempint.ToString
                             expressionCollection.Add((returnNode))
                             tempExpression = ""
@@ -604,10 +606,13 @@ Partial Public Class FormulaControl
 
                                     'we assume evaluationstring is a variable or a value here
                                     evaulationString = Mid(expression, charIndex + 4, i - (charIndex + 4))
+                                    breakLoop = index
+                                    index = 1
                                     ' The argument is evaluated as a whole expression first.
                                     ' colorOffset + charIndex + 3 is the editor offset of its
                                     ' first character.
                                     evaulationString = resolveExpression(evaulationString, silent, colorOffset + charIndex + 3).value
+                                    index = breakLoop
 
                                     If IsExpressionValueSetAsError(evaulationString) Then Return New formulaNode(evaulationString, False)
 
@@ -728,6 +733,10 @@ Partial Public Class FormulaControl
 
                                     If mLinkedDataSet Is Nothing Then
                                         returnNode.value = ErrorMessageFromErrorType(ErrorTypes.No_Data_Linked, silent)
+                                        charIndex = i
+                                        tempExpression = ""
+                                        expressionCollection.Add((returnNode))
+                                        Exit For
                                     Else
                                         Dim validLinkedTableName As String = ""
                                         ' The loop leaves validLinkedTableName empty only when
@@ -792,7 +801,7 @@ Partial Public Class FormulaControl
                                     charIndex = i + 1
                                     If UCase(Mid(expression, charIndex, 5)) = ".ROWS" Then
                                         makeColor(colorOffset + charIndex, 4, EntityColor_ReservedWord)
-                                        charIndex = charIndex + 5
+                                        charIndex = charIndex + 4
                                         returnNode = New formulaNode
                                         ' The linked data entry is fetched again, indexed by
                                         ' the evaluated ID string.
@@ -802,7 +811,7 @@ Partial Public Class FormulaControl
                                         Exit For
                                     ElseIf UCase(Mid(expression, charIndex, 8)) = ".COLUMNS" Then
                                         makeColor(colorOffset + charIndex, 7, EntityColor_ReservedWord)
-                                        charIndex = charIndex + 8
+                                        charIndex = charIndex + 7
                                         returnNode = New formulaNode
                                         returnNode.value = CType(mLinkedDataSet.AllLinkedData(evaulationString), LinkedData).linkedDataTable.Columns.Count.ToString
                                         expressionCollection.Add((returnNode))
@@ -1107,10 +1116,8 @@ TABLE_MACRO_Done:
                                         Else
                                             iChar = 0
                                         End If
-                                        ' Str reserves a leading space for the sign of a
-                                        ' non-negative number, so the value is " 7" with a
-                                        ' leading space.
-                                        returnNode.value = Str(iChar)
+                                        ' CStr gives the digit alone, so the value is "7".
+                                        returnNode.value = CStr(iChar)
                                     Else
                                         returnNode.value = ErrorMessageFromErrorType(ErrorTypes.Bad_MOD10_Value, silent)
                                     End If
@@ -1658,13 +1665,13 @@ TABLE_MACRO_Done:
                             ' usable table, an error node is added and Exit For ends the whole
                             ' scan, so nothing after FIELDNAME( in this expression is
                             ' evaluated. FIELD( below behaves the same way.
-                            If mLinkedDataSet.AllLinkedData.Count = 0 Then
+                            If mLinkedDataSet IsNot Nothing AndAlso mLinkedDataSet.AllLinkedData.Count = 0 Then
                                 Dim tempNode As New formulaNode(ErrorMessageFromErrorType(ErrorTypes.No_Linked_Tables, silent), False)
                                 tempExpression = ""
                                 expressionCollection.Add(tempNode)
                                 Exit For
                             End If
-                            If mLinkedDataSet.AllLinkedData.Count = 1 And CType(mLinkedDataSet.AllLinkedData(1), LinkedData).linkedDataTable Is Nothing Then
+                            If mLinkedDataSet IsNot Nothing AndAlso (mLinkedDataSet.AllLinkedData.Count = 1 And CType(mLinkedDataSet.AllLinkedData(1), LinkedData).linkedDataTable Is Nothing) Then
                                 Dim tempNode As New formulaNode(ErrorMessageFromErrorType(ErrorTypes.No_Linked_Tables, silent), False)
                                 tempExpression = ""
                                 expressionCollection.Add(tempNode)
@@ -1756,13 +1763,13 @@ TABLE_MACRO_Done:
                             ' FIELD(
                             makeColor(colorOffset + charIndex - 1, 5, EntityColor_ReservedWord)
 
-                            If mLinkedDataSet.AllLinkedData.Count = 0 Then
+                            If mLinkedDataSet IsNot Nothing AndAlso mLinkedDataSet.AllLinkedData.Count = 0 Then
                                 Dim tempNode As New formulaNode(ErrorMessageFromErrorType(ErrorTypes.No_Linked_Tables, silent), False)
                                 tempExpression = ""
                                 expressionCollection.Add(tempNode)
                                 Exit For
                             End If
-                            If mLinkedDataSet.AllLinkedData.Count = 1 And CType(mLinkedDataSet.AllLinkedData(1), LinkedData).linkedDataTable Is Nothing Then
+                            If mLinkedDataSet IsNot Nothing AndAlso (mLinkedDataSet.AllLinkedData.Count = 1 And CType(mLinkedDataSet.AllLinkedData(1), LinkedData).linkedDataTable Is Nothing) Then
                                 Dim tempNode As New formulaNode(ErrorMessageFromErrorType(ErrorTypes.No_Linked_Tables, silent), False)
                                 tempExpression = ""
                                 expressionCollection.Add(tempNode)
@@ -1919,10 +1926,9 @@ TABLE_MACRO_Done:
                                                     Rem64 = CStr(digit) & Rem64
                                                     orig = CInt(orig \ convN)
                                                 Loop
-                                                ' A value of 0 never enters the loop and is not
-                                                ' prepended, so the result is an empty string rather
-                                                ' than "0".
-                                                If orig <> 0 Then Rem64 = CStr(orig) & Rem64
+                                                ' A value of 0 never enters the loop; the remaining
+                                                ' digit is always prepended, so it gives "0".
+                                                Rem64 = CStr(orig) & Rem64
 
                                                 For current = 1 To Len(Rem64)
                                                     ' Each digit of Rem64 is read back as a number and
@@ -2018,9 +2024,9 @@ TABLE_MACRO_Done:
                                                     Rem64 = CStr(digit) & Rem64
                                                     orig = CInt(orig \ convN)
                                                 Loop
-                                                ' As with BASE4, a value of 0 yields an empty
-                                                ' string.
-                                                If orig <> 0 Then Rem64 = CStr(orig) & Rem64
+                                                ' As with BASE4, a value of 0 yields the zero
+                                                ' digit.
+                                                Rem64 = CStr(orig) & Rem64
 
                                                 For current = 1 To Len(Rem64)
                                                     Str64 = Str64 & Chr(CInt(Mid(Rem64, current, 1)) + ixOff)
@@ -2065,7 +2071,10 @@ TABLE_MACRO_Done:
                                     Dim item As New formulaNode
                                     evaulationString = Mid(expression, charIndex + 7, i - (charIndex + 7))
 
+                                    breakLoop = index
+                                    index = 1
                                     evaulationString = resolveExpression(evaulationString, silent, colorOffset + charIndex + 6).value
+                                    index = breakLoop
 
                                     If IsExpressionValueSetAsError(evaulationString) Then Return New formulaNode(evaulationString, False)
 
@@ -3045,10 +3054,8 @@ RETURN_Parse_Error:
 
             If Me.Visible Then
                 ' While the control is visible and either no text is pending or no character
-                ' has been read, the parse error is dropped. Whatever was collected is then
-                ' returned as a normal result.
-                If tempExpression = "" Or elementString = "" Then GoTo RETURN_Result
-                If displaySyntaxError Then
+                ' has been read, no dialog is shown; the parse error is still returned.
+                If displaySyntaxError And tempExpression <> "" And elementString <> "" Then
                     ' displaySyntaxError is one-shot: it is cleared here even when silent
                     ' suppresses the box, and nothing in this method sets it back.
                     displaySyntaxError = False

@@ -174,6 +174,11 @@ Public Class DataSetTests
     <Theory>
     <InlineData("L# * 3 + 1 & ""MidaDex""", 2, "7MidaDex")>
     <InlineData("""No. "" & L#", 12, "No. 12")>
+    <InlineData("MOD10(""12345"")", 1, "7")>
+    <InlineData("BASE4(0,48)", 1, "0")>
+    <InlineData("3 != 4", 1, "TRUE")>
+    <InlineData("(1+2) & BASE64(""AB"")", 1, "3QUI=")>
+    <InlineData("NUMBER(-1234.5,2,TRUE,FALSE)", 1, "(1234.50)")>
     Public Sub FormulaCombinesTheLabelNumberAndText(ByVal formula As String, ByVal labelNumber As Integer, ByVal expected As String)
         Dim fc As New FormulaControl()
         fc.formula = formula
