@@ -30,7 +30,7 @@ Partial Public Class FormulaControl
                     Case "="
                         compileVariableExpression = valueEntity.operator
                     Case ""
-                        If compileVariableExpression = "=" Then
+                        If compileVariableExpression = "=" And compileVariableName <> "" Then
                             setVariable(compileVariableName, dereference(valueEntity.value))
                             valueEntity.value = ""
                             ' The "=" node at x-1 is removed before the name node at x-2, so that
@@ -85,11 +85,12 @@ L0: errorOut("FormulaControl:replaceAll", False, True, 0, Nothing)
     End Function
     Public Function isFinite(ByVal num As String) As Boolean
         If IsNumeric(num) Then
-            ' These checks are exact and case-sensitive.
-            If num = "NaN" Then
+            ' These checks ignore letter case, surrounding spaces and a leading sign.
+            Dim bare As String = num.Trim().TrimStart("-"c, "+"c)
+            If String.Equals(bare, "NaN", StringComparison.OrdinalIgnoreCase) Then
                 Return False
             End If
-            If num = "Infinity" Then
+            If String.Equals(bare, "Infinity", StringComparison.OrdinalIgnoreCase) Then
                 Return False
             End If
             Return True
@@ -232,7 +233,7 @@ L0: errorOut("NumberBox:NumberBox_Resize", False, True, 0, Nothing)
     Private Sub txFormula_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txFormula.KeyDown
         ' Colouring stops after deletion keys, arrow keys and the listed modifier values. Any
         ' other key turns it back on.
-        If e.KeyCode = Keys.Back Or e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Or e.KeyCode = Keys.Shift Or e.KeyCode = Keys.Alt Or e.KeyCode = Keys.ControlKey Then
+        If e.KeyCode = Keys.Back Or e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Or e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Menu Or e.KeyCode = Keys.ControlKey Then
             OkToMakeColor = False
         Else
             OkToMakeColor = True
@@ -258,6 +259,7 @@ L1: errorOut("FormulaControl:txFormula_KeyDown", False, True, 0, Nothing)
         ' take effect.
         OkToMakeColor = True
         resolveValue(labelNumber, True, 0)
+        MyBase.OnLoad(e)
 
 
 
