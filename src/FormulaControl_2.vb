@@ -395,6 +395,7 @@ Partial Public Class FormulaControl
         ElseIf mLinkedDataSet(1).linkedDataTable Is Nothing Then
             maxRows = 0
         Else
+            maxRows = 0
             ' Entries that have no loaded DataTable are skipped, so they add nothing to the
             ' maximum.
             For itemp As Integer = 1 To mLinkedDataSet.AllLinkedData.Count
