@@ -58,8 +58,8 @@ Public Class HelpFile
 
         Catch ex As Exception
             Try
-                ' If Process.Start fails, Shell is tried before reporting the problem.
-                Shell(helpFileLocation)
+                ' If Process.Start fails, the help viewer is started on the quoted path before reporting the problem.
+                Shell("hh.exe """ & helpFileLocation & """", AppWinStyle.NormalFocus)
             Catch ex1 As Exception
                 MsgBox("There was a problem trying to open " & helpFileLocation & " from the program directory. Either the application was not installed properly or Windows is not configured to open help files." & vbCrLf & ex1.Message)
             End Try
