@@ -318,7 +318,7 @@ Public Class LinkedData
                 For c As Integer = 1 To value.AllLinkedData.Count
                     If CType(value.AllLinkedData(c), LinkedData).LinkedDataID = CStr(potential) Then
                         potential += 1
-                        c = 1
+                        c = 0
                     End If
                 Next
                 mtableID = potential
@@ -449,6 +449,7 @@ Public Class LinkedData
     ''' columns with default names. An existing table keeps its columns and rows.
     ''' </summary>
     Public Sub makeInternalDataTable()
+        dr = Nothing
         If linkedDataTable Is Nothing Then
             linkedDataTable = New DataTable("Embedded")
             linkedDataTable.Columns.Add()
@@ -744,6 +745,9 @@ err:
     End Function
 #End Region
     Private GUIMode As Boolean = False
+    ' Set while another provider remains to be tried, so linkData passes connect failures back to
+    ' the caller instead of handling them itself.
+    Private mFallbackPending As Boolean = False
     ''' <summary>
     ''' GUIMode is on while the link dialog runs, so errors in linkData show an OK-only box instead
     ''' of Abort/Retry/Ignore.
@@ -772,6 +776,7 @@ err:
         mExternalDataTableName = ""
         mExternalDataHasHeader = 0
         linkedDataTable = Nothing
+        dr = Nothing
         If Not silent Then Me.broadcastChanges()
         Exit Sub
 err:
@@ -793,8 +798,10 @@ err:
                 Try
                     ' "]" is doubled so a name can sit inside the [ ] identifier quotes. Example:
                     ' "Sheet]1" becomes "[Sheet]]1]".
+                    mFallbackPending = True
                     linkData("Select * From [" + Replace(tableName, "]", "]]") + "]", getConnectionAccess2007(fileSpec), embed)
                 Catch ex1 As Exception
+                    mFallbackPending = False
                     Try
                         linkData("Select * From [" + Replace(tableName, "]", "]]") + "]", getConnectionAccess(fileSpec), embed)
                     Catch ex3 As Exception
@@ -805,6 +812,7 @@ err:
 
             Else
                 Try
+                    mFallbackPending = MidaDexApp.isAdmin
                     linkData("Select * From [" + Replace(tableName, "]", "]]") + "]", getConnectionAccess(fileSpec), embed)
                 Catch ex1 As Exception
                     If MidaDexApp.isAdmin Then
@@ -817,6 +825,8 @@ err:
             End If
         Catch ex As Exception
             Debugger.errorOut("LinkedData:linkExternalAccessFile", False, True, 0, Nothing)
+        Finally
+            mFallbackPending = False
         End Try
     End Sub
     Public Sub linkExternalAccess2007File(ByVal fileSpec As String, ByVal tableName As String, ByVal embed As Boolean)
@@ -901,12 +911,14 @@ err:
 
             If isACEInstalled() Then
                 Try
+                    mFallbackPending = True
                     linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcel2007(fileSpec, hasHeader), embed)
                 Catch ex1 As Exception
                     Try
                         linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcel(fileSpec, hasHeader), embed)
                     Catch ex2 As Exception
                         Try
+                            mFallbackPending = False
                             linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcelAlt(fileSpec, hasHeader), embed)
                         Catch ex3 As Exception
                             Debugger.errorOut("LinkedData:linkExternalExcelFile", False, True, 0, Nothing)
@@ -916,9 +928,11 @@ err:
                 End Try
             Else
                 Try
+                    mFallbackPending = True
                     linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcel(fileSpec, hasHeader), embed)
                 Catch ex1 As Exception
                     Try
+                        mFallbackPending = MidaDexApp.isAdmin
                         linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcelAlt(fileSpec, hasHeader), embed)
                     Catch ex2 As Exception
                         If MidaDexApp.isAdmin Then
@@ -933,6 +947,8 @@ err:
             End If
         Catch ex As Exception
             Debugger.errorOut("LinkedData:linkExternalExcelFile", False, True, 0, Nothing)
+        Finally
+            mFallbackPending = False
         End Try
     End Sub
     Public Sub linkExternalExcel2007File(ByVal fileSpec As String, ByVal sheetName As String, ByVal hasHeader As Boolean, ByVal embed As Boolean)
@@ -1001,6 +1017,7 @@ err:
         Dim datareader As Xml.XmlTextReader = New Xml.XmlTextReader(xmlString, Xml.XmlNodeType.Element, Nothing)
         datareader.XmlResolver = Nothing
         dataSetForEmeddedData.ReadXml(datareader)
+        dr = Nothing
         If dataSetForEmeddedData.Tables.Count > 0 Then
             linkedDataTable = dataSetForEmeddedData.Tables(0)
         End If
@@ -1052,6 +1069,7 @@ poparison:
                 End Using
                 Dim lastEmbeddedDataTable As Integer = dataSetForEmeddedData.Tables.Count - 1
                 linkedDataTable = dataSetForEmeddedData.Tables(lastEmbeddedDataTable)
+                dr = Nothing
                 If embed Then
                     mExternalDataFileSpec = "Embedded"
                 End If
@@ -1060,6 +1078,13 @@ poparison:
                 myConnection.Open()
             End If
         Catch ex As Exception
+            ' While another provider remains to be tried, the caller handles the failure.
+            If mFallbackPending Then
+                If Not myConnection Is Nothing Then
+                    myConnection.Close()
+                End If
+                Throw
+            End If
             Dim msg As MsgBoxStyle
             If GUIMode Then
                 msg = MsgBoxStyle.Critical
@@ -1081,6 +1106,7 @@ poparison:
                     If Not linkedDataTable Is Nothing Then
                         linkedDataTable.Dispose()
                     End If
+                    dr = Nothing
                     Exit Sub
             End Select
         End Try
@@ -1148,6 +1174,7 @@ Cancel_Connection:
         If Not linkedDataTable Is Nothing Then
             linkedDataTable.Dispose()
         End If
+        dr = Nothing
         Dim msgboxres As MsgBoxResult = MsgBox("Would you like to link another data source to this project?", MsgBoxStyle.YesNoCancel)
         Select Case msgboxres
             Case MsgBoxResult.Yes
