@@ -29,6 +29,10 @@ ErrorHandler:
         regions = graphics.MeasureCharacterRanges(text, font, rect, stringFormat)
 
         rect = regions(0).GetBounds(graphics)
+        stringFormat.Dispose()
+        For Each r As Region In regions
+            r.Dispose()
+        Next
         Return CInt(rect.Right + 1.0F)
     End Function
 
@@ -78,7 +82,7 @@ ErrorHandler:
         If SetterControl.AutoSize Or (Not SetterControl.AutoSize And (SetterControl.TextAlign = ContentAlignment.BottomRight Or SetterControl.TextAlign = ContentAlignment.TopRight Or SetterControl.TextAlign = ContentAlignment.MiddleRight)) Then
             With SetterControl
                 Dim graphics As Graphics = .CreateGraphics
-                leftPad = leftPad + CInt(.Width - MidaDexApp.MeasureDisplayStringWidth(graphics, .Text, .Font))
+                leftPad = leftPad - CInt(.Width - MidaDexApp.MeasureDisplayStringWidth(graphics, .Text, .Font))
                 graphics.Dispose()
             End With
         End If
@@ -369,9 +373,12 @@ ErrorHandler:
             If regKey Is Nothing Then
                 regKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\")
                 regKey.SetValue("useRibbonsTheme", True)
+                regKey.Close()
                 Return True
             Else
-                Return CType(regKey.GetValue("useRibbonsTheme", True), Boolean)
+                Dim useTheme As Boolean = CType(regKey.GetValue("useRibbonsTheme", True), Boolean)
+                regKey.Close()
+                Return useTheme
             End If
 
         End Get
@@ -394,16 +401,19 @@ ErrorHandler:
             Dim regKey As Microsoft.Win32.RegistryKey
             regKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\", True)
             If regKey Is Nothing Then regKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\")
+            regKey.Close()
             regKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\QuickAccessItems", True)
             If regKey Is Nothing Then
                 regKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\QuickAccessItems")
                 regKey.SetValue("New", True)
                 regKey.SetValue("Open", True)
                 regKey.SetValue("Save", True)
+                regKey.Close()
                 If quickLinkName = "New" Or quickLinkName = "Open" Or quickLinkName = "Save" Then Return True
                 Return False
             Else
                 Dim retVal As Boolean = CType(regKey.GetValue(quickLinkName, False), Boolean)
+                regKey.Close()
                 Return retVal
             End If
         End Get
@@ -414,6 +424,7 @@ ErrorHandler:
             If regKey Is Nothing Then
                 regKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\")
             End If
+            regKey.Close()
             regKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\QuickAccessItems", True)
             If regKey Is Nothing Then
                 regKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\QuickAccessItems")

@@ -1217,6 +1217,10 @@ Public Class frmBarcodeProperties
 
         regions = graphics.MeasureCharacterRanges(text, font, rect, format)
         rect = regions(0).GetBounds(graphics)
+        format.Dispose()
+        For Each r As System.Drawing.Region In regions
+            r.Dispose()
+        Next
         Return CInt(Fix(rect.Right + 1.0F))
     End Function
     ''' <summary>

@@ -987,6 +987,10 @@ Public Class frmBarcodeProperties
 
         regions = graphics.MeasureCharacterRanges(text, font, rect, format)
         rect = regions(0).GetBounds(graphics)
+        format.Dispose()
+        For Each r As Region In regions
+            r.Dispose()
+        Next
 
         Return CInt(Fix(rect.Right + 1.0F))
     End Function 'MeasureDisplayStringWidth
@@ -1077,7 +1081,7 @@ Public Class frmBarcodeProperties
 
             With SetterControl
                 Dim graphicsHandle = .CreateGraphics()
-                ControlOffset += .Width - MeasureDisplayStringWidth(graphicsHandle, .Text, .Font)
+                ControlOffset -= .Width - MeasureDisplayStringWidth(graphicsHandle, .Text, .Font)
                 graphicsHandle.Dispose()
             End With
 
