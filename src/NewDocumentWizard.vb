@@ -13,7 +13,10 @@ Public Class NewDocumentWizard
 
         Dim I As New frmLabelCreationWizardOptions(unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout)
 
-        Select Case I.ShowDialog(unShownDocument.ParentForm)
+        Dim iResult As DialogResult = I.ShowDialog(unShownDocument.ParentForm)
+        Dim predefined As Boolean = I.rbLabelStockPredefined.Checked
+        I.Dispose()
+        Select Case iResult
             Case DialogResult.Cancel
                 unShownDocument.Close()
                 unShownDocument.Dispose()
@@ -21,7 +24,7 @@ Public Class NewDocumentWizard
             Case Else
         End Select
 
-        If I.rbLabelStockPredefined.Checked Then
+        If predefined Then
             ' A False from choose ends the wizard the same way as a cancel.
             If unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout.LabelStockDefinition.choose(True) = False Then
                 unShownDocument.Close()
@@ -30,7 +33,9 @@ Public Class NewDocumentWizard
             End If
         Else
             Dim stock As New frmLabelCreationWizardStockDefinition(unShownDocument.DesignSpace1.LabelComponent1.PrintingLayout, True)
-            Select Case stock.ShowDialog(unShownDocument.ParentForm)
+            Dim stockResult As DialogResult = stock.ShowDialog(unShownDocument.ParentForm)
+            stock.Dispose()
+            Select Case stockResult
                 Case DialogResult.Cancel
                     unShownDocument.Close()
                     unShownDocument.Dispose()

@@ -767,11 +767,14 @@ errorOut:
                 blueprint = lbWizard.selectedStockDefinition.bluePrint(xmlDefinitionRoot)
 
                 xmldoc = Nothing
+                lbWizard.Dispose()
                 Return True
             Else
+                lbWizard.Dispose()
                 Return False
             End If
         Else
+            lbWizard.Dispose()
             Return False
         End If
 
