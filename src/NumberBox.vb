@@ -139,6 +139,11 @@ L0: errorOut("NumberBox:NumberBox_Resize", False, True, 0, Nothing)
                 ' With no decimals, everything from the first separator is cut: 12.5 becomes 12.
                 dataTextBoxField.Text = Split(dataTextBoxField.Text, CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, -1, CompareMethod.Text)(0)
             End If
+
+            ' With positiveNumbersOnly set, a negative number is cleared.
+            If positiveNumbersOnly AndAlso IsNumeric(dataTextBoxField.Text) AndAlso CDbl(dataTextBoxField.Text) < 0 Then
+                dataTextBoxField.Text = ""
+            End If
         Else
             If positiveNumbersOnly = False Then
                 ' A lone sign, or a sign followed by numeric text, is kept so that a negative
