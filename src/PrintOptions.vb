@@ -602,7 +602,7 @@ errorOut:
         End If
 
         If [eNum] = 5 Then
-            MsgBox("The printer you have selected '" & PrintDocument1.PrinterSettings.PrinterName & "' is unavailable. Please Pick a different printer." & Chr(13) & "[" & Err.Description & "]", MsgBoxStyle.Critical, "Printer Unavailable")
+            MsgBox("The printer you have selected '" & PrintDocument1.PrinterSettings.PrinterName & "' is unavailable. Please Pick a different printer." & Chr(13) & "[" & eMsg & "]", MsgBoxStyle.Critical, "Printer Unavailable")
             Exit Sub
         End If
         Debugger.errorOut("PrintOptions:Print", False, True, [eNum], eX)
@@ -714,7 +714,7 @@ errorOut:
         If Me.isThermalPrinter = False Then
             marginStartY = CInt(LabelStockDefinition.MarginTop - RulerConverter.UnitsToPoints(minTopMargin, supportedUnits.inch) / 1000)
         Else
-            marginStartY = CInt(LabelStockDefinition.MarginTop / 1000)
+            marginStartY = CInt(LabelStockDefinition.MarginTop)
         End If
 
         Dim labelCounter As Integer = 0
@@ -875,10 +875,14 @@ errorOut:
         mForm.MdiParent = Nothing
         If showAsPrintPreview Then
             mForm.butPrint.Text = "Print Preview"
-            Return mForm.ShowDialog()
+            showPrintOptions = mForm.ShowDialog()
+            mForm.Dispose()
+            Exit Function
         ElseIf showAsPrint Then
             mForm.butPrint.Text = "Print"
-            Return mForm.ShowDialog()
+            showPrintOptions = mForm.ShowDialog()
+            mForm.Dispose()
+            Exit Function
         Else
             mForm.butPrint.Text = "OK"
             mForm.gbRange.Visible = False
@@ -894,6 +898,7 @@ errorOut:
 
             Dim oldPrinterName As String = Me.PrinterName
             Dim mDialogResult As DialogResult = mForm.ShowDialog()
+            mForm.Dispose()
 
 
             If mDialogResult <> System.Windows.Forms.DialogResult.Cancel Then
