@@ -275,6 +275,7 @@ Public Class PrinterSpecs
                         'Add each value to results.
                         _sTemp = Marshal.PtrToStringAnsi(_dStruct.pDriverPath)
                     Else
+                        Marshal.FreeCoTaskMem(_pDriverInfo)
                         Throw New Win32Exception(Marshal.GetLastWin32Error)
                     End If
 
@@ -339,7 +340,10 @@ Public Class PrinterSpecs
 
             ret = GetPrinter(_hPrinter, 2, pPrinters, pBytesNeeded, pBytesNeeded)
 
-            If ret = 0 Then Throw New Win32Exception(Marshal.GetLastWin32Error)
+            If ret = 0 Then
+                Marshal.FreeCoTaskMem(pPrinters)
+                Throw New Win32Exception(Marshal.GetLastWin32Error)
+            End If
 
             pi2 = CType(Marshal.PtrToStructure(pPrinters, GetType(PRINTER_INFO_2)), PRINTER_INFO_2)
 
@@ -530,7 +534,7 @@ Public Class PrinterSpecs
             PrinterSpecToUpdate.mBottom = CInt((((tempPhysicalHeight - tempprintTopVar) - myVertRes) / myLogPixelsY) * 1000)
         Else
             ' A resolution that is not positive takes fixed values instead of dividing by zero.
-            ' The function still returns True on this path, so these values are saved to the file.
+            ' The function returns False on this path, so these values are not saved to the file.
             PrinterSpecToUpdate.mLeft = 0
             PrinterSpecToUpdate.mTop = 0
             PrinterSpecToUpdate.mRight = 0
@@ -551,7 +555,7 @@ Public Class PrinterSpecs
         PrinterSpecToUpdate.mPaperSizes = PrinterSpecToUpdate.SourcePrintDocument.PrinterSettings.PaperSizes
         PrinterSpecToUpdate.mDefaultPaperSize = PrinterSpecToUpdate.SourcePrintDocument.PrinterSettings.DefaultPageSettings.PaperSize
 
-        Return True
+        Return myLogPixelsX > 0 And myLogPixelsY > 0
         'Return without saving.  This is a nonfatal error state, and the printer driver is suspected to be corrupt.
 ErrorHandler:
         ' Only error 5 takes the fixed fallback values. Any other error leaves the fields as they
@@ -799,6 +803,7 @@ ErrorHandler:
                 tempAttrib.Value = PrinterSpec.mPrintableAreaWidth
                 tempPrinterNode.Attributes.Append(tempAttrib)
 
+                If Not PrinterSpec.PaperSizes Is Nothing Then
                 For Each paperSizePrinter In PrinterSpec.PaperSizes
                     tempPaperNode = ownerDoc.CreateNode(Xml.XmlNodeType.Element, "Paper", "")
                     tempAttrib = ownerDoc.CreateAttribute("PaperName")
@@ -823,6 +828,7 @@ ErrorHandler:
 
                     tempPrinterNode.AppendChild(tempPaperNode)
                 Next
+                End If
 
                 tempNode.AppendChild(tempPrinterNode)
 
