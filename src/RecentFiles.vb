@@ -23,10 +23,10 @@ Public Class RecentFiles
     End Function
 
     Public Shared Sub makeRecentDocument(ByVal filename As String)
+        Dim regKey As Microsoft.Win32.RegistryKey = Nothing
         Try
             Const appName As String = "MidaDex"
 
-            Dim regKey As Microsoft.Win32.RegistryKey
             regKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\Recent Files", True)
             If regKey Is Nothing Then
                 regKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\" & appName & "\\Barcode Label Software\\Recent Files")
@@ -83,6 +83,10 @@ Public Class RecentFiles
             'this exception is ignored.
         Catch ex As Exception
             Debugger.errorOut("MidaDexApp:makeRecentDocument ", False, True, 0, Nothing)
+        Finally
+            If regKey IsNot Nothing Then
+                regKey.Close()
+            End If
         End Try
     End Sub
 
