@@ -289,6 +289,7 @@ Partial Public Class AztecBarcode
         GR.PageUnit = GraphicsUnit.Pixel
         GR.PageScale = 1
         PaintEntryPoint(GR, GR.DpiX, autoSize, True)
+        GR.Dispose()
     End Sub
 
     ''' <summary>
@@ -336,6 +337,7 @@ Partial Public Class AztecBarcode
     ''' </summary>
     Public Function SaveMetafile(ByVal FileNameAndPath As String) As Boolean
         Try
+            If mPicture IsNot Nothing Then mPicture.Dispose()
             mPicture = Nothing
             CreateImageObject()
             mPicture.Save(FileNameAndPath)
@@ -350,6 +352,7 @@ Partial Public Class AztecBarcode
     ''' </summary>
     Public Function SaveIndependentEMF(ByVal FileNameAndPath As String) As Boolean
         Try
+            If mIndependentEMF IsNot Nothing Then mIndependentEMF.Dispose()
             mIndependentEMF = Nothing
             CreateIndependentEMF()
             mIndependentEMF.Save(FileNameAndPath)
@@ -390,7 +393,9 @@ Partial Public Class AztecBarcode
             Else
                 ' The 1-bit conversion replaces the cached bitmap while it stays flagged valid.
                 If imageFmt Is ImageFormat.Bmp AndAlso MyBase.oneBitPerPixelImage Then
-                    mBmpPicture = OneBitPerPixel(mBmpPicture)
+                    Dim originalBmp As Bitmap = mBmpPicture
+                    mBmpPicture = OneBitPerPixel(originalBmp)
+                    If originalBmp IsNot mBmpPicture Then originalBmp.Dispose()
                 End If
                 mBmpPicture.Save(FileNameAndPath, imageFmt)
             End If
@@ -433,7 +438,11 @@ Partial Public Class AztecBarcode
                     If mPrinterGraphics Is Nothing Then
                         mPrinterGraphics = pageSet.PrinterSettings.CreateMeasurementGraphics()
                     End If
-                    CurrentResolution = DefaultPrinterResolution
+                    If DefaultPrinterResolution > 0 Then
+                        CurrentResolution = DefaultPrinterResolution
+                    Else
+                        CurrentResolution = 600
+                    End If
                 End If
             Else
                 previousPrinter = pageSet.PrinterSettings.PrinterName
@@ -506,15 +515,17 @@ Partial Public Class AztecBarcode
         ' Only image objects get an explicit canvas fill. On-screen painting relies on the Clear
         ' above. Offsets are negated or swapped to match the coordinate space after rotation.
         If IsImageObject AndAlso backgroundColor <> Color.Transparent Then
-            If MyBase.rotationAngle = RotationAngles.Zero_Degrees Then
-                grfx.FillRectangle(New SolidBrush(backgroundColor), mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
-            ElseIf MyBase.rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
-                grfx.FillRectangle(New SolidBrush(backgroundColor), -mXOffset, -mYOffset, CanvasSize.Width, CanvasSize.Height)
-            ElseIf MyBase.rotationAngle = RotationAngles.Ninety_Degrees Then
-                grfx.FillRectangle(New SolidBrush(backgroundColor), -mYOffset, mXOffset, CanvasSize.Height, CanvasSize.Width)
-            ElseIf MyBase.rotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
-                grfx.FillRectangle(New SolidBrush(backgroundColor), mYOffset, -mXOffset, CanvasSize.Height, CanvasSize.Width)
-            End If
+            Using bgBrush As New SolidBrush(backgroundColor)
+                If MyBase.rotationAngle = RotationAngles.Zero_Degrees Then
+                    grfx.FillRectangle(bgBrush, mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
+                ElseIf MyBase.rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+                    grfx.FillRectangle(bgBrush, -mXOffset, -mYOffset, CanvasSize.Width, CanvasSize.Height)
+                ElseIf MyBase.rotationAngle = RotationAngles.Ninety_Degrees Then
+                    grfx.FillRectangle(bgBrush, -mYOffset, mXOffset, CanvasSize.Height, CanvasSize.Width)
+                ElseIf MyBase.rotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
+                    grfx.FillRectangle(bgBrush, mYOffset, -mXOffset, CanvasSize.Height, CanvasSize.Width)
+                End If
+            End Using
         End If
 
         RotateTheImage(grfx)
@@ -577,7 +588,6 @@ Partial Public Class AztecBarcode
         g.PageScale = 1
         PaintEntryPoint(g, g.DpiX, autoSize, False)
         SizeControlArea(g)
-        g.Dispose()
         g = Nothing
     End Sub
 

@@ -587,7 +587,11 @@ Namespace Windows.Forms.DataMatrixBarcode
 
                         End If
 
-                        currentResolution = DefaultPrinterResolution
+                        If DefaultPrinterResolution > 0 Then
+                            currentResolution = DefaultPrinterResolution
+                        Else
+                            currentResolution = 600
+                        End If
 
                     End If
                 Else

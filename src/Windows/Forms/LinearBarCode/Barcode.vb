@@ -355,7 +355,11 @@ Partial Public Class Barcode
                     If mPrinterGraphics Is Nothing Then
                         mPrinterGraphics = tpagesettings.PrinterSettings.CreateMeasurementGraphics
                     End If
-                    currentResolution = Me.DefaultPrinterResolution
+                    If Me.DefaultPrinterResolution > 0 Then
+                        currentResolution = Me.DefaultPrinterResolution
+                    Else
+                        currentResolution = 600
+                    End If
                 End If
             Else
                 Dim oldPrinterName As String = tpagesettings.PrinterSettings.PrinterName

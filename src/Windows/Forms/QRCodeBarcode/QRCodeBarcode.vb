@@ -400,7 +400,11 @@ Public Class QRCodeBarcode
                         'create a new one
                         mPrinterGraphics = ps.PrinterSettings.CreateMeasurementGraphics
                     End If
-                    currentResolution = DefaultPrinterResolution
+                    If DefaultPrinterResolution > 0 Then
+                        currentResolution = DefaultPrinterResolution
+                    Else
+                        currentResolution = 600
+                    End If
                 End If
             Else
                 'they have other page setups, and we want this one
