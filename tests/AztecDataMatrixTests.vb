@@ -65,6 +65,18 @@ Public Class AztecDataMatrixTests
         Assert.Equal(New String() {data}, texts)
     End Sub
 
+    ''' <summary>A text at a high error correction level, which takes many check words, reads back.</summary>
+    <Fact>
+    Public Sub AztecWithHighErrorCorrectionReadsBack()
+        Dim data As String = String.Join("", Enumerable.Range(0, 300).Select(Function(i) Chr(32 + i Mod 95)))
+        Dim bc As AztecBarcode = New AztecBarcode() With {.ErrorCorrectionLevel = 90}
+        Dim texts As List(Of String) = DrawAndRead(Function()
+                                                       bc.DataToEncode = data
+                                                       Return bc.BMPPicture
+                                                   End Function, "Aztec")
+        Assert.Equal(New String() {data}, texts)
+    End Sub
+
     <Fact>
     Public Sub DataMatrixPageChangesReachTheControl()
         Dim bc As DataMatrixBarcode = New DataMatrixBarcode()

@@ -95,9 +95,7 @@ Namespace Windows.Forms.AztecBarcode
                             userDataTilde &= ChrW(inData)
                         End If
                     Catch ex As Exception
-                        If ex.Message.Equals("Index was outside the bounds of the array.") = True Then
-                            userDataTilde &= ChrW(inData)
-                        End If
+                        userDataTilde &= ChrW(inData)
                     End Try
                 Else
                     userDataTilde &= ChrW(inData)
@@ -157,7 +155,7 @@ Namespace Windows.Forms.AztecBarcode
                 Loop
 
                 ' Copies row references for the first rows rows only.
-                bitMat.CopyTo(bitMatrix, 0)
+                If bitMat IsNot Nothing Then bitMat.CopyTo(bitMatrix, 0)
                 For i As Integer = 0 To rows - 1 Step 4
                     MyBuilder.Append(" "c)
                     For j As Integer = 0 To cols - 1
@@ -1176,7 +1174,7 @@ Namespace Windows.Forms.AztecBarcode
         Private Function ReedSolomon() As Integer
             Dim i, j, k As Integer
             Dim tmp As Integer = 0
-            Dim check As Integer() = New Integer(499) {}
+            Dim check As Integer() = New Integer(ncheck) {}
             log(0) = 1 - gfield
             alog(0) = 1
 
