@@ -44,7 +44,7 @@ Namespace Windows.Forms.AztecBarcode
         Private captionTopSpace As Single = 0.1F
         Private captionBottomSpace As Single = 0.1F
         Private X_Dimension As Single = 0.06F
-        Private X_Dimension_Mils As Single = 0.07619999F
+        Private X_Dimension_Mils As Single = 0.06F / 0.00254F
         Friend DemoFont As New System.Drawing.Font("Arial", 10, GraphicsUnit.Pixel)
         Private bm As Bitmap
         ''' <summary>
@@ -617,6 +617,7 @@ Namespace Windows.Forms.AztecBarcode
             ' and the actual caption fonts it sets.
             Me.SetCaptionFont(grfx, resolution)
             Me.CalculateCanvasSize(grfx)
+            Dim measureBmp As Bitmap = imgDraw
             imgDraw = Nothing
 
             Dim s As String
@@ -630,20 +631,28 @@ Namespace Windows.Forms.AztecBarcode
                 s = "The pixel size of the image has been exceeded. Please reduce the values of either the Xdimension, or the Image Resolution."
                 Dim h As Single = grfx.MeasureString(s, Me.captionFontBelow).Height
                 Dim w As Single = grfx.MeasureString(s, Me.captionFontBelow).Width
+                grfx.Dispose()
+                measureBmp.Dispose()
                 imgDraw = New Bitmap(CType(Fix(w), Integer), _
                             CType(Fix(h), Integer))
                 imgDraw.SetResolution(resolution, resolution)
                 grfx = Graphics.FromImage(imgDraw)
                 grfx.PageUnit = GraphicsUnit.Pixel
                 grfx.PageScale = 1.0F
-                grfx.FillRectangle(New SolidBrush(Color.White), 0, 0, w, h)
-                grfx.DrawString(s, Me.captionFontBelow, _
-                                New SolidBrush(Color.Black), 0, 0)
+                Using bgBrush As New SolidBrush(Color.White)
+                    grfx.FillRectangle(bgBrush, 0, 0, w, h)
+                End Using
+                Using txtBrush As New SolidBrush(Color.Black)
+                    grfx.DrawString(s, Me.captionFontBelow, _
+                                    txtBrush, 0, 0)
+                End Using
+                grfx.Dispose()
                 Return imgDraw
             End Try
 
             grfx.Dispose()
             grfx = Nothing
+            measureBmp.Dispose()
             grfx = Graphics.FromImage(bmpPicture)
             ' A transparent background is cleared to white, so the returned bitmap never has a
             ' transparent background.
@@ -683,17 +692,21 @@ Namespace Windows.Forms.AztecBarcode
             Dim lclFont As Font = actualCaptionFontAbove
             ' The canvas is resized to the measured text, replacing any barcode size calculated
             ' before.
+            Dim oldPageUnit As GraphicsUnit = grfx.PageUnit
+            If grfx.PageUnit = GraphicsUnit.Inch Then grfx.PageUnit = GraphicsUnit.Pixel
             Me.CanvasSize.Width = grfx.MeasureString(TextToDraw, lclFont).Width
             Me.CanvasSize.Height = grfx.MeasureString(TextToDraw, lclFont).Height
-            If grfx.PageUnit = GraphicsUnit.Inch Then grfx.PageUnit = GraphicsUnit.Pixel
 
             Dim lcr As New RectangleF(Me.mXOffset, Me.mYOffset, _
                     Me.CanvasSize.Width, Me.CanvasSize.Height)
 
             If Not doPaint = False Then
-                grfx.FillRectangle(New SolidBrush(Me.backgroundColor), lcr)
+                Using bgBrush As New SolidBrush(Me.backgroundColor)
+                    grfx.FillRectangle(bgBrush, lcr)
+                End Using
                 grfx.DrawString(TextToDraw, lclFont, mob, lcr)
             End If
+            grfx.PageUnit = oldPageUnit
             mob.Dispose()
             mob = Nothing
             lclFont.Dispose()
@@ -751,6 +764,8 @@ Namespace Windows.Forms.AztecBarcode
 
             End If
 
+            Dim barBrush As New SolidBrush(Me.barColor)
+            Dim bgBrush As New SolidBrush(Me.backgroundColor)
             For r As Integer = 0 To Me.rows - 1
                 For c As Integer = 0 To Me.cols - 1
                     ' A nonzero cell is a dark module. Every cell is filled, including light ones,
@@ -758,14 +773,16 @@ Namespace Windows.Forms.AztecBarcode
                     ' is no bar.
                     If Not bitmapToDraw(r)(c) = 0 Then
 
-                        grfx.FillRectangle(New SolidBrush(Me.barColor), curX + (Me.XDimensionPixels * c), curY + (Me.XDimensionPixels * r), Me.XDimensionPixels, Me.XDimensionPixels)
+                        grfx.FillRectangle(barBrush, curX + (Me.XDimensionPixels * c), curY + (Me.XDimensionPixels * r), Me.XDimensionPixels, Me.XDimensionPixels)
 
                     Else
-                        grfx.FillRectangle(New SolidBrush(Me.backgroundColor), curX + (Me.XDimensionPixels * c), curY + (Me.XDimensionPixels * r), Me.XDimensionPixels, Me.XDimensionPixels)
+                        grfx.FillRectangle(bgBrush, curX + (Me.XDimensionPixels * c), curY + (Me.XDimensionPixels * r), Me.XDimensionPixels, Me.XDimensionPixels)
 
                     End If
                 Next
             Next
+            barBrush.Dispose()
+            bgBrush.Dispose()
 
         End Sub
 
