@@ -47,6 +47,7 @@ Partial Public Class frmBarcodeProperties
         ' The dialog keeps a reference to the barcode passed in, and Apply writes straight to it.
         ' Cancel only hides the form, so anything already applied stays on the barcode.
         mBarcode = srcBarCode
+        blnShowCaptions = Captions
 
         cmbAngle.Text = cmbAngle.Text ' initializes customText value properly
 
@@ -321,16 +322,16 @@ Partial Public Class frmBarcodeProperties
         If mBarcode.IndependentEMF.Width <= mBarcode.IndependentEMF.Height Then
             tmpHeight = PictureBox1.Height
             If tmpHeight > mBarcode.Height Then
-                tmpWidth = PictureBox1.Width * mBarcode.IndependentEMF.Height / tmpHeight
+                tmpWidth = tmpHeight * mBarcode.IndependentEMF.Width / mBarcode.IndependentEMF.Height
             Else
-                tmpWidth = PictureBox1.Width * tmpHeight / mBarcode.IndependentEMF.Height
+                tmpWidth = tmpHeight * mBarcode.IndependentEMF.Width / mBarcode.IndependentEMF.Height
             End If
         Else
             tmpWidth = PictureBox1.Width
             If tmpWidth > mBarcode.Width Then
-                tmpHeight = PictureBox1.Height * mBarcode.IndependentEMF.Width / tmpWidth
+                tmpHeight = tmpWidth * mBarcode.IndependentEMF.Height / mBarcode.IndependentEMF.Width
             Else
-                tmpHeight = PictureBox1.Height * tmpWidth / mBarcode.IndependentEMF.Width
+                tmpHeight = tmpWidth * mBarcode.IndependentEMF.Height / mBarcode.IndependentEMF.Width
             End If
         End If
 
@@ -676,6 +677,10 @@ Partial Public Class frmBarcodeProperties
         regions = graphics.MeasureCharacterRanges(text, font, rectf, StringFormat)
 
         rectf = regions(0).GetBounds(graphics)
+        For Each measuredRegion As Region In regions
+            measuredRegion.Dispose()
+        Next
+        StringFormat.Dispose()
         Return CInt(Fix(rectf.Right + 1.0F))
 
     End Function
