@@ -83,7 +83,7 @@ Namespace Windows.Forms.DataMatrixBarcode
         'Private variable for the X_Dimension in CM
         Private X_Dimension As Single = 0.06 'Initialize with X_Dimension of .06 CM
         'Private variable for the Xdimension in Mils
-        Private X_Dimension_Mils As Single = 0.07619999
+        Private X_Dimension_Mils As Single = 0.06F / 0.00254F
 
 #Region "Xdimension MILS"
         'Public accessors for the X_Dimension in Mils
@@ -262,7 +262,7 @@ Namespace Windows.Forms.DataMatrixBarcode
 #Region "OneBitpPerPixel"
         Friend Function OneBitPerPixel(ByVal bmpPicture As Bitmap) As Bitmap
             Dim mySource As Bitmap = bmpPicture
-            Dim myTemp As Bitmap
+            Dim myTemp As Bitmap = Nothing
             Dim myGraphic As Graphics
             Dim bmData As BitmapData
             Dim bmData1 As BitmapData
@@ -317,6 +317,10 @@ Namespace Windows.Forms.DataMatrixBarcode
 
             bm.UnlockBits(bmData1)
             mySource.UnlockBits(bmData)
+
+            If myTemp IsNot Nothing Then
+                myTemp.Dispose()
+            End If
 
             Return bm
         End Function
@@ -802,6 +806,7 @@ Namespace Windows.Forms.DataMatrixBarcode
             'Set the canvasSize
             CalculateCanvasSize(grfx)
 
+            Dim measureBitmap As Bitmap = bmpPicture
             bmpPicture = Nothing
 
             'Create the actual bitmap
@@ -820,6 +825,8 @@ Namespace Windows.Forms.DataMatrixBarcode
                 'Create an image to and graphic objects in order to measure the strings
                 fltHeight = grfx.MeasureString(DirectionalTextMessage, captionFontBelow).Height
                 fltWidth = grfx.MeasureString(DirectionalTextMessage, captionFontBelow).Width
+                grfx.Dispose()
+                measureBitmap.Dispose()
 
                 bmpPicture = New Bitmap(CInt(Fix(fltWidth)), CInt(Fix(fltHeight)))
                 'Set the bitmap resolution
@@ -834,9 +841,13 @@ Namespace Windows.Forms.DataMatrixBarcode
                 'Set the scale of the image to the graphics unit.
                 grfx.PageScale = 1.0
                 'Fill the rectangle with a solid brush
-                grfx.FillRectangle(New SolidBrush(Color.White), 0, 0, fltWidth, fltHeight)
-                'Draw the 'please reduce the Xdimension' to the image
-                grfx.DrawString(DirectionalTextMessage, captionFontBelow, New SolidBrush(Color.Black), 0, 0)
+                Using whiteBrush As New SolidBrush(Color.White), blackBrush As New SolidBrush(Color.Black)
+                    grfx.FillRectangle(whiteBrush, 0, 0, fltWidth, fltHeight)
+                    'Draw the 'please reduce the Xdimension' to the image
+                    grfx.DrawString(DirectionalTextMessage, captionFontBelow, blackBrush, 0, 0)
+                End Using
+                grfx.Dispose()
+                grfx = Nothing
 
                 Return bmpPicture
 
@@ -845,6 +856,7 @@ Namespace Windows.Forms.DataMatrixBarcode
             'Reset the grfx object
             grfx.Dispose()
             grfx = Nothing
+            measureBitmap.Dispose()
             grfx = Graphics.FromImage(bmpPicture)
 
             ' With a transparent background the canvas is cleared to white. Light modules are
@@ -906,13 +918,13 @@ Namespace Windows.Forms.DataMatrixBarcode
             ' fnt is the shared actualCaptionFontAbove and is disposed below, so SetCaptionFont
             ' must run again before the top caption is drawn.
             Dim fnt As Font = actualCaptionFontAbove
-            ' CanvasSize is overwritten with the size of the error text.
-            CanvasSize.Width = grfx.MeasureString(TextToDraw, fnt).Width
-            CanvasSize.Height = grfx.MeasureString(TextToDraw, fnt).Height
-
             If grfx.PageUnit = GraphicsUnit.Inch Then
                 grfx.PageUnit = GraphicsUnit.Pixel
             End If
+
+            ' CanvasSize is overwritten with the size of the error text.
+            CanvasSize.Width = grfx.MeasureString(TextToDraw, fnt).Width
+            CanvasSize.Height = grfx.MeasureString(TextToDraw, fnt).Height
 
             Dim myRectF As New System.Drawing.RectangleF(mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
 
@@ -1006,15 +1018,19 @@ Namespace Windows.Forms.DataMatrixBarcode
             ' bitmapToDraw is indexed as (row)(column) and needs at least Rows by Columns entries.
             ' Any nonzero value is a dark module. Light modules are painted explicitly with the
             ' background colour.
+            Dim darkBrush As New SolidBrush(barColor)
+            Dim lightBrush As New SolidBrush(backgroundColor)
             For y = 0 To ConfigurationSettings.Rows - 1
                 For x = 0 To ConfigurationSettings.Columns - 1
                     If bitmapToDraw(y)(x) <> 0 Then
-                        grfx.FillRectangle(New SolidBrush(barColor), xStart + (XDimensionPixels * x), yStart + (XDimensionPixels * y), XDimensionPixels, XDimensionPixels)
+                        grfx.FillRectangle(darkBrush, xStart + (XDimensionPixels * x), yStart + (XDimensionPixels * y), XDimensionPixels, XDimensionPixels)
                     Else
-                        grfx.FillRectangle(New SolidBrush(backgroundColor), xStart + (XDimensionPixels * x), yStart + (XDimensionPixels * y), XDimensionPixels, XDimensionPixels)
+                        grfx.FillRectangle(lightBrush, xStart + (XDimensionPixels * x), yStart + (XDimensionPixels * y), XDimensionPixels, XDimensionPixels)
                     End If
                 Next
             Next
+            darkBrush.Dispose()
+            lightBrush.Dispose()
         End Sub
 #End Region
 
