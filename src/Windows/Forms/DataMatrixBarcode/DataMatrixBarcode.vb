@@ -184,9 +184,10 @@ Namespace Windows.Forms.DataMatrixBarcode
             ' Painting first computes CanvasSize, which SizeControlArea then uses to size the
             ' control.
             PaintEntryPoint(grfx, grfx.DpiX, mAutoSize, False)
-            SizeControlArea(grfx)
+            If mAutoSize Then
+                SizeControlArea(grfx)
+            End If
 
-            grfx.Dispose()
             grfx = Nothing
 
         End Sub
@@ -402,6 +403,7 @@ Namespace Windows.Forms.DataMatrixBarcode
             grfx.PageUnit = GraphicsUnit.Pixel
             grfx.PageScale = 1
             PaintEntryPoint(grfx, grfx.DpiX, mAutoSize, True)
+            grfx.Dispose()
         End Sub
 
         Public Sub PaintOnGraphics(ByVal grfx As Graphics, ByVal xOffset As Single, ByVal yOffset As Single)
@@ -449,6 +451,9 @@ Namespace Windows.Forms.DataMatrixBarcode
         Public Function SaveMetafile(ByVal FileNameAndPath As String) As Boolean
             Try
                 'set local variable to nothing
+                If Not mPicture Is Nothing Then
+                    mPicture.Dispose()
+                End If
                 mPicture = Nothing
                 'from class level
                 CreateImageObject()
@@ -463,6 +468,9 @@ Namespace Windows.Forms.DataMatrixBarcode
         Public Function SaveIndependentEMF(ByVal FileNameAndPath As String) As Boolean
             Try
                 'set local variable to nothing
+                If Not mIndependentEMF Is Nothing Then
+                    mIndependentEMF.Dispose()
+                End If
                 mIndependentEMF = Nothing
 
                 'from class level
@@ -512,7 +520,11 @@ Namespace Windows.Forms.DataMatrixBarcode
 
                     ' The cached bitmap is replaced, so BMPPicture returns the monochrome image
                     ' until it is rebuilt.
-                    mBmpPicture = OneBitPerPixel(mBmpPicture)
+                    Dim oldBmp As Bitmap = mBmpPicture
+                    mBmpPicture = OneBitPerPixel(oldBmp)
+                    If Not oldBmp Is mBmpPicture Then
+                        oldBmp.Dispose()
+                    End If
                     mBmpPicture.Save(FileNameAndPath, imageFmt)
 
                 Else
