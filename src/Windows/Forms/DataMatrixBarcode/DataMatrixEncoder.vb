@@ -430,7 +430,7 @@ Namespace Windows.Forms.DataMatrixBarcode
                     Do
                         char1 = mvarDataToEncode(i + j)
                         j += 1
-                        If (char1 <> vbNullChar) Then
+                        If (System.Convert.ToInt32(char1) And &H80) <> 0 Then
                             k += 2
                             char1 = ChrW(System.Convert.ToInt32(char1) And &H7F)
                         End If
@@ -1414,9 +1414,9 @@ nextloop:
                     If ((col Mod (colsRegionCW + 2) = 0) Or row Mod (rowsRegionCW + 2) = (rowsRegionCW + 1)) Then ' solid edges are dark
                         finalArray(row + quietZone)(col + quietZone) = 1
                     ElseIf ((col Mod (colsRegionCW + 2) = colsRegionCW) And (row Mod (rowsRegionCW + 2) = rowsRegionCW)) Then
-                        finalArray(row + quietZone)(col + quietZone) = 1
+                        finalArray(row + quietZone)(col + quietZone) = Matrix(row - 1 - 2 * (row \ (rowsRegionCW + 2)))(col - 1 - 2 * ((col) \ (colsRegionCW + 2)))
                     ElseIf ((col Mod (colsRegionCW + 2) = colsRegionCW - 1) And (row Mod (rowsRegionCW + 2) = (rowsRegionCW - 1))) Then
-                        finalArray(row + quietZone)(col + quietZone) = 1
+                        finalArray(row + quietZone)(col + quietZone) = Matrix(row - 1 - 2 * (row \ (rowsRegionCW + 2)))(col - 1 - 2 * ((col) \ (colsRegionCW + 2)))
                     ElseIf (row Mod (rowsRegionCW + 2) = 0) Then ' alternating pattern start with dark
                         finalArray(row + quietZone)(col + quietZone) = If(col Mod 2 <> 0, 0, 1)
                     ElseIf (col Mod (colsRegionCW + 2) = colsRegionCW + 1) Then ' alternating pattern start with light
@@ -1563,7 +1563,7 @@ skip:
 
                     ' "~m" or "~f" followed by two digits appends a check character over
                     ' characters already output. It consumes 4 input chars.
-                    If (charActual < (nrChar - 2)) AndAlso (UserDataToEncode.Substring(charActual + 1, 1) = "m" OrElse UserDataToEncode.Substring(charActual + 1, 1) = "f") AndAlso NumericHelper.IsNumeric(UserDataToEncode.Substring(charActual + 2, 2)) Then
+                    If (charActual < (nrChar - 3)) AndAlso (UserDataToEncode.Substring(charActual + 1, 1) = "m" OrElse UserDataToEncode.Substring(charActual + 1, 1) = "f") AndAlso NumericHelper.IsNumeric(UserDataToEncode.Substring(charActual + 2, 2)) Then
 
                         Dim cnt As Integer = CInt(NumericHelper.Val(UserDataToEncode.Substring(charActual + 2, 2)))
                         Dim outNext As Integer
@@ -1572,6 +1572,7 @@ skip:
                         Dim lastChar As Integer = 0
                         Dim newUpper As Integer = ReturnString.Length
                         Dim strProcessed As String = ""
+                        leftOverChar = 0
 
                         ' Mod-10 check digit with weights 3, 1, 3... from the right. Example:
                         ' "12345~m05" gives 15+4+9+2+3 = 33, so "7" is appended.
@@ -1610,7 +1611,7 @@ skip:
                             Next
 
                             outTotal = 0
-                            For outNext = 1 To cnt
+                            For outNext = 1 To strProcessed.Length
                                 outTotal += "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ-. $/+%".IndexOf(strProcessed.Substring(outNext - 1, 1))
                             Next
                             outTotal = outTotal Mod 43
@@ -1798,20 +1799,20 @@ skip:
 
                     ' The letter is 'A' + 15 - (8*m0 + 4*m1 + 2*m2 + m3) for the four modules top
                     ' to bottom. Example: dark, light, light, light gives "H".
-                    If DMDotMatrice(x)(rows) <> 0 Then
-                        If DMDotMatrice(x)(rows + 1) <> 0 Then
+                    If DMDotMatrice(rows)(x) <> 0 Then
+                        If DMDotMatrice(rows + 1)(x) <> 0 Then
                             ' Symbol heights are even, so the last line covers 4 or 2 rows. With 2
                             ' rows, the missing rows count as light (D, H, L, P).
                             If (rows + 2) >= ConfigurationSettings.Rows Then
                                 sbReturn.Append("D")
-                            ElseIf DMDotMatrice(x)(rows + 2) <> 0 Then
-                                If DMDotMatrice(x)(rows + 3) <> 0 Then
+                            ElseIf DMDotMatrice(rows + 2)(x) <> 0 Then
+                                If DMDotMatrice(rows + 3)(x) <> 0 Then
                                     sbReturn.Append("A")
                                 Else
                                     sbReturn.Append("B")
                                 End If
                             Else
-                                If DMDotMatrice(x)(rows + 3) <> 0 Then
+                                If DMDotMatrice(rows + 3)(x) <> 0 Then
                                     sbReturn.Append("C")
                                 Else
                                     sbReturn.Append("D")
@@ -1820,14 +1821,14 @@ skip:
                         Else
                             If (rows + 2) >= ConfigurationSettings.Rows Then
                                 sbReturn.Append("H")
-                            ElseIf DMDotMatrice(x)(rows + 2) <> 0 Then
-                                If DMDotMatrice(x)(rows + 3) <> 0 Then
+                            ElseIf DMDotMatrice(rows + 2)(x) <> 0 Then
+                                If DMDotMatrice(rows + 3)(x) <> 0 Then
                                     sbReturn.Append("E")
                                 Else
                                     sbReturn.Append("F")
                                 End If
                             Else
-                                If DMDotMatrice(x)(rows + 3) <> 0 Then
+                                If DMDotMatrice(rows + 3)(x) <> 0 Then
                                     sbReturn.Append("G")
                                 Else
                                     sbReturn.Append("H")
@@ -1835,17 +1836,17 @@ skip:
                             End If
                         End If
                     Else
-                        If DMDotMatrice(x)(rows + 1) <> 0 Then
+                        If DMDotMatrice(rows + 1)(x) <> 0 Then
                             If (rows + 2) >= ConfigurationSettings.Rows Then
                                 sbReturn.Append("L")
-                            ElseIf DMDotMatrice(x)(rows + 2) <> 0 Then
-                                If DMDotMatrice(x)(rows + 3) <> 0 Then
+                            ElseIf DMDotMatrice(rows + 2)(x) <> 0 Then
+                                If DMDotMatrice(rows + 3)(x) <> 0 Then
                                     sbReturn.Append("I")
                                 Else
                                     sbReturn.Append("J")
                                 End If
                             Else
-                                If DMDotMatrice(x)(rows + 3) <> 0 Then
+                                If DMDotMatrice(rows + 3)(x) <> 0 Then
                                     sbReturn.Append("K")
                                 Else
                                     sbReturn.Append("L")
@@ -1854,14 +1855,14 @@ skip:
                         Else
                             If (rows + 2) >= ConfigurationSettings.Rows Then
                                 sbReturn.Append("P")
-                            ElseIf DMDotMatrice(x)(rows + 2) <> 0 Then
-                                If DMDotMatrice(x)(rows + 3) <> 0 Then
+                            ElseIf DMDotMatrice(rows + 2)(x) <> 0 Then
+                                If DMDotMatrice(rows + 3)(x) <> 0 Then
                                     sbReturn.Append("M")
                                 Else
                                     sbReturn.Append("N")
                                 End If
                             Else
-                                If DMDotMatrice(x)(rows + 3) <> 0 Then
+                                If DMDotMatrice(rows + 3)(x) <> 0 Then
                                     sbReturn.Append("O")
                                 Else
                                     sbReturn.Append("P")
