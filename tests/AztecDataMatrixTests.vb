@@ -77,6 +77,21 @@ Public Class AztecDataMatrixTests
         Assert.Equal(New String() {data}, texts)
     End Sub
 
+    ''' <summary>
+    ''' The page's number boxes clear a negative in a box for positive numbers only (as the sizes
+    ''' are) and text with an exponent, which is no number to them.
+    ''' </summary>
+    <Theory>
+    <InlineData(True, "-5")>
+    <InlineData(False, "1e3")>
+    Public Sub DataMatrixPageNumberBoxClearsWhatItDoesNotTake(ByVal positiveOnly As Boolean, ByVal typed As String)
+        Using box As New DM.PropertyPage.NumberBox With {.numberOfDecimalPlaces = 3, .positiveNumbersOnly = positiveOnly}
+            Dim text As TextBox = box.Controls.OfType(Of TextBox)().First()
+            text.Text = typed
+            Assert.Equal("", text.Text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DataMatrixPageChangesReachTheControl()
         Dim bc As DataMatrixBarcode = New DataMatrixBarcode()

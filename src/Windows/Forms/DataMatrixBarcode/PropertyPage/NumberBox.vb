@@ -42,7 +42,8 @@ Public Class NumberBox
             If s.Trim = "" Then
                 Return True
             End If
-            Dim d2 As Double = Double.Parse(s)
+            If System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign <> "" AndAlso s.IndexOf(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign) >= 0 Then Return False
+            Dim d2 As Double = Double.Parse(s, (System.Globalization.NumberStyles.Float And Not System.Globalization.NumberStyles.AllowExponent) Or System.Globalization.NumberStyles.AllowThousands)
         Catch
             Return False
         End Try
@@ -88,8 +89,7 @@ Public Class NumberBox
             Return mpositiveNumbersOnly
         End Get
         Set(ByVal value As Boolean)
-            ' Only consulted when the text does not parse as a number, such as a lone negative
-            ' sign, which is then cleared.
+            ' When True, a negative number, or a lone negative sign, is cleared.
             mpositiveNumbersOnly = value
         End Set
     End Property
@@ -123,7 +123,7 @@ Public Class NumberBox
 
             ' The fraction is truncated, not rounded. For example, 1.23456 with 3 places shows
             ' 1.234.
-            If Value.fraction <> "0" Then
+            If Value.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                 dataTextBoxField.Text = preString & Value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(Value.fraction), numberOfDecimalPlaces)
             Else
                 dataTextBoxField.Text = preString & Value.integerValue
@@ -161,7 +161,7 @@ Public Class NumberBox
                 End If
 
 
-                If mValue.fraction <> "0" Then
+                If mValue.fraction <> "0" AndAlso Me.numberOfDecimalPlaces <> 0 Then
                     dataTextBoxField.Text = preString & mValue.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(mValue.fraction), Me.numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = preString & mValue.integerValue
@@ -196,13 +196,19 @@ Public Class NumberBox
             ' that uses commas.
             newString = dataTextBoxField.Text.Replace(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
 
-            If IsNumeric(newString) Then
+            If (IsNumeric(newString) OrElse (newString.Length > 1 AndAlso Str_Right(newString, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(newString, (newString.Length - 1))))) AndAlso Not (Me.positiveNumbersOnly AndAlso Str_Left(newString.Trim, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
                 If Str_Right(newString, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
-                    dataTextBoxField.Text = Str_Left(newString, (dataTextBoxField.Text.Length - 1))
+                    dataTextBoxField.Text = Str_Left(newString, (newString.Length - 1))
+                    Exit Sub
                 End If
-                If Me.numberOfDecimalPlaces = 0 Then
+                If Me.numberOfDecimalPlaces = 0 AndAlso newString.Trim <> "" Then
                     ' Rewriting as an integer also drops leading zeros, so "007" becomes "7".
-                    dataTextBoxField.Text = Convert.ToString(Convert.ToInt32(newString))
+                    Dim n As Integer
+                    If Int32.TryParse(newString, n) Then
+                        dataTextBoxField.Text = Convert.ToString(n)
+                    Else
+                        dataTextBoxField.Text = ""
+                    End If
                 End If
             Else
                 If Not Me.positiveNumbersOnly Then
@@ -213,11 +219,10 @@ Public Class NumberBox
 
                             If Me.numberOfDecimalPlaces = 0 Then
                                 Dim s As String = Str_Right(newString, (newString.Length - 1))
-                                ' With no decimals allowed, a lone sign becomes "-0".
-                                If s.Trim = "" Then
-                                    s = "0"
+                                ' With no decimals allowed, a lone sign is kept as typed.
+                                If s.Trim <> "" Then
+                                    dataTextBoxField.Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Convert.ToString(Int32.Parse(s))
                                 End If
-                                dataTextBoxField.Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Convert.ToString(Int32.Parse(s))
                             End If
                         Else
                             ' Invalid input clears the whole box rather than removing only the
