@@ -79,15 +79,15 @@ Public Class precisionNumber
                         Value = Str_Left(Value, Value.Length - 1)
                     End While
                 End If
-                While Str_Left(Value, 1) = "0"
+                While Value.Length > 0 AndAlso Str_Left(Value, 1) = "0"
                     Value = Str_Right(Value, Value.Length - 1)
                 End While
 
 
-                While Str_Left(Value, 1) = System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign AndAlso Value.Substring(1, 1) = "0"
+                While Value.Length > 1 AndAlso Str_Left(Value, 1) = System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign AndAlso Value.Substring(1, 1) = "0"
                     Value = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Str_Right(Value, Value.Length - 2)
                 End While
-                If Str_Right(Value, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator Then
+                If Value.Length > 0 AndAlso Str_Right(Value, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator Then
                     Value = Str_Left(Value, (Value.Length - 1))
                 End If
                 ' Input left empty or holding only a sign becomes "0".
@@ -268,15 +268,17 @@ Public Class precisionNumber
         End If
 
 
+        If p.Value = "0" Then Return New precisionNumber("0")
         While p.integerValue <> "1"
             pn2 = pn2.op_Add(pn1)
             p = p.op_Add(New precisionNumber("-1"))
         End While
+        Dim digits As String = pn2.Value.PadLeft(len, "0"c)
         ' The result is negative exactly when the two signs differ.
         If pn.isPositive AndAlso Not Me.isPositive OrElse Not pn.isPositive And Me.isPositive Then
-            Return New precisionNumber(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Str_Left(pn2.Value, pn2.Value.Length - len) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(pn2.Value, len))
+            Return New precisionNumber(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Str_Left(digits, digits.Length - len) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(digits, len))
         Else
-            Return New precisionNumber(Str_Left(pn2.Value, pn2.Value.Length - len) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(pn2.Value, len))
+            Return New precisionNumber(Str_Left(digits, digits.Length - len) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(digits, len))
         End If
     End Function
 
