@@ -103,9 +103,25 @@ Public Class DatabarTests
         Assert.Equal("3312345678903", Read(bc, "EAN-13", 60))
     End Sub
 
+    ''' <summary>
+    ''' A composite whose AI 11 or 17 does not lead the data, (21)A11B(10)X, is not encoded by
+    ''' the date method (10): its CC-A rows are those of the general method.
+    ''' </summary>
+    <Fact>
+    Public Sub CompositeWithoutALeadingDateKeepsItsData()
+        Dim bmp As Bitmap = Draw(Make(S.Ean13, "331234567890", "(21)A11B(10)X"))
+        Dim rows() As String = {"110110111011010000100000110110101111011111001001110100110100011100111101110111001000100011011000101",
+                                "110110110011111011001100110101001111101100001001100100100110001111101001110101100100000011001000101",
+                                "110110100010000011010001110111101000111101001001100110111110010111000101001111101100001011101000101"}
+        For r As Integer = 0 To 2
+            Assert.Equal(rows(r), ModulesAt(bmp, 18 + 6 * r + 3))
+        Next
+    End Sub
+
     ''' <summary>The linear parts carry the linkage (ZXingReader shows it as DataBar's leading 1).</summary>
     <Theory>
     <InlineData(S.Databar, "(01)03612345678904", "(11)990102", "DataBar", 33, "103612345678903")>
+    <InlineData(S.Databar, "(01)03612345678904", "(11)ABCDEF", "DataBar", 33, "103612345678903")>
     <InlineData(S.DatabarExpanded, "(01)93712345678904(3103)001234", "(91)1A2B3C4D5E", "DataBarExpanded", 34, "(01)93712345678904(3103)001234")>
     <InlineData(S.UPCa, "41600033610", "(21)ABC123", "UPC-A", 60, "416000336108")>
     <InlineData(S.Code128, "(00)030123456789012340", "(02)13012345678909(37)24(10)1234567ABCDEFG", "Code128", 30, "00030123456789012340")>

@@ -464,14 +464,14 @@ Public Class CompositeBarcode
         Else
             Dim IndexOf11 = (UserDataToEncode.IndexOf("11"))
             Dim IndexOf10 = (UserDataToEncode.IndexOf("10"))
-            ' IndexOf gives -1 when absent. With no 10 the < test fails, and with no 11 the >= 0
-            ' test fails, so both must be present with 11 first.
-            If (IndexOf11 < IndexOf10) AndAlso (IndexOf11 >= 0) Then
+            ' IndexOf gives -1 when absent. With no 10 the < test fails, and the = 0 test only
+            ' passes when the AI leads the data, so method 10 needs a leading 11 or 17.
+            If (IndexOf11 < IndexOf10) AndAlso (IndexOf11 = 0) Then
                 cc = "10"
             Else
                 IndexOf11 = (UserDataToEncode.IndexOf("17"))
                 IndexOf10 = (UserDataToEncode.IndexOf("10"))
-                If (IndexOf11 < IndexOf10) AndAlso (IndexOf11 >= 0) Then
+                If (IndexOf11 < IndexOf10) AndAlso (IndexOf11 = 0) Then
                     cc = "10"
                 End If
             End If
@@ -666,10 +666,10 @@ Public Class CompositeBarcode
 
             Catch
 
-                ' A failed parse or index ends up here. Nothing more is appended, so the field
-                ' keeps what was written before the failure and GeneralPurposeData is left as it
-                ' was.
-                CompressedDataField.Append("")
+                ' A date that is not six digits goes as "no date" (11), and FNC1 then leads the
+                ' whole data into general-purpose compaction.
+                CompressedDataField.Append("11")
+                GeneralPurposeData = ChrW(FNC_1) & UserDataToEncode
             End Try
 
         ElseIf EncodationMethod = "11" Then
@@ -724,13 +724,16 @@ Public Class CompositeBarcode
 
             Dim CodedNumbers As New StringBuilder
             Dim orgLetter As String = ""
-            ' Every digit before the FNC1 joins one number, digits after the letter included. Only
-            ' the last uppercase letter is kept.
+            Dim LetterLocation As Integer = 0
+            ' The digits before the first uppercase letter join one number, and that letter is
+            ' kept. Data after the letter goes to general-purpose compaction.
             For n1 As Integer = 0 To NumberString.Length - 1
                 If Char.IsNumber(NumberString, n1) Then
                     CodedNumbers.Append(NumberString.Substring(n1, 1))
                 ElseIf Char.IsUpper(NumberString, n1) Then
                     orgLetter = NumberString.Substring(n1, 1)
+                    LetterLocation = n1
+                    Exit For
                 End If
             Next
 
@@ -772,7 +775,7 @@ Public Class CompositeBarcode
                 CompressedDataField.Append(BinaryNum)
             End If
 
-            GeneralPurposeData = UserDataToEncode.Substring(givehaslocation + 1)
+            GeneralPurposeData = UserDataToEncode.Substring(LetterLocation + 3)
 
         End If
 
@@ -960,11 +963,11 @@ Public Class CompositeBarcode
                             DataCodeSet.Append(TempString.PadLeft(7, "0"))
                         ElseIf MaxSymbolBytes >= 4 AndAlso MaxSymbolBytes <= 6 Then
                             PadSize = Integer.Parse(GeneralPurposeData.Substring(XCodingLoop, 1))
-                            ' With four to six bits left, the digit is written as d+1 without
-                            ' padding, so 0 gives "1" and 9 gives "1010".
+                            ' With four to six bits left, the digit is written as d+1 in four
+                            ' bits, so 0 gives "0001" and 9 gives "1010".
                             PadSize += 1
                             TempString = ConvertToBinary(PadSize)
-                            DataCodeSet.Append(TempString)
+                            DataCodeSet.Append(TempString.PadLeft(4, "0"))
                         Else
                             'Do the code 10 case
                             TempString = DoNumericEncoding(GeneralPurposeData.Substring(XCodingLoop, 1) + "Ê", 7)
