@@ -21,7 +21,8 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
     Private Function IsNumeric(ByVal s As String) As Boolean
         Try
             If s.Trim = "" Then Return True
-            Double.Parse(s)
+            If Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign <> "" AndAlso s.IndexOf(Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign) >= 0 Then Return False
+            Double.Parse(s, (Globalization.NumberStyles.Float And Not Globalization.NumberStyles.AllowExponent) Or Globalization.NumberStyles.AllowThousands)
         Catch
             Return False
         End Try
@@ -86,7 +87,7 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
             Dim tstr As String = ""
             ' Adds a sign only when integerValue does not already carry one.
             If Not Value.isPositive AndAlso Me.Str_Left(Value.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then tstr = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
-            If Value.fraction <> "0" Then
+            If Value.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                 ' The fraction is cut, not rounded: "1.23456" with 3 places shows "1.234".
                 dataTextBoxField.Text = tstr & Value.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(Convert.ToString(Value.fraction), numberOfDecimalPlaces)
             Else
@@ -122,7 +123,7 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
             Try
                 Dim tstr As String = ""
                 If Not iPrecision.isPositive AndAlso Me.Str_Left(iPrecision.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then tstr = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
-                If iPrecision.fraction <> "0" Then
+                If iPrecision.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                     dataTextBoxField.Text = tstr & iPrecision.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(Convert.ToString(iPrecision.fraction), numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = tstr & iPrecision.integerValue
@@ -157,24 +158,30 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
                 Exit Sub
             End If
             Dim istrNoThousands As String = dataTextBoxField.Text.Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
-            If IsNumeric(istrNoThousands) Then
+            If (IsNumeric(istrNoThousands) OrElse (istrNoThousands.Length > 1 AndAlso Me.Str_Right(istrNoThousands, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Me.Str_Left(istrNoThousands, istrNoThousands.Length - 1)))) AndAlso Not (Me.positiveNumbersOnly AndAlso Me.Str_Left(istrNoThousands.Trim, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
                 If Me.Str_Right(istrNoThousands, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
-                    dataTextBoxField.Text = Me.Str_Left(istrNoThousands, dataTextBoxField.Text.Length - 1)
+                    dataTextBoxField.Text = Me.Str_Left(istrNoThousands, istrNoThousands.Length - 1)
+                    Exit Sub
                 End If
                 If numberOfDecimalPlaces = 0 AndAlso istrNoThousands.Trim <> "" Then
                     ' With zero decimal places the text is rewritten as a whole number. Assigning
                     ' the text re-enters this handler, so ValueChanged is raised for each pass.
-                    dataTextBoxField.Text = Convert.ToString(Convert.ToInt32(istrNoThousands))
+                    Dim n As Integer
+                    If Integer.TryParse(istrNoThousands, n) Then
+                        dataTextBoxField.Text = Convert.ToString(n)
+                    Else
+                        dataTextBoxField.Text = ""
+                    End If
                 End If
 
             Else
-                ' Only text that does not parse reaches here, such as a lone negative sign while
-                ' typing; anything else is cleared.
+                ' Only text that does not parse, or a negative number when only positive numbers are
+                ' allowed, reaches here, such as a lone negative sign while typing; anything else is cleared.
                 If Not Me.positiveNumbersOnly Then
                     If Me.Str_Left(istrNoThousands, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                         ' A lone sign is kept so typing can continue.
                         If istrNoThousands.Length = 1 OrElse (IsNumeric(Me.Str_Right(istrNoThousands, istrNoThousands.Length - 1))) Then
-                            If numberOfDecimalPlaces = 0 Then
+                            If numberOfDecimalPlaces = 0 AndAlso istrNoThousands.Length > 1 Then
                                 Dim i As String = Me.Str_Right(istrNoThousands, istrNoThousands.Length - 1)
                                 If i.Trim = "" Then i = "0"
                                 dataTextBoxField.Text = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Convert.ToString(Int32.Parse(i))
