@@ -286,15 +286,17 @@ Public Class precisionNumber
             total = New precisionNumber(piN)
             fracdist -= 1
         End If
+        If tn.Value = "0" Then Return New precisionNumber("0")
         Do Until tn.integerValue = "1"
             total = total.op_Add(pnumb)
             tn = tn.op_Add(New precisionNumber("-1"))
         Loop
+        Dim digits As String = total.Value.PadLeft(fracdist, "0"c)
         ' The result is negative when exactly one operand is.
         If (pn.isPositive AndAlso Not Me.isPositive) OrElse (Not pn.isPositive And Me.isPositive) Then
-            Return New precisionNumber(Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Me.Str_Left(total.Value, total.Value.Length - fracdist) & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Right(total.Value, fracdist))
+            Return New precisionNumber(Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Me.Str_Left(digits, digits.Length - fracdist) & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Right(digits, fracdist))
         Else
-            Return New precisionNumber(Me.Str_Left(total.Value, total.Value.Length - fracdist) & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Right(total.Value, fracdist))
+            Return New precisionNumber(Me.Str_Left(digits, digits.Length - fracdist) & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Right(digits, fracdist))
         End If
 
     End Function
