@@ -158,6 +158,15 @@ Public Class LinearBarcodeTests
         Assert.Equal(New String() {expected}, ReadBack(bc.BMPPicture).ToArray)
     End Sub
 
+    ''' <summary>A changed UPC-E number system is drawn at once, not the picture drawn before.</summary>
+    <Fact>
+    Public Sub ChangedUpcESystemIsDrawn()
+        Dim bc As Barcode = NewBarcode(Symbologies.UPCe, "123456", "UPCESystem=0")
+        Assert.Equal(New String() {"01234565"}, ReadBack(bc.BMPPicture).ToArray)
+        bc.UPCESystem = "1"
+        Assert.Equal(New String() {"11234562"}, ReadBack(bc.BMPPicture).ToArray)
+    End Sub
+
     ''' <summary>
     ''' Published encodings of known values (USPS-B-3200 examples for Intelligent Mail).
     ''' Industrial 2 of 5 carries its data in the bars; this control draws its spaces wide.

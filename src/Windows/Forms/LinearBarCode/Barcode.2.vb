@@ -703,7 +703,7 @@ Partial Public Class Barcode
         End Set
     End Property
     ''' <summary>
-    ''' Unlike the other setters, this one never invalidates the cached images.
+    ''' As with the other setters, a new value invalidates cached images only while DoPaint is True.
     ''' </summary>
     <System.ComponentModel.Description("Determines which UPCE system should be used when encoding with the UPCE symbology.  Valid values are 1 and 0.")> _
     Public Property UPCESystem() As String
@@ -712,6 +712,9 @@ Partial Public Class Barcode
         End Get
         Set(ByVal Value As String)
             inUPCESystem = Value
+            If doPaint Then
+                imagesValid = False
+            End If
         End Set
     End Property
     <System.ComponentModel.Description("The distance between the end of the barcode and the beginning of the supplement for UPC/EAN symbologies.")> _
