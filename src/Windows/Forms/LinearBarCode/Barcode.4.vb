@@ -121,8 +121,8 @@ Partial Public Class Barcode
         grfx.PageScale = 1
         PaintEntryPoint(grfx, grfx.DpiX, autoSize, False)
         SizeControlArea(grfx)
-        grfx.Dispose()
         grfx = Nothing
+        MyBase.OnPaint(e)
 
     End Sub
 
