@@ -219,6 +219,7 @@ Partial Public Class Barcode
         tgraphics.PageUnit = GraphicsUnit.Pixel
         tgraphics.PageScale = 1
         PaintEntryPoint(tgraphics, tgraphics.DpiX, autoSize, True)
+        tgraphics.Dispose()
     End Sub
 
     ''' <summary>
@@ -444,23 +445,25 @@ Partial Public Class Barcode
             ' Fills in pre-rotation coordinates, which is why offsets and dimensions are swapped
             ' for 90 and 270 degrees.
             If IsImageObject = True AndAlso backgroundColor <> Color.Transparent Then 'need to correct clearing the graphics here, seems to do both ways confusingly.
+                Using bgBrush As New SolidBrush(backgroundColor)
                 If rotationAngle = RotationAngles.Normal Then
-                    grfx.FillRectangle(New SolidBrush(backgroundColor), _
+                    grfx.FillRectangle(bgBrush, _
                         mXOffset, mYOffset, _
                         CanvasSize.Width, CanvasSize.Height)
                 ElseIf rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
-                    grfx.FillRectangle(New SolidBrush(backgroundColor), _
+                    grfx.FillRectangle(bgBrush, _
                         -mXOffset, -mYOffset, _
                         CanvasSize.Width, CanvasSize.Height)
                 ElseIf rotationAngle = RotationAngles.Ninety_Degrees Then
-                    grfx.FillRectangle(New SolidBrush(backgroundColor), _
+                    grfx.FillRectangle(bgBrush, _
                         -mYOffset, mXOffset, _
                         CanvasSize.Height, CanvasSize.Width)
                 ElseIf rotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
-                    grfx.FillRectangle(New SolidBrush(backgroundColor), _
+                    grfx.FillRectangle(bgBrush, _
                         mYOffset, -mXOffset, _
                         CanvasSize.Height, CanvasSize.Width)
                 End If
+                End Using
 
             End If
             RotateTheImage(grfx)
