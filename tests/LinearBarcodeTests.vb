@@ -168,6 +168,25 @@ Public Class LinearBarcodeTests
     End Sub
 
     ''' <summary>
+    ''' With a caption and the text both above, the bars end inside the picture (the caption's
+    ''' height is counted once), drawn as a picture and on a graphics.
+    ''' </summary>
+    <Fact>
+    Public Sub CaptionAndTextAboveLeaveTheBarsWhole()
+        Dim bc As Barcode = NewBarcode(Symbologies.Code128, "MidaDex", "CaptionAbove=TOP CAPTION;ShowText=True;ShowTextLocation=Top")
+        Dim picture As Bitmap = bc.BMPPicture
+        Dim painted As New Bitmap(picture.Width, picture.Height)
+        Using g As Graphics = Graphics.FromImage(painted)
+            g.Clear(Color.White)
+            bc.PaintOnGraphics(g, 0, 0)
+        End Using
+        For Each bmp As Bitmap In {picture, painted}
+            Dim y As Integer = bmp.Height - 1
+            Assert.False(Enumerable.Range(0, bmp.Width).Any(Function(x) IsDark(bmp, x, y)))
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Published encodings of known values (USPS-B-3200 examples for Intelligent Mail).
     ''' Industrial 2 of 5 carries its data in the bars; this control draws its spaces wide.
     ''' </summary>

@@ -475,13 +475,10 @@ Partial Public Class Barcode
             If MyBase.showText = True AndAlso MyBase.showTextLocation = HRTextPositions.Above Then
                 DrawHRText(grfx, HRText.ToString, dpi)
                 ' PaintBarcode starts the bars below the top text. For example, a margin of 10
-                ' plus caption spacing 5, caption height 12, text height 14 and text margin 3
-                ' gives 44 px. The margin is restored before the bottom caption is drawn.
+                ' plus text height 14 and text margin 3 gives 27 px; DrawBar adds the top caption
+                ' (spacing 5, height 12), so the bars start at 44 px. The margin is restored
+                ' before the bottom caption is drawn.
                 topMarginPixels = savedTopMargin
-                If captionAbove <> "" Then
-                    topMarginPixels += captionTopSpacePixels
-                    topMarginPixels += CaptionTextFontHeightAbove
-                End If
                 topMarginPixels += HRTextFontHeight
                 topMarginPixels += hrMarginPixels
             End If

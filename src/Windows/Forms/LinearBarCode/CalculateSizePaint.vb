@@ -1083,7 +1083,6 @@ Public Class CalculateSizePaint
         ' CalculateCanvasSize relies on CalculateSizesPixels having just reset leftMarginPixels,
         ' and on both fonts being set, because it measures captions and HR text with them.
         CalculateCanvasSize(grfx)
-        smallImage = Nothing
         Try
             ' CanvasSize is fractional when white space is widened, and the bitmap takes the
             ' truncated size: 250.7 becomes 250 pixels. Any failure here, including a size that
@@ -1099,6 +1098,8 @@ Public Class CalculateSizePaint
             ' returned at once.
             Dim errorHeight As Single = grfx.MeasureString(errorDescription, captionFontBelow).Height
             Dim errorWidth As Single = grfx.MeasureString(errorDescription, captionFontBelow).Width
+            grfx.Dispose()
+            smallImage.Dispose()
             smallImage = New Bitmap(CInt(Fix(errorWidth)), CInt(Fix(errorHeight)))
             smallImage.SetResolution(resolution, resolution)
             grfx = Graphics.FromImage(smallImage)
@@ -1106,10 +1107,15 @@ Public Class CalculateSizePaint
             grfx.PageScale = 1
             grfx.FillRectangle(New SolidBrush(Color.White), 0, 0, errorWidth, errorHeight)
             grfx.DrawString(errorDescription, captionFontBelow, New SolidBrush(Color.Black), 0, 0)
+            inCheckCharacterInText = existingCheckDigitSetting
+            checkCharacter = existingCheckCharacterENabled
+            ClearTableValues()
             Return smallImage
         End Try
         grfx.Dispose()
         grfx = Nothing
+        smallImage.Dispose()
+        smallImage = Nothing
 
         grfx = Graphics.FromImage(bmpPicture)
         ' A transparent background is painted white.
@@ -1139,10 +1145,6 @@ Public Class CalculateSizePaint
             If showText AndAlso showTextLocation = HRTextPositions.Top Then
                 DrawHRText(grfx, HRText.ToString, resolution)
                 topMarginPixels = topMarginTemp
-                If captionAbove <> "" Then
-                    topMarginPixels += captionTopSpacePixels
-                    topMarginPixels += CaptionTextFontHeightAbove
-                End If
                 topMarginPixels += HRTextFontHeight
                 topMarginPixels += hrMarginPixels
             End If
@@ -1174,11 +1176,15 @@ Public Class CalculateSizePaint
         Else
             'set the image output values for error text
             DrawErrorText(grfx, DataErrors.ErrorDescription, resolution, False)
+            grfx.Dispose()
+            bmpPicture.Dispose()
             'now we have the size, we create the proper image and call the method to create the error text
             bmpPicture = New Bitmap(CInt(Fix(CanvasSize.Width)), CInt(Fix(CanvasSize.Height)))
 
             grfx = Graphics.FromImage(bmpPicture)
             DrawErrorText(grfx, DataErrors.ErrorDescription, resolution, True)
+            grfx.Dispose()
+            grfx = Nothing
         End If
         inCheckCharacterInText = existingCheckDigitSetting
         checkCharacter = existingCheckCharacterENabled
@@ -1497,7 +1503,7 @@ Public Class CalculateSizePaint
                 End If
                 CurYCoord += hrMarginPixels
             Else
-                CurYCoord = topMarginPixels - (bearerBarHorizontal * XDimensionPixels)
+                CurYCoord += topMarginPixels - (bearerBarHorizontal * XDimensionPixels)
             End If
             If symbology = Symbologies.IntelligentMail Then
                 sf.Alignment = StringAlignment.Near
@@ -3617,9 +3623,11 @@ Public Class CalculateSizePaint
 
             CurYCoord += getCaptionAboveHeight()
             'Draw Code
-            grfx.FillRectangle(New SolidBrush(barColor), XCoordForBar + mXOffset, _
-                              CurYCoord + mYOffset, _
-                              XDimensionPixels, BarHeight)
+            Using br As New SolidBrush(barColor)
+                grfx.FillRectangle(br, XCoordForBar + mXOffset, _
+                                  CurYCoord + mYOffset, _
+                                  XDimensionPixels, BarHeight)
+            End Using
 
             XCoordForBar += XDimensionPixels
             XCoordForBar += postNetSpacingPixels
@@ -3677,10 +3685,12 @@ Public Class CalculateSizePaint
         If captionAbove <> "" Then
             CurYCoord += captionTopSpacePixels + CaptionTextFontHeightAbove
         End If
-        grfx.FillRectangle(New SolidBrush(barColor), _
-            XCoordForBar + mXOffset, _
-            CSng(CurYCoord) + mYOffset, _
-            XDimensionPixels, BarHeight)
+        Using br As New SolidBrush(barColor)
+            grfx.FillRectangle(br, _
+                XCoordForBar + mXOffset, _
+                CSng(CurYCoord) + mYOffset, _
+                XDimensionPixels, BarHeight)
+        End Using
 
         XCoordForBar += (XDimensionPixels + postNetSpacingPixels)
     End Sub
@@ -4424,7 +4434,7 @@ Public Class CalculateSizePaint
     ''' 0.03 cm is 3.54 pixels at 300 dpi, drawn as 4.
     ''' </summary>
     Private X_Dimension As Single = 0.03!
-    Private X_Dimension_Mils As Single = 0.07619999!
+    Private X_Dimension_Mils As Single = X_Dimension / 0.00254!
 
     'for function purposes, the height in cm and mils is always for an X=1cm(.4in) per Symbol Prodeture
     Private postnetHeightTallBar As Single = 0.3226! '0.3226 cm or 127 mils
