@@ -25,12 +25,13 @@ Public Class NumberBox
     End Function
     ''' <summary>
     ''' Blank or whitespace counts as numeric, so an empty box passes. Double.Parse follows the
-    ''' current culture, so exponent forms such as 1e3 also pass.
+    ''' current culture; exponent forms such as 1e3 and a plus sign do not pass.
     ''' </summary>
     Private Function IsNumeric(ByVal s As String) As Boolean
         Try
             If s.Trim = "" Then Return True
-            Double.Parse(s)
+            If System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign <> "" AndAlso s.IndexOf(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign) >= 0 Then Return False
+            Double.Parse(s, (System.Globalization.NumberStyles.Float And Not System.Globalization.NumberStyles.AllowExponent) Or System.Globalization.NumberStyles.AllowThousands)
         Catch
             Return False
         End Try
@@ -83,8 +84,8 @@ Public Class NumberBox
     End Property
     Private mpositiveNumbersOnly As Boolean
     ''' <summary>
-    ''' Only consulted for text that fails IsNumeric, such as a lone negative sign while typing.
-    ''' When True, such text is cleared.
+    ''' When True, no negative numbers are accepted: a negative number, or a lone negative sign
+    ''' while typing, is cleared.
     ''' </summary>
     Public Property positiveNumbersOnly() As Boolean
         Get
@@ -118,7 +119,7 @@ Public Class NumberBox
             If Not Value.isPositive AndAlso Str_Left(Value.integerValue, 1) <> System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then negativeSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             ' A fraction of "0" means there is no fractional part. With 3 places, "12.34567" shows
             ' as "12.345".
-            If Value.fraction <> "0" Then
+            If Value.fraction <> "0" AndAlso numberOfDecimalPlaces > 0 Then
                 dataTextBoxField.Text = negativeSign & Value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(Value.fraction), numberOfDecimalPlaces)
             Else
                 dataTextBoxField.Text = negativeSign & Value.integerValue
@@ -145,7 +146,7 @@ Public Class NumberBox
             Try
                 Dim negativeSign As String = ""
                 If Not pnValue.isPositive AndAlso Str_Left(pnValue.integerValue, 1) <> System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then negativeSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
-                If pnValue.fraction <> "0" Then
+                If pnValue.fraction <> "0" AndAlso numberOfDecimalPlaces > 0 Then
                     dataTextBoxField.Text = negativeSign & pnValue.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(pnValue.fraction), numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = negativeSign & pnValue.integerValue
@@ -183,12 +184,13 @@ Public Class NumberBox
             ' Group separators are removed only for checking, so "1,234" is tested as 1234 while
             ' the box keeps the comma.
             Dim s As String = dataTextBoxField.Text.Replace(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
-            If IsNumeric(s) Then
+            If (IsNumeric(s) OrElse (s.Length > 1 AndAlso Str_Right(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(s, s.Length - 1)))) AndAlso Not (positiveNumbersOnly AndAlso Str_Left(s.Trim, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
                 If Str_Right(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
-                    dataTextBoxField.Text = Str_Left(s, dataTextBoxField.Text.Length - 1)
+                    dataTextBoxField.Text = Str_Left(s, s.Length - 1)
+                    Exit Sub
                 End If
                 ' With zero places the text is rewritten as an Int32, so "007" becomes "7".
-                If numberOfDecimalPlaces = 0 Then dataTextBoxField.Text = Convert.ToString(Convert.ToInt32(s))
+                If numberOfDecimalPlaces = 0 AndAlso s.Trim <> "" Then dataTextBoxField.Text = Convert.ToString(Convert.ToInt32(System.Math.Truncate(Double.Parse(s))))
             Else
                 If Not positiveNumbersOnly Then
                     If Str_Left(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
@@ -197,10 +199,8 @@ Public Class NumberBox
                         If s.Length = 1 OrElse IsNumeric(Str_Right(s, s.Length - 1)) Then
                             If numberOfDecimalPlaces = 0 Then
                                 Dim tempS As String = Str_Right(s, s.Length - 1)
-                                ' With zero places a lone sign becomes "-0", and the re-entered
-                                ' handler then rewrites that as "0".
-                                If tempS.Trim = "" Then tempS = "0"
-                                dataTextBoxField.Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Convert.ToString(Integer.Parse(tempS))
+                                ' With zero places a lone sign is left as typed.
+                                If tempS.Trim <> "" Then dataTextBoxField.Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Convert.ToString(Integer.Parse(tempS))
                             End If
                         Else
                             ' A rejected edit empties the whole box; the previous text is not
@@ -472,15 +472,17 @@ VALUE_FINISH:
         End If
         ' Each pass counts the left operand down by one, and the loop ends only when its integer
         ' part is "1". For 3 × 4: 4 + 4 + 4 = 12 after two passes.
+        If decimalNumber.integerValue = "0" Then Return New precisionNumber("0")
         While decimalNumber.integerValue <> "1"
             sum = sum.op_Add(numberLoop)
             decimalNumber = decimalNumber.op_Add(New precisionNumber("-1"))
         End While
+        Dim digits As String = sum.Value.PadLeft(numberOfDecimalPlaces, "0"c)
         ' The result is negative only when the signs differ.
         If (pn.isPositive AndAlso Not Me.isPositive) OrElse (Not pn.isPositive And Me.isPositive) Then
-            Return New precisionNumber(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Me.Str_Left(sum.Value, sum.Value.Length - numberOfDecimalPlaces) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Right(sum.Value, numberOfDecimalPlaces))
+            Return New precisionNumber(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Me.Str_Left(digits, digits.Length - numberOfDecimalPlaces) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Right(digits, numberOfDecimalPlaces))
         Else
-            Return New precisionNumber(Me.Str_Left(sum.Value, sum.Value.Length - numberOfDecimalPlaces) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Right(sum.Value, numberOfDecimalPlaces))
+            Return New precisionNumber(Me.Str_Left(digits, digits.Length - numberOfDecimalPlaces) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Right(digits, numberOfDecimalPlaces))
         End If
     End Function
     ''' <summary>
