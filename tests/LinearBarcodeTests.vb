@@ -111,6 +111,19 @@ Public Class LinearBarcodeTests
     End Sub
 
     ''' <summary>
+    ''' The property page holds every input it loads and applies: the text margin, the caption
+    ''' spacings and the check digit box, and the labels of the encoding tab's boxes.
+    ''' </summary>
+    <Fact>
+    Public Sub PropertyPageHoldsEveryInput()
+        Dim page As New PropertyPage.frmBarcodeProperties(NewBarcode(Symbologies.Code128, "Page", ""), True)
+        For Each name As String In {"nbTextMargins", "nbUpperSpace", "nbBottomSpace", "ckShowCheckDigit", "lblShowCheckDigit", "lblApplyTilde", "lblUseCheckDigit"}
+            Assert.Single(page.Controls.Find(name, True))
+        Next
+        page.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' The way a label prints the control: onto its own graphics at an offset, turned as set.
     ''' </summary>
     <Theory>

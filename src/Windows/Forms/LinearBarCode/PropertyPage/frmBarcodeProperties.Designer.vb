@@ -526,6 +526,8 @@ Partial Class frmBarcodeProperties
         Me.tpEncoding.Controls.Add(Me.lblUPCE)
         Me.tpEncoding.Controls.Add(Me.lblBarCodeEndoding)
         Me.tpEncoding.Controls.Add(Me.cmboEncoding)
+        Me.tpEncoding.Controls.Add(Me.lblApplyTilde)
+        Me.tpEncoding.Controls.Add(Me.lblUseCheckDigit)
         Me.tpEncoding.Location = New System.Drawing.Point(4, 25)
         Me.tpEncoding.Name = "tpEncoding"
         Me.tpEncoding.Size = New System.Drawing.Size(320, 280)
@@ -603,6 +605,9 @@ Partial Class frmBarcodeProperties
         Me.tpText.Controls.Add(Me.cmboFontNames)
         Me.tpText.Controls.Add(Me.cmboFontSize)
         Me.tpText.Controls.Add(Me.lblFontSize)
+        Me.tpText.Controls.Add(Me.nbTextMargins)
+        Me.tpText.Controls.Add(Me.ckShowCheckDigit)
+        Me.tpText.Controls.Add(Me.lblShowCheckDigit)
         Me.tpText.Location = New System.Drawing.Point(4, 25)
         Me.tpText.Name = "tpText"
         Me.tpText.Size = New System.Drawing.Size(320, 280)
@@ -736,7 +741,7 @@ Partial Class frmBarcodeProperties
         '
         'lblNarrowtoWide
         '
-        Me.lblNarrowtoWide.Location = New System.Drawing.Point(-16, 96)
+        Me.lblNarrowtoWide.Location = New System.Drawing.Point(-11, 72)
         Me.lblNarrowtoWide.Name = "lblNarrowtoWide"
         Me.lblNarrowtoWide.Size = New System.Drawing.Size(83, 32)
         Me.lblNarrowtoWide.TabIndex = 9
@@ -810,6 +815,7 @@ Partial Class frmBarcodeProperties
         Me.tpBottomCaption.Controls.Add(Me.lblBottomCaptionAlign)
         Me.tpBottomCaption.Controls.Add(Me.txtBottomCaption)
         Me.tpBottomCaption.Controls.Add(Me.lblBottomCaption)
+        Me.tpBottomCaption.Controls.Add(Me.nbBottomSpace)
         Me.tpBottomCaption.Location = New System.Drawing.Point(4, 25)
         Me.tpBottomCaption.Name = "tpBottomCaption"
         Me.tpBottomCaption.Size = New System.Drawing.Size(320, 280)
@@ -925,6 +931,7 @@ Partial Class frmBarcodeProperties
         Me.tpTopCaption.Controls.Add(Me.lblUpperCaptAlign)
         Me.tpTopCaption.Controls.Add(Me.txtUpperCaption)
         Me.tpTopCaption.Controls.Add(Me.lblTopCaption)
+        Me.tpTopCaption.Controls.Add(Me.nbUpperSpace)
         Me.tpTopCaption.Location = New System.Drawing.Point(4, 25)
         Me.tpTopCaption.Name = "tpTopCaption"
         Me.tpTopCaption.Size = New System.Drawing.Size(320, 280)
