@@ -292,7 +292,9 @@ Partial Public Class frmBarcodeProperties
             Try
                 finalGraphics.DrawImage(mBarcode.IndependentEMF, 0, 0, PictureBox1.Width, PictureBox1.Height)
             Catch
-                finalGraphics.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                Using invalidFont As New Font("Arial", 8)
+                    finalGraphics.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                End Using
             End Try
 
             finalGraphics.Dispose()
@@ -302,7 +304,9 @@ Partial Public Class frmBarcodeProperties
             End If
             PictureBox1.Image = tmpPictureBoxBitmap
         Else
-            finalGraphics.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            Using invalidFont As New Font("Arial", 8)
+                finalGraphics.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            End Using
             finalGraphics.Dispose()
             If PictureBox1.Image Is Nothing = False Then
                 PictureBox1.Image.Dispose()
@@ -345,7 +349,9 @@ Partial Public Class frmBarcodeProperties
                 ' bitmap still replaces the preview.
                 finalGraphics.DrawImage(mBarcode.IndependentEMF, (PictureBox1.Width - tmpWidth) / 2, (PictureBox1.Height - tmpHeight) / 2, tmpWidth, tmpHeight)
             Catch
-                finalGraphics.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                Using invalidFont As New Font("Arial", 8)
+                    finalGraphics.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                End Using
             End Try
 
             finalGraphics.Dispose()
@@ -355,7 +361,9 @@ Partial Public Class frmBarcodeProperties
             If PictureBox1.Image Is Nothing = False Then PictureBox1.Image.Dispose()
             PictureBox1.Image = tmpPictureBoxBitmap
         Else
-            finalGraphics.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            Using invalidFont As New Font("Arial", 8)
+                finalGraphics.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            End Using
             finalGraphics.Dispose()
             If PictureBox1.Image Is Nothing = False Then
                 PictureBox1.Image.Dispose()
@@ -447,14 +455,18 @@ Partial Public Class frmBarcodeProperties
 
         ' Painting is off while the groups below are written and back on before the preview is
         ' rebuilt. Groups are written in this order. An exception in one group leaves the earlier
-        ' groups already on the barcode and skips the rest of this method.
+        ' groups already on the barcode, skips the later ones and is reported.
         mBarcode.DoPaint = False
-        blnInvalidDataToEncode = False
-        apply_ColorProperites()
-        apply_PositionAndValueProperites()
-        If blnShowCaptions = True Then apply_CaptionProperties()
-        apply_AZTEC_Properties()
-        updateComponentPreviewAngle()
+        Try
+            blnInvalidDataToEncode = False
+            apply_ColorProperites()
+            apply_PositionAndValueProperites()
+            If blnShowCaptions = True Then apply_CaptionProperties()
+            apply_AZTEC_Properties()
+            updateComponentPreviewAngle()
+        Catch ex As Exception
+            Debugger.errorOut("Error during butApply_Click", False, True, 0, ex)
+        End Try
 
         mBarcode.DoPaint = True
         UpdatePictureBox()

@@ -173,7 +173,9 @@ Partial Public Class frmBarcodeProperties
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
             g.DrawImage(pic, (PictureBox1.Width - w) / 2, (PictureBox1.Height - h) / 2, w, h)
         Catch
-            g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            Using invalidFont As New Font("Arial", 8)
+                g.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            End Using
         End Try
         g.Dispose()
         If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
@@ -202,10 +204,14 @@ Partial Public Class frmBarcodeProperties
     Private Sub butApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Painting is off while the groups are written, and one repaint follows.
         mBarcode.DoPaint = False
-        apply_ColorProperites()
-        apply_PositionAndValueProperites()
-        If blnShowCaptions = True Then apply_CaptionProperties()
-        apply_DataMatrix_Properties()
+        Try
+            apply_ColorProperites()
+            apply_PositionAndValueProperites()
+            If blnShowCaptions = True Then apply_CaptionProperties()
+            apply_DataMatrix_Properties()
+        Catch ex As Exception
+            Debugger.errorOut("Error butApply_Click", ex)
+        End Try
         mBarcode.DoPaint = True
         UpdatePictureBox()
     End Sub

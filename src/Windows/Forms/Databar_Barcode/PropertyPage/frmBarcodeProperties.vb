@@ -376,11 +376,10 @@ Public Class frmBarcodeProperties
             ' dialog was last opened with.
             mUnits = units
             If Not mBarcode Is Nothing Then
-                ' Left is in pixels at 96 per inch. It is multiplied by 72 first, because * binds
-                ' tighter than \, then integer-divided by 96 to give whole points. 192 px becomes
-                ' 144 pt (2 inches); 101 px gives 7272 \ 96 = 75 pt, dropping the 0.75.
-                Me.nbLeft.Text = UnitConverter.PointsToUnits(mBarcode.Left * 72 \ 96, units).ToString
-                Me.nbTop.Text = UnitConverter.PointsToUnits(mBarcode.Top * 72 \ 96, units).ToString
+                ' Left is in pixels at 96 per inch, converted to points keeping the fraction. 192 px
+                ' becomes 144 pt (2 inches); 101 px gives 75.75 pt.
+                Me.nbLeft.Text = UnitConverter.PointsToUnits(mBarcode.Left * 72 / 96, units).ToString
+                Me.nbTop.Text = UnitConverter.PointsToUnits(mBarcode.Top * 72 / 96, units).ToString
                 Me.lblLeftUnits.Text = UnitConverter.UnitsName(units)
                 Me.lblTopUnits.Text = UnitConverter.UnitsName(units)
                 'the following adds the angle to the rotation angle property setter for the comboBox
@@ -523,9 +522,8 @@ Public Class frmBarcodeProperties
             ' If the stored font name isn't installed, index 0 stays selected, and Apply would
             ' switch the text to the first family listed.
             FillComboBoxFontName(mBarcode.Font.Name)
-            ' Convert.ToInt32 rounds to the nearest whole point, halves to even: 10.5 shows as 10,
-            ' and 11.5 as 12.
-            cmboFontSize.Text = Convert.ToInt32(mBarcode.Font.Size).ToString
+            ' The size is shown unrounded, so a size of 10.5 shows as 10.5.
+            cmboFontSize.Text = mBarcode.Font.Size.ToString
             ckShowCheckDigit.Visible = False
             lblShowCheckDigit.Visible = False
 
@@ -560,16 +558,18 @@ Public Class frmBarcodeProperties
             Try
                 g.DrawImage(mBarcode.IndependentEMF, 0, 0, PictureBox1.Width, PictureBox1.Height)
             Catch
-                g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                            New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                Using invalidFont As New Font("Arial", 8)
+                    g.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                End Using
             End Try
 
             g.Dispose()
             If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
             PictureBox1.Image = FinalImage
         Else
-            g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            Using invalidFont As New Font("Arial", 8)
+                g.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            End Using
             g.Dispose()
             If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
             PictureBox1.Image = FinalImage
@@ -617,8 +617,9 @@ Public Class frmBarcodeProperties
                     ' Centred in the box: a 200-wide box with fitWidth 160 draws from x = 20.
                     g.DrawImage(mBarcode.IndependentEMF, (PictureBox1.Width - fitWidth) / 2, (PictureBox1.Height - fitHeight) / 2, fitWidth, fitHeight)
                 Catch
-                    g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                            New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                    Using invalidFont As New Font("Arial", 8)
+                        g.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                    End Using
                 End Try
 
                 ' The Graphics is released before the bitmap goes to the PictureBox. The previous
@@ -627,8 +628,9 @@ Public Class frmBarcodeProperties
                 If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                 PictureBox1.Image = FinalImage
             Else
-                g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                Using invalidFont As New Font("Arial", 8)
+                    g.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                End Using
                 g.Dispose()
                 If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                 PictureBox1.Image = FinalImage
@@ -720,26 +722,30 @@ Public Class frmBarcodeProperties
         ' DoPaint stays False while the apply_ steps change properties one by one. It is set True
         ' only after all of them.
         mBarcode.DoPaint = False
-        ' Cleared before the apply steps. apply_PositionAndValueProperites may set it again, and
-        ' UpdatePictureBox then draws the error text instead of the barcode.
-        blnInvalidDataToEncode = False
-        apply_SizeProperites()
-        ' Encoding is applied before position and value, so the numeric check in
-        ' apply_PositionAndValueProperites sees the newly chosen symbology rather than the old
-        ' one.
-        apply_EncodingProperites()
-        apply_TextProperites()
-        apply_ColorProperites()
-        apply_PositionAndValueProperites()
-        If blnShowCaptions Then
-            apply_CaptionProperties()
-        End If
-        ' This runs after apply_EncodingProperites. A checked PDF tilde box therefore turns
-        ' ApplyTilde on even when the Code128 tilde box was unchecked.
-        apply_PDF_Properties()
-        apply_DATABAR_Properties()
+        Try
+            ' Cleared before the apply steps. apply_PositionAndValueProperites may set it again, and
+            ' UpdatePictureBox then draws the error text instead of the barcode.
+            blnInvalidDataToEncode = False
+            apply_SizeProperites()
+            ' Encoding is applied before position and value, so the numeric check in
+            ' apply_PositionAndValueProperites sees the newly chosen symbology rather than the old
+            ' one.
+            apply_EncodingProperites()
+            apply_TextProperites()
+            apply_ColorProperites()
+            apply_PositionAndValueProperites()
+            If blnShowCaptions Then
+                apply_CaptionProperties()
+            End If
+            ' This runs after apply_EncodingProperites. A checked PDF tilde box therefore turns
+            ' ApplyTilde on even when the Code128 tilde box was unchecked.
+            apply_PDF_Properties()
+            apply_DATABAR_Properties()
 
-        updateComponentPreviewAngle()
+            updateComponentPreviewAngle()
+        Catch ex As Exception
+            Debugger.errorOut("Error butApply_Click", ex)
+        End Try
         mBarcode.DoPaint = True
         UpdatePictureBox()
     End Sub

@@ -397,11 +397,10 @@ Public Class frmBarcodeProperties
             Me.ckApplyCode128Tilde.Visible = False
             mUnits = units
             If mBarcode IsNot Nothing Then
-                ' Converts pixels at 96 per inch to points at 72 per inch. The backslash is
-                ' integer division, so the fraction is dropped: 200 px gives 150 points, 101 px
-                ' gives 75.
-                nbLeft.Text = UnitConverter.PointsToUnits(mBarcode.Left * 72 \ 96, units).ToString
-                nbTop.Text = UnitConverter.PointsToUnits(mBarcode.Top * 72 \ 96, units).ToString
+                ' Converts pixels at 96 per inch to points at 72 per inch, keeping the fraction:
+                ' 200 px gives 150 points, 101 px gives 75.75.
+                nbLeft.Text = UnitConverter.PointsToUnits(mBarcode.Left * 72.0F / 96.0F, units).ToString
+                nbTop.Text = UnitConverter.PointsToUnits(mBarcode.Top * 72.0F / 96.0F, units).ToString
                 lblLeftUnits.Text = UnitConverter.UnitsName(units)
                 lblTopUnits.Text = UnitConverter.UnitsName(units)
                 Me.cmbAngle.Text = GetRotationAngleValue()
@@ -497,8 +496,8 @@ Public Class frmBarcodeProperties
 
                 FillComboBoxFontName(mBarcode.Font.Name)
 
-                ' CInt rounds halves to even, so a size of 8.5 shows as 8 and 9.5 as 10.
-                cmboFontSize.Text = CInt(mBarcode.Font.Size).ToString
+                ' The size is shown unrounded, so a size of 8.5 shows as 8.5.
+                cmboFontSize.Text = mBarcode.Font.Size.ToString
                 ' Compared by Name, so only the named Transparent colour ticks the box, not any
                 ' other colour whose alpha is zero.
                 If mBarcode.BackColor.Name = Color.Transparent.Name Then
@@ -529,7 +528,9 @@ Public Class frmBarcodeProperties
                 ' UpdatePictureBox.
                 g.DrawImage(mBarcode.IndependentEMF, 0, 0, PictureBox1.Width, PictureBox1.Height)
             Catch
-                g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                Using invalidFont As New Font("Arial", 8)
+                    g.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                End Using
             End Try
 
             g.Dispose()
@@ -537,7 +538,9 @@ Public Class frmBarcodeProperties
             PictureBox1.Image = bm
         Else
             ' draw an error message
-            g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            Using invalidFont As New Font("Arial", 8)
+                g.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            End Using
             g.Dispose()
             If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
             PictureBox1.Image = bm
@@ -576,7 +579,9 @@ Public Class frmBarcodeProperties
                 ' the same bitmap.
                 g.DrawImage(mBarcode.IndependentEMF, (PictureBox1.Width - xp) / 2, (PictureBox1.Height - yp) / 2, xp, yp)
             Catch
-                g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                Using msgFont As New Font("Arial", 8)
+                    g.DrawString("Invalid Data for Symbology", msgFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                End Using
             End Try
 
             g.Dispose()
@@ -586,7 +591,9 @@ Public Class frmBarcodeProperties
             PictureBox1.Image = bm
         Else
             ' draw an error message
-            g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            Using msgFont As New Font("Arial", 8)
+                g.DrawString("Invalid Data for Symbology", msgFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            End Using
             g.Dispose()
             If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
             PictureBox1.Image = bm
@@ -660,6 +667,7 @@ Public Class frmBarcodeProperties
         ' Painting stays off while the apply steps set properties one at a time, and is switched
         ' back on before the preview is redrawn.
         mBarcode.DoPaint = False
+        Try
 
         ' Cleared on every Apply; only apply_PositionAndValueProperites sets it again, so the
         ' preview message reflects the latest value only.
@@ -676,7 +684,11 @@ Public Class frmBarcodeProperties
         If blnShowCaptions Then apply_CaptionProperties()
 
         updateComponentPreviewAngle()
-        mBarcode.DoPaint = True
+        Catch ex As Exception
+            MessageBox.Show("Error: Bad input: " & ex.Message)
+        Finally
+            mBarcode.DoPaint = True
+        End Try
         UpdatePictureBox()
     End Sub
 
@@ -842,6 +854,7 @@ Public Class frmBarcodeProperties
                 ElseIf fontFamily.IsStyleAvailable(FontStyle.Strikeout) Then
                     sFontStyle = FontStyle.Strikeout
                 End If
+                fontFamily.Dispose()
                 mBarcode.Font = New System.Drawing.Font(Me.cmboFontNames.Text, System.Convert.ToSingle(Me.cmboFontSize.Text), sFontStyle)
             Catch
                 ' An unknown family name or a non-numeric size lands here; the font stays as it

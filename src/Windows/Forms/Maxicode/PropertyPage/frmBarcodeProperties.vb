@@ -280,7 +280,9 @@ Namespace Windows.Forms.Maxicode.PropertyPage
                         tmpGr.DrawImage(mBarcode.IndependentEMF, (PictureBox1.Width - TmpWidth) / 2, (PictureBox1.Height - TmpHeight) / 2, TmpWidth, TmpHeight)
                     Catch
 
-                        tmpGr.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                        Using invalidFont As New Font("Arial", 8)
+                            tmpGr.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                        End Using
                         'If error occurs, draw invalid data
                     End Try
                     tmpGr.Dispose()
@@ -290,7 +292,9 @@ Namespace Windows.Forms.Maxicode.PropertyPage
                     PictureBox1.Image = tmpBm
 
                 Else
-                    tmpGr.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                    Using invalidFont As New Font("Arial", 8)
+                        tmpGr.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                    End Using
                     tmpGr.Dispose()
                     If Not PictureBox1.Image Is Nothing Then
                         PictureBox1.Image.Dispose()

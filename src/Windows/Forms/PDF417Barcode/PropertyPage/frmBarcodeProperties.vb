@@ -139,7 +139,9 @@ Partial Public Class frmBarcodeProperties
             Dim scale As Single = System.Math.Min(CSng(PictureBox1.Width / pic.Width), CSng(PictureBox1.Height / pic.Height))
             g.DrawImage(pic, (PictureBox1.Width - pic.Width * scale) / 2, (PictureBox1.Height - pic.Height * scale) / 2, pic.Width * scale, pic.Height * scale)
         Catch
-            g.DrawString("Invalid Data for Symbology", New Font("Arial", 8), Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            Using invalidFont As New Font("Arial", 8)
+                g.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+            End Using
         End Try
         g.Dispose()
         If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()

@@ -156,7 +156,9 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
                 Dim w As Single = img.Width * scale, h As Single = img.Height * scale
                 tmpGr.DrawImage(img, (PictureBox1.Width - w) / 2, (PictureBox1.Height - h) / 2, w, h)
             Catch
-                tmpGr.DrawString("Invalid Data for Symbology", New Font("Arial", 8), Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                Using invalidFont As New Font("Arial", 8)
+                    tmpGr.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                End Using
             End Try
             tmpGr.Dispose()
             If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
@@ -189,12 +191,16 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
         Private Sub butApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butApply.Click
             ' Painting is off while the values are written one by one.
             mBarcode.DoPaint = False
-            blnInvalidDataToEncode = False
-            apply_ColorProperites()
-            apply_PositionAndValueProperites()
-            If blnShowCaptions Then apply_CaptionProperties()
-            apply_SizeProperites()
-            apply_QRCode_Properties()
+            Try
+                blnInvalidDataToEncode = False
+                apply_ColorProperites()
+                apply_PositionAndValueProperites()
+                If blnShowCaptions Then apply_CaptionProperties()
+                apply_SizeProperites()
+                apply_QRCode_Properties()
+            Catch ex As Exception
+                Debugger.errorOut("Error butApply_Click", ex)
+            End Try
             mBarcode.DoPaint = True
             blnInvalidDataToEncode = (mBarcode.EncodeMatrix() Is Nothing)
             UpdatePictureBox()
