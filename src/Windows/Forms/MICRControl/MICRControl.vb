@@ -280,7 +280,6 @@ Partial Public Class MICRControl
 		grfx.PageScale = 1.0F
 
 		PaintEntryPoint(grfx, mAutoSize)
-		grfx.Dispose()
 		grfx = Nothing
 	End Sub
 
@@ -424,6 +423,7 @@ Partial Public Class MICRControl
 	' ************************************************* 
 	Private Function OneBitPerPixel(ByVal bmpPicture As Bitmap) As Bitmap
 		Dim OriginalImage As Bitmap = bmpPicture
+		Dim convertedImage As Bitmap = Nothing
 
 		' Normalises to 32bppPArgb so every pixel is 4 bytes in B, G, R, A order. The input bitmap
 		' is disposed.
@@ -434,6 +434,7 @@ Partial Public Class MICRControl
 			OriginalImage.Dispose()
 			g.Dispose()
 			OriginalImage = bmpptr
+			convertedImage = bmpptr
 		End If
 
 		bmpPicture = OriginalImage
@@ -467,6 +468,7 @@ Partial Public Class MICRControl
 
 		bm.UnlockBits(bmdOriginal)
 		OriginalImage.UnlockBits(bmd1)
+		If Not convertedImage Is Nothing Then convertedImage.Dispose()
 
 		Return bm
 	End Function
