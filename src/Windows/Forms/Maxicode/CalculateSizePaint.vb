@@ -339,6 +339,7 @@ Public Class CalculateSizePaint
         grfx.DrawString(captionBelow, actualCaptionFontBelow, b, r, stringFormatting)
         b.Dispose()
         b = Nothing
+        stringFormatting.Dispose()
         grfx.SmoothingMode = sm
         grfx.TextRenderingHint = tr
     End Sub
@@ -459,6 +460,7 @@ Public Class CalculateSizePaint
         Dim yCoordCenter As Single = TopQuietAreaPixels + mYOffset
         Dim xCoordCenter As Single = mXOffset
 
+        Dim measureBitmap As Bitmap = b
         b = Nothing
         ' Whatever bitmap was passed in is replaced. If a canvas of this size cannot be created, a
         ' bitmap showing an error message is returned instead of an exception.
@@ -469,17 +471,25 @@ Public Class CalculateSizePaint
             Dim drawText As String = "The pixel size of the image has been exceeded. Please reduce the values of either the Xdimension, or the Image Resolution."
             Dim textHeight As Single = grfx.MeasureString(drawText, captionFontBelow).Height
             Dim textWidth As Single = grfx.MeasureString(drawText, captionFontBelow).Width
+            grfx.Dispose()
+            measureBitmap.Dispose()
             b = New Bitmap(CInt(Fix(textWidth)), CInt(Fix(textHeight)))
             b.SetResolution(resolution, resolution)
             grfx = Graphics.FromImage(b)
             grfx.PageUnit = GraphicsUnit.Pixel
             grfx.PageScale = 1
-            grfx.FillRectangle(New SolidBrush(Color.White), 0, 0, textWidth, textHeight)
-            grfx.DrawString(drawText, captionFontBelow, New SolidBrush(Color.Black), 0, 0)
+            Using whiteBrush As New SolidBrush(Color.White)
+                grfx.FillRectangle(whiteBrush, 0, 0, textWidth, textHeight)
+            End Using
+            Using blackBrush As New SolidBrush(Color.Black)
+                grfx.DrawString(drawText, captionFontBelow, blackBrush, 0, 0)
+            End Using
+            grfx.Dispose()
             Return b
         End Try
         grfx.Dispose()
         grfx = Nothing
+        measureBitmap.Dispose()
 
         grfx = Graphics.FromImage(CType(bmpPicture, Image))
         ' A transparent background is replaced with white.
@@ -713,7 +723,9 @@ Public Class CalculateSizePaint
         ' The six circles are filled from the largest inward, alternating bar and background
         ' colour. Each fill covers the centre of the one before, so this order is what forms the
         ' rings.
-        grfx.FillPie(New SolidBrush(barColor), x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
+        Dim barBrush As New SolidBrush(barColor)
+        Dim backBrush As New SolidBrush(backgroundColor)
+        grfx.FillPie(barBrush, x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
 
         If grfx.PageUnit = GraphicsUnit.Pixel Then
             x = CInt(Fix(CenterXPos - r5))
@@ -738,7 +750,7 @@ Public Class CalculateSizePaint
             End If
         End If
 
-        grfx.FillPie(New SolidBrush(backgroundColor), x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
+        grfx.FillPie(backBrush, x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
 
         If grfx.PageUnit = GraphicsUnit.Pixel Then
             x = CInt(Fix(CenterXPos - r4))
@@ -763,7 +775,7 @@ Public Class CalculateSizePaint
             End If
         End If
 
-        grfx.FillPie(New SolidBrush(barColor), x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
+        grfx.FillPie(barBrush, x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
 
         If grfx.PageUnit = GraphicsUnit.Pixel Then
             x = CInt(Fix(CenterXPos - r3))
@@ -788,7 +800,7 @@ Public Class CalculateSizePaint
             End If
         End If
 
-        grfx.FillPie(New SolidBrush(backgroundColor), x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
+        grfx.FillPie(backBrush, x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
 
         If grfx.PageUnit = GraphicsUnit.Pixel Then
             x = CInt(Fix(CenterXPos - r2))
@@ -813,7 +825,7 @@ Public Class CalculateSizePaint
             End If
         End If
 
-        grfx.FillPie(New SolidBrush(barColor), x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
+        grfx.FillPie(barBrush, x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
 
         If grfx.PageUnit = GraphicsUnit.Pixel Then
             x = CInt(Fix(CenterXPos - r1))
@@ -838,7 +850,9 @@ Public Class CalculateSizePaint
             End If
         End If
 
-        grfx.FillPie(New SolidBrush(backgroundColor), x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
+        grfx.FillPie(backBrush, x + mXOffset, y + mYOffset, Rwidth, Rheight, 0, -360)
+        barBrush.Dispose()
+        backBrush.Dispose()
     End Sub
 
     'draw the color Hexagons that do not correspond to the Maxicode finder pattern area
@@ -855,9 +869,13 @@ Public Class CalculateSizePaint
         New PointF(fltPox - fltH / 2 * CSng(Math.Cos(Math.PI / 6)), fltPoy - fltH / 4)}
 
         If FillHexagon Then
-            grfx.FillPolygon(New SolidBrush(barColor), points)
+            Using hexBrush As New SolidBrush(barColor)
+                grfx.FillPolygon(hexBrush, points)
+            End Using
         Else
-            grfx.DrawPolygon(New Pen(barColor, HEX_SEPARATOR), points)
+            Using hexPen As New Pen(barColor, HEX_SEPARATOR)
+                grfx.DrawPolygon(hexPen, points)
+            End Using
         End If
     End Sub
 
