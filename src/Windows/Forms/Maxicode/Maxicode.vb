@@ -224,6 +224,7 @@ Namespace Windows.Forms.Maxicode
         picGrfx.PageUnit = GraphicsUnit.Pixel
         picGrfx.PageScale = 1
         PaintEntryPoint(picGrfx, picGrfx.DpiX, Me.autoSize, True)
+        picGrfx.Dispose()
     End Sub
     ''' <summary>
     ''' Paints the barcode on an existing graphics object.  This is most often used to draw directly to a printer.  This subroutine uses the barcode's current properties and resolution
@@ -388,7 +389,11 @@ Namespace Windows.Forms.Maxicode
                     If mPrinterGraphics Is Nothing Then
                         mPrinterGraphics = pageSetup.PrinterSettings.CreateMeasurementGraphics()
                     End If
-                    resolutionDPI = DefaultPrinterResolution
+                    If DefaultPrinterResolution > 0 Then
+                        resolutionDPI = DefaultPrinterResolution
+                    Else
+                        resolutionDPI = 600
+                    End If
 
                 End If
             Else
@@ -469,15 +474,17 @@ Namespace Windows.Forms.Maxicode
         ' 90 and 270 degrees the offsets and the width and height are swapped to cover the turned
         ' symbol.
         If IsImageObject AndAlso backgroundColor <> Color.Transparent Then
+            Using bgBrush As New SolidBrush(Me.backgroundColor)
             If rotationAngle = RotationAngles.None Then
-                grfx.FillRectangle(New SolidBrush(Me.backgroundColor), mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
+                grfx.FillRectangle(bgBrush, mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
             ElseIf rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
-                grfx.FillRectangle(New SolidBrush(Me.backgroundColor), -mXOffset, -mYOffset, CanvasSize.Width, CanvasSize.Height)
+                grfx.FillRectangle(bgBrush, -mXOffset, -mYOffset, CanvasSize.Width, CanvasSize.Height)
             ElseIf rotationAngle = RotationAngles.Ninety_Degrees Then
-                grfx.FillRectangle(New SolidBrush(Me.backgroundColor), -mYOffset, mXOffset, CanvasSize.Height, CanvasSize.Width)
+                grfx.FillRectangle(bgBrush, -mYOffset, mXOffset, CanvasSize.Height, CanvasSize.Width)
             ElseIf rotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
-                grfx.FillRectangle(New SolidBrush(Me.backgroundColor), mYOffset, -mXOffset, CanvasSize.Height, CanvasSize.Width)
+                grfx.FillRectangle(bgBrush, mYOffset, -mXOffset, CanvasSize.Height, CanvasSize.Width)
             End If
+            End Using
         End If
 
         RotateTheImage(grfx)
@@ -1182,7 +1189,6 @@ Namespace Windows.Forms.Maxicode
 
         ' Must follow the paint, because CanvasSize is computed during PaintEntryPoint.
         SizeControlArea(grfx)
-        grfx.Dispose()
         grfx = Nothing
     End Sub
     ''' <summary>
