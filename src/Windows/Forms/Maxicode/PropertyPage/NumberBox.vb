@@ -35,7 +35,8 @@ Partial Public Class NumberBox
     Private Function IsNumeric(ByVal s As String) As Boolean
         Try
             If s.Trim = "" Then Return True
-            Dim v As Double = Double.Parse(s)
+            If Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign <> "" AndAlso s.IndexOf(Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign) >= 0 Then Return False
+            Dim v As Double = Double.Parse(s, (Globalization.NumberStyles.Float And Not Globalization.NumberStyles.AllowExponent) Or Globalization.NumberStyles.AllowThousands)
         Catch
             Return False
         End Try
@@ -110,7 +111,7 @@ GetIt:
                 If Str_Left(Value.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then Neg = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             End If
 
-            If Value.fraction <> "0" Then
+            If Value.fraction <> "0" AndAlso Me.numberOfDecimalPlaces > 0 Then
                 ' The fraction is cut, not rounded, to numberOfDecimalPlaces: 1.23456 with 3
                 ' places shows as 1.234.
                 Me.dataTextBoxField.Text = Neg & Value.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & _
@@ -149,7 +150,7 @@ GetIt:
                 If place.isPositive() = False Then
                     If Str_Left(place.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then Neg = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 End If
-                If place.fraction <> "0" Then
+                If place.fraction <> "0" AndAlso Me.numberOfDecimalPlaces > 0 Then
                     Me.dataTextBoxField.Text = Neg & place.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & _
                     Str_Left(Convert.ToString(place.fraction), Me.numberOfDecimalPlaces)
                 Else
@@ -190,27 +191,30 @@ GetIt:
             If dataTextBoxField.Text = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator AndAlso numberOfDecimalPlaces <> 0 Then Exit Sub
             Dim temp As String = dataTextBoxField.Text.Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
             'Dictates what characters can be typed
-            If IsNumeric(temp) = True Then
-                If Str_Right(temp, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then dataTextBoxField.Text = Str_Left(temp, dataTextBoxField.Text.Length - 1)
+            If (IsNumeric(temp) = True OrElse (temp.Length > 1 AndAlso Str_Right(temp, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(temp, temp.Length - 1)))) AndAlso Not (positiveNumbersOnly AndAlso Str_Left(temp.Trim, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
+                If Str_Right(temp, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
+                    dataTextBoxField.Text = Str_Left(temp, temp.Length - 1)
+                    Exit Sub
+                End If
                 ' With no decimal places the text is reformatted through Int32, so 007 becomes 7
                 ' and -0 becomes 0.
                 If numberOfDecimalPlaces = 0 Then
                     'This is important since we are not going to allow zeros that hang around.
                     'Visual Basic.net will allow double, single data types to be -0.00000 that will not be tolerated.
-                    dataTextBoxField.Text = Convert.ToString(Convert.ToInt32(temp))
+                    If temp.Trim <> "" Then dataTextBoxField.Text = Convert.ToString(Convert.ToInt32(Math.Truncate(Double.Parse(temp))))
                 End If
             Else
-                ' positiveNumbersOnly is consulted only for text that failed IsNumeric.
+                ' Reached by text that failed IsNumeric, and by a negative number when
+                ' positiveNumbersOnly is set.
                 If Not positiveNumbersOnly Then
                     If Str_Left(temp, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                         ' A lone negative sign, or one followed by numeric text, is kept so a
-                        ' negative number can be typed. When whole numbers are required, a blank
-                        ' rest counts as 0.
+                        ' negative number can be typed. When whole numbers are required, a lone
+                        ' sign is left as typed.
                         If temp.Length = 1 OrElse IsNumeric(Str_Right(temp, temp.Length - 1)) Then
                             If numberOfDecimalPlaces = 0 Then
                                 Dim holder As String = Str_Right(temp, temp.Length - 1)
-                                If holder.Trim = "" Then holder = "0"
-                                dataTextBoxField.Text = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Convert.ToString(Integer.Parse(holder))
+                                If holder.Trim <> "" Then dataTextBoxField.Text = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Convert.ToString(Integer.Parse(holder))
                             End If
                         Else
                             dataTextBoxField.Text = ""
