@@ -110,7 +110,7 @@ Public Class precisionNumber
                 End While
 
                 'If the last index is a decimal point remove it.
-                If Me.Str_Right(Value, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator Then Value = Me.Str_Left(Value, Value.Length - 1)
+                If Value.Length > 0 AndAlso Me.Str_Right(Value, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator Then Value = Me.Str_Left(Value, Value.Length - 1)
 
                 ' set zero
                 If Value = Globalization.NumberFormatInfo.CurrentInfo.NegativeSign OrElse Value = "" Then Value = "0"
@@ -304,21 +304,23 @@ Public Class precisionNumber
             rval = New precisionNumber(StrInt)
             gdl -= 1
         End If
-        While num1.integerValue <> "1"
+        If num1.Value = "0" Then rval = New precisionNumber("0")
+        While num1.Value <> "0" AndAlso num1.integerValue <> "1"
             rval = rval.op_Add(num2)
             num1 = num1.op_Add(New precisionNumber("-1"))
         End While
+        Dim rDigits As String = rval.Value.PadLeft(gdl, "0"c)
         'Who cares which grammer is correct. (add/minus lots of confusion (a+-b) (a-b)
         If (pn.isPositive() = True AndAlso isPositive() = False) OrElse (pn.isPositive() = False And isPositive() = True) Then
             ' The result is negative exactly when the two signs differ.
             Return New precisionNumber(Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & _
-            Str_Left(rval.Value, rval.Value.Length - gdl) & _
+            Str_Left(rDigits, rDigits.Length - gdl) & _
             Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & _
-            Str_Right(rval.Value, gdl))
+            Str_Right(rDigits, gdl))
         Else
-            Return New precisionNumber(Str_Left(rval.Value, rval.Value.Length - gdl) & _
+            Return New precisionNumber(Str_Left(rDigits, rDigits.Length - gdl) & _
             Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & _
-            Str_Right(rval.Value, gdl))
+            Str_Right(rDigits, gdl))
         End If
     End Function
 
