@@ -68,4 +68,16 @@ Public Class MaxicodeTests
             Assert.Equal("B1050 <GS>840<GS>001<GS>Parcel 7", ReadDrawn(m))
         End Using
     End Sub
+
+    ''' <summary>OK on the property page leaves the control where it was.</summary>
+    <Fact>
+    Public Sub PropertyPageOkKeepsThePlace()
+        Using m As Maxicode = NewMaxicode()
+            m.Left = 10
+            m.Top = 5
+            OnPropertyPage(Sub(page) page.AcceptButton.PerformClick())
+            m.ShowPropertiesDialogBox()
+            Assert.Equal(New Point(10, 5), m.Location)
+        End Using
+    End Sub
 End Class

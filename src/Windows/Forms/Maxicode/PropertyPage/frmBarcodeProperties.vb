@@ -156,8 +156,8 @@ Namespace Windows.Forms.Maxicode.PropertyPage
                 If mBarcode Is Nothing Then Exit Sub
 
                 ' -----------------Write UI values based on the current barcode-------------------
-                nbLeft.Text = UnitConverter.PointsToUnits((mBarcode.Left * 72 \ 96), units).ToString
-                nbTop.Text = UnitConverter.PointsToUnits((mBarcode.Top * 72 \ 96), units).ToString
+                nbLeft.Text = UnitConverter.PointsToUnits(CSng(mBarcode.Left * 72 / 96), units).ToString
+                nbTop.Text = UnitConverter.PointsToUnits(CSng(mBarcode.Top * 72 / 96), units).ToString
                 lblLeftUnits.Text = UnitConverter.UnitsName(units)
                 lblTopUnits.Text = UnitConverter.UnitsName(units)
 
@@ -221,7 +221,9 @@ Namespace Windows.Forms.Maxicode.PropertyPage
                     tmpGr.DrawImage(mBarcode.IndependentEMF, 0, 0, PictureBox1.Width, PictureBox1.Height)
                 Catch
 
-                    tmpGr.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                    Using invalidFont As New Font("Arial", 8)
+                        tmpGr.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                    End Using
                     'If error occurs, draw invalid data
                 End Try
                 tmpGr.Dispose()
@@ -232,7 +234,9 @@ Namespace Windows.Forms.Maxicode.PropertyPage
 
 
             Else
-                tmpGr.DrawString("Invalid Data for Symbology", New Font("Arial", 8), New SolidBrush(Color.Black), New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                Using invalidFont As New Font("Arial", 8)
+                    tmpGr.DrawString("Invalid Data for Symbology", invalidFont, Brushes.Black, New RectangleF(0, 0, PictureBox1.Width, PictureBox1.Height))
+                End Using
                 tmpGr.Dispose()
                 If Not PictureBox1.Image Is Nothing Then
                     PictureBox1.Image.Dispose()
@@ -387,21 +391,25 @@ Namespace Windows.Forms.Maxicode.PropertyPage
             ' DoPaint is off while the properties are assigned one by one, and on again before the
             ' preview is rebuilt. Keep every apply_ call between these two lines.
             mBarcode.DoPaint = False
-            blnInvalidDataToEncode = False 'Assume data is valid
-            apply_SizeProperites()
-            apply_EncodingProperites()
-            apply_TextProperites()
-            apply_ColorProperites()
-            apply_PositionAndValueProperites()
+            Try
+                blnInvalidDataToEncode = False 'Assume data is valid
+                apply_SizeProperites()
+                apply_EncodingProperites()
+                apply_TextProperites()
+                apply_ColorProperites()
+                apply_PositionAndValueProperites()
 
-            ' The caption tabs were removed when captions are off, so their combos would have no
-            ' selection to read.
-            If blnShowCaptions = True Then
-                apply_CaptionProperties()
-            End If
+                ' The caption tabs were removed when captions are off, so their combos would have no
+                ' selection to read.
+                If blnShowCaptions = True Then
+                    apply_CaptionProperties()
+                End If
 
-            apply_MX_Properties()
-            updateComponentPreviewAngle()
+                apply_MX_Properties()
+                updateComponentPreviewAngle()
+            Catch ex As System.Exception
+                Debugger.errorOut("Error during butApply_Click", ex)
+            End Try
             mBarcode.DoPaint = True
             UpdatePictureBoxDataMatrix()
         End Sub
@@ -607,6 +615,10 @@ Namespace Windows.Forms.Maxicode.PropertyPage
 
             sizeable = graphics.MeasureCharacterRanges(text, font, rect, format)
             rect = sizeable(0).GetBounds(graphics)
+            For Each rgn As Region In sizeable
+                rgn.Dispose()
+            Next
+            format.Dispose()
 
             Return CInt(Fix(rect.Right + 1))
         End Function
