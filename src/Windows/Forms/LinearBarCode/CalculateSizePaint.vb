@@ -1205,12 +1205,12 @@ Public Class CalculateSizePaint
         SetCaptionFont(grfx, resolution)
         Dim errorFont As Font = actualCaptionFontAbove
 
-        CanvasSize.Width = grfx.MeasureString(TextToDraw, errorFont).Width
-        CanvasSize.Height = grfx.MeasureString(TextToDraw, errorFont).Height
-
         If grfx.PageUnit = GraphicsUnit.Inch Then
             grfx.PageUnit = GraphicsUnit.Pixel
         End If
+
+        CanvasSize.Width = grfx.MeasureString(TextToDraw, errorFont).Width
+        CanvasSize.Height = grfx.MeasureString(TextToDraw, errorFont).Height
 
         Dim textRect As System.Drawing.RectangleF = New RectangleF( _
                 mXOffset, _

@@ -26,7 +26,7 @@ Public Class CalculateSizePaint
     Private captionTopSpace As Single = 0.1
     Private captionBottomSpace As Single = 0.1
     Private X_Dimension As Single = 0.03
-    Private X_Dimension_Mils As Single = 0.07619999
+    Private X_Dimension_Mils As Single = 0.03 / 0.00254
     Private L As Single = 25.5
 
     Friend DemoFont As New Font("Arial", 10, GraphicsUnit.Pixel)
@@ -551,14 +551,13 @@ Public Class CalculateSizePaint
         Dim brshBarcode As Brush = New SolidBrush(barColor)
         SetCaptionFont(grfx, resolution)
         Dim lclFont As Font = actualCaptionFontAbove
-        ' The canvas takes the measured message size in the current unit. It is measured before an
-        ' inch unit is switched to pixels.
-        CanvasSize.Width = grfx.MeasureString(TextToDraw, lclFont).Width
-        CanvasSize.Height = grfx.MeasureString(TextToDraw, lclFont).Height
-
         If grfx.PageUnit = GraphicsUnit.Inch Then
             grfx.PageUnit = GraphicsUnit.Pixel
         End If
+
+        ' The canvas takes the measured message size, in pixels after any switch from inches.
+        CanvasSize.Width = grfx.MeasureString(TextToDraw, lclFont).Width
+        CanvasSize.Height = grfx.MeasureString(TextToDraw, lclFont).Height
 
         Dim r As New RectangleF(mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
         ' With doPaint False, only CanvasSize is set.

@@ -26,7 +26,7 @@ Namespace Windows.Forms.PDF417Barcode
 
         Dim leftMarginCM As Single = 0.2, topMarginCM As Single = 0.2
         Dim captionTopSpace As Single = 0.1, captionBottomSpace As Single = 0.1
-        Dim X_Dimension As Single = 0.03, X_Dimension_Mils As Single = 0.07619999F
+        Dim X_Dimension As Single = 0.03, X_Dimension_Mils As Single = 0.03F / 0.00254F
 
         Friend DemoFont As Font = New Font("Arial", 10, GraphicsUnit.Pixel)
         Friend mXOffset, mYOffset, IMBTextXCoord As Single
@@ -417,6 +417,7 @@ Namespace Windows.Forms.PDF417Barcode
             grfx.DrawString(captionBelow, actualCaptionFontBelow, myBrush, rect, stringFormat)
             myBrush.Dispose()
             myBrush = Nothing
+            stringFormat.Dispose()
 
             grfx.SmoothingMode = sm
             grfx.TextRenderingHint = tr
@@ -550,6 +551,7 @@ Namespace Windows.Forms.PDF417Barcode
             ' setup.
             CalculateCanvasSize(grfx)
 
+            Dim measureBm As Bitmap = bm
             bm = Nothing
 
             'Size the image
@@ -562,6 +564,8 @@ Namespace Windows.Forms.PDF417Barcode
                 Dim strError As String = "The pixel size of the image has been exceeded. Please reduce the values of either the Xdimension, or the Image Resolution."
                 Dim sHeight As Single = CSng(grfx.MeasureString(strError, captionFontBelow).Height)
                 Dim sWidth As Single = CSng(grfx.MeasureString(strError, captionFontBelow).Width)
+                grfx.Dispose()
+                measureBm.Dispose()
 
                 bm = New Bitmap(CInt(Fix(sWidth)), CInt(Fix(sHeight)))
                 bm.SetResolution(CSng(resolution), CSng(resolution))
@@ -571,8 +575,11 @@ Namespace Windows.Forms.PDF417Barcode
                 grfx.PageUnit = GraphicsUnit.Pixel
                 grfx.PageScale = 1
 
-                grfx.FillRectangle(New SolidBrush(Color.White), 0, 0, sWidth, sHeight)
-                grfx.DrawString(strError, captionFontBelow, New SolidBrush(Color.Black), 0, 0)
+                Using whiteBrush As New SolidBrush(Color.White), blackBrush As New SolidBrush(Color.Black)
+                    grfx.FillRectangle(whiteBrush, 0, 0, sWidth, sHeight)
+                    grfx.DrawString(strError, captionFontBelow, blackBrush, 0, 0)
+                End Using
+                grfx.Dispose()
 
                 Return bm
             End Try
@@ -580,6 +587,7 @@ Namespace Windows.Forms.PDF417Barcode
             'Draw the image
             grfx.Dispose()
             grfx = Nothing
+            measureBm.Dispose()
             grfx = Graphics.FromImage(bmpPicture)
             If backgroundColor <> Color.Transparent Then
                 grfx.Clear(backgroundColor)
@@ -628,14 +636,14 @@ Namespace Windows.Forms.PDF417Barcode
             SetCaptionFont(grfx, resolution)
             Dim CaptionFont As Font = actualCaptionFontAbove
 
-            ' The canvas takes the size of the message, measured in the current page unit before
-            ' any switch to pixels.
-            CanvasSize.Width = grfx.MeasureString(TextToDraw, CaptionFont).Width
-            CanvasSize.Height = grfx.MeasureString(TextToDraw, CaptionFont).Height
-
             If grfx.PageUnit = GraphicsUnit.Inch Then
                 grfx.PageUnit = GraphicsUnit.Pixel
             End If
+
+            ' The canvas takes the size of the message, measured in pixels after any switch from
+            ' inches.
+            CanvasSize.Width = grfx.MeasureString(TextToDraw, CaptionFont).Width
+            CanvasSize.Height = grfx.MeasureString(TextToDraw, CaptionFont).Height
 
             Dim rect As New RectangleF(mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
             If doPaint Then
@@ -958,7 +966,9 @@ Namespace Windows.Forms.PDF417Barcode
 
         Protected Friend Overridable Sub addBarWithHeight(ByVal grfx As Graphics, ByVal lclBarWidth As Single, ByVal black As Boolean, ByVal lclYCoord As Single, ByVal lclBarHeight As Single)
             If black AndAlso privDoPaint = True Then
-                grfx.FillRectangle(New SolidBrush(barColor), CurrentX, lclYCoord, lclBarWidth, lclBarHeight)
+                Using barBrush As New SolidBrush(barColor)
+                    grfx.FillRectangle(barBrush, CurrentX, lclYCoord, lclBarWidth, lclBarHeight)
+                End Using
             End If
 
             ' CurrentX advances for spaces too, so white elements keep their width without being

@@ -700,11 +700,10 @@ Namespace Windows.Forms.QRCodeBarcode
             Dim myBrush As Brush = New SolidBrush(barColor)
             SetCaptionFont(grfx, resolution)
             Dim myFont As Font = actualCaptionFontAbove
+            ' Only inch mode is switched to pixels, and the switch happens before measuring.
+            If grfx.PageUnit = GraphicsUnit.Inch Then grfx.PageUnit = GraphicsUnit.Pixel
             CanvasSize.Width = grfx.MeasureString(TextToDraw, myFont).Width
             CanvasSize.Height = grfx.MeasureString(TextToDraw, myFont).Height
-
-            ' Only inch mode is switched to pixels, and the switch happens after measuring.
-            If grfx.PageUnit = GraphicsUnit.Inch Then grfx.PageUnit = GraphicsUnit.Pixel
             Dim rect As New RectangleF(mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
 
             If doPaint = True Then
