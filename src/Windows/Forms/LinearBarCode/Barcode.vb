@@ -266,6 +266,7 @@ Partial Public Class Barcode
     ''' </summary>
     Public Function SaveMetafile(ByVal FileNameAndPath As String) As Boolean
         Try
+            If mPicture IsNot Nothing Then mPicture.Dispose()
             mPicture = Nothing
             CreateImageObject() 'always create.  cant save old one because it does not look good.
             mPicture.Save(FileNameAndPath)
@@ -281,6 +282,7 @@ Partial Public Class Barcode
     ''' </summary>
     Public Function SaveIndependentEMF(ByVal FileNameAndPath As String) As Boolean
         Try
+            If mIndependentEMF IsNot Nothing Then mIndependentEMF.Dispose()
             mIndependentEMF = Nothing
             CreateIndependentEMF() 'always create.  cant save old one because it does not look good.
             mIndependentEMF.Save(FileNameAndPath)

@@ -280,6 +280,7 @@ Namespace Windows.Forms.Maxicode
         Try
             ' Cleared first, so a silent failure inside CreateImageObject surfaces here as a False
             ' result rather than saving a stale image.
+            If mPicture IsNot Nothing Then mPicture.Dispose()
             mPicture = Nothing
             CreateImageObject()
             mPicture.Save(FileNameAndPath)
@@ -297,6 +298,7 @@ Namespace Windows.Forms.Maxicode
     ''' <remarks></remarks>
     Public Function SaveIndependentEMF(ByVal FileNameAndPath As String) As Boolean
         Try
+            If mIndependentEMF IsNot Nothing Then mIndependentEMF.Dispose()
             mIndependentEMF = Nothing
             CreateIndependentEMF()
             mIndependentEMF.Save(FileNameAndPath)

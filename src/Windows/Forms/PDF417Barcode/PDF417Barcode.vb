@@ -193,6 +193,7 @@ Partial Public Class PDF417Barcode
         g.PageUnit = GraphicsUnit.Pixel
         g.PageScale = 1
         Me.PaintEntryPoint(g, g.DpiX, Me.autoSize, True)
+        g.Dispose()
     End Sub
     ''' <summary>
     ''' The offsets are turned into the rotated frame that RotateTheImage sets up before drawing.
@@ -237,6 +238,7 @@ Partial Public Class PDF417Barcode
         Try
             ' The cache is cleared first. If CreateImageObject exits early, Save then throws and
             ' the function returns False instead of writing an old image.
+            If Not privPicture Is Nothing Then privPicture.Dispose()
             privPicture = Nothing
             CreateImageObject()
             privPicture.Save(FileNameAndPath)
@@ -249,6 +251,7 @@ Partial Public Class PDF417Barcode
         Try
             ' The cache is cleared first so that a failed rebuild makes Save throw and the
             ' function return False.
+            If Not privIndependentEMF Is Nothing Then privIndependentEMF.Dispose()
             privIndependentEMF = Nothing
             CreateIndependentEMF()
             privIndependentEMF.Save(FileNameAndPath)
@@ -371,7 +374,11 @@ Partial Public Class PDF417Barcode
                     If doPaintEnabled Then imagesValid = False
                 Else
                     If mPrinterGraphics Is Nothing Then mPrinterGraphics = ps.PrinterSettings.CreateMeasurementGraphics()
-                    currentResolution = DefaultPrinterResolution
+                    If DefaultPrinterResolution > 0 Then
+                        currentResolution = DefaultPrinterResolution
+                    Else
+                        currentResolution = 600
+                    End If
                 End If
             Else
                 ' If the named printer is not valid, the previous name is restored and the
@@ -995,8 +1002,8 @@ Partial Public Class PDF417Barcode
         g.PageScale = 1
         PaintEntryPoint(g, g.DpiX, autoSize, False)
         SizeControlArea(g)
-        g.Dispose()
         g = Nothing
+        MyBase.OnPaint(e)
     End Sub
     ''' <summary>
     ''' A new encoder is created on every call.

@@ -293,6 +293,7 @@ Public Class QRCodeBarcode
         'save as EMF image
         Try
             ' Forces a fresh recording instead of saving a stale cached one.
+            If mPicture IsNot Nothing Then mPicture.Dispose()
             mPicture = Nothing
 
             CreateImageObject()
@@ -307,6 +308,7 @@ Public Class QRCodeBarcode
     Public Function SaveIndependentEMF(ByVal FileNameAndPath As String) As Boolean
         'save as independent EMF image
         Try
+            If mIndependentEMF IsNot Nothing Then mIndependentEMF.Dispose()
             mIndependentEMF = Nothing
 
             CreateIndependentEMF()
