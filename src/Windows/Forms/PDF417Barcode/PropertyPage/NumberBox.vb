@@ -39,7 +39,8 @@ Namespace Windows.Forms.PDF417Barcode.PropertyPage
         Dim d As Double
         Try
             If s.Trim = "" Then Return True
-            d = Double.Parse(s)
+            If System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign <> "" AndAlso s.IndexOf(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign) >= 0 Then Return False
+            d = Double.Parse(s, (System.Globalization.NumberStyles.Float And Not System.Globalization.NumberStyles.AllowExponent) Or System.Globalization.NumberStyles.AllowThousands)
         Catch
             Return False
         End Try
@@ -109,7 +110,7 @@ Namespace Windows.Forms.PDF417Barcode.PropertyPage
             If Not Value.isPositive AndAlso Not Str_Left(Value.integerValue, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                 preSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             End If
-            If Value.fraction <> "0" Then
+            If Value.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                 ' The fraction is truncated, not rounded: with 3 places, 2.34567 shows as 2.345.
                 dataTextBoxField.Text = preSign & Value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(CType(Value.fraction, String), numberOfDecimalPlaces)
             Else
@@ -144,7 +145,7 @@ Namespace Windows.Forms.PDF417Barcode.PropertyPage
                 If Not p.isPositive AndAlso Not Str_Left(p.integerValue, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                     preSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 End If
-                If p.fraction <> "0" Then
+                If p.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                     dataTextBoxField.Text = preSign & p.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(CType(p.fraction, String), numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = preSign & p.integerValue
@@ -168,10 +169,11 @@ Namespace Windows.Forms.PDF417Barcode.PropertyPage
         End Try
     End Sub
     ''' <summary>
-    ''' Filters every edit. Text Double.Parse accepts is kept, as a whole number when
-    ''' numberOfDecimalPlaces is 0. Text it rejects is kept only when it is a negative sign, alone
-    ''' or before a number, and negatives are allowed; otherwise the whole box is cleared, not just
-    ''' the last keystroke.
+    ''' Filters every edit. Text IsNumeric accepts is kept, as a whole number when
+    ''' numberOfDecimalPlaces is 0, and a negative sign typed after such text is dropped; a negative
+    ''' number is not kept when positiveNumbersOnly is set. Other text is kept only when it is a
+    ''' negative sign, alone or before a number, and negatives are allowed;
+    ''' otherwise the whole box is cleared, not just the last keystroke.
     ''' </summary>
     Private Sub dataTextBoxField_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 
@@ -185,26 +187,28 @@ Namespace Windows.Forms.PDF417Barcode.PropertyPage
             ' Group separators are ignored for validation only.
             Dim s As String = dataTextBoxField.Text.Replace(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
 
-            If IsNumeric(s) Then
+            If (IsNumeric(s) OrElse (s.Length > 1 AndAlso Str_Right(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(s, s.Length - 1)))) AndAlso Not (positiveNumbersOnly AndAlso Str_Left(s.Trim, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
                 If Str_Right(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
-                    dataTextBoxField.Text = Str_Left(s, dataTextBoxField.Text.Length - 1)
+                    dataTextBoxField.Text = Str_Left(s, s.Length - 1)
+                    Exit Sub
                 End If
-                If numberOfDecimalPlaces = 0 Then
+                If numberOfDecimalPlaces = 0 AndAlso s.Trim <> "" Then
                     ' Assigning dataTextBoxField.Text raises TextChanged again, so this handler
                     ' re-runs on the rewritten text before this pass raises ValueChanged.
-                    dataTextBoxField.Text = System.Convert.ToString(System.Convert.ToInt32(s))
+                    dataTextBoxField.Text = System.Convert.ToString(CInt(System.Math.Truncate(Double.Parse(s))))
                 End If
             Else
-                ' positiveNumbersOnly is read only here: when set, text that fails to parse is
+                ' When positiveNumbersOnly is set, a negative number or text that fails to parse is
                 ' cleared instead of kept as the start of a negative number.
                 If Not positiveNumbersOnly Then
                     If Str_Left(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                         If s.Length = 1 OrElse IsNumeric(Str_Right(s, s.Length - 1)) Then
                             If numberOfDecimalPlaces = 0 Then
                                 Dim tmpTrim As String = Str_Right(s, s.Length - 1)
-                                ' A lone negative sign becomes "-0" when no decimals are allowed.
-                                If tmpTrim.Trim = "" Then tmpTrim = "0"
-                                dataTextBoxField.Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & CStr(Integer.Parse(tmpTrim))
+                                ' A lone negative sign is left as typed when no decimals are allowed.
+                                If tmpTrim.Trim <> "" Then
+                                    dataTextBoxField.Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & CStr(Integer.Parse(tmpTrim))
+                                End If
                             End If
                         Else
                             dataTextBoxField.Text = ""
@@ -510,6 +514,7 @@ Public Class precisionNumber
         ' part is exactly "1". Time grows with that digit value. Example 1.5 × 2: the count runs
         ' from 15 down to 1, total ends at 30, one fraction digit is marked, giving 3.0, stored as
         ' 3.
+        If n1Pd.integerValue = "0" Then Return New precisionNumber("0")
         While n1Pd.integerValue <> "1"
             total = total.op_Add(n2Pd)
             n1Pd = n1Pd.op_Add(New precisionNumber("-1"))
@@ -517,11 +522,12 @@ Public Class precisionNumber
 
         ' Signs were stripped above; the product is negative exactly when the operand signs
         ' differ.
+        Dim totalDigits As String = total.Value.PadLeft(fractionsizedif, "0"c)
         If (pn.isPositive AndAlso Not Me.isPositive) OrElse (Not pn.isPositive And Me.isPositive) Then
-            Return New precisionNumber(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Str_Left(total.Value, total.Value.Length - fractionsizedif) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(total.Value, fractionsizedif))
+            Return New precisionNumber(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Str_Left(totalDigits, totalDigits.Length - fractionsizedif) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(totalDigits, fractionsizedif))
 
         Else
-            Return New precisionNumber(Str_Left(total.Value, total.Value.Length - fractionsizedif) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(total.Value, fractionsizedif))
+            Return New precisionNumber(Str_Left(totalDigits, totalDigits.Length - fractionsizedif) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(totalDigits, fractionsizedif))
 
         End If
     End Function
