@@ -49,7 +49,7 @@ Namespace Windows.Forms.QRCodeBarcode
         Private captionTopSpace As Single = 0.1!
         Private captionBottomSpace As Single = 0.1!
         Private X_Dimension As Single = 0.06!
-        Private X_Dimension_Mils As Single = 0.07619999!
+        Private X_Dimension_Mils As Single = 0.06! / 0.00254!
         Friend DemoFont As Font = New Font("Arial", 10, GraphicsUnit.Pixel)
 
         Friend Property inTopMarginCM() As Single
@@ -207,10 +207,11 @@ Namespace Windows.Forms.QRCodeBarcode
         ''' </summary>
         Friend Function OneBitPerPixel(ByVal bmpPicture As Bitmap) As Bitmap
 
+            Dim newBMP As Bitmap = Nothing
             If bmpPicture.PixelFormat <> PixelFormat.Format32bppPArgb Then
                 'Convert the image to 32 bit pARgb
 
-                Dim newBMP As Bitmap = New Bitmap(bmpPicture.Width, bmpPicture.Height, PixelFormat.Format32bppPArgb)
+                newBMP = New Bitmap(bmpPicture.Width, bmpPicture.Height, PixelFormat.Format32bppPArgb)
                 Dim g As Graphics = Graphics.FromImage(newBMP)
                 g.DrawImage(bmpPicture, New Rectangle(0, 0, bmpPicture.Width, bmpPicture.Height), 0, 0, bmpPicture.Width, bmpPicture.Height, GraphicsUnit.Pixel)
 
@@ -246,6 +247,7 @@ Namespace Windows.Forms.QRCodeBarcode
 
             bm.UnlockBits(bmd2)
             tmpBMP.UnlockBits(bmd)
+            If newBMP IsNot Nothing Then newBMP.Dispose()
             Return bm
 
         End Function
@@ -610,7 +612,6 @@ Namespace Windows.Forms.QRCodeBarcode
             ' Takes the dots-per-inch value, not the per-centimetre one.
             SetCaptionFont(grfx, resolution)
             CalculateCanvasSize(grfx)
-            tBMP = Nothing
 
             Dim widthNeeded As Single = 0
             Dim heightNeeded As Single = 0
@@ -630,6 +631,8 @@ Namespace Windows.Forms.QRCodeBarcode
                 "Please reduce the values of either the Xdimension, or the Image Resolution."
                 heightNeeded = grfx.MeasureString(msg, captionFontBelow).Height
                 widthNeeded = grfx.MeasureString(msg, captionFontBelow).Width
+                grfx.Dispose()
+                tBMP.Dispose()
 
                 tBMP = New Bitmap(CInt(Fix(widthNeeded)), CInt(Fix(heightNeeded)))
                 tBMP.SetResolution(resolution, resolution)
@@ -637,15 +640,22 @@ Namespace Windows.Forms.QRCodeBarcode
                 grfx.PageUnit = GraphicsUnit.Pixel
                 grfx.PageScale = 1
 
-                grfx.FillRectangle(New SolidBrush(Color.White), 0, 0, widthNeeded, heightNeeded)
+                Dim whiteBrush As SolidBrush = New SolidBrush(Color.White)
+                grfx.FillRectangle(whiteBrush, 0, 0, widthNeeded, heightNeeded)
+                whiteBrush.Dispose()
 
-                grfx.DrawString(msg, captionFontBelow, New SolidBrush(Color.Black), 0, 0)
+                Dim blackBrush As SolidBrush = New SolidBrush(Color.Black)
+                grfx.DrawString(msg, captionFontBelow, blackBrush, 0, 0)
+                blackBrush.Dispose()
+                grfx.Dispose()
 
                 Return tBMP
 
             End Try
             grfx.Dispose()
             grfx = Nothing
+            tBMP.Dispose()
+            tBMP = Nothing
 
             grfx = Graphics.FromImage(bmpPicture)
             ' A transparent background is cleared to white, so the result never has transparent
@@ -707,7 +717,9 @@ Namespace Windows.Forms.QRCodeBarcode
             Dim rect As New RectangleF(mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
 
             If doPaint = True Then
-                grfx.FillRectangle(New SolidBrush(backgroundColor), rect)
+                Using bgBrush As New SolidBrush(backgroundColor)
+                    grfx.FillRectangle(bgBrush, rect)
+                End Using
                 grfx.DrawString(TextToDraw, myFont, myBrush, rect)
             End If
 
@@ -783,17 +795,21 @@ Namespace Windows.Forms.QRCodeBarcode
                 YCoord += captionTopSpacePixels + Me.CaptionTextFontHeightAbove
             End If
 
+            Dim barBrush As SolidBrush = New SolidBrush(barColor)
+            Dim bgBrush As SolidBrush = New SolidBrush(backgroundColor)
             Dim lclY As Integer
             For lclY = 0 To QRBmpSize - 1
                 Dim lclX As Integer
                 For lclX = 0 To QRBmpSize - 1
                     If bitmapToDraw(lclX)(lclY) <> 0 Then
-                        grfx.FillRectangle(New SolidBrush(barColor), XCoord + (XDimensionPixels * lclX), YCoord + (XDimensionPixels * lclY), XDimensionPixels, XDimensionPixels)
+                        grfx.FillRectangle(barBrush, XCoord + (XDimensionPixels * lclX), YCoord + (XDimensionPixels * lclY), XDimensionPixels, XDimensionPixels)
                     Else
-                        grfx.FillRectangle(New SolidBrush(backgroundColor), XCoord + (XDimensionPixels * lclX), YCoord + (XDimensionPixels * lclY), XDimensionPixels, XDimensionPixels)
+                        grfx.FillRectangle(bgBrush, XCoord + (XDimensionPixels * lclX), YCoord + (XDimensionPixels * lclY), XDimensionPixels, XDimensionPixels)
                     End If
                 Next
             Next
+            barBrush.Dispose()
+            bgBrush.Dispose()
 
 
         End Sub
