@@ -28,14 +28,15 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
 
         ''' <summary>
         ''' Blank counts as numeric so an emptied box is kept. Double.Parse uses the current culture
-        ''' and its default style, which also accepts group separators, a leading sign and an
+        ''' and accepts group separators and a leading negative sign, but not a plus sign or an
         ''' exponent.
         ''' </summary>
         Private Function IsNumeric(ByVal s As String) As Boolean
             Try
                 If s.Trim = "" Then Return True
+                If System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign <> "" AndAlso s.IndexOf(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PositiveSign) >= 0 Then Return False
 
-                Double.Parse(s)
+                Double.Parse(s, (System.Globalization.NumberStyles.Float And Not System.Globalization.NumberStyles.AllowExponent) Or System.Globalization.NumberStyles.AllowThousands)
             Catch
 
                 Return False
@@ -76,8 +77,8 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
 
         Private mpositiveNumbersOnly As Boolean
         ''' <summary>
-        ''' Read only when the text fails to parse; text that parses is kept whatever this is set
-        ''' to.
+        ''' When True, no negative numbers are accepted: a negative number, or a lone negative sign
+        ''' while typing, is cleared.
         ''' </summary>
         Public Property positiveNumbersOnly() As Boolean
             Get
@@ -120,7 +121,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
 
                 ' fraction is "0" only when there is no separator, so whole numbers show without
                 ' one. Fraction digits are truncated, not rounded.
-                If value.fraction <> "0" Then
+                If value.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                     dataTextBoxField.Text = NegOrNothing & value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(value.fraction), numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = NegOrNothing & value.integerValue
@@ -162,7 +163,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
                         NegOrNothing = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                     End If
 
-                    If PN.fraction <> "0" Then
+                    If PN.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                         dataTextBoxField.Text = NegOrNothing & PN.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(PN.fraction), numberOfDecimalPlaces)
                     Else
                         dataTextBoxField.Text = NegOrNothing & PN.integerValue
@@ -212,15 +213,16 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
                 ' Only the parsed copy drops group separators; the box keeps them.
                 numnoComma = dataTextBoxField.Text.Replace(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
 
-                If IsNumeric(numnoComma) Then
+                If (IsNumeric(numnoComma) OrElse (numnoComma.Length > 1 AndAlso Str_Right(numnoComma, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(numnoComma, numnoComma.Length - 1)))) AndAlso Not (positiveNumbersOnly AndAlso Str_Left(numnoComma.Trim, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
                     ' if user lets the character be a negative sign at the end - remove it for them
                     If Str_Right(numnoComma, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
-                        dataTextBoxField.Text = Str_Left(numnoComma, dataTextBoxField.Text.Length - 1)
+                        dataTextBoxField.Text = Str_Left(numnoComma, numnoComma.Length - 1)
+                        Exit Sub
                     End If
                     If numberOfDecimalPlaces = 0 AndAlso numnoComma.Trim <> "" Then
                         ' Integer mode rewrites the text through Int32, so "007" becomes "7". A
                         ' value outside the Int32 range throws and is reported through Debugger.
-                        dataTextBoxField.Text = Convert.ToString(Convert.ToInt32(numnoComma))
+                        dataTextBoxField.Text = Convert.ToString(Convert.ToInt32(Math.Truncate(Double.Parse(numnoComma))))
                     End If
                 Else
                     ' Text that does not parse is kept only when negatives are allowed and it is a
@@ -232,9 +234,8 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
                                 If numberOfDecimalPlaces = 0 Then
                                     'we are showing only integers
                                     Dim leftOfDecimalPlace As String = Str_Right(numnoComma, numnoComma.Length - 1)
-                                    ' Nothing after the sign is taken as 0.
-                                    If leftOfDecimalPlace.Trim = "" Then leftOfDecimalPlace = "0"
-                                    dataTextBoxField.Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Convert.ToString(Int32.Parse(leftOfDecimalPlace))
+                                    ' A lone sign is left as typed.
+                                    If leftOfDecimalPlace.Trim <> "" Then dataTextBoxField.Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Convert.ToString(Int32.Parse(leftOfDecimalPlace))
                                 End If
                             Else
                                 dataTextBoxField.Text = ""
@@ -345,15 +346,15 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
                     End If
 
                     'remove leading zeros
-                    While Str_Left(value, 1) = "0"
+                    While value.Length > 1 AndAlso Str_Left(value, 1) = "0"
                         value = Str_Right(value, value.Length - 1)
                     End While
 
-                    While Str_Left(value, 1) = System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign AndAlso value.Substring(1, 1) = "0"
+                    While value.Length > 1 AndAlso Str_Left(value, 1) = System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign AndAlso value.Substring(1, 1) = "0"
                         value = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Str_Right(value, value.Length - 2)
                     End While
 
-                    If Str_Right(value, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator Then
+                    If value.Length > 0 AndAlso Str_Right(value, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator Then
                         value = Str_Left(value, value.Length - 1)
                     End If
 
@@ -520,8 +521,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
         ''' Multiplies by repeated addition. The left operand's digits, read as a whole number N,
         ''' add the right operand's digits to themselves N - 1 times, then the separator goes back
         ''' by the combined fraction length. Example: 1.5 × 2 gives 15 × 2 = 30 with one fraction
-        ''' digit, so 3.0, stored as 3. The work grows with N, and the loop ends only when the
-        ''' counter reaches 1, so N must be a positive whole number.
+        ''' digit, so 3.0, stored as 3. The work grows with N; an N of 0 returns 0 at once.
         ''' </summary>
         Public Function op_Multiply(ByVal pn As precisionNumber) As precisionNumber
             Dim y As String
@@ -568,16 +568,18 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
                 tDuplications -= 1
             End If
 
+            If nDuplicator.integerValue = "0" Then Return New precisionNumber("0")
             While nDuplicator.integerValue <> "1"
                 nNew = nNew.op_Add(nReference)
                 nDuplicator = nDuplicator.op_Add(New precisionNumber("-1"))
             End While
 
             '### put a decimal point in the answer
+            Dim productDigits As String = nNew.Value.PadLeft(tDuplications, "0"c)
             If (pn.isPositive = True AndAlso isPositive() = False) OrElse (pn.isPositive = False And isPositive() = True) Then
-                Return New precisionNumber(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Str_Left(nNew.Value, nNew.Value.Length - tDuplications) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(nNew.Value, tDuplications))
+                Return New precisionNumber(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign & Str_Left(productDigits, productDigits.Length - tDuplications) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(productDigits, tDuplications))
             Else
-                Return New precisionNumber(Str_Left(nNew.Value, nNew.Value.Length - tDuplications) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(nNew.Value, tDuplications))
+                Return New precisionNumber(Str_Left(productDigits, productDigits.Length - tDuplications) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(productDigits, tDuplications))
             End If
         End Function
 
