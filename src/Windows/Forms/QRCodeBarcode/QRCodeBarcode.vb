@@ -241,6 +241,7 @@ Public Class QRCodeBarcode
         g.PageUnit = GraphicsUnit.Pixel
         g.PageScale = 1
         PaintEntryPoint(g, g.DpiX, autoSize, True)
+        g.Dispose()
     End Sub
     ''' <summary>
     ''' Maps the caller's offsets into the rotated coordinate space. For example, at 90 degrees (10,
@@ -500,19 +501,21 @@ Public Class QRCodeBarcode
             ' The fill happens before RotateTheImage, so its rectangle uses the mapped offsets.
             ' The canvas sides are swapped at 90 and 270 degrees.
             If IsImageObject AndAlso backgroundColor <> Color.Transparent Then
+                Using bgBrush As New SolidBrush(backgroundColor)
                 If rotationAngle = RotationAngles.Zero_Degrees Then
-                    grfx.FillRectangle(New SolidBrush(backgroundColor), mXOffset, mYOffset, _
+                    grfx.FillRectangle(bgBrush, mXOffset, mYOffset, _
                     CanvasSize.Width, CanvasSize.Height)
                 ElseIf rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
-                    grfx.FillRectangle(New SolidBrush(backgroundColor), -mXOffset, -mYOffset, _
+                    grfx.FillRectangle(bgBrush, -mXOffset, -mYOffset, _
                     CanvasSize.Width, CanvasSize.Height)
                 ElseIf rotationAngle = RotationAngles.Ninety_Degrees Then
-                    grfx.FillRectangle(New SolidBrush(backgroundColor), -mYOffset, mXOffset, _
+                    grfx.FillRectangle(bgBrush, -mYOffset, mXOffset, _
                     CanvasSize.Height, CanvasSize.Width)
                 ElseIf rotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
-                    grfx.FillRectangle(New SolidBrush(backgroundColor), mYOffset, -mXOffset, _
+                    grfx.FillRectangle(bgBrush, mYOffset, -mXOffset, _
                     CanvasSize.Height, CanvasSize.Width)
                 End If
+                End Using
             End If
 
             RotateTheImage(grfx)
@@ -1091,7 +1094,6 @@ Public Class QRCodeBarcode
         PaintEntryPoint(grfx, grfx.DpiX, autoSize, False)
 
         SizeControlArea(grfx)
-        grfx.Dispose()
         grfx = Nothing
     End Sub
 
