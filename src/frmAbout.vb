@@ -64,8 +64,10 @@ Public Class frmAbout
         e.Graphics.DrawImage(PictureBox1.Image, New Rectangle(0, 0, Me.Width, PictureBox1.Height))
         ' This separator sits at y = PictureBox1.Height, which is 66 in the designer, just under
         ' the banner.
-        e.Graphics.DrawLine(New Pen(Color.Black, 3), 0, PictureBox1.Height, Me.Width, PictureBox1.Height)
-        e.Graphics.DrawPath(New Pen(Color.Black, 3), getRoundedPathForForm(8, Me.Width - 3, Me.Height - 3, True, True, 1))
+        Using blackPen As New Pen(Color.Black, 3)
+            e.Graphics.DrawLine(blackPen, 0, PictureBox1.Height, Me.Width, PictureBox1.Height)
+            e.Graphics.DrawPath(blackPen, getRoundedPathForForm(8, Me.Width - 3, Me.Height - 3, True, True, 1))
+        End Using
     End Sub
 
 End Class
