@@ -57,9 +57,13 @@ Public Class frmBut1But2But3Box
     Private Sub YesNoAlwayBox_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
         Dim f = New StringFormat(StringFormatFlags.FitBlackBox)
+        f.Dispose()
         f = StringFormat.GenericTypographic
         f.Alignment = StringAlignment.Near
-        e.Graphics.DrawString(newMessage, New Font("Arial", 8), New SolidBrush(Color.Black), 10, 10, f)
+        Using fnt As New Font("Arial", 8), br As New SolidBrush(Color.Black)
+            e.Graphics.DrawString(newMessage, fnt, br, 10, 10, f)
+        End Using
+        f.Dispose()
 
     End Sub
     Public Shared Function YesNoAlwaysBox(ByVal message As String, Optional ByVal title As String = "") As But1But2But3Results
