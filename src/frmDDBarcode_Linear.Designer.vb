@@ -6,7 +6,7 @@ Partial Public Class frmDDBarcode_Linear
     Private components As System.ComponentModel.IContainer
     Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
 
-    Protected Overloads Sub Dispose(ByVal disposing As Boolean)
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         On Error GoTo errorOut
 
         If disposing Then
