@@ -405,6 +405,7 @@ L0:
         Me.tpFont_Color.Controls.Add(Me.lblPrintIntensity)
         Me.tpFont_Color.Controls.Add(Me.TrackBarSize)
         Me.tpFont_Color.Controls.Add(Me.gbTextAlignment)
+        Me.tpFont_Color.Controls.Add(Me.GroupBox2)
         Me.tpFont_Color.Controls.Add(Me.lblFontName)
         Me.tpFont_Color.Controls.Add(Me.lblFontSize)
         Me.tpFont_Color.Controls.Add(Me.lblExampleText)

@@ -226,6 +226,18 @@ Public Class DialogsTests
         End If
     End Sub
 
+    ''' <summary>The MICR dialog holds its sizing choices (resize horizontally or wrap).</summary>
+    <Fact>
+    Public Sub MicrDialogHoldsItsSizingChoices()
+        Dim c As DDCanvas = TheCanvas()
+        Dim found As Integer = 0
+        WithDialog(c.addMICR(), Sub(f)
+                                    found = f.Controls.Find("rbAutoSizeHorizontally", True).Length
+                                    Press(f, "butCancel")
+                                End Sub)
+        Assert.Equal(1, found)
+    End Sub
+
     ''' <summary>
     ''' The label's own properties (Properties with no element under the mouse) show its size, and a
     ''' label field made a constant there reaches the label's fields on OK.
