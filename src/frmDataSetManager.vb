@@ -134,7 +134,7 @@ errorhandler:
             For selectedquery = 1 To mExternalDataSetReference.AllLinkedData.Count
                 If mExternalDataSetReference(selectedquery).FriendlyName.Replace("$", "") = CStr(cbdataTables.SelectedItem) Then Exit For
             Next
-            If mExternalDataSetReference(selectedquery).ExternalDataType = LinkedData.ExternalDataTypes.Embedded Then
+            If mExternalDataSetReference(selectedquery).ExternalDataType <> LinkedData.ExternalDataTypes.Embedded Then
                 mExternalDataSetReference(selectedquery).makeInternalDataTable()
             End If
         End If
