@@ -59,9 +59,9 @@ errorHandler:
                 Case actionTypes.canvasOrderChanged
                     mActionType = "reorder"
                 Case actionTypes.canvasAddExternalData
-                    mActionType = "removeExternalData"
-                Case actionTypes.canvasRemoveExternalData
                     mActionType = "addExternalData"
+                Case actionTypes.canvasRemoveExternalData
+                    mActionType = "removeExternalData"
             End Select
 
             txUndoRedo.AppendText(undorduoItem.componentID & " - " & mActionType & ControlChars.Lf)
@@ -76,8 +76,8 @@ errorHandler:
         Dim mFormGraphics As Graphics = PictureBox1.CreateGraphics
         If (Debugger.Erroring = True) Then
             Timer1.Enabled = False
+            Me.Text = "Stopped Drawing due to the error message: Click form to continue"
         End If
-        Me.Text = "Stopped Drawing due to the error message: Click form to continue"
         ' Draws the whole canvas into PictureBox1 at offset 0,0 on every tick.
         mFrmDocument.DesignSpace1.LabelComponent1.DDCanvas1.drawSelfExtended(mFormGraphics, 0, 0, False, True)
         mFormGraphics.Dispose()
@@ -130,6 +130,7 @@ errorHandler:
 
         ' An empty canvas draws nothing, but mlocation has already moved down 10.
         If (currentLayeredComponent Is Nothing) Then
+            formGraphics.Dispose()
             Exit Sub
         End If
 
@@ -140,7 +141,11 @@ errorHandler:
             currentLayeredComponent = currentLayeredComponent.nextComponentForward
             orderString &= "," & currentLayeredComponent.component.orderedID
         End While
-        formGraphics.DrawString(orderString, New Font("Arial", 11), New SolidBrush(Color.Black), 200, mlocation)
+        Dim mFont As New Font("Arial", 11)
+        Dim mBrush As New SolidBrush(Color.Black)
+        formGraphics.DrawString(orderString, mFont, mBrush, 200, mlocation)
+        mFont.Dispose()
+        mBrush.Dispose()
         formGraphics.Dispose()
         Exit Sub
 errorHandler:
@@ -163,7 +168,11 @@ errorHandler:
         For Each currentComponent In mFrmDocument.DesignSpace1.LabelComponent1.DDCanvas1.selectedDDComponents()
             orderString &= "," & currentComponent.Name & " (" & currentComponent.setter & ")-" & currentComponent.orderedID
         Next
-        formGraphics.DrawString(orderString, New Font("Arial", 11), New SolidBrush(Color.Black), 200, mlocation)
+        Dim mFont As New Font("Arial", 11)
+        Dim mBrush As New SolidBrush(Color.Black)
+        formGraphics.DrawString(orderString, mFont, mBrush, 200, mlocation)
+        mFont.Dispose()
+        mBrush.Dispose()
         formGraphics.Dispose()
         Exit Sub
 errorHandler:
