@@ -113,9 +113,11 @@ Public Class DDLinkedSubComponent
                                 If getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows.Count < lblcount Then
                                     lblcount = getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows.Count
                                 End If
+                                ' A row deleted in the open data editor keeps its values until the editor's OK.
+                                If getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows(lblcount - 1).RowState = DataRowState.Deleted Then RowVersion = DataRowVersion.Original
                                 ' A DBNull cell shows the literal text "NULL", not the
                                 ' standard value.
-                                If getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows(lblcount - 1).IsNull(LDV.mLinkedValueColumn) Then
+                                If getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows(lblcount - 1).IsNull(getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Columns(LDV.mLinkedValueColumn), RowVersion) Then
                                     rtn = "NULL"
                                 ElseIf LDV.mLinkedValueFullCell = False Then
                                     ' Array cell values fall back to the standard value, but

@@ -177,10 +177,10 @@ Err_:
         If DataGrid1.ReadOnly Then
             Exit Sub
         End If
-        ' A row index equal to Rows.Count is the grid's empty append row, which has no DataRow
-        ' behind it, so it is never removed.
-        If tmpds.Rows.Count > 0 And Not (hti.Row = tmpds.Rows.Count) Then
-            tmpds.Rows.RemoveAt(hti.Row)
+        ' A row index equal to the view's count is the grid's empty append row, which has no
+        ' DataRow behind it, so it is never removed.
+        If tmpds.DefaultView.Count > 0 And Not (hti.Row = tmpds.DefaultView.Count) Then
+            tmpds.DefaultView.Item(hti.Row).Delete()
         End If
         Exit Sub
 Err_:

@@ -213,6 +213,38 @@ Public Class DataSetTests
     End Sub
 
     ''' <summary>
+    ''' A row deleted in the data set editor (right-click on its header, Delete) is back after
+    ''' Cancel, and a text linked to it shows it, with no error, while the editor is open.
+    ''' </summary>
+    <Fact>
+    Public Sub RowDeletedInTheEditorComesBackOnCancel()
+        Dim main As frmMidaDexMain = Nothing
+        Dim doc As frmMidaDexDocument = NewDocument(main)
+        Dim data As LinkedData = Nothing, value As String = Nothing, shown As List(Of String)
+        Try
+            shown = AsUser(Sub()
+                               Dim canvas As DDCanvas = doc.DesignSpace1.DDCanvas1
+                               Dim text As DDText = canvas.addText()
+                               data = FillDataSet(canvas, "first", "second", "third")
+                               data.linkedDataTable.AcceptChanges()
+                               LinkTo(text, data, 1)
+                               main.miToolsDataSetsEditDataSet.PerformClick()
+                               Dim editor As frmExternalDataEditor = main.MdiChildren.OfType(Of frmExternalDataEditor)().Single()
+                               Dim cell As Rectangle = editor.DataGrid1.GetCellBounds(0, 0)
+                               GetType(frmExternalDataEditor).GetField("hti", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(editor, editor.DataGrid1.HitTest(cell.X - 5, cell.Y + cell.Height \ 2))
+                               editor.miRow_Delete.PerformClick()
+                               value = text.Value
+                               Find(Of Button)(editor, "butCancel").PerformClick()
+                           End Sub)
+        Finally
+            CloseAll(main)
+        End Try
+        Assert.Empty(shown)
+        Assert.Equal("first", value)
+        Assert.Equal(3, data.linkedDataTable.Rows.Count)
+    End Sub
+
+    ''' <summary>
     ''' As a user: the main window's data set command opens the editor, whose rows and OK make the
     ''' label's data set; a text and a barcode added from the Edit menu are linked to its columns in
     ''' their dialogs; each label number shows its row, and the print preview of labels 1 to 3
