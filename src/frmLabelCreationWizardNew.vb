@@ -36,7 +36,7 @@ Public Class frmLabelCreationWizardNew
                 ' must handle the cases where "MidaDex Labels" doe not appear in the label filename
                 If InStr(Value, Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & mproduct & " Labels\", CompareMethod.Text) > 0 Then
                     ' the file is in the labels folder like the app was designed
-                    mshortname = Strings.Left(Value, 3) & Replace(Value, Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & mproduct & " Labels\", "..")
+                    mshortname = Strings.Left(Value, 3) & Replace(Value, Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & mproduct & " Labels\", "..", 1, -1, CompareMethod.Text)
                 Else
                     ' something else punky is floating around here
                     ' try an generic displayname, grab the last folder in the path
