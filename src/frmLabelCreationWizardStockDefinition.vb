@@ -156,6 +156,7 @@ WriteError:
             If Me.myPrinterName = "<no default printer>" Or Me.myPrinterName = "Default printer is not set." Then
                 psCol = PrintOptions.NoPrinterPaperSizes
             Else
+                If myPrinterName <> "" Then prtdoc.PrinterSettings.PrinterName = myPrinterName
                 psCol = prtdoc.PrinterSettings.PaperSizes
             End If
 
@@ -417,7 +418,16 @@ WriteError:
             printAreaWidth = Me.pbExample.Width
             printAreaHeight = Me.pbExample.Height
         End If
-        bGrafx.FillPath(New SolidBrush(Drawing.Color.Gainsboro), bgRegion)
+        Dim bgBrush As New SolidBrush(Drawing.Color.Gainsboro)
+        bGrafx.FillPath(bgBrush, bgRegion)
+        bgBrush.Dispose()
+        bgRegion.Dispose()
+        Dim outlinePen As New Drawing.Pen(Drawing.Color.Gray)
+        Dim labelBrush As New SolidBrush(Drawing.Color.LightGray)
+        Dim textFont As New Font("Arial", 6)
+        Dim textBrush As New SolidBrush(Drawing.Color.Black)
+        Dim textFormat As New StringFormat(Drawing.StringFormatFlags.FitBlackBox)
+        Dim blackPen As New Drawing.Pen(Drawing.Color.Black)
         Dim xPos As Single
         Dim ThisLabelHeight As Single
         For cy As Integer = 1 To nudRowsPerPage.Text
@@ -446,11 +456,11 @@ WriteError:
                 If mPrintOptions Is Nothing = False Then
                     'draw the picture
                     mPrintOptions.LabelComponent1.DDCanvas1.drawLabel(bGrafx, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
-                    bGrafx.DrawRectangle(New Drawing.Pen(Drawing.Color.Gray), xPos, yPos, ThisLabelWidth, ThisLabelHeight)
+                    bGrafx.DrawRectangle(outlinePen, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
                 Else
-                    bGrafx.FillRectangle(New SolidBrush(Drawing.Color.LightGray), xPos, yPos, ThisLabelWidth, ThisLabelHeight)
-                    bGrafx.DrawString("Label " & li, New Font("Arial", 6), New SolidBrush(Drawing.Color.Black), New RectangleF(xPos, yPos, ThisLabelWidth, ThisLabelHeight), New StringFormat(Drawing.StringFormatFlags.FitBlackBox))
-                    bGrafx.DrawRectangle(New Drawing.Pen(Drawing.Color.Black), xPos, yPos, ThisLabelWidth, ThisLabelHeight)
+                    bGrafx.FillRectangle(labelBrush, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
+                    bGrafx.DrawString("Label " & li, textFont, textBrush, New RectangleF(xPos, yPos, ThisLabelWidth, ThisLabelHeight), textFormat)
+                    bGrafx.DrawRectangle(blackPen, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
                 End If
                 xPos = xPos + ThisLabelWidth + LabelHGap
             Next
@@ -458,10 +468,18 @@ WriteError:
             ' trimmed one.
             yPos = yPos + ThisLabelHeight + LabelVGap
         Next
+        outlinePen.Dispose()
+        labelBrush.Dispose()
+        textFont.Dispose()
+        textBrush.Dispose()
+        textFormat.Dispose()
+        blackPen.Dispose()
         If lwIsPoint = True Then
             'this is just to show if something is wrong - remove if Not needed
-            bGrafx.DrawLine(New Drawing.Pen(Drawing.Color.Red), 0, 0, Me.pbExample.Width, Me.pbExample.Height)
-            bGrafx.DrawLine(New Drawing.Pen(Drawing.Color.Red), 0, Me.pbExample.Height, Me.pbExample.Width, 0)
+            Dim redPen As New Drawing.Pen(Drawing.Color.Red)
+            bGrafx.DrawLine(redPen, 0, 0, Me.pbExample.Width, Me.pbExample.Height)
+            bGrafx.DrawLine(redPen, 0, Me.pbExample.Height, Me.pbExample.Width, 0)
+            redPen.Dispose()
         End If
         ' Only one kind of gap is highlighted, and horizontal wins. The pen is as wide as the gap
         ' and starts at the gap's centre. With a 50 pixel label, a 10 pixel left margin and a 4
@@ -469,17 +487,21 @@ WriteError:
         If showHGaps = True Then
             'show the horizontal gaps
             xPos = LabelWidth + LeftMargin + (LabelHGap / 2)
+            Dim hGapPen As New Drawing.Pen(Drawing.Color.Red, LabelHGap)
             For cx As Integer = 2 To CType(Me.nudColsPerPage.Text, Integer)
-                bGrafx.DrawLine(New Drawing.Pen(Drawing.Color.Red, LabelHGap), xPos, 0, xPos, Me.pbExample.Height)
+                bGrafx.DrawLine(hGapPen, xPos, 0, xPos, Me.pbExample.Height)
                 xPos = xPos + LabelWidth + LabelHGap
             Next
+            hGapPen.Dispose()
         ElseIf showVGaps = True Then
             'show the Vertical gaps
             yPos = LabelHeight + TopMargin + (LabelVGap / 2)
+            Dim vGapPen As New Drawing.Pen(Drawing.Color.Red, LabelVGap)
             For cy As Integer = 2 To CType(Me.nudRowsPerPage.Text, Integer)
-                bGrafx.DrawLine(New Drawing.Pen(Drawing.Color.Red, LabelVGap), 0, yPos, Me.pbExample.Width, yPos)
+                bGrafx.DrawLine(vGapPen, 0, yPos, Me.pbExample.Width, yPos)
                 yPos = yPos + LabelHeight + LabelVGap
             Next
+            vGapPen.Dispose()
         End If
         ' The bitmap is drawn straight onto the picture box here, and Paint draws it again from
         ' the cache.
@@ -487,6 +509,7 @@ WriteError:
 
         g.DrawImage(Me.mBackGroundBMP, 0, 0)
         g.Dispose()
+        bGrafx.Dispose()
     End Sub
 #End Region
 #Region "Process and save data"
