@@ -75,12 +75,14 @@ ErrorHandler:
 
     Private Sub butFindData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butFindData.Click
         On Error GoTo ErrorHandler
+        Dim openedConn As LinkedData.genericConnection = Nothing
         ' For SQL Server, connect to "master" to list the server's databases. Search then stays
         ' disabled until the server name is edited, which re-enables it in
         ' txSourcePath_TextChanged.
         If LinkedData.DataTypeFromName(cmboDataSourceType.Items(cmboDataSourceType.SelectedIndex).ToString.Trim()) = LinkedData.ExternalDataTypes.SQLServer Then
             Dim tempConn As LinkedData.genericConnection = externalData.getConnectionSQLServer(txSourcePath.Text, "master")
             tempConn.Open()
+            openedConn = tempConn
             cmboDataBaseName.Items.Clear()
             Dim DBName As String
             For Each DBName In tempConn.AllDatabaseNames
@@ -95,12 +97,12 @@ ErrorHandler:
             Exit Sub
         End If
 
-        ' The path is cleared before the dialog, so a file rejected below leaves it empty, and
-        ' Link Data then refuses for a missing path.
-        txSourcePath.Text = ""
+        ' The path is cleared once a file is chosen, so a file rejected below leaves it empty, and
+        ' Link Data then refuses for a missing path. A cancelled dialog keeps the path.
         OpenFileDialog1.CheckFileExists = True
         OpenFileDialog1.CheckPathExists = True
-        OpenFileDialog1.ShowDialog(Me)
+        If Not OpenFileDialog1.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then Exit Sub
+        txSourcePath.Text = ""
         If Not OpenFileDialog1.FileName = "" Then
             ' Only Access, Excel and file DSN sources have their table list read here. CSV, Text
             ' and data files need just the path.
@@ -145,6 +147,10 @@ ErrorHandler:
                         Exit Sub
                     Else
                         fillTables(OpenFileDialog1.FileName)
+                        cmboDataBaseName.Items.Clear()
+                        For Each tableItem As Object In cmboSourceTable.Items
+                            cmboDataBaseName.Items.Add(tableItem)
+                        Next
                     End If
             End Select
             ' The path is shown only after the type check passed and any table list was read.
@@ -152,6 +158,7 @@ ErrorHandler:
         End If
         Exit Sub
 ErrorHandler:
+        If Not openedConn Is Nothing Then openedConn.Close()
         Call Debugger.errorOut("frmLinkExternalSource:butFindData_Click", False, True, 0, Nothing)
     End Sub
 
@@ -162,6 +169,7 @@ ErrorHandler:
     ''' </summary>
     Private Sub fillTables(ByVal parameter1 As String, Optional ByVal parameter2 As String = "")
         Dim connData As LinkedData.genericConnection
+        Dim connOpened As Boolean
         Dim data As System.Data.DataTable
         Dim rowI As Integer
         Dim dataType As LinkedData.ExternalDataTypes
@@ -184,7 +192,7 @@ startOver:
                 ' instead of the plain retry at 2.
                 attempt += 2 '3
                 connData = externalData.getConnectionAccess(parameter1)
-            ElseIf dataType = LinkedData.ExternalDataTypes.Access And attempt = 2 Then
+            ElseIf dataType = LinkedData.ExternalDataTypes.Access And attempt = 3 Then
                 attempt += 10
                 connData = externalData.getConnectionAccess2007(parameter1)
             ElseIf dataType = LinkedData.ExternalDataTypes.Access2007 Then
@@ -215,6 +223,7 @@ startOver:
                 Exit Sub
             End If
             connData.Open()
+            connOpened = True
             data = connData.GetDBSchemaTable
 
             With data
@@ -249,6 +258,10 @@ startOver:
             End With
 
         Catch ex As Exception
+            If connOpened Then
+                connOpened = False
+                connData.Close()
+            End If
             ' The GoTo out of the Catch re-enters the Try with the new attempt value. Err.Clear
             ' resets the Err object left over from the failed pass.
             If attempt = 2 Then
@@ -445,7 +458,7 @@ startOver:
                 cmboDataBaseName.Top = cmboSourceTable.Top
             Case Else
                 If cmboDataSourceType.SelectedIndex <> -1 Then
-                    MsgBox(cmboSourceTable.Text + " unsupported")
+                    MsgBox(cmboDataSourceType.Text + " unsupported")
                 End If
         End Select
         ' Label texts change per type and the labels auto-size, so they are realigned after every
@@ -604,12 +617,15 @@ ErrorHandler:
                 Exit Sub
         End Select
         ' Validation failures above only show a message and fall through. The caption and grid are
-        ' then refreshed from whatever link externalData already holds.
-        setDataGridCaption()
-        DataGrid1.DataSource = externalData.linkedDataTable
-        butRemoveLink.Visible = True
+        ' then refreshed only when externalData holds a link.
+        If Not externalData.linkedDataTable Is Nothing Then
+            setDataGridCaption()
+            DataGrid1.DataSource = externalData.linkedDataTable
+            butRemoveLink.Visible = True
+        End If
         Exit Sub
 ErrorHandler:
+        Me.Cursor = System.Windows.Forms.Cursors.Default 'done
         MsgBox("Error (frmLinkExternalSourcel.butLinkData): Encountered an error while attempting to link external data", MsgBoxStyle.Critical, "External Linking Error")
     End Sub
 
