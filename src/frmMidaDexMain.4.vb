@@ -120,14 +120,19 @@ ErrorHandler:
     Private Sub ribOrbButExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ribOrbButExit.Click
         On Error GoTo ErrorHandlerFileClose
 
-        ' With no document open, this handler returns before reaching Me.Close.
+        ' With no document open, this handler closes the main window straight away.
         If Me.ActiveMdiChild Is Nothing Then
+            Me.Close()
             Return
         End If
 
-        While Me.ActiveMdiChild Is Nothing
+        Dim lastClosedChild As Form = Nothing
+        While Me.ActiveMdiChild IsNot Nothing AndAlso Me.ActiveMdiChild IsNot lastClosedChild
+            lastClosedChild = Me.ActiveMdiChild
             Me.ActiveMdiChild.Close()
         End While
+        ' A document whose save prompt was cancelled stays open, and so does the main window.
+        If Not lastClosedChild.IsDisposed Then Return
 
         Me.Close()
         Return

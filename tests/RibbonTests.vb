@@ -149,4 +149,41 @@ Public Class RibbonTests
         AnsweringDialogs(Sub() main.Dispose())
         Assert.Equal({"&File &Edit &View &Tools &Window &Help", "", "&File &Edit &View &Tools &Window &Help"}, {classic, ribbonView, classicAgain})
     End Sub
+
+    ''' <summary>
+    ''' The orb menu's Exit closes the main window, also with no document open; a changed
+    ''' document whose save prompt is cancelled keeps both windows open, asked once.
+    ''' </summary>
+    <Fact>
+    Public Sub OrbExitClosesTheMainWindowUnlessASaveIsCancelled()
+        MidaDexApp.registryUseRibbonsTheme = False
+        Dim main As New frmMidaDexMain("")
+        main.Show()
+        Dim doc As New frmMidaDexDocument With {.MdiParent = main}
+        doc.Show()
+        doc.bAllDesignChangesSaved = False
+        Dim prompts As Integer = 0, bothOpen As Boolean
+        Try
+            WhileTicking(Sub()
+                             For Each f As Form In Application.OpenForms
+                                 If f.Modal AndAlso Not TypeOf f Is DemoForm.frmDemo Then
+                                     prompts += 1
+                                     f.DialogResult = DialogResult.Cancel
+                                     Exit For
+                                 End If
+                             Next
+                         End Sub, Sub() main.ribOrbButExit.PerformClick({}, Nothing))
+            bothOpen = Not doc.IsDisposed AndAlso Not main.IsDisposed
+            doc.bAllDesignChangesSaved = True
+            AnsweringDialogs(Sub()
+                                 doc.Close()
+                                 main.ribOrbButExit.PerformClick({}, Nothing)
+                             End Sub)
+            Assert.Equal(1, prompts)
+            Assert.True(bothOpen)
+            Assert.True(main.IsDisposed)
+        Finally
+            If Not main.IsDisposed Then AnsweringDialogs(Sub() main.Dispose())
+        End Try
+    End Sub
 End Class
