@@ -60,13 +60,7 @@ Public Class DDImage
                 If Not mimg Is Nothing Then mimg.Dispose()
                 mimg = Nothing
 
-                ' Surrounding spaces and trailing backslashes are removed before loading, so
-                ' "C:\a.png \ " loads "C:\a.png".
-                Dim mTmp As String = mpictureLocation.Trim
-                While mTmp.EndsWith("\")
-                    mTmp = mTmp.Substring(0, mTmp.Length - 1).Trim
-                End While
-                mimg = Image.FromFile(mTmp)
+                mimg = Image.FromFile(trimPicturePath(mpictureLocation))
                 tryedToLoadButFailed = False
                 ' The natural size in points gives the aspect ratio that scaleOriginalDimensions
                 ' uses.
@@ -339,9 +333,7 @@ errHandler:
             g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
             g.TextContrast = 3
 
-            Dim sf As StringFormat = New StringFormat(System.Drawing.StringFormatFlags.FitBlackBox)
-            sf.Dispose()
-            sf = System.Drawing.StringFormat.GenericTypographic
+            Dim sf As StringFormat = System.Drawing.StringFormat.GenericTypographic
             sf.Alignment = StringAlignment.Near
             Dim f As Font = New Font("Arial", 10)
             g.DrawString("Image file cannot be loaded: '" & Me(1) & "'", f, b, ddd * tmpZoom, xxx * tmpZoom, sf)
@@ -613,8 +605,11 @@ errHandler:
 
     End Function
 
+    ''' <summary>
+    ''' Surrounding spaces and trailing backslashes are removed, so "C:\a.png \ " gives "C:\a.png".
+    ''' </summary>
     Private Function trimPicturePath(ByVal value As String) As String
-        Dim mTmp As String = Trim(value)
+        Dim mTmp As String = value.Trim
         While mTmp.EndsWith("\")
             mTmp = mTmp.Substring(0, mTmp.Length - 1).Trim
         End While

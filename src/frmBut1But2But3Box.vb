@@ -56,9 +56,7 @@ Public Class frmBut1But2But3Box
     ''' </summary>
     Private Sub YesNoAlwayBox_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
-        Dim f = New StringFormat(StringFormatFlags.FitBlackBox)
-        f.Dispose()
-        f = StringFormat.GenericTypographic
+        Dim f = StringFormat.GenericTypographic
         f.Alignment = StringAlignment.Near
         Using fnt As New Font("Arial", 8), br As New SolidBrush(Color.Black)
             e.Graphics.DrawString(newMessage, fnt, br, 10, 10, f)
