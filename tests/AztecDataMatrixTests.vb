@@ -52,24 +52,17 @@ Public Class AztecDataMatrixTests
         If format <> PreferredFormats.Auto Then Assert.Equal(format, bc.CurrentFormat)
     End Sub
 
+    ''' <summary>
+    ''' Short and long texts read back, also at a high error correction level, which takes many
+    ''' check words (0 is the control's own default).
+    ''' </summary>
     <Theory>
-    <InlineData(12)>
-    <InlineData(700)>
-    Public Sub AztecReadsBack(ByVal length As Integer)
+    <InlineData(12, 0)>
+    <InlineData(700, 0)>
+    <InlineData(300, 90)>
+    Public Sub AztecReadsBack(ByVal length As Integer, ByVal level As Integer)
         Dim data As String = String.Join("", Enumerable.Range(0, length).Select(Function(i) Chr(32 + i Mod 95)))
-        Dim bc As AztecBarcode = New AztecBarcode()
-        Dim texts As List(Of String) = DrawAndRead(Function()
-                                                       bc.DataToEncode = data
-                                                       Return bc.BMPPicture
-                                                   End Function, "Aztec")
-        Assert.Equal(New String() {data}, texts)
-    End Sub
-
-    ''' <summary>A text at a high error correction level, which takes many check words, reads back.</summary>
-    <Fact>
-    Public Sub AztecWithHighErrorCorrectionReadsBack()
-        Dim data As String = String.Join("", Enumerable.Range(0, 300).Select(Function(i) Chr(32 + i Mod 95)))
-        Dim bc As AztecBarcode = New AztecBarcode() With {.ErrorCorrectionLevel = 90}
+        Dim bc As AztecBarcode = New AztecBarcode() With {.ErrorCorrectionLevel = level}
         Dim texts As List(Of String) = DrawAndRead(Function()
                                                        bc.DataToEncode = data
                                                        Return bc.BMPPicture

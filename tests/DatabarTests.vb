@@ -86,6 +86,13 @@ Public Class DatabarTests
                      ModulesAt(Draw(Make(S.DatabarLimited, "(01)15012345678907")), 18 + 15))
     End Sub
 
+    ''' <summary>The three 2X-high rows of an EAN-13's CC-A component, above its separator.</summary>
+    Private Shared Sub CcaRowsAre(ByVal bmp As Bitmap, ByVal ParamArray rows() As String)
+        For r As Integer = 0 To 2
+            Assert.Equal(rows(r), ModulesAt(bmp, 18 + 6 * r + 3))
+        Next
+    End Sub
+
     ''' <summary>
     ''' ISO/IEC 24723 Figure 1: EAN-13 331234567890 with the CC-A component (21)1234-123, a
     ''' 4-column MicroPDF417 of 3 rows (2X high) above its separator.
@@ -93,13 +100,9 @@ Public Class DatabarTests
     <Fact>
     Public Sub CompositeMatchesISO24723Figure1()
         Dim bc As Databar = Make(S.Ean13, "331234567890", "(21)1234-123")
-        Dim bmp As Bitmap = Draw(bc)
-        Dim rows() As String = {"110110111011010000100000110100110011101100001001110100100001011001100001000010000010001011011000101",
-                                "110110110011011111010011110100000100011110101001100100110100000011101001001011111100111011001000101",
-                                "110110100010001110100110000100011111001101001001100110100011100101100001011001001110000011101000101"}
-        For r As Integer = 0 To 2
-            Assert.Equal(rows(r), ModulesAt(bmp, 18 + 6 * r + 3))
-        Next
+        CcaRowsAre(Draw(bc), "110110111011010000100000110100110011101100001001110100100001011001100001000010000010001011011000101",
+                             "110110110011011111010011110100000100011110101001100100110100000011101001001011111100111011001000101",
+                             "110110100010001110100110000100011111001101001001100110100011100101100001011001001110000011101000101")
         Assert.Equal("3312345678903", Read(bc, "EAN-13", 60))
     End Sub
 
@@ -109,13 +112,10 @@ Public Class DatabarTests
     ''' </summary>
     <Fact>
     Public Sub CompositeWithoutALeadingDateKeepsItsData()
-        Dim bmp As Bitmap = Draw(Make(S.Ean13, "331234567890", "(21)A11B(10)X"))
-        Dim rows() As String = {"110110111011010000100000110110101111011111001001110100110100011100111101110111001000100011011000101",
-                                "110110110011111011001100110101001111101100001001100100100110001111101001110101100100000011001000101",
-                                "110110100010000011010001110111101000111101001001100110111110010111000101001111101100001011101000101"}
-        For r As Integer = 0 To 2
-            Assert.Equal(rows(r), ModulesAt(bmp, 18 + 6 * r + 3))
-        Next
+        CcaRowsAre(Draw(Make(S.Ean13, "331234567890", "(21)A11B(10)X")),
+                   "110110111011010000100000110110101111011111001001110100110100011100111101110111001000100011011000101",
+                   "110110110011111011001100110101001111101100001001100100100110001111101001110101100100000011001000101",
+                   "110110100010000011010001110111101000111101001001100110111110010111000101001111101100001011101000101")
     End Sub
 
     ''' <summary>The linear parts carry the linkage (ZXingReader shows it as DataBar's leading 1).</summary>
