@@ -480,6 +480,7 @@ L0:
 L0:
         Call Debugger.errorOut("frmMidaDexMain:miViewUnitsInCentimeters_Click", False, True, 0, Nothing)
     End Sub
+    Private gridLinesUpdating As Boolean = False
     Private Sub miViewShowGridLines_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ribCbShowGridLines.CheckBoxCheckChanged, ribCbShowGridLines.Click, _
                                                                                                                miViewShowGridLines.Click
         On Error GoTo L0
@@ -487,15 +488,23 @@ L0:
         If Not TypeOf Me.ActiveMdiChild Is frmMidaDexDocument Then Exit Sub
         Dim doc As frmMidaDexDocument
         doc = CType(Me.ActiveMdiChild, frmMidaDexDocument)
-        ' The menu item's check state holds the grid setting. It is flipped first, then copied to
-        ' the ribbon checkbox and the canvas, so all three end up with the same value. This
-        ' handler serves the ribbon checkbox's click and check change events as well as the menu
-        ' click.
-        miViewShowGridLines.Checked = Not miViewShowGridLines.Checked
+        ' The menu item's check state holds the grid setting. It is flipped by a menu click, or
+        ' taken from the ribbon checkbox, then copied to the ribbon checkbox and the canvas, so
+        ' all three end up with the same value. This handler serves the ribbon checkbox's click
+        ' and check change events as well as the menu click.
+        If gridLinesUpdating Then Exit Sub
+        gridLinesUpdating = True
+        If sender Is ribCbShowGridLines Then
+            miViewShowGridLines.Checked = ribCbShowGridLines.Checked
+        Else
+            miViewShowGridLines.Checked = Not miViewShowGridLines.Checked
+        End If
         ribCbShowGridLines.Checked = miViewShowGridLines.Checked
         doc.DesignSpace1.LabelComponent1.DDCanvas1.showGridLines = miViewShowGridLines.Checked
+        gridLinesUpdating = False
         Exit Sub
 L0:
+        gridLinesUpdating = False
         Call Debugger.errorOut("frmMidaDexMain:miViewShowGridLines_Click", False, True, 0, Nothing)
     End Sub
 #End Region
