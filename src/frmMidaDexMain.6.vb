@@ -38,8 +38,11 @@ Partial Public Class frmMidaDexMain
                         Dim dsFrm As frmDataSetManager = New frmDataSetManager(.ExternalDataSet, activeMDIDocument, True)
                         dsFrm.ShowDialog(Me)
                         tableIndex = dsFrm.selectedselectedLinkedDataIndex
-                        If tableIndex = -1 Then Exit Sub
                         dsFrm.Dispose()
+                        If tableIndex = -1 Then
+                            If CType(activeMDIDocument.MdiParent, frmMidaDexMain).Ribbon1.Visible Then activeMDIDocument.WindowState = FormWindowState.Maximized
+                            Exit Sub
+                        End If
                     End If
                     If .ExternalDataSet(tableIndex) Is Nothing Then
                         Dim errFrm As New frmErrorDisplay("miToolsDataSetsEditExternalData_Click", "Error editing external embedded data set.", "Attempt to edit external dataset when Table(1).linkedTable is Nothing." & vbNewLine & "miToolsDataSetsEditExternalData should be hidden by miToolsDataSets_Select when Table(tableIndex).linkedTable is Nothing.." & vbNewLine & "Contact: " & Application.CompanyName, "", "", True, False)
@@ -228,6 +231,7 @@ ErrorHandler:
             Next
 
         End If
+        printerConfigurator.Dispose()
         Exit Sub
 ErrorHandler:
         Debugger.errorOut("frmMidaDexMain:miToolsConfigurePrinter_Click", False, True, 0, Nothing)
@@ -377,6 +381,7 @@ ErrorHandler:
         Me.Cursor = Cursors.Default
         Exit Sub
 ErrorHandler:
+        Me.Cursor = Cursors.Default
         Debugger.errorOut("frmMidaDexMain:miEditProperties_Click", False, True, 0, Nothing)
     End Sub
     
