@@ -122,6 +122,9 @@ Partial Public Class frmMidaDexMain
         If Not activeDocumentState AndAlso (Not activeDocumentLabelNumber_Label Is Nothing And Ribbon1.Controls.Contains(activeDocumentLabelNumber_Label)) Then
             Ribbon1.Controls.Remove(activeDocumentLabelNumber_Label)
             Ribbon1.Controls.Remove(activeDocumentLabelNumber_NumericUpDown)
+            Ribbon1.Controls.Remove(activeDocument_MinimizeView)
+            Ribbon1.Controls.Remove(activeDocument_NormalView)
+            Ribbon1.Controls.Remove(activeDocument_Close)
             activeDocumentLabelNumber_Label = Nothing
             activeDocumentLabelNumber_NumericUpDown = Nothing
         End If
@@ -345,6 +348,9 @@ Partial Public Class frmMidaDexMain
         Ribbon1.Controls.Remove(activeDocument_MinimizeView)
         Ribbon1.Controls.Remove(activeDocument_NormalView)
         Ribbon1.Controls.Remove(activeDocument_Close)
+        For Each oldControl As Control In New Control() {activeDocumentLabelNumber_Label, activeDocumentLabelNumber_NumericUpDown, activeDocument_MinimizeView, activeDocument_NormalView, activeDocument_Close}
+            If Not oldControl Is Nothing Then oldControl.Dispose()
+        Next
 
 
         Dim cbClose As Button = New Button
@@ -441,11 +447,16 @@ Partial Public Class frmMidaDexMain
 
     Public Sub showLabelNumberControls()
         If activeDocumentLabelNumber_Label Is Nothing Then Exit Sub
-        activeDocumentLabelNumber_Label.Visible = False
-        activeDocumentLabelNumber_NumericUpDown.Visible = False
-        activeDocument_MinimizeView.Visible = False
-        activeDocument_NormalView.Visible = False
-        activeDocument_Close.Visible = False
+        activeDocumentLabelNumber_Label.Visible = True
+        activeDocumentLabelNumber_NumericUpDown.Visible = True
+        activeDocument_MinimizeView.Visible = True
+        activeDocument_NormalView.Visible = True
+        activeDocument_Close.Visible = True
+        Ribbon1.Controls.Add(activeDocumentLabelNumber_NumericUpDown)
+        Ribbon1.Controls.Add(activeDocumentLabelNumber_Label)
+        Ribbon1.Controls.Add(activeDocument_MinimizeView)
+        Ribbon1.Controls.Add(activeDocument_NormalView)
+        Ribbon1.Controls.Add(activeDocument_Close)
 
 
     End Sub
