@@ -102,12 +102,12 @@ ErrorHandler:
         If marLeft >= 0 And marTop >= 0 And printAreaWidth >= 0 And printAreaHeight >= 0 Then
             path.AddRectangle(New RectangleF(marLeft, marTop, printAreaWidth, printAreaHeight))
         Else
-            path.AddRectangle(New RectangleF(marLeft, marTop, pbExample.Width, pbExample.Height))
+            path.AddRectangle(New RectangleF(0, 0, pbExample.Width, pbExample.Height))
             printAreaWidth = pbExample.Width
             printAreaHeight = pbExample.Height
         End If
 
-        g.FillPath(New SolidBrush(Color.Gainsboro), path)
+        g.FillPath(Brushes.Gainsboro, path)
 
 
         ' Position numbers follow the chosen ordering. Horizontal walks rows and then columns;
@@ -150,14 +150,18 @@ ErrorHandler:
                     mPrintOptions.LabelComponent1.DDCanvas1.drawLabel(g, newX, newY, newW, newH)
 
                     If labelNum = Convert.ToSingle(Me.nudFirstLabelPositionToPrintOn.Value) Then
-                        g.DrawRectangle(New Pen(Color.Red), newX, newY, newW, newH)
+                        g.DrawRectangle(Pens.Red, newX, newY, newW, newH)
                     Else
-                        g.DrawRectangle(New Pen(Color.Gray), newX, newY, newW, newH)
+                        g.DrawRectangle(Pens.Gray, newX, newY, newW, newH)
                     End If
                 Else
-                    g.FillRectangle(New SolidBrush(Color.LightGray), newX, newY, newW, newH)
-                    g.DrawString(CStr(labelNum), New Font("Arial", 6), New SolidBrush(Color.Black), New System.Drawing.RectangleF(newX, newY, newW, newH), New StringFormat(StringFormatFlags.FitBlackBox))
-                    g.DrawRectangle(New Pen(Color.Black), newX, newY, newW, newH)
+                    Dim numFont As New Font("Arial", 6)
+                    Dim numFormat As New StringFormat(StringFormatFlags.FitBlackBox)
+                    g.FillRectangle(Brushes.LightGray, newX, newY, newW, newH)
+                    g.DrawString(CStr(labelNum), numFont, Brushes.Black, New System.Drawing.RectangleF(newX, newY, newW, newH), numFormat)
+                    g.DrawRectangle(Pens.Black, newX, newY, newW, newH)
+                    numFormat.Dispose()
+                    numFont.Dispose()
                 End If
 
                 If rbHorizontal.Checked = True Then
@@ -186,6 +190,8 @@ ErrorHandler:
             g2.Dispose()
 
         End If
+        path.Dispose()
+        g.Dispose()
 
 
     End Sub
@@ -278,11 +284,12 @@ ErrorHandler:
                 ' The value name is the printer name without backslashes, so a network printer
                 ' path is stored as one flat name.
                 stampDriverOK = regKey.GetValue(printerName.Replace("\", ""), "").ToString
+                regKey.Close()
 
                 If stampDriverOK = "" Then
                     'stamp has not been set
-                ElseIf stampDriverOK < stamp Then
-                    'the stamp in the registry is older than this version
+                ElseIf stampDriverOK <> stamp Then
+                    'the stamp in the registry is from a different version
                 Else
                     Return True
                 End If
@@ -357,6 +364,11 @@ ErrorHandler:
 
         mPrintOptions.rememberLastUsedOptions = Me.ckRememberSettings.Checked
 
+        If Me.cmboPrinter.SelectedIndex = -1 Then
+            MsgBox("First select a valid printer.", MsgBoxStyle.Information)
+            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
+            Exit Sub
+        End If
         Dim printerName As String = Me.cmboPrinter.GetItemText(Me.cmboPrinter.Items(Me.cmboPrinter.SelectedIndex))
         If Not isDriverOK(printerName) Then
             Me.DialogResult = System.Windows.Forms.DialogResult.Abort
@@ -389,6 +401,7 @@ ErrorHandler:
                     Next i
                 End If
                 If .setPrintRange(firstLabelNumberToPrint, lastLabelNumberToPrint) = False Then
+                    Me.DialogResult = System.Windows.Forms.DialogResult.Abort
                     Exit Sub 'setPrintRange shows error
                 End If
             ElseIf rbCurrent.Checked = True Then
@@ -396,6 +409,7 @@ ErrorHandler:
                 lastLabelNumberToPrint = .getCanvas.currentLabelNumber
                 .printRangeType = printRangeTypes.current
                 If .setPrintRange(firstLabelNumberToPrint, lastLabelNumberToPrint) = False Then
+                    Me.DialogResult = System.Windows.Forms.DialogResult.Abort
                     Exit Sub 'setPrintRange shows error
                 End If
             ElseIf rbRange.Checked Then
@@ -678,7 +692,7 @@ ErrorHandler:
     End Sub
 
     Private Sub nudFirstLabel_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudFirstLabel.TextChanged
-        If IsNumeric(nudFirstLabel.Text) Then
+        If IsNumeric(nudFirstLabel.Text) AndAlso Math.Abs(CDbl(nudFirstLabel.Text)) <= Integer.MaxValue Then
             ' Writing Text here raises TextChanged once more. That second pass finds a numeric
             ' text and leaves it unchanged, so the handler does not loop. CInt rounds fractions,
             ' so "2.5" becomes 2.
@@ -688,7 +702,7 @@ ErrorHandler:
         End If
     End Sub
     Private Sub nudLastLabel_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudLastLabel.TextChanged
-        If IsNumeric(nudLastLabel.Text) Then
+        If IsNumeric(nudLastLabel.Text) AndAlso Math.Abs(CDbl(nudLastLabel.Text)) <= Integer.MaxValue Then
             nudLastLabel.Text = CStr(Math.Abs(CInt(nudLastLabel.Text)))
         Else
             nudLastLabel.Text = "1"
@@ -696,7 +710,7 @@ ErrorHandler:
     End Sub
 
     Private Sub nudDuplicates_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudDuplicates.TextChanged
-        If IsNumeric(nudDuplicates.Text) Then
+        If IsNumeric(nudDuplicates.Text) AndAlso Math.Abs(CDbl(nudDuplicates.Text)) <= Integer.MaxValue Then
             nudDuplicates.Text = CStr(Math.Abs(CInt(nudDuplicates.Text)))
         Else
             nudDuplicates.Text = "0"
@@ -704,7 +718,7 @@ ErrorHandler:
     End Sub
 
     Private Sub nudCopies_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudCopies.TextChanged
-        If IsNumeric(nudCopies.Text) Then
+        If IsNumeric(nudCopies.Text) AndAlso Math.Abs(CDbl(nudCopies.Text)) <= Integer.MaxValue Then
             nudCopies.Text = CStr(Math.Abs(CInt(nudCopies.Text)))
         Else
             nudCopies.Text = "1"

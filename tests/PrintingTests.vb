@@ -197,6 +197,30 @@ Public Class PrintingTests
         Assert.Equal(0, printed)
     End Sub
 
+    ' A first label beyond the integer range falls back to 1, and Print with no printer chosen (a
+    ' saved printer that is gone) asks for one and the dialog comes back; the user cancels.
+    <Fact>
+    Public Sub ThePrintOptionsAskForAPrinter()
+        Dim layout As PrintOptions = NewDocument()
+        Dim printed As Integer = 0
+        Dim first As String = Nothing
+        AddHandler layout.PrintDocument1.PrintPage, Sub() printed += 1
+        Dim seen = AsUser(Sub() layout.Print(False), Sub(f, n)
+                                                         If n > 1 Then
+                                                             CType(Find(f, "butCancel"), Button).PerformClick()
+                                                             Return
+                                                         End If
+                                                         CType(Find(f, "rbRange"), RadioButton).Checked = True
+                                                         Find(f, "nudFirstLabel").Text = "99999999999"
+                                                         first = Find(f, "nudFirstLabel").Text
+                                                         CType(Find(f, "cmboPrinter"), ComboBox).SelectedIndex = -1
+                                                         CType(Find(f, "butPrint"), Button).PerformClick()
+                                                     End Sub)
+        Assert.Equal("1", first)
+        Assert.Equal({"First select a valid printer."}, seen)
+        Assert.Equal(0, printed)
+    End Sub
+
     ' Labels fill the places from the first position on, in the chosen order, each label number
     ' duplicates + 1 times; later pages start again at place 1.
     <Theory>
