@@ -63,6 +63,11 @@ Public Class LinkedDataSet '' mainly here to create new LinkedData objects, and 
     Public Sub addNewInternalDataTable()
         Dim ld As New LinkedData(Me)
         ld.makeInternalDataTable()
+        If mAllLinkedData.Count = 1 Then
+            If DirectCast(mAllLinkedData.Item(1), LinkedData).linkedDataTable Is Nothing Then
+                mAllLinkedData.Remove(1)
+            End If
+        End If
         mAllLinkedData.Add(ld, ld.LinkedDataID)
     End Sub
 
