@@ -27,20 +27,22 @@ Public Class precisionNumber
         If Me.isPositive And Not n.isPositive Then Return True
         If n.isPositive And Not Me.isPositive Then Return False
 
-        'check for value length
-        If Len(n.uValue) < Len(Me.uValue) Then
+        'check for integer part length
+        If Len(Split(n.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0)) < Len(Split(Me.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0)) Then
             If Me.isPositive Then Return True
             Return False
-        ElseIf Len(n.uValue) > Len(Me.uValue) Then
+        ElseIf Len(Split(n.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0)) > Len(Split(Me.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0)) Then
             If Me.isPositive Then Return False
             Return True
         End If
 
-        'at this point, we know lengths are equal
-        For iCounter = 1 To Len(n.uValue)
+        'at this point, we know integer part lengths are equal, so the separators line up
+        'and missing fraction digits count as zero
+        For iCounter = 1 To Math.Max(Len(n.uValue), Len(Me.uValue))
             'compare the values
-            tmpByte = CByte(Mid(n.uValue, iCounter, 1))
-            currentByte = CByte(Mid(Me.uValue, iCounter, 1))
+            If Mid(n.uValue, iCounter, 1) = NumberFormatInfo.CurrentInfo.NumberDecimalSeparator Then Continue For
+            tmpByte = CByte(Val(Mid(n.uValue, iCounter, 1)))
+            currentByte = CByte(Val(Mid(Me.uValue, iCounter, 1)))
 
             ' Equal lengths are compared digit by digit from the left. The first differing digit
             ' decides, and the result is flipped when both values are negative.
@@ -108,8 +110,8 @@ Public Class precisionNumber
 
             'remove leading zeroes to the left of the decimal separator and
             ' trailing zeroes to the right of the decimal separator'
-            If InStr(Value, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator) > 0 Then
-                ' Trailing zeros are stripped only when a separator is present. So "100" keeps its
+            If InStr(Value, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator) > 0 And InStr(Value, "E") = 0 Then
+                ' Trailing zeros are stripped only when a separator is present and there is no exponent. So "100" keeps its
                 ' zeros, while "1.500" becomes "1.5" and "2.000" becomes "2.".
                 While Right(Value, 1) = "0"
                     Value = Left(Value, Len(Value) - 1)
@@ -195,7 +197,7 @@ Public Class precisionNumber
                     ' starts an exponent; a lower-case e is an invalid character.
                     If sCurrent = "E" And Not ePlus And Not eNumber Then
                         'set flags so we know we are working with a number before E or E+
-                        If intLen > intCounter + 1 Then
+                        If intLen > intCounter Then
                             'make sure the next item is a plus or minus
                             If Mid(Value, intCounter + 1, 1) = "-" Then
                                 'see if there are more chars to group afterwards
@@ -225,9 +227,8 @@ Public Class precisionNumber
                                 ePlus = True
                             End If
                         Else
-                            ' Reached when fewer than two characters follow the E. So "1E5" lands
-                            ' here, while "1E+5" and "1E05" are accepted, the last as a positive
-                            ' exponent.
+                            ' Reached when nothing follows the E, as in "1E". "1E5", "1E+5" and
+                            ' "1E05" are accepted, the last two as a positive exponent.
                             MsgBox("A number can not have a E in it." & vbCr & "Value not set(precisionNumber:Value)", _
                             MsgBoxStyle.Critical)
                             Value = "0"
@@ -260,6 +261,15 @@ Public Class precisionNumber
                     End If
                 End If
             Next intCounter
+
+            'a rejected value was reset to zero above, so drop any parts parsed before it
+            If Value = "0" Then
+                Negative = False
+                sWholeNumberStart = ""
+                sWholeNumberEnd = ""
+                eNumber = False
+                ePlus = False
+            End If
 
             'if the number is in the exponet format, convert it back to standard double format
             If eNumber Or ePlus Then

@@ -240,7 +240,8 @@ Public Class DialogsTests
 
     ''' <summary>
     ''' The label's own properties (Properties with no element under the mouse) show its size, and a
-    ''' label field made a constant there reaches the label's fields on OK.
+    ''' label field made a constant there, and one made a serial typed as 1E5, reach the label's
+    ''' fields on OK.
     ''' </summary>
     <Fact>
     Public Sub LabelPropertiesShowTheSizeAndApplyALabelField()
@@ -249,10 +250,14 @@ Public Class DialogsTests
                           Assert.Equal(CStr(c.PointsToUnits(c.componentWidth)), Find(Of Control)(f, "txWidth").Text)
                           Find(Of RadioButton)(f, "rbConstant1").Checked = True
                           SetText(f, "txLabelField1", "LOT-7")
+                          Find(Of RadioButton)(f, "rbSerial2").Checked = True
+                          Find(Of NumberBox)(f, "nbLabelField2").dataTextBoxField.Text = "1E5"
                           Press(f, "butOK")
                       End Sub)
         Assert.False(c.LabelFields.Item(0).isSerialNumber)
         Assert.Equal("LOT-7", c.LabelFields.Item(0).Constant_Value)
+        Assert.Equal("100000", c.LabelFields.Item(1).Next_SerialNumber.Value)
+        Assert.Empty(messages)
     End Sub
 
     <Fact>

@@ -9,31 +9,36 @@ Public Class precisionNumber
     Private mAccurateNumber As String
 
     ''' <summary>
-    ''' Expects plain digit strings, optionally signed, without leading zeros. A longer magnitude
-    ''' counts as larger, so 100 is greater than 99. A decimal separator reaching Convert.ToByte
-    ''' throws. Equal numbers give False.
+    ''' Expects normalised strings, optionally signed, without leading zeros. A longer integer part
+    ''' counts as larger, so 100 is greater than 99.5, and a lone "0" counts as none, like ".5".
+    ''' Otherwise digits are compared from the left, skipping the separator and counting a missing
+    ''' fraction digit as zero. Equal numbers give False.
     ''' </summary>
     Public Function greaterThan(ByVal n As precisionNumber) As Boolean
+        Dim nIntLength As Integer = n.uValue.Split(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0).TrimStart("0"c).Length
+        Dim intLength As Integer = uValue.Split(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0).TrimStart("0"c).Length
         If isPositive() AndAlso Not n.isPositive Then
             Return True
         ElseIf n.isPositive AndAlso Not isPositive() Then
             Return False
-        ElseIf n.uValue.Length < uValue.Length Then
+        ElseIf nIntLength < intLength Then
             If isPositive() Then
                 Return True
             Else
                 Return False
             End If
-        ElseIf n.uValue.Length > uValue.Length Then
+        ElseIf nIntLength > intLength Then
             If isPositive() Then
                 Return False
             Else
                 Return True
             End If
         End If
-        For i As Integer = 1 To n.uValue.Length
-            Dim n2 As Byte = Convert.ToByte(n.uValue.Substring(i - 1, 1))
-            Dim n1 As Byte = Convert.ToByte(uValue.Substring(i - 1, 1))
+        For i As Integer = 1 To Math.Max(n.uValue.Length, uValue.Length)
+            ' Integer parts are equally long: skip the separator, a missing fraction digit counts as zero.
+            If i = nIntLength + 1 Then Continue For
+            Dim n2 As Byte = Convert.ToByte(n.uValue.PadRight(i, "0"c).Substring(i - 1, 1))
+            Dim n1 As Byte = Convert.ToByte(uValue.PadRight(i, "0"c).Substring(i - 1, 1))
             If n1 > n2 Then
                 If isPositive() Then
                     Return True

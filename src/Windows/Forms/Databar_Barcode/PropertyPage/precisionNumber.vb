@@ -9,9 +9,10 @@ Public Class precisionNumber
 
 
     ''' <summary>
-    ''' Signs decide first. Then, on the unsigned digit strings, the longer one is the larger
-    ''' magnitude. That holds for digit-only strings without leading zeros, as sumWholeNumbers
-    ''' passes. For two negatives the answer flips.
+    ''' Signs decide first. Then, on the unsigned strings, the longer integer part is the larger
+    ''' magnitude. That holds because Value drops leading zeros; a lone "0" counts as no integer
+    ''' digits, like ".5". Equal integer lengths are compared digit by digit, a missing fraction
+    ''' digit counting as zero. For two negatives the answer flips.
     ''' </summary>
     Public Function greaterThan(ByVal n As precisionNumber) As Boolean
         If isPositive() = True AndAlso n.isPositive() = False Then
@@ -20,13 +21,15 @@ Public Class precisionNumber
             Return False
         End If
 
-        If n.uValue.Length < uValue.Length Then
+        Dim nIntLength As Integer = n.uValue.Split(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0).TrimStart("0"c).Length
+        Dim thisIntLength As Integer = uValue.Split(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0).TrimStart("0"c).Length
+        If nIntLength < thisIntLength Then
             If Me.isPositive Then
                 Return True
             Else
                 Return False
             End If
-        ElseIf n.uValue.Length > uValue.Length Then
+        ElseIf nIntLength > thisIntLength Then
             If Me.isPositive Then
                 Return False
             Else
@@ -34,17 +37,18 @@ Public Class precisionNumber
             End If
         Else
 
-            'both are of the same length
+            'both integer parts are of the same length
             'return true if byte at this byte in n is less than it is in this
             'otherwise always return false
 
             Dim i As Integer
             Dim nint, thisint As Byte 'untilized space is for negative sign at 0 for negative numbers
-            For i = 1 To n.uValue.Length
-                ' Convert.ToByte needs a single digit here, so a separator in either string
-                ' throws.
-                nint = Convert.ToByte(n.uValue.Substring(i - 1, 1))
-                thisint = Convert.ToByte(uValue.Substring(i - 1, 1))
+            For i = 1 To Math.Max(n.uValue.Length, uValue.Length)
+                ' Convert.ToByte needs a single digit here, so the separator is skipped and a
+                ' missing fraction digit counts as zero.
+                If i = nIntLength + 1 Then Continue For
+                nint = Convert.ToByte(n.uValue.PadRight(i, "0"c).Substring(i - 1, 1))
+                thisint = Convert.ToByte(uValue.PadRight(i, "0"c).Substring(i - 1, 1))
                 If thisint > nint Then
                     If Me.isPositive = True Then
                         Return True

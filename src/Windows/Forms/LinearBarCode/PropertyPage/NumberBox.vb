@@ -229,24 +229,30 @@ End Class
 ''' </summary>
 Public Class precisionNumber
     ''' <summary>
-    ''' Intended for values without a decimal separator. The longer digit string counts as the
-    ''' larger magnitude, so 100 &gt; 99, and the result is reversed for negatives.
+    ''' The longer integer part counts as the larger magnitude, so 100 &gt; 99.5; otherwise digits
+    ''' are compared from the left, a missing fraction digit counting as zero. The result is
+    ''' reversed for negatives.
     ''' </summary>
     Public Function greaterThan(ByVal n As precisionNumber) As Boolean
         If Me.isPositive AndAlso Not n.isPositive Then Return True
         If n.isPositive AndAlso Not Me.isPositive Then Return False
-        ' Comparing lengths is valid only because normalisation strips leading zeros.
-        If n.uValue.Length < Me.uValue.Length Then
+        ' Comparing integer-part lengths is valid only because normalisation strips leading zeros;
+        ' a lone "0" counts as no integer digits, like ".5".
+        Dim compareIntLength As Integer = n.uValue.Split(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.Chars(0))(0).TrimStart("0"c).Length
+        Dim localIntLength As Integer = Me.uValue.Split(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.Chars(0))(0).TrimStart("0"c).Length
+        If compareIntLength < localIntLength Then
             If Me.isPositive Then Return True Else Return False
         End If
-        If n.uValue.Length > Me.uValue.Length Then
+        If compareIntLength > localIntLength Then
             If Me.isPositive Then Return False Else Return True
         End If
         Dim compareNumber As Byte
         Dim localNumber As Byte
-        For i As Integer = 1 To n.uValue.Length
-            compareNumber = Convert.ToByte(n.uValue.Substring(i - 1, 1))
-            localNumber = Convert.ToByte(Me.uValue.Substring(i - 1, 1))
+        For i As Integer = 1 To Math.Max(n.uValue.Length, Me.uValue.Length)
+            ' Integer parts are equally long: skip the separator, a missing fraction digit counts as zero.
+            If i = compareIntLength + 1 Then Continue For
+            compareNumber = Convert.ToByte(n.uValue.PadRight(i, "0"c).Substring(i - 1, 1))
+            localNumber = Convert.ToByte(Me.uValue.PadRight(i, "0"c).Substring(i - 1, 1))
             If localNumber > compareNumber Then
                 If Me.isPositive Then Return True Else Return False
             End If

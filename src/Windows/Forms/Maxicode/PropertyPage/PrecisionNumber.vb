@@ -11,10 +11,10 @@ Public Class precisionNumber
 
 #Region "Math"
     ''' <summary>
-    ''' Checks signs first, then digit count, then digits from left to right; equal values give
-    ''' False. Digits are read with Convert.ToByte, so both values must be whole numbers without a
-    ''' separator, as sumWholeNumbers passes them. Example: 123 vs 99 is True by length, and -123 vs
-    ''' -99 is False.
+    ''' Checks signs first, then integer digit count (a lone 0 counts as none, like .5), then digits
+    ''' from left to right, skipping the separator and counting a missing fraction digit as zero;
+    ''' equal values give False. Example: 123 vs 99.5 is True by length, and -123 vs -99.5 is
+    ''' False.
     ''' </summary>
     Public Function greaterThan(ByVal n As precisionNumber) As Boolean
         'Determines if this number is greater than n.
@@ -28,13 +28,15 @@ Public Class precisionNumber
             End If
         End If
 
-        If n.uValue.Length < Me.uValue.Length Then
+        Dim nIntLength As Integer = n.uValue.Split(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0).TrimStart("0"c).Length
+        Dim meIntLength As Integer = Me.uValue.Split(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0).TrimStart("0"c).Length
+        If nIntLength < meIntLength Then
             If Me.isPositive Then
                 Return True
             Else
                 Return False
             End If
-        ElseIf n.uValue.Length > Me.uValue.Length Then
+        ElseIf nIntLength > meIntLength Then
             If Me.isPositive = True Then
                 Return False
             Else
@@ -43,9 +45,11 @@ Public Class precisionNumber
         End If
 
         Dim ni, me1 As Byte
-        For k As Integer = 1 To n.uValue.Length
-            ni = Convert.ToByte(n.uValue.Substring(k - 1, 1))
-            me1 = Convert.ToByte(Me.uValue.Substring(k - 1, 1))
+        For k As Integer = 1 To Math.Max(n.uValue.Length, Me.uValue.Length)
+            'Integer parts are equally long: skip the separator, a missing fraction digit counts as zero.
+            If k = nIntLength + 1 Then Continue For
+            ni = Convert.ToByte(n.uValue.PadRight(k, "0"c).Substring(k - 1, 1))
+            me1 = Convert.ToByte(Me.uValue.PadRight(k, "0"c).Substring(k - 1, 1))
             If me1 > ni Then
                 If Me.isPositive = True Then
                     Return True

@@ -238,22 +238,25 @@ Public Class precisionNumber
     Private mAccurateNumber As String
 
     ''' <summary>
-    ''' Strict comparison of whole-number strings: signs first, then digit count, which holds
-    ''' because Value drops leading zeros, then digits left to right. When both are negative, more
-    ''' digits or a larger digit means smaller. Equal values give False.
+    ''' Strict comparison: signs first, then integer digit count, which holds because Value drops
+    ''' leading zeros (a lone "0" counts as none, like ".5"), then digits left to right with a
+    ''' missing fraction digit counting as zero. When both are negative, more integer digits or a
+    ''' larger digit means smaller. Equal values give False.
     ''' </summary>
     Public Function greaterThan(ByVal n As precisionNumber) As Boolean
+        Dim nIntLength As Integer = n.uValue.Split(CChar(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator))(0).TrimStart("0"c).Length
+        Dim intLength As Integer = uValue.Split(CChar(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator))(0).TrimStart("0"c).Length
         If Me.isPositive AndAlso Not n.isPositive Then
             Return True
         ElseIf n.isPositive AndAlso Not Me.isPositive Then
             Return False
-        ElseIf n.uValue.Length < uValue.Length Then
+        ElseIf nIntLength < intLength Then
             If Me.isPositive Then
                 Return True
             Else
                 Return False
             End If
-        ElseIf n.uValue.Length > uValue.Length Then
+        ElseIf nIntLength > intLength Then
             If Me.isPositive Then
                 Return False
             Else
@@ -263,9 +266,11 @@ Public Class precisionNumber
             Dim i As Integer
             Dim v2 As Byte
             Dim v1 As Byte
-            For i = 1 To n.uValue.Length
-                v1 = CByte(n.uValue.Substring(i - 1, 1))
-                v2 = CByte(uValue.Substring(i - 1, 1))
+            For i = 1 To Math.Max(n.uValue.Length, uValue.Length)
+                ' Integer parts are equally long: skip the separator, a missing fraction digit counts as zero.
+                If i = nIntLength + 1 Then Continue For
+                v1 = CByte(n.uValue.PadRight(i, "0"c).Substring(i - 1, 1))
+                v2 = CByte(uValue.PadRight(i, "0"c).Substring(i - 1, 1))
                 If v2 > v1 Then
                     If Me.isPositive Then
                         Return True

@@ -265,21 +265,23 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
         Private mAccurateNumber As String  'holds the string of an accurate number. ex: "-5643213234321.967465442235333322"
 
         ''' <summary>
-        ''' Compares sign, then digit count, then digits from the left; the order flips for
-        ''' negatives, and equal values give False. Because length decides magnitude, this holds
-        ''' only for whole numbers without leading zeros, as sumWholeNumbers passes them.
+        ''' Compares sign, then integer digit count (a lone "0" counts as none, like ".5"), then
+        ''' digits from the left with a missing fraction digit counting as zero; the order flips for
+        ''' negatives, and equal values give False.
         ''' </summary>
         Public Function greaterThan(ByVal n As precisionNumber) As Boolean
             If isPositive() = True AndAlso n.isPositive = False Then Return True
             If n.isPositive = True AndAlso isPositive() = False Then Return False
 
-            If n.uValue.Length < uValue.Length Then
+            Dim nIntLength As Integer = n.uValue.Split(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.Chars(0))(0).TrimStart("0"c).Length
+            Dim thisIntLength As Integer = uValue.Split(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.Chars(0))(0).TrimStart("0"c).Length
+            If nIntLength < thisIntLength Then
                 If isPositive() Then
                     Return True
                 Else
                     Return False
                 End If
-            ElseIf n.uValue.Length > uValue.Length Then
+            ElseIf nIntLength > thisIntLength Then
                 If isPositive() Then
                     Return False
                 Else
@@ -288,9 +290,11 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             End If
 
             Dim thisNumberbyt As Byte, nNumberbyt As Byte
-            For i As Integer = 1 To n.uValue.Length
-                nNumberbyt = Convert.ToByte(n.uValue.Substring(i - 1, 1))
-                thisNumberbyt = Convert.ToByte(uValue.Substring(i - 1, 1))
+            For i As Integer = 1 To Math.Max(n.uValue.Length, uValue.Length)
+                'integer parts are equally long: skip the separator, a missing fraction digit counts as zero
+                If i = nIntLength + 1 Then Continue For
+                nNumberbyt = Convert.ToByte(n.uValue.PadRight(i, "0"c).Substring(i - 1, 1))
+                thisNumberbyt = Convert.ToByte(uValue.PadRight(i, "0"c).Substring(i - 1, 1))
 
                 If thisNumberbyt > nNumberbyt Then
                     If isPositive() Then
