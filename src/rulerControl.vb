@@ -80,7 +80,7 @@ Public Class rulerControl
             If m_Orientation = asrOrientationConstants.asrHorizontal Then
                 ' The first mark sits one step in, so no label is drawn at zero. Marks continue
                 ' through partial units up to the edge.
-                Do While x1 < .Width
+                Do While x1 > 0 AndAlso x1 < .Width
                     For x = 1 To numMarks
                         If x = numMarks Then
 
@@ -117,7 +117,7 @@ Public Class rulerControl
                 Loop
             Else
                 ' Same rules as the horizontal branch, with the axes swapped.
-                Do While x1 < .Height
+                Do While x1 > 0 AndAlso x1 < .Height
                     For x = 1 To numMarks
                         If x = numMarks Then
 
