@@ -460,12 +460,7 @@ ErrorHandler:
         mPrintOptions.FirstLabelStockPosition = Convert.ToInt32(Me.nudFirstLabelPositionToPrintOn.Value)
         mPrintOptions.LabelsToPrintPerPage = Convert.ToInt32(Me.nudLabelsToPrintPerPage.Value)
         mPrintOptions.UseSubsetForFirstPageOnly = Me.ckUseSubsetOnFirstPageOnly.Checked
-        If Me.cmboPrinter.SelectedIndex = -1 Then
-            MsgBox("First select a valid printer.", MsgBoxStyle.Information)
-            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
-        Else
-            mPrintOptions.PrinterName = Me.cmboPrinter.GetItemText(Me.cmboPrinter.Items(Me.cmboPrinter.SelectedIndex))
-        End If
+        mPrintOptions.PrinterName = printerName
 
         ' Runs only when the range holds more than 100 labels, for example 1 to 101. The stored
         ' value is the date one day before today.

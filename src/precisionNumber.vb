@@ -28,10 +28,12 @@ Public Class precisionNumber
         If n.isPositive And Not Me.isPositive Then Return False
 
         'check for integer part length
-        If Len(Split(n.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0)) < Len(Split(Me.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0)) Then
+        Dim nIntLength As Integer = Len(Split(n.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0))
+        Dim meIntLength As Integer = Len(Split(Me.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0))
+        If nIntLength < meIntLength Then
             If Me.isPositive Then Return True
             Return False
-        ElseIf Len(Split(n.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0)) > Len(Split(Me.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0)) Then
+        ElseIf nIntLength > meIntLength Then
             If Me.isPositive Then Return False
             Return True
         End If
