@@ -1,4 +1,0 @@
-Partial Public Class frmMidaDexMain
-    Inherits System.Windows.Forms.RibbonForm
-
-End Class
