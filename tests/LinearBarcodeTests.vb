@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports MidaDex.Windows.Forms.LinearBarCode
 
 ''' <summary>
-''' Issue 4: the linear barcode control (LinearBarCode.Barcode on LinearEncoder) encodes and draws
+''' The linear barcode control (LinearBarCode.Barcode on LinearEncoder) encodes and draws
 ''' every symbology. Bitmaps are drawn at 300 dpi, so a module (X 0.03 cm) is 4 pixels and, at ratio
 ''' 3, a wide element 12. The demo mark may cover the top 60 pixels of the bars, so patterns are read
 ''' lower down.
