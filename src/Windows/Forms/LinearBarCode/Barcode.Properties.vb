@@ -57,13 +57,13 @@ Partial Public Class Barcode
         End Get
 
         Set(ByVal Value As Resolutions)
-            Dim oldRes As Boolean = False
+            Dim modeChanged As Boolean = False
             If Value = Resolutions.Printer AndAlso UserResolution <> Resolutions.Printer Then
-                oldRes = True
+                modeChanged = True
                 UserResolution = Value
                 RefreshPrinterDPI()
             ElseIf Value = Resolutions.Screen AndAlso UserResolution <> Resolutions.Screen Then
-                oldRes = True
+                modeChanged = True
                 UserResolution = Value
 
                 Dim tgraphics As System.Drawing.Graphics = Me.CreateGraphics
@@ -72,12 +72,12 @@ Partial Public Class Barcode
                 displayResolution = (dpi / 2.54F)
                 currentResolution = dpi
             ElseIf Value = Resolutions.Custom AndAlso UserResolution <> Resolutions.Custom Then
-                oldRes = True
+                modeChanged = True
                 UserResolution = Value
                 If currentResolution = -1 Then currentResolution = 96
             End If
             If doPaint Then
-                If oldRes Then
+                If modeChanged Then
                     imagesValid = False
                 End If
             End If

@@ -507,7 +507,7 @@ Public Class CalculateSizePaint
         ' A pixel turns white only when its lightness is above this value; exactly 0.5 stays
         ' black. Example: grey 128,128,128 is 0.502 and becomes white, 127,127,127 is 0.498 and
         ' stays black, and pure red 255,0,0 is exactly 0.5 and stays black.
-        Const _CONST = 0.5F  'no shading in 1 bit per pixel.  Only black and white
+        Const lightnessThreshold = 0.5F  'no shading in 1 bit per pixel.  Only black and white
 
         If blnIndexedBitmap.PixelFormat <> PixelFormat.Format32bppPArgb Then
             blnPargbBitmap = New Bitmap(blnIndexedBitmap.Width, _
@@ -553,7 +553,7 @@ Public Class CalculateSizePaint
                         Marshal.ReadByte(blnPargbBitmapData.Scan0, blnRowOffset + blnColumnOffset))
                 blnLightness = blnTransparencyColor.GetBrightness()
 
-                If blnLightness > _CONST Then
+                If blnLightness > lightnessThreshold Then
                     SetIndexedPixel(x, y, blnIndexedBitmapData, True)
                 Else
                     'don't set the other pixels because they are already black
@@ -1719,15 +1719,15 @@ Public Class CalculateSizePaint
                     'add up module size
                     CanvasSize.Width += 9 * XDimensionPixels  'start/stop delimeters
                     CanvasSize.Width += (10 * XDimensionPixels) 'check digits
-                    Dim lclReplacedWithUnderscoreChars As String = ""
+                    Dim lclWithoutUnderscores As String = ""
                     ' A "_" pair encodes one character, so the underscores are removed before
                     ' counting: "(A_1)" counts as "(A1)", which is two data characters.
                     If EncodedData.ToString.IndexOf("_") = -1 Then
                         'standard
                         CanvasSize.Width += ((EncodedData.Length - 2) * (9 * XDimensionPixels))
                     Else
-                        lclReplacedWithUnderscoreChars = EncodedData.ToString.Replace("_", "")
-                        CanvasSize.Width += ((lclReplacedWithUnderscoreChars.Length - 2) * (9 * XDimensionPixels))
+                        lclWithoutUnderscores = EncodedData.ToString.Replace("_", "")
+                        CanvasSize.Width += ((lclWithoutUnderscores.Length - 2) * (9 * XDimensionPixels))
                     End If
                     If whiteBarIncrease > 0 Then
                         CharTable = set93
@@ -3430,7 +3430,7 @@ Public Class CalculateSizePaint
         Else
             smallLatterBString = set128B
         End If
-        Dim smallLatterB() As String = set128
+        Dim set128Patterns() As String = set128
         Dim encodedDataAsArray() As Char = EncodedData.ToString.ToCharArray
         For i As Integer = 0 To EncodedData.Length - 1
             Dim integerValueForTheNextFor As Integer = 0
@@ -3477,7 +3477,7 @@ Public Class CalculateSizePaint
                         barpattern = "bwbwbwb"
                         spacePattern = "2331112"
                     Case Else
-                        spacePattern = smallLatterB(integerValueForTheNextFor)
+                        spacePattern = set128Patterns(integerValueForTheNextFor)
                 End Select
 
                 DrawBar(grfx, barpattern, spacePattern, False)
