@@ -445,7 +445,7 @@ Partial Public Class MICRControl
 
 
 		bm = New Bitmap(bmpPicture.Width, bmpPicture.Height, Drawing.Imaging.PixelFormat.Format1bppIndexed)
-		Dim bmdOriginal As System.Drawing.Imaging.BitmapData = bm.LockBits(New Rectangle(0, 0, bm.Width, bm.Height), _
+		Dim bmdMonochrome As System.Drawing.Imaging.BitmapData = bm.LockBits(New Rectangle(0, 0, bm.Width, bm.Height), _
 							Drawing.Imaging.ImageLockMode.ReadWrite, Drawing.Imaging.PixelFormat.Format1bppIndexed)
 
 		Dim timer As Date = Date.Now
@@ -462,11 +462,11 @@ Partial Public Class MICRControl
 				' The new 1bpp image starts at index 0, which is black in the default palette.
 				' Only pixels brighter than 0.5 are set to white. Alpha is ignored, and
 				' premultiplied transparent pixels read as black.
-				If pixelColor.GetBrightness() > 0.5 Then SetIndexedPixel(X, Y, bmdOriginal, True)
+				If pixelColor.GetBrightness() > 0.5 Then SetIndexedPixel(X, Y, bmdMonochrome, True)
 			Next
 		Next
 
-		bm.UnlockBits(bmdOriginal)
+		bm.UnlockBits(bmdMonochrome)
 		OriginalImage.UnlockBits(bmd1)
 		If Not convertedImage Is Nothing Then convertedImage.Dispose()
 
@@ -508,12 +508,12 @@ Partial Public Class MICRControl
 			' takes this branch.
 			If imageFmt Is System.Drawing.Imaging.ImageFormat.Jpeg Then
 				' 100 is the highest JPEG quality.
-				Dim compression As Integer = 100
+				Dim jpegQuality As Integer = 100
 				Dim myEncoders() As System.Drawing.Imaging.ImageCodecInfo = System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders
 				'change your quality here. 50L is lower quality then 100L(long type) 
 				Dim myEncoderParameters As New System.Drawing.Imaging.EncoderParameters
 
-				Dim myEncoderParameter As New System.Drawing.Imaging.EncoderParameter(System.Drawing.Imaging.Encoder.Quality, CLng(compression))
+				Dim myEncoderParameter As New System.Drawing.Imaging.EncoderParameter(System.Drawing.Imaging.Encoder.Quality, CLng(jpegQuality))
 				myEncoderParameters.Param(0) = myEncoderParameter
 				MICR_bmp.Save(PathAndFileName, myEncoders(1), myEncoderParameters)
 			ElseIf imageFmt Is System.Drawing.Imaging.ImageFormat.Bmp AndAlso mOneBitPerPixelImage Then
