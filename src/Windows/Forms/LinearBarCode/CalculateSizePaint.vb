@@ -181,8 +181,8 @@ Public Class CalculateSizePaint
         End Get
         Set(ByVal Value As Single)
             Dim tempLacalVal As String = Value.ToString
-            If tempLacalVal.IndexOf(Convert.ToString("%"c)) > -1 AndAlso _
-                tempLacalVal.IndexOf(Convert.ToString("%"c)) = (tempLacalVal.Length - 1) Then
+            If tempLacalVal.IndexOf("%") > -1 AndAlso _
+                tempLacalVal.IndexOf("%") = (tempLacalVal.Length - 1) Then
                 'the character was the last character, so strip it off
                 tempLacalVal = "." & Value.ToString.Substring(0, tempLacalVal.Length - 1)
             End If
@@ -1245,7 +1245,7 @@ Public Class CalculateSizePaint
         UPC_HR_TextPosition.FirstCharacterStart = XCoordForBar
         Select Case symbology
             Case Symbologies.UPCa
-                charSize = MeasureStringOnPageUnits(lclGrfx, lclFont, TextToCheck.ToString.Substring(0, 1))
+                charSize = MeasureStringOnPageUnits(lclGrfx, lclFont, TextToCheck.Substring(0, 1))
                 ' PaintUPCANew leaves no gap before the start guard, so the text starts 3 modules
                 ' after the first digit. The EAN-13 and UPC-E branches below use 4 because their
                 ' paint methods leave one module before the guard.
@@ -1298,7 +1298,7 @@ Public Class CalculateSizePaint
                 End If
                 Exit Sub
             Case Symbologies.UPCe
-                charSize = MeasureStringOnPageUnits(lclGrfx, lclFont, TextToCheck.ToString.Substring(0, 1))
+                charSize = MeasureStringOnPageUnits(lclGrfx, lclFont, TextToCheck.Substring(0, 1))
                 CurxCoord = UPC_HR_TextPosition.FirstCharacterStart + charSize + (4 * XDimensionPixels)
                 If whiteBarIncrease > 0 Then
                     CurxCoord += (4 / 2) * (XDimensionPixels * whiteBarIncrease)
@@ -1376,7 +1376,7 @@ Public Class CalculateSizePaint
                 Exit Sub
 
             Case Symbologies.Ean13
-                charSize = MeasureStringOnPageUnits(lclGrfx, lclFont, TextToCheck.ToString.Substring(0, 1))
+                charSize = MeasureStringOnPageUnits(lclGrfx, lclFont, TextToCheck.Substring(0, 1))
                 CurxCoord = UPC_HR_TextPosition.FirstCharacterStart + charSize + (4 * XDimensionPixels)
                 If whiteBarIncrease > 0 Then
                     CurxCoord += (4 / 2) * (XDimensionPixels * whiteBarIncrease)
@@ -1451,7 +1451,7 @@ Public Class CalculateSizePaint
         Dim lclStandaloneMTrack As Integer = 0
         For j As Integer = 0 To input.Length - 1
             Dim ByteValue As Char
-            ByteValue = Convert.ToChar(input(j))
+            ByteValue = input(j)
             If (AscW(ByteValue) > 31 AndAlso AscW(ByteValue) < 128) Then
                 lclStanalone.Append(input(j))
                 lclStandaloneMTrack += 1

@@ -120,7 +120,7 @@ Public Class NumberBox
             ' A fraction of "0" means there is no fractional part. With 3 places, "12.34567" shows
             ' as "12.345".
             If Value.fraction <> "0" AndAlso numberOfDecimalPlaces > 0 Then
-                dataTextBoxField.Text = negativeSign & Value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(Value.fraction), numberOfDecimalPlaces)
+                dataTextBoxField.Text = negativeSign & Value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Value.fraction, numberOfDecimalPlaces)
             Else
                 dataTextBoxField.Text = negativeSign & Value.integerValue
             End If
@@ -147,7 +147,7 @@ Public Class NumberBox
                 Dim negativeSign As String = ""
                 If Not pnValue.isPositive AndAlso Str_Left(pnValue.integerValue, 1) <> System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then negativeSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 If pnValue.fraction <> "0" AndAlso numberOfDecimalPlaces > 0 Then
-                    dataTextBoxField.Text = negativeSign & pnValue.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(pnValue.fraction), numberOfDecimalPlaces)
+                    dataTextBoxField.Text = negativeSign & pnValue.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(pnValue.fraction, numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = negativeSign & pnValue.integerValue
                 End If
@@ -573,12 +573,12 @@ VALUE_FINISH:
                 If tN = 0 Then
                     tN = 9
                 Else
-                    tN = tN - Convert.ToByte(1)
+                    tN = tN - 1
                     bBorrowed = False
                 End If
             End If
             If bOverFlow Then
-                tN = tN + Convert.ToByte(1)
+                tN = tN + 1
                 bOverFlow = False
             End If
             If bDoAdd Then
