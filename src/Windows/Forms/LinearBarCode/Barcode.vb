@@ -300,8 +300,7 @@ Partial Public Class Barcode
             ' colour becomes transparent.
             If backgroundColor = Color.Transparent Then
                 'get color in pixel 1,1
-                Dim myColor As Color = mBmpPicture.GetPixel(1, 1)
-                mBmpPicture.MakeTransparent(myColor)
+                mBmpPicture.MakeTransparent(mBmpPicture.GetPixel(1, 1))
             End If
 
             ' JPEG output is written at quality 100.

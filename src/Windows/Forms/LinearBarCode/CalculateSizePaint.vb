@@ -620,10 +620,8 @@ Public Class CalculateSizePaint
 
         Dim lclCellDescent As Integer = _
             FontToCheck.FontFamily.GetCellDescent(FontStyle.Regular)
-        Dim fltDecentInPixels As Integer = CInt(Fix(FontToCheck.Size * _
-            lclCellDescent / FontToCheck.FontFamily.GetEmHeight(FontStyle.Regular)))
 
-        GetFontDecentInPixels = fltDecentInPixels
+        GetFontDecentInPixels = CInt(Fix(FontToCheck.Size * lclCellDescent / FontToCheck.FontFamily.GetEmHeight(FontStyle.Regular)))
     End Function
 
     ''' <summary>
@@ -782,9 +780,7 @@ Public Class CalculateSizePaint
     ''' </summary>
     Private Function getDeci(ByVal val As Single, ByVal divF As Single, _
                             ByVal divI As Integer) As Single
-        Dim tempLocal As Single
-        tempLocal = CInt(Fix(val * divI))
-        Return tempLocal / divF
+        Return CInt(Fix(val * divI)) / divF
     End Function
 
     ''' <summary>
