@@ -10,27 +10,27 @@ Public Class Debugger
     ''' Debug Usage
     ''' </summary>
     Public Shared Function DebugUsage() As String
-        Dim sCLINAMETOBETAKEN As String
+        Dim usageText As String
 
-        sCLINAMETOBETAKEN = "DebugTypes:"
-        sCLINAMETOBETAKEN &= vbCr & "        None = 0"
-        sCLINAMETOBETAKEN &= vbCr & "        Errors = 1"
-        sCLINAMETOBETAKEN &= vbCr & "        ComponentCreationDeletion = 2"
-        sCLINAMETOBETAKEN &= vbCr & "        MouseEvents = 4"
-        sCLINAMETOBETAKEN &= vbCr & "        Rotating = 8"
-        sCLINAMETOBETAKEN &= vbCr & "        CopyPaste = 16"
-        sCLINAMETOBETAKEN &= vbCr & "        OtherMajorAction = 32"
-        sCLINAMETOBETAKEN &= vbCr & "        Unused1 = 64"
-        sCLINAMETOBETAKEN &= vbCr & "        ValidateSettings_Paint_DrawSelf = 128"
-        sCLINAMETOBETAKEN &= vbCr & "        StretchGrabRelease = 256"
-        sCLINAMETOBETAKEN &= vbCr & "        OtherMinorActions = 512"
-        sCLINAMETOBETAKEN &= vbCr & "        Unused2 = 1024"
-        sCLINAMETOBETAKEN &= vbCr & "        MoveSelected = 2048"
-        sCLINAMETOBETAKEN &= vbCr & "        OtherHelpers = 4096"
-        sCLINAMETOBETAKEN &= vbCr & "        Trace = 8192"
-        sCLINAMETOBETAKEN &= vbCr & "ex /D=8193 [reports Errors(1) and Trace(8192)] "
-        sCLINAMETOBETAKEN &= vbCr & "ex /D=16382 [reports everything]"
-        Return sCLINAMETOBETAKEN
+        usageText = "DebugTypes:"
+        usageText &= vbCr & "        None = 0"
+        usageText &= vbCr & "        Errors = 1"
+        usageText &= vbCr & "        ComponentCreationDeletion = 2"
+        usageText &= vbCr & "        MouseEvents = 4"
+        usageText &= vbCr & "        Rotating = 8"
+        usageText &= vbCr & "        CopyPaste = 16"
+        usageText &= vbCr & "        OtherMajorAction = 32"
+        usageText &= vbCr & "        Unused1 = 64"
+        usageText &= vbCr & "        ValidateSettings_Paint_DrawSelf = 128"
+        usageText &= vbCr & "        StretchGrabRelease = 256"
+        usageText &= vbCr & "        OtherMinorActions = 512"
+        usageText &= vbCr & "        Unused2 = 1024"
+        usageText &= vbCr & "        MoveSelected = 2048"
+        usageText &= vbCr & "        OtherHelpers = 4096"
+        usageText &= vbCr & "        Trace = 8192"
+        usageText &= vbCr & "ex /D=8193 [reports Errors(1) and Trace(8192)] "
+        usageText &= vbCr & "ex /D=16382 [reports everything]"
+        Return usageText
     End Function
 
     Public Shared debugThreshHold As Integer = 0
@@ -127,7 +127,7 @@ Public Class Debugger
     'internal resource for error reporting
     Private Shared firstErrorTime As String
     Public Shared Sub errorOut(ByVal headerMesg As String, Optional ByVal silent As Boolean = False, Optional ByVal DisplaySendOption As Boolean = True, Optional ByVal overrideErrNumber As Integer = 0, Optional ByVal overrideException As Exception = Nothing)
-        Dim reportString As Boolean
+        Dim errorLogWritten As Boolean
 
         If overrideException Is Nothing Then
             overrideException = Err.GetException()
@@ -165,7 +165,7 @@ Public Class Debugger
                 firstErrorTime = Replace(firstErrorTime, ":", ".")
             End If
 
-            reportString = writeErrorOut(mainErrorMessage) 'write to a file 
+            errorLogWritten = writeErrorOut(mainErrorMessage) 'write to a file 
             debugOut(basicMessage, DebugLevels.Errors) 'write to debuglog.
 
             If silent Then
@@ -275,7 +275,7 @@ Public Class Debugger
 
         Catch exp As Exception
 
-            If reportString Then
+            If errorLogWritten Then
                 writeErrorOut(produceErrorMessage(exp, "none", "errorOut(sending report)"))
             Else
                 MsgBox("An error occurred while handling the error." & vbNewLine & exp.Message & vbCr & exp.StackTrace.ToString, MsgBoxStyle.Critical, "Error: Debugger:errorOut")

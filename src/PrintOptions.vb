@@ -59,7 +59,7 @@ Public Class PrintOptions
         End Set
     End Property
     Private mFirstLabelStockPosition As Integer = 1
-    Private Label1sToPrintPerPage As Integer = 0
+    Private mLabelsToPrintPerPage As Integer = 0
     Public UseSubsetForFirstPageOnly As Boolean = True
     ''' <summary>
     ''' A non-zero set value wins, because Option Strict Off lets the Integer stand as the
@@ -69,11 +69,11 @@ Public Class PrintOptions
     ''' </summary>
     Public Property LabelsToPrintPerPage() As Integer
         Get
-            If Label1sToPrintPerPage Then Return Label1sToPrintPerPage
+            If mLabelsToPrintPerPage Then Return mLabelsToPrintPerPage
             Return LabelStockDefinition.RowsPerPage * LabelStockDefinition.ColsPerPage - mFirstLabelStockPosition + 1
         End Get
         Set(ByVal Value As Integer)
-            Label1sToPrintPerPage = Value
+            mLabelsToPrintPerPage = Value
         End Set
     End Property
 

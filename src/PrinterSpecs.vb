@@ -653,14 +653,14 @@ ErrorHandler:
             Dim tmpNode As System.Xml.XmlNode
             Dim newPrinterSpecs As PrinterSpecs
             Dim curNode As System.Xml.XmlNode
-            Dim columnCollection As Collection
-            Dim tempColumnNode As System.Xml.XmlNode
+            Dim paperSizeList As Collection
+            Dim paperNode As System.Xml.XmlNode
             Dim DefaultPaper As Boolean
             Dim curPaperName As String
-            Dim curWidthIndex As Integer
+            Dim curWidth As Integer
             Dim column As Integer
             Dim countOfPapersizes As Integer
-            Dim curHeightIndex As Integer
+            Dim curHeight As Integer
             Dim paperSizeArray() As PaperSize
             Dim PaperSize As System.Drawing.Printing.PaperSize
 
@@ -700,41 +700,41 @@ ErrorHandler:
                             End Select
                         Next
 
-                        columnCollection = New Collection
-                        For Each tempColumnNode In curNode.ChildNodes()
+                        paperSizeList = New Collection
+                        For Each paperNode In curNode.ChildNodes()
                             curPaperName = ""
-                            curWidthIndex = 0
-                            curHeightIndex = 0
+                            curWidth = 0
+                            curHeight = 0
                             DefaultPaper = False
-                            For column = 0 To tempColumnNode.Attributes.Count - 1
-                                Select Case UCase(tempColumnNode.Attributes(column).Name)
+                            For column = 0 To paperNode.Attributes.Count - 1
+                                Select Case UCase(paperNode.Attributes(column).Name)
                                     Case "PAPERNAME"
-                                        curPaperName = tempColumnNode.Attributes(column).Value
+                                        curPaperName = paperNode.Attributes(column).Value
                                     Case "WIDTH"
-                                        curWidthIndex = CInt(tempColumnNode.Attributes(column).Value)
+                                        curWidth = CInt(paperNode.Attributes(column).Value)
                                     Case "HEIGHT"
-                                        curHeightIndex = CInt(tempColumnNode.Attributes(column).Value)
+                                        curHeight = CInt(paperNode.Attributes(column).Value)
                                     Case "DEFAULT"
-                                        DefaultPaper = CBool(tempColumnNode.Attributes(column).Value)
+                                        DefaultPaper = CBool(paperNode.Attributes(column).Value)
                                 End Select
                             Next
                             ' A paper entry needs a non-empty name and a nonzero width and height,
                             ' or it is dropped. If several entries are marked Default, the last
                             ' one kept wins.
-                            If curPaperName <> "" And curWidthIndex <> 0 And curHeightIndex <> 0 Then
-                                columnCollection.Add(New System.Drawing.Printing.PaperSize(curPaperName, curWidthIndex, curHeightIndex))
+                            If curPaperName <> "" And curWidth <> 0 And curHeight <> 0 Then
+                                paperSizeList.Add(New System.Drawing.Printing.PaperSize(curPaperName, curWidth, curHeight))
                                 If DefaultPaper Then
-                                    newPrinterSpecs.mDefaultPaperSize = New System.Drawing.Printing.PaperSize(curPaperName, curWidthIndex, curHeightIndex)
+                                    newPrinterSpecs.mDefaultPaperSize = New System.Drawing.Printing.PaperSize(curPaperName, curWidth, curHeight)
                                 End If
                             End If
                         Next
                         ' With no usable paper entries, mPaperSizes stays Nothing. The
                         ' PaperSizeCollection constructor takes an array, hence the copy out of
                         ' the Collection.
-                        If columnCollection.Count > 0 Then
-                            ReDim paperSizeArray(columnCollection.Count - 1)
+                        If paperSizeList.Count > 0 Then
+                            ReDim paperSizeArray(paperSizeList.Count - 1)
                             countOfPapersizes = 0
-                            For Each PaperSize In columnCollection
+                            For Each PaperSize In paperSizeList
                                 paperSizeArray(countOfPapersizes) = PaperSize
                                 countOfPapersizes += 1
                             Next
@@ -914,14 +914,14 @@ ErrorHandler:
         End If
 
         Dim ownerDoc As New Xml.XmlDataDocument() 'New and declare variable for blank xml 
-        Dim blackLitNodeList As System.Xml.XmlNodeList
+        Dim docNodeList As System.Xml.XmlNodeList
         ' With no XmlResolver, no external entities or DTDs are fetched while loading.
         ownerDoc.XmlResolver = Nothing
         ownerDoc.Load(strPrinterFile)
-        blackLitNodeList = ownerDoc.ChildNodes
-        For intDocIndex = 0 To blackLitNodeList.Count - 1
-            If blackLitNodeList.Item(intDocIndex).Name = "Known_Printers" Then
-                curNode = blackLitNodeList.Item(intDocIndex)
+        docNodeList = ownerDoc.ChildNodes
+        For intDocIndex = 0 To docNodeList.Count - 1
+            If docNodeList.Item(intDocIndex).Name = "Known_Printers" Then
+                curNode = docNodeList.Item(intDocIndex)
                 For attribIndex = 0 To curNode.Attributes.Count - 1
                     attribName = curNode.Attributes(attribIndex).Name
                     If attribName = "version" Then version = CInt(curNode.Attributes(attribIndex).Value)
@@ -938,21 +938,21 @@ ErrorHandler:
                     If curNode.ChildNodes(intBarIndex).LocalName = NodeName Then
                         ' This assignment runs the write-only blueprint setter on this instance,
                         ' which adds the printers to the shared cache.
-                        blueprint = blackLitNodeList.Item(intDocIndex).ChildNodes(intBarIndex)
+                        blueprint = docNodeList.Item(intDocIndex).ChildNodes(intBarIndex)
                     Else
                         MsgBox("PrinterSpecsError=Can't Read: " & curNode.ChildNodes(intBarIndex).Name)
                         Exit Sub
                     End If
                 Next
 
-            ElseIf blackLitNodeList.Item(intDocIndex).Name = "xml" Then 'Processing the bad file, remove this first line
+            ElseIf docNodeList.Item(intDocIndex).Name = "xml" Then 'Processing the bad file, remove this first line
 
             Else
-                MsgBox("PrinterSpecsError=Can't Read: " & blackLitNodeList.Item(intDocIndex).Name)
+                MsgBox("PrinterSpecsError=Can't Read: " & docNodeList.Item(intDocIndex).Name)
                 Exit Sub
             End If
         Next intDocIndex
-        blackLitNodeList = Nothing
+        docNodeList = Nothing
         ownerDoc = Nothing
 
         Exit Sub

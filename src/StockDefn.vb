@@ -34,10 +34,10 @@ Public Class StockDefn
             Return midaDexStockFileExtention
         End Get
     End Property
-    Dim Label1Name As String = ""
-    Dim Label1Id As Integer = 0
-    Dim Label1Height As Single = 0
-    Dim Label1Width As Single = 0
+    Dim mLabelName As String = ""
+    Dim mLabelId As Integer = 0
+    Dim mLabelHeight As Single = 0
+    Dim mLabelWidth As Single = 0
 
     Dim mRowsPerPage As Integer = 1
     Dim mColsPerPage As Integer = 1
@@ -65,22 +65,22 @@ Public Class StockDefn
     ''' </summary>
     Public Property LabelName As String
         Get
-            If Label1Name <> "" Then
-                Return Label1Name
+            If mLabelName <> "" Then
+                Return mLabelName
             Else
                 Return shortFileName
             End If
         End Get
         Set(value As String)
-            Label1Name = value
+            mLabelName = value
         End Set
     End Property
     Public Property LabelID As Integer
         Get
-            Return Label1Id
+            Return mLabelId
         End Get
         Set(value As Integer)
-            Label1Id = value
+            mLabelId = value
         End Set
     End Property
 
@@ -160,7 +160,7 @@ Public Class StockDefn
     Public Property LabelHeight As Single
         Get
             If mPrintOptions Is Nothing Then
-                Return Label1Height
+                Return mLabelHeight
             Else
                 ' With print options attached, label size lives on the design canvas. The local
                 ' fields are only used when there are none.
@@ -169,7 +169,7 @@ Public Class StockDefn
         End Get
         Set(ByVal value As Single)
             If mPrintOptions Is Nothing Then
-                Label1Height = value
+                mLabelHeight = value
             Else
                 mPrintOptions.LabelComponent1.DDCanvas1.componentHeight = value
             End If
@@ -178,14 +178,14 @@ Public Class StockDefn
     Public Property LabelWidth As Single
         Get
             If mPrintOptions Is Nothing Then
-                Return Label1Width
+                Return mLabelWidth
             Else
                 Return mPrintOptions.LabelComponent1.DDCanvas1.componentWidth
             End If
         End Get
         Set(ByVal value As Single)
             If mPrintOptions Is Nothing Then
-                Label1Width = value
+                mLabelWidth = value
             Else
                 mPrintOptions.LabelComponent1.DDCanvas1.componentWidth = value
             End If
@@ -380,13 +380,13 @@ errorOut:
                     For Attil = 0 To .Attributes.Count - 1
                         Select Case UCase(.Attributes(Attil).Name)
                             Case UCase("LabelName")
-                                Label1Name = .Attributes(Attil).Value
+                                mLabelName = .Attributes(Attil).Value
                             Case UCase("ProductName")
                                 mProductName = .Attributes(Attil).Value
                             Case UCase("LabelID")
                                 ' A LabelID, row count or column count that is not an integer
                                 ' raises an error, which is handled at errorOut.
-                                Label1Id = CInt(.Attributes(Attil).Value)
+                                mLabelId = CInt(.Attributes(Attil).Value)
                             Case UCase("RowsPerPage")
                                 mRowsPerPage = CInt(.Attributes(Attil).Value)
                             Case UCase("ColsPerPage")
@@ -470,7 +470,7 @@ errorOut:
             Dim mydoc As System.Xml.XmlDocument = parentNode.OwnerDocument
             myNode = mydoc.CreateNode(Xml.XmlNodeType.Element, mNodeName, "")
             xmlA = mydoc.CreateAttribute("LabelName")
-            xmlA.Value = Label1Name
+            xmlA.Value = mLabelName
             myNode.Attributes.Append(xmlA)
 
             xmlA = mydoc.CreateAttribute("ProductName")
@@ -478,7 +478,7 @@ errorOut:
             myNode.Attributes.Append(xmlA)
 
             xmlA = mydoc.CreateAttribute("LabelID")
-            ' LabelID is always written as 0, not as Label1Id, so a saved template reloads with ID
+            ' LabelID is always written as 0, not as mLabelId, so a saved template reloads with ID
             ' 0.
             xmlA.Value = "0"
             myNode.Attributes.Append(xmlA)
@@ -626,7 +626,7 @@ errorOut:
 
         ' The requested ID is stored first, so the not-found message can report it. A loaded node
         ' may then overwrite it.
-        Label1Id = IDofLabel
+        mLabelId = IDofLabel
 
         Dim tStockDefn As StockDefn = Nothing
 
@@ -687,7 +687,7 @@ errorOut:
             ' In collect-all mode, control falls through and the function returns Nothing; the
             ' results are in allStockDefs.
             If IDofLabel <> -1 Then
-                MsgBox("Error: Unable to find Label " & CStr(Label1Id) & " in " & vbCr & mFileName, MsgBoxStyle.OkOnly, "StockDefn:loadFromFile")
+                MsgBox("Error: Unable to find Label " & CStr(mLabelId) & " in " & vbCr & mFileName, MsgBoxStyle.OkOnly, "StockDefn:loadFromFile")
                 Return Nothing
             End If
 
