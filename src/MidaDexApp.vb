@@ -42,7 +42,7 @@ ErrorHandler:
         If Not ControlToSet.AutoSize And (ControlToSet.TextAlign = ContentAlignment.BottomRight Or ControlToSet.TextAlign = ContentAlignment.TopRight Or ControlToSet.TextAlign = ContentAlignment.MiddleRight) Then
             With ControlToSet
                 Dim graphics As Graphics = .CreateGraphics
-                leftPad = CInt(.Width - MidaDexApp.MeasureDisplayStringWidth(graphics, .Text, .Font))
+                leftPad = .Width - MidaDexApp.MeasureDisplayStringWidth(graphics, .Text, .Font)
                 graphics.Dispose()
             End With
         ElseIf ControlToSet.AutoSize Or (Not ControlToSet.AutoSize And (ControlToSet.TextAlign = ContentAlignment.BottomCenter Or ControlToSet.TextAlign = ContentAlignment.TopCenter Or ControlToSet.TextAlign = ContentAlignment.MiddleCenter)) Then
@@ -62,7 +62,7 @@ ErrorHandler:
         If Not SetterControl.AutoSize And (SetterControl.TextAlign = ContentAlignment.BottomRight Or SetterControl.TextAlign = ContentAlignment.TopRight Or SetterControl.TextAlign = ContentAlignment.MiddleRight) Then
             With SetterControl
                 Dim graphics As Graphics = .CreateGraphics
-                leftPad = CInt(.Width - MidaDexApp.MeasureDisplayStringWidth(graphics, .Text, .Font))
+                leftPad = .Width - MidaDexApp.MeasureDisplayStringWidth(graphics, .Text, .Font)
                 graphics.Dispose()
             End With
         ElseIf SetterControl.AutoSize Or (Not SetterControl.AutoSize And (SetterControl.TextAlign = ContentAlignment.BottomCenter Or SetterControl.TextAlign = ContentAlignment.TopCenter Or SetterControl.TextAlign = ContentAlignment.MiddleCenter)) Then
@@ -82,7 +82,7 @@ ErrorHandler:
         If SetterControl.AutoSize Or (Not SetterControl.AutoSize And (SetterControl.TextAlign = ContentAlignment.BottomRight Or SetterControl.TextAlign = ContentAlignment.TopRight Or SetterControl.TextAlign = ContentAlignment.MiddleRight)) Then
             With SetterControl
                 Dim graphics As Graphics = .CreateGraphics
-                leftPad = leftPad - CInt(.Width - MidaDexApp.MeasureDisplayStringWidth(graphics, .Text, .Font))
+                leftPad = leftPad - (.Width - MidaDexApp.MeasureDisplayStringWidth(graphics, .Text, .Font))
                 graphics.Dispose()
             End With
         End If

@@ -821,7 +821,7 @@ ErrorHandler:
                     If Not PrinterSpec.DefaultPaperSize Is Nothing Then
                         If paperSizePrinter.PaperName = PrinterSpec.DefaultPaperSize.PaperName Then
                             tempAttrib = ownerDoc.CreateAttribute("Default")
-                            tempAttrib.Value = CBool(True)
+                            tempAttrib.Value = True
                             tempPaperNode.Attributes.Append(tempAttrib)
                         End If
                     End If
