@@ -953,7 +953,6 @@ errorOut:
         ' releases it.
         e.Cancel = True
         Me.PrintPreviewDialog1.Visible = False
-        Dim pare As Form = Me.PrintPreviewDialog1.MdiParent
         ' The canvas is revalidated and redrawn so it shows the label state left after the
         ' preview.
         Me.LabelComponent1.DDCanvas1.validateSettings(False)
@@ -1089,7 +1088,6 @@ errorOut:
     Private Sub PrintPreviewDialog1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPreviewDialog1.Activated
         If TypeOf Me.PrintPreviewDialog1.Controls(1) Is ToolStrip Then
             Dim mStrip As ToolStrip
-            Dim mValue As String = ""
             mStrip = Me.PrintPreviewDialog1.Controls(1)
             mStrip.Items.Item(0).Visible = False
         Else

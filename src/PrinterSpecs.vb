@@ -861,7 +861,7 @@ ErrorHandler:
 
         doc.CreateNode(Xml.XmlNodeType.Element, "Document", "")
 
-        Dim tempNode, tempFileNode, barNode, columnNode As Xml.XmlNode
+        Dim tempNode, tempFileNode As Xml.XmlNode
         tempFileNode = doc.CreateElement("Known_Printers")
         tempAttrib = doc.CreateAttribute("version")
         tempAttrib.Value = currentVersion
@@ -883,8 +883,6 @@ ErrorHandler:
         System.IO.File.SetAttributes(strPrinterFile, IO.FileAttributes.Hidden)
 
         tempNode = Nothing
-        barNode = Nothing
-        columnNode = Nothing
         doc = Nothing
 
         Exit Sub
