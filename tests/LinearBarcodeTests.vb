@@ -75,7 +75,7 @@ Public Class LinearBarcodeTests
     End Function
 
     ''' <summary>
-    ''' Job 8: the control paints itself (OnPaint) at screen resolution, Code 128 by default; the first
+    ''' The control paints itself (OnPaint) at screen resolution, Code 128 by default; the first
     ''' paint fits it to the symbol, and its data reads back.
     ''' </summary>
     <Fact>

@@ -56,7 +56,7 @@ Public Class PDF417Tests
     End Function
 
     ''' <summary>
-    ''' Job 11: the PDF417 control draws its data as a symbol that reads back.
+    ''' The PDF417 control draws its data as a symbol that reads back.
     ''' </summary>
     <Fact>
     Public Sub DrawsTheDataToEncode()

@@ -1,7 +1,7 @@
 Imports MidaDex.Windows.Forms.QRCodeBarcode
 
 ''' <summary>
-''' Job 10: the QR Code control draws symbols that a reader decodes, and its property page edits it.
+''' The QR Code control draws symbols that a reader decodes, and its property page edits it.
 ''' </summary>
 Public Class QRCodeTests
 
