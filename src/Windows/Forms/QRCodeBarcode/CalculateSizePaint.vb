@@ -86,7 +86,7 @@ Namespace Windows.Forms.QRCodeBarcode
                     Me.X_Dimension = Value * 0.00254!
                 Else
                     Me.X_Dimension_Mils = temp
-                    Me.X_Dimension = CSng(Me.X_Dimension_Mils * 0.00254!)
+                    Me.X_Dimension = Me.X_Dimension_Mils * 0.00254!
                 End If
             End Set
         End Property
@@ -104,7 +104,7 @@ Namespace Windows.Forms.QRCodeBarcode
                     Me.X_Dimension_Mils = Value / 0.00254!
                 Else
                     Me.X_Dimension = temp
-                    Me.X_Dimension_Mils = CSng(Me.X_Dimension / 0.00254!)
+                    Me.X_Dimension_Mils = Me.X_Dimension / 0.00254!
                 End If
             End Set
         End Property
@@ -157,7 +157,7 @@ Namespace Windows.Forms.QRCodeBarcode
                 Me.captionBottomSpacePixels = 0
             End If
 
-            Dim Xdim As Single = Me.X_Dimension * CSng(PixelResolution)
+            Dim Xdim As Single = Me.X_Dimension * PixelResolution
             Me.XDimensionPixels = Math.Round(Xdim, 0)
 
             ' A module is at least 1 pixel, so a small X dimension at low resolution still draws
@@ -166,13 +166,13 @@ Namespace Windows.Forms.QRCodeBarcode
                 Me.XDimensionPixels = 1
             End If
 
-            Me.topMarginPixels = Math.Round(CSng(Me.topMarginCM * PixelResolution), 0)
+            Me.topMarginPixels = Math.Round(Me.topMarginCM * PixelResolution, 0)
 
             If Me.topMarginPixels < 0 Then
                 Me.topMarginPixels = 0
             End If
 
-            Me.leftMarginPixels = Math.Round(CSng(Me.leftMarginCM * PixelResolution), 0)
+            Me.leftMarginPixels = Math.Round(Me.leftMarginCM * PixelResolution, 0)
             If Me.leftMarginPixels < 0 Then
                 Me.leftMarginPixels = 0
             End If
@@ -385,7 +385,7 @@ Namespace Windows.Forms.QRCodeBarcode
                                 ByVal divF As Single, _
                                 ByVal divI As Integer) As Single
 
-            Return CSng(CInt(Fix(val * divI)) / divF)
+            Return CInt(Fix(val * divI)) / divF
 
         End Function
 

@@ -64,7 +64,7 @@ Public Class QRCodeBarcode
                         Dim myRes = g.DpiX
                         g.Dispose()
                         ' Pixels per centimetre, e.g. 96 DPI / 2.54 = 37.795.
-                        displayResolution = CType((myRes / 2.54F), Single)
+                        displayResolution = myRes / 2.54F
                         myresolution = myRes
                     End If
                 Else
@@ -273,7 +273,7 @@ Public Class QRCodeBarcode
         grfx.PageUnit = GraphicsUnit.Pixel
 
         Dim saveResolution As Single = currentResolution
-        currentResolution = CType(grfx.DpiX / 2.54F, Single)
+        currentResolution = grfx.DpiX / 2.54F
 
         PaintEntryPoint(grfx, grfx.DpiX, False, True)
         grfx.ResetTransform()
@@ -602,7 +602,7 @@ Public Class QRCodeBarcode
                 Dim g As Graphics = Me.CreateGraphics()
                 Dim myRes = g.DpiX
                 g.Dispose()
-                displayResolution = CType((myRes / 2.54F), Single)
+                displayResolution = myRes / 2.54F
 
                 currentResolution = myRes
             ElseIf Value = Resolutions.Custom AndAlso Not UserResolution = Resolutions.Custom Then
@@ -777,7 +777,7 @@ Public Class QRCodeBarcode
             Return MyBase.captionFontAbove
         End Get
         Set(ByVal Value As Font)
-            MyBase.captionFontAbove = CType(Value, Font)
+            MyBase.captionFontAbove = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -788,7 +788,7 @@ Public Class QRCodeBarcode
             Return MyBase.captionFontBelow
         End Get
         Set(ByVal Value As Font)
-            MyBase.captionFontBelow = CType(Value, Font)
+            MyBase.captionFontBelow = Value
             If mDoPaint Then imagesValid = False
         End Set
     End Property
@@ -1051,7 +1051,7 @@ Public Class QRCodeBarcode
         ' The setter stores a DPI value here. displayResolution on the next line holds the
         ' per-centimetre equivalent.
         currentResolution = myres
-        displayResolution = CType((myres / 2.54F), Single)
+        displayResolution = myres / 2.54F
     End Sub
 
     ''' <summary>

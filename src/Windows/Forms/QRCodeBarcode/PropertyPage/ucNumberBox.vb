@@ -122,7 +122,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
                 ' fraction is "0" only when there is no separator, so whole numbers show without
                 ' one. Fraction digits are truncated, not rounded.
                 If value.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
-                    dataTextBoxField.Text = NegOrNothing & value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(value.fraction), numberOfDecimalPlaces)
+                    dataTextBoxField.Text = NegOrNothing & value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(value.fraction, numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = NegOrNothing & value.integerValue
                 End If
@@ -164,7 +164,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
                     End If
 
                     If PN.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
-                        dataTextBoxField.Text = NegOrNothing & PN.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(PN.fraction), numberOfDecimalPlaces)
+                        dataTextBoxField.Text = NegOrNothing & PN.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(PN.fraction, numberOfDecimalPlaces)
                     Else
                         dataTextBoxField.Text = NegOrNothing & PN.integerValue
                     End If
