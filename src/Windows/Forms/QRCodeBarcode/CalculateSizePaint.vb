@@ -157,8 +157,7 @@ Namespace Windows.Forms.QRCodeBarcode
                 Me.captionBottomSpacePixels = 0
             End If
 
-            Dim Xdim As Single = Me.X_Dimension * PixelResolution
-            Me.XDimensionPixels = Math.Round(Xdim, 0)
+            Me.XDimensionPixels = Math.Round(Me.X_Dimension * PixelResolution, 0)
 
             ' A module is at least 1 pixel, so a small X dimension at low resolution still draws
             ' something.
@@ -275,8 +274,7 @@ Namespace Windows.Forms.QRCodeBarcode
         ''' </summary>
         Friend Function GetFontDecentInPixels(ByVal FontToCheck As Font) As Integer
             Dim fntDecent As Integer = FontToCheck.FontFamily.GetCellDescent(FontStyle.Regular)
-            Dim Decent As Integer = CInt(Fix(FontToCheck.Size * fntDecent / FontToCheck.FontFamily.GetEmHeight(FontStyle.Regular)))
-            Return Decent
+            Return CInt(Fix(FontToCheck.Size * fntDecent / FontToCheck.FontFamily.GetEmHeight(FontStyle.Regular)))
         End Function
 
         Friend Function GetFontHeightPixels(ByVal inFont As Font, ByVal res As Single) As Integer
@@ -821,8 +819,7 @@ Namespace Windows.Forms.QRCodeBarcode
         Private Function getStringSize(ByVal grfx As Graphics, ByVal StrToMeasure As String, ByVal StrFont As Font) As SizeF
             Dim format As StringFormat = StringFormat.GenericTypographic
             Dim pnt As PointF = New PointF(0, 0)
-            Dim siz As SizeF = grfx.MeasureString(StrToMeasure, StrFont, pnt, format)
-            Return siz
+            Return grfx.MeasureString(StrToMeasure, StrFont, pnt, format)
         End Function
     End Class
 End Namespace
