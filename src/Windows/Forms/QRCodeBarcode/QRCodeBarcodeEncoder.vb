@@ -231,9 +231,9 @@ Namespace Windows.Forms.QRCodeBarcode
         Private Function CandidateVersions() As List(Of Integer)
             Dim list As New List(Of Integer)
             Dim first As Integer = CInt(version)
-            If first = 0 Then first = 1
-            For v As Integer = first To 40
-                If v <> 0 Then list.Add(v)
+            If first = Versions.AUTO Then first = Versions.V01
+            For v As Integer = first To Versions.V40
+                If v <> Versions.AUTO Then list.Add(v)
             Next
             Return list
         End Function
