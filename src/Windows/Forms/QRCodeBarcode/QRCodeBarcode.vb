@@ -339,9 +339,9 @@ Public Class QRCodeBarcode
                 'JPEG can't be transparent
                 Dim info As Imaging.ImageCodecInfo() = Imaging.ImageCodecInfo.GetImageEncoders()
                 ' Quality 100 is the highest JPEG quality setting.
-                Dim length As Integer = 100
+                Dim quality As Integer = 100
                 Dim encoderParams As System.Drawing.Imaging.EncoderParameters = New Imaging.EncoderParameters()
-                Dim encoderParam As Imaging.EncoderParameter = New Imaging.EncoderParameter(Imaging.Encoder.Quality, CLng(length))
+                Dim encoderParam As Imaging.EncoderParameter = New Imaging.EncoderParameter(Imaging.Encoder.Quality, CLng(quality))
                 encoderParams.Param(0) = encoderParam
                 mBmpPicture.Save(FileNameAndPath, info(1), encoderParams)
             Else

@@ -528,12 +528,12 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
         ''' digit, so 3.0, stored as 3. The work grows with N; an N of 0 returns 0 at once.
         ''' </summary>
         Public Function op_Multiply(ByVal pn As precisionNumber) As precisionNumber
-            Dim y As String
-            Dim wholeLeft, wholeRight, fractionLeft, fractionRight, nPositiveSign As String
+            Dim nPositiveSign As String
+            Dim wholeLeft, wholeRight, fractionLeft, fractionRight, lhsPositiveSign As String
             wholeLeft = integerValue
             fractionLeft = fraction
             If isPositive() = False Then
-                nPositiveSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+                lhsPositiveSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 If Str_Left(fractionLeft, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                     fractionLeft = Str_Right(fractionLeft, fractionLeft.Length - 1)
                 End If
@@ -545,7 +545,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             wholeRight = pn.integerValue
             fractionRight = pn.fraction
             If pn.isPositive = False Then
-                y = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+                nPositiveSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 If Str_Left(fractionRight, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                     fractionRight = Str_Right(fractionRight, fractionRight.Length - 1)
                 End If
@@ -595,8 +595,8 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
         ''' </summary>
         Private Function sumWholeNumbers(ByVal n1 As String, ByVal n2 As String) As String
             Dim tempSum As String = ""
-            Dim n1PositiveSign As String = ""
-            Dim n2PositiveSign As String = ""
+            Dim bigNumberSign As String = ""
+            Dim smallNumberSign As String = ""
             Dim bigNumber As String = ""
             Dim smallNumber As String = ""
             Dim nLeft As String, nRight As String
@@ -628,7 +628,7 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             If Str_Left(bigNumber, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                 bigNumberLength = bigNumber.Length - 1
                 bigNumber = Str_Right(bigNumber, bigNumberLength)
-                n1PositiveSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+                bigNumberSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             Else
                 bigNumberLength = bigNumber.Length
             End If
@@ -636,23 +636,23 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             If Str_Left(smallNumber, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                 smallNumberLength = smallNumber.Length - 1
                 smallNumber = Str_Right(smallNumber, smallNumberLength)
-                n2PositiveSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+                smallNumberSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             Else
                 smallNumberLength = smallNumber.Length
             End If
 
             'bigNumberLength and smallNumberLength are the length of the numbers. This is needed in this case because of costs of left/right getting number places.
 
-            Dim Carry As Boolean = False
-            Dim Negative As Boolean = False
-            Dim SmallNumberNegative As Boolean = False
+            Dim sameSign As Boolean = False
+            Dim carry As Boolean = False
+            Dim borrow As Boolean = False
 
-            If n1PositiveSign = n2PositiveSign Then
-                Carry = True
+            If bigNumberSign = smallNumberSign Then
+                sameSign = True
             End If
 
-            Dim currentNumberValue3 As Byte
-            Dim currentNumberValue4 As Byte
+            Dim bigDigit As Byte
+            Dim smallDigit As Byte
             Dim smallIndex As Integer = smallNumberLength + 1
 
             For i As Integer = bigNumberLength To 1 Step -1
@@ -660,54 +660,54 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
 
                 'current number finding here
                 If bigNumber.Substring(i - 1, 1) <> "" Then
-                    currentNumberValue3 = Convert.ToByte(bigNumber.Substring(i - 1, 1))
+                    bigDigit = Convert.ToByte(bigNumber.Substring(i - 1, 1))
                 Else
-                    currentNumberValue3 = 0
+                    bigDigit = 0
                 End If
 
                 If smallIndex < 1 Then
-                    currentNumberValue4 = 0
+                    smallDigit = 0
                 ElseIf smallNumber.Substring(smallIndex - 1, 1) <> "" Then
-                    currentNumberValue4 = Convert.ToByte(smallNumber.Substring(smallIndex - 1, 1))
+                    smallDigit = Convert.ToByte(smallNumber.Substring(smallIndex - 1, 1))
                 Else
-                    currentNumberValue4 = 0
+                    smallDigit = 0
                 End If
 
                 ' A pending borrow takes 1 from this digit; a 0 becomes 9 and passes the borrow
                 ' on.
-                If SmallNumberNegative = True Then
-                    If currentNumberValue3 = 0 Then
-                        currentNumberValue3 = 9
+                If borrow = True Then
+                    If bigDigit = 0 Then
+                        bigDigit = 9
                     Else
-                        currentNumberValue3 -= 1
-                        SmallNumberNegative = False
+                        bigDigit -= 1
+                        borrow = False
                     End If
                 End If
-                ' Negative holds the carry from the previous digit.
-                If Negative = True Then
-                    currentNumberValue3 += 1
-                    Negative = False
+                ' carry holds the carry from the previous digit.
+                If carry = True Then
+                    bigDigit += 1
+                    carry = False
                 End If
-                If Carry = True Then
-                    If currentNumberValue3 + currentNumberValue4 > 9 Then
-                        tempSum = Str_Right(Convert.ToString(currentNumberValue3 + currentNumberValue4), 1) & tempSum
-                        Negative = True
+                If sameSign = True Then
+                    If bigDigit + smallDigit > 9 Then
+                        tempSum = Str_Right(Convert.ToString(bigDigit + smallDigit), 1) & tempSum
+                        carry = True
                     Else
-                        tempSum = currentNumberValue3 + currentNumberValue4 & tempSum
+                        tempSum = bigDigit + smallDigit & tempSum
                     End If
-                ElseIf currentNumberValue4 > currentNumberValue3 Then
-                    tempSum = 10 + currentNumberValue3 - currentNumberValue4 & tempSum
-                    SmallNumberNegative = True
+                ElseIf smallDigit > bigDigit Then
+                    tempSum = 10 + bigDigit - smallDigit & tempSum
+                    borrow = True
                 Else
-                    tempSum = currentNumberValue3 - currentNumberValue4 & tempSum
+                    tempSum = bigDigit - smallDigit & tempSum
                 End If
             Next
             ' A carry out of the top digit adds a leading 1, so 9 + 1 gives "10".
-            If Negative = True Then
+            If carry = True Then
                 tempSum = "1" & tempSum
             End If
 
-            Return n1PositiveSign & tempSum
+            Return bigNumberSign & tempSum
         End Function
 
         ''' <summary>
