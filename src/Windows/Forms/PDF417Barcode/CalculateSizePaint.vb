@@ -535,7 +535,7 @@ Namespace Windows.Forms.PDF417Barcode
             ' This 1x1 bitmap only supplies a Graphics at the target resolution for measuring
             ' fonts.
             bm = New Bitmap(1, 1)
-            bm.SetResolution(CSng(resolution), CSng(resolution))
+            bm.SetResolution(resolution, resolution)
             grfx = Graphics.FromImage(bm)
 
             'Set Units
@@ -559,16 +559,16 @@ Namespace Windows.Forms.PDF417Barcode
                 ' The Bitmap constructor throws for sizes GDI+ cannot allocate. The catch then
                 ' returns an image of the message instead of the barcode.
                 bmpPicture = New Bitmap(CInt(Fix(CanvasSize.Width)), CInt(Fix(CanvasSize.Height)))
-                bmpPicture.SetResolution(CSng(resolution), CSng(resolution))
+                bmpPicture.SetResolution(resolution, resolution)
             Catch
                 Dim strError As String = "The pixel size of the image has been exceeded. Please reduce the values of either the Xdimension, or the Image Resolution."
-                Dim sHeight As Single = CSng(grfx.MeasureString(strError, captionFontBelow).Height)
-                Dim sWidth As Single = CSng(grfx.MeasureString(strError, captionFontBelow).Width)
+                Dim sHeight As Single = grfx.MeasureString(strError, captionFontBelow).Height
+                Dim sWidth As Single = grfx.MeasureString(strError, captionFontBelow).Width
                 grfx.Dispose()
                 measureBm.Dispose()
 
                 bm = New Bitmap(CInt(Fix(sWidth)), CInt(Fix(sHeight)))
-                bm.SetResolution(CSng(resolution), CSng(resolution))
+                bm.SetResolution(resolution, resolution)
                 grfx = Graphics.FromImage(bm)
 
                 'Set Units

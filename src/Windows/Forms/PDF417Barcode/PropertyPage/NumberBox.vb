@@ -112,7 +112,7 @@ Namespace Windows.Forms.PDF417Barcode.PropertyPage
             End If
             If Value.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                 ' The fraction is truncated, not rounded: with 3 places, 2.34567 shows as 2.345.
-                dataTextBoxField.Text = preSign & Value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(CType(Value.fraction, String), numberOfDecimalPlaces)
+                dataTextBoxField.Text = preSign & Value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Value.fraction, numberOfDecimalPlaces)
             Else
                 dataTextBoxField.Text = preSign & Value.integerValue
             End If
@@ -146,7 +146,7 @@ Namespace Windows.Forms.PDF417Barcode.PropertyPage
                     preSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 End If
                 If p.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
-                    dataTextBoxField.Text = preSign & p.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(CType(p.fraction, String), numberOfDecimalPlaces)
+                    dataTextBoxField.Text = preSign & p.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(p.fraction, numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = preSign & p.integerValue
                 End If
@@ -461,7 +461,7 @@ Public Class precisionNumber
         Next
 
         Dim n5 As String = Me.sumWholeNumbers(n4, n3)
-        n5 = Str_Left(n5, n5.Length - fPointLoc) & CStr(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator) & Str_Right(n5, fPointLoc)
+        n5 = Str_Left(n5, n5.Length - fPointLoc) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(n5, fPointLoc)
         Return New precisionNumber(n5)
     End Function
     Public Shadows Function op_Multiply(ByVal pn As precisionNumber) As precisionNumber
@@ -628,16 +628,16 @@ Public Class precisionNumber
                 If sum1 = 0 Then
                     ' A 0 cannot pay the borrow, so it becomes 9 and [next] stays set for the next
                     ' digit to the left.
-                    sum1 = CByte(9)
+                    sum1 = 9
                 Else
                     ' Any nonzero digit pays the borrow and ends it.
-                    sum1 = sum1 - CByte(1)
+                    sum1 = sum1 - 1
                     [next] = False
                 End If
             End If
             'deal with send from current flag
             If [char] Then
-                sum1 = sum1 + CByte(1)
+                sum1 = sum1 + 1
                 [char] = False
             End If
             If same Then
@@ -743,11 +743,11 @@ Public Class UnitConverter
                     Return value * 75.0F / 72.0F
                 Case Else
                     MessageBox.Show("Units Error - unsupported units type")
-                    Return CSng(0)
+                    Return 0
             End Select
         Catch ex As Exception
             Debugger.errorOut("UnitConverter:PointsToUnits", ex)
-            Return CSng(0)
+            Return 0
         End Try
     End Function
     'conversion factor from cm to points, change this constant to different values to account for reduced or magnified printer output.
@@ -765,12 +765,12 @@ Public Class UnitConverter
                     Return value * 72.0F / 75.0F
                 Case Else
                     MessageBox.Show("Units Error - unsupported units type")
-                    Return CSng(0)
+                    Return 0
             End Select
         Catch ex As Exception
 
             Debugger.errorOut("UnitConverter:UnitsToPoints", ex)
-            Return CSng(0)
+            Return 0
         End Try
     End Function
 End Class

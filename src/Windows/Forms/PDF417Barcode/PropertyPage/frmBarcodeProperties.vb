@@ -63,7 +63,7 @@ Partial Public Class frmBarcodeProperties
 
             ' Size
             If units = supportedUnits.inch Then
-                nbXDim.Text = CSng(CMToUnits(mBarcode.XDimensionCM, units) * 1000).ToString
+                nbXDim.Text = (CMToUnits(mBarcode.XDimensionCM, units) * 1000).ToString
                 lblXDimUnits.Text = "mils"
             Else
                 nbXDim.Text = CMToUnits(mBarcode.XDimensionCM, units).ToString
