@@ -137,9 +137,8 @@ Namespace Windows.Forms.PDF417Barcode
             ' PixelResolution is pixels per centimetre here, because CreateBitmap passes dpi /
             ' 2.54. Example: at 300 dpi that is 118.11 px/cm, and an X dimension of 0.03 cm gives
             ' 3.54, rounded to 4 px.
-            Dim tmpXDimensionPixels As Single = X_Dimension * PixelResolution
             ' Math.Round sends halves to the even neighbour, so 2.5 becomes 2.
-            XDimensionPixels = System.Math.Round(tmpXDimensionPixels, 0)
+            XDimensionPixels = System.Math.Round(X_Dimension * PixelResolution, 0)
             ' The width is held at one pixel or more so bars never vanish at low resolutions.
             If XDimensionPixels < 1 Then XDimensionPixels = 1
 
@@ -256,12 +255,7 @@ Namespace Windows.Forms.PDF417Barcode
         End Function
 
         Friend Function GetFontHeightPixels(ByVal inFont As Font, ByVal res As Single) As Integer
-            Dim FontDecentPixels As Integer, FontHeightPixels As Integer
-
-            FontHeightPixels = CInt(Fix(inFont.GetHeight(res)))
-            FontDecentPixels = GetFontDecentInPixels(inFont)
-
-            Return FontHeightPixels + FontDecentPixels
+            Return CInt(Fix(inFont.GetHeight(res))) + GetFontDecentInPixels(inFont)
         End Function
 
         Friend Sub SetCaptionFont(ByVal grfx As Graphics, ByVal fltResolution As Single)
