@@ -248,10 +248,10 @@ Namespace Windows.Forms.PDF417Barcode
         End Sub
 
         Friend Function GetFontDecentInPixels(ByVal FontToCheck As Font) As Integer
-            Dim b As Integer = FontToCheck.FontFamily.GetCellDescent(FontStyle.Regular)
+            Dim cellDescent As Integer = FontToCheck.FontFamily.GetCellDescent(FontStyle.Regular)
             ' Size is in the font's own unit, so the result is in pixels only for pixel fonts.
             ' Example: size 40 with a descent of a fifth of the em gives 8.
-            Return CInt(Fix(FontToCheck.Size * b / FontToCheck.FontFamily.GetEmHeight(FontStyle.Regular)))
+            Return CInt(Fix(FontToCheck.Size * cellDescent / FontToCheck.FontFamily.GetEmHeight(FontStyle.Regular)))
         End Function
 
         Friend Function GetFontHeightPixels(ByVal inFont As Font, ByVal res As Single) As Integer
@@ -718,7 +718,7 @@ Namespace Windows.Forms.PDF417Barcode
             If numberPDF417Columns = 0 Then numberColumnsNotInRange = True
 
             'Paint the barcode
-            Dim ii, iii As Integer, debugPattern As String = ""
+            Dim cluster, levelInfo As Integer, debugPattern As String = ""
 
             Dim debugTestArray(2, 647) As Integer
             Dim debugPixelCount As Integer = 0
@@ -730,13 +730,13 @@ Namespace Windows.Forms.PDF417Barcode
 
                 ' Rows cycle through clusters 0, 1 and 2. The cluster picks the PDF417_BITS table
                 ' and decides which indicator value goes on each side.
-                ii = i Mod 3
-                ' The three row indicator values are built from different inputs: iiB from the row
-                ' count, iii from the error correction level and the row count, and
+                cluster = i Mod 3
+                ' The three row indicator values are built from different inputs: rowInfo from the row
+                ' count, levelInfo from the error correction level and the row count, and
                 ' numberPDF417Columns - 1 from the column count. Example: 12 rows, 4 columns and
-                ' level 2 give iiB = 3, iii = 2 * 3 + 2 = 8, and 3.
-                iii = (PDF_ECLevel * 3) + ((runtimeRows - 1) Mod 3)
-                Dim iiB As Integer = (runtimeRows - 1) \ 3 'This is used to capture the last column bit at the end and the beginning of the row
+                ' level 2 give rowInfo = 3, levelInfo = 2 * 3 + 2 = 8, and 3.
+                levelInfo = (PDF_ECLevel * 3) + ((runtimeRows - 1) Mod 3)
+                Dim rowInfo As Integer = (runtimeRows - 1) \ 3 'This is used to capture the last column bit at the end and the beginning of the row
                 debugPixelCount = 1
 
                 Dim x, y As Integer
@@ -751,7 +751,7 @@ Namespace Windows.Forms.PDF417Barcode
                     debugPattern = "81111113"
                     For iv As Integer = 0 To 7
                         For y = 1 To AscW(debugPattern(iv)) - 48
-                            debugTestArray(ii, debugPixelCount) = x
+                            debugTestArray(cluster, debugPixelCount) = x
                             debugPixelCount += 1
                         Next
 
@@ -760,31 +760,31 @@ Namespace Windows.Forms.PDF417Barcode
                 End If
                 'the start pattern has 8 elements but is not in the table, so we need to produce it by this way.
                 If privDoPaint = True Then
-                    Select Case ii
+                    Select Case cluster
                         Case 0
                             ' The index adds 30 for every group of three rows. Example: row 4 is
-                            ' cluster 1 of group 1, so its left indicator reads entry 30 + iii.
-                            paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + iiB)), CurrentY, barHeightPixels)
+                            ' cluster 1 of group 1, so its left indicator reads entry 30 + levelInfo.
+                            paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + rowInfo)), CurrentY, barHeightPixels)
                         Case 1
-                            paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + iii)), CurrentY, barHeightPixels)
+                            paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + levelInfo)), CurrentY, barHeightPixels)
                         Case 2
-                            paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + numberPDF417Columns - 1)), CurrentY, barHeightPixels)
-                    End Select 'left ROW indicator (ii) 17 modules
+                            paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + numberPDF417Columns - 1)), CurrentY, barHeightPixels)
+                    End Select 'left ROW indicator (cluster) 17 modules
                 Else
                     x = 3
 
-                    Select Case ii
+                    Select Case cluster
                         Case 0
-                            debugPattern = toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + iiB))
+                            debugPattern = toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + rowInfo))
                         Case 1
-                            debugPattern = toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + iii))
+                            debugPattern = toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + levelInfo))
                         Case 2
-                            debugPattern = toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + numberPDF417Columns - 1))
+                            debugPattern = toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + numberPDF417Columns - 1))
                     End Select
 
                     For iv As Integer = 0 To 7
                         For y = 1 To AscW(debugPattern(iv)) - 48
-                            debugTestArray(ii, debugPixelCount) = x
+                            debugTestArray(cluster, debugPixelCount) = x
                             debugPixelCount += 1
                         Next
 
@@ -798,16 +798,16 @@ Namespace Windows.Forms.PDF417Barcode
                     For iv As Integer = 0 To numberPDF417Columns - 1
                         ' countARRcodewords is never reset per row, so iarrCodeWords must hold at
                         ' least runtimeRows * numberPDF417Columns entries, read row by row.
-                        paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(ii)(iarrCodeWords(countARRcodewords))), CurrentY, barHeightPixels) 'this will paint code words 17 modules x numberPDF417Columns
+                        paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(cluster)(iarrCodeWords(countARRcodewords))), CurrentY, barHeightPixels) 'this will paint code words 17 modules x numberPDF417Columns
                         countARRcodewords += 1
                     Next
                 Else
                     For iv As Integer = 0 To numberPDF417Columns - 1
                         x = 3
-                        debugPattern = toXSecuence(PDF417_BITS(ii)(iarrCodeWords(countARRcodewords)))
+                        debugPattern = toXSecuence(PDF417_BITS(cluster)(iarrCodeWords(countARRcodewords)))
                         For yy As Integer = 0 To 7
                             For y = 1 To AscW(debugPattern(yy)) - 48
-                                debugTestArray(ii, debugPixelCount) = x
+                                debugTestArray(cluster, debugPixelCount) = x
                                 debugPixelCount += 1
                             Next
                             x = 4 - x
@@ -820,13 +820,13 @@ Namespace Windows.Forms.PDF417Barcode
                     If privDoPaint = True Then
                         ' The right indicator uses the same three values as the left one, in a
                         ' shifted order per cluster.
-                        Select Case ii
+                        Select Case cluster
                             Case 0
-                                paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + numberPDF417Columns - 1)), CurrentY, barHeightPixels)
+                                paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + numberPDF417Columns - 1)), CurrentY, barHeightPixels)
                             Case 1
-                                paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + iiB)), CurrentY, barHeightPixels)
+                                paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + rowInfo)), CurrentY, barHeightPixels)
                             Case 2
-                                paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + iii)), CurrentY, barHeightPixels)
+                                paintCharWithHeight(g, "bwbwbwbw", toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + levelInfo)), CurrentY, barHeightPixels)
                         End Select
                         ' The widths 7+1+1+3+1+1+1+2+1 add up to the 18 modules: nine elements,
                         ' starting with a bar.
@@ -834,19 +834,19 @@ Namespace Windows.Forms.PDF417Barcode
                     Else
                         x = 3
 
-                        Select Case ii
+                        Select Case cluster
                             Case 0
-                                debugPattern = toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + numberPDF417Columns - 1))
+                                debugPattern = toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + numberPDF417Columns - 1))
                             Case 1
-                                debugPattern = toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + iiB))
+                                debugPattern = toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + rowInfo))
                             Case 2
-                                debugPattern = toXSecuence(PDF417_BITS(ii)(30 * (i \ 3) + iii))
+                                debugPattern = toXSecuence(PDF417_BITS(cluster)(30 * (i \ 3) + levelInfo))
                         End Select
 
                         'add last column byte
                         For iv As Integer = 0 To 7
                             For y = 1 To AscW(debugPattern(iv)) - 48
-                                debugTestArray(ii, debugPixelCount) = x
+                                debugTestArray(cluster, debugPixelCount) = x
                                 debugPixelCount += 1
                             Next
 
@@ -861,7 +861,7 @@ Namespace Windows.Forms.PDF417Barcode
 
                         For iv As Integer = 0 To 8
                             For y = 1 To AscW(debugPattern(iv)) - 48
-                                debugTestArray(ii, debugPixelCount) = x
+                                debugTestArray(cluster, debugPixelCount) = x
                                 debugPixelCount += 1
                             Next
 
@@ -877,12 +877,12 @@ Namespace Windows.Forms.PDF417Barcode
                         ' No stop pattern 2 modules
                         Dim xxx As Integer = 3
 
-                        debugTestArray(ii, debugPixelCount) = xxx
+                        debugTestArray(cluster, debugPixelCount) = xxx
                         debugPixelCount += 1
 
                         xxx = 4 - xxx
 
-                        debugTestArray(ii, debugPixelCount) = xxx
+                        debugTestArray(cluster, debugPixelCount) = xxx
                         debugPixelCount += 1
                     End If
                 End If
@@ -890,13 +890,13 @@ Namespace Windows.Forms.PDF417Barcode
                 ' Rows are stacked directly on each other with no gap.
                 CurrentY += barHeightPixels
                 If privDoPaint = False Then
-                    If ii = 2 OrElse i = runtimeRows - 1 Then
+                    If cluster = 2 OrElse i = runtimeRows - 1 Then
                         For jj As Integer = 1 To debugPixelCount - 1
                             If debugTestArray(0, jj) = 3 Then
-                                If ii = 0 Then
+                                If cluster = 0 Then
                                     ModuleCount.Append("4")
                                 ElseIf debugTestArray(1, jj) = 3 Then
-                                    If ii = 1 Then
+                                    If cluster = 1 Then
                                         ModuleCount.Append("6")
                                     ElseIf debugTestArray(2, jj) = 3 Then
                                         ModuleCount.Append("7")
@@ -904,7 +904,7 @@ Namespace Windows.Forms.PDF417Barcode
                                         ModuleCount.Append("6")
                                     End If
                                 Else
-                                    If ii = 1 Then
+                                    If cluster = 1 Then
                                         ModuleCount.Append("4")
                                     ElseIf debugTestArray(2, jj) = 3 Then
                                         ModuleCount.Append("5")
@@ -913,10 +913,10 @@ Namespace Windows.Forms.PDF417Barcode
                                     End If
                                 End If
                             Else
-                                If ii = 0 Then
+                                If cluster = 0 Then
                                     ModuleCount.Append("0")
                                 ElseIf debugTestArray(1, jj) = 3 Then
-                                    If ii = 1 Then
+                                    If cluster = 1 Then
                                         ModuleCount.Append("2")
                                     ElseIf debugTestArray(2, jj) = 3 Then
                                         ModuleCount.Append("3")
@@ -924,7 +924,7 @@ Namespace Windows.Forms.PDF417Barcode
                                         ModuleCount.Append("2")
                                     End If
                                 Else
-                                    If ii = 1 Then
+                                    If cluster = 1 Then
                                         ModuleCount.Append("0")
                                     ElseIf debugTestArray(2, jj) = 3 Then
                                         ModuleCount.Append("1")

@@ -475,14 +475,14 @@ Partial Public Class PDF417Barcode
             Return UserResolution
         End Get
         Set(ByVal Value As Resolutions)
-            Dim prevResolution As Boolean
-            prevResolution = False
+            Dim changed As Boolean
+            changed = False
             If Value = Resolutions.Printer AndAlso UserResolution <> Resolutions.Printer Then
-                prevResolution = True
+                changed = True
                 UserResolution = Value
                 RefreshPrinterDPI()
             ElseIf Value = Resolutions.Screen AndAlso UserResolution <> Resolutions.Screen Then
-                prevResolution = True
+                changed = True
                 UserResolution = Value
                 Dim tg As System.Drawing.Graphics = Me.CreateGraphics()
                 Dim dpi As Single = tg.DpiX
@@ -490,7 +490,7 @@ Partial Public Class PDF417Barcode
                 displayResolution = dpi / 2.54 '(in Centimeters)
                 currentResolution = dpi
             ElseIf Value = Resolutions.Custom AndAlso UserResolution <> Resolutions.Custom Then
-                prevResolution = True
+                changed = True
                 UserResolution = Value
                 If currentResolution = -1 Then
                     currentResolution = 96
@@ -498,7 +498,7 @@ Partial Public Class PDF417Barcode
             End If
 
             If doPaintEnabled Then
-                If prevResolution Then imagesValid = False
+                If changed Then imagesValid = False
             End If
         End Set
     End Property

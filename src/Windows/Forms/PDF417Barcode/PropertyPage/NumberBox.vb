@@ -565,8 +565,8 @@ Public Class precisionNumber
         Dim strBig As String = ""
         Dim strSmall As String = ""
         Dim i As Integer
-        Dim n3 As Integer
-        Dim n4 As Integer
+        Dim bigNumberLength As Integer
+        Dim smallNumberLength As Integer
 
         ' The result takes the sign of the larger magnitude, so subtraction always takes the
         ' smaller from the larger. Example "-25" and "100": the big string is "100" and the digits
@@ -580,84 +580,84 @@ Public Class precisionNumber
         End If
         If Str_Left(strBig, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
 
-            n3 = strBig.Length - 1
-            strBig = Str_Right(strBig, n3)
+            bigNumberLength = strBig.Length - 1
+            strBig = Str_Right(strBig, bigNumberLength)
             sign1 = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
         Else
-            n3 = strBig.Length
+            bigNumberLength = strBig.Length
         End If
 
         If Str_Left(strSmall, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
-            n4 = strSmall.Length - 1
-            strSmall = Str_Right(strSmall, n4)
+            smallNumberLength = strSmall.Length - 1
+            strSmall = Str_Right(strSmall, smallNumberLength)
             sign2 = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
         Else
-            n4 = strSmall.Length
+            smallNumberLength = strSmall.Length
         End If
         Dim same As Boolean = False
-        Dim [char] As Boolean = False
-        Dim [next] As Boolean = False
+        Dim carry As Boolean = False
+        Dim borrow As Boolean = False
         If sign1 = sign2 Then same = True
-        Dim sum1, sum2 As Integer
-        Dim j2 As Integer
-        j2 = n4 + 1
-        ' Works right to left over the larger magnitude's digits while j2 walks the smaller one in
-        ' step, reading 0 once it runs out. [char] carries 1 when the signs match and [next]
+        Dim bigDigit, smallDigit As Integer
+        Dim smallIndex As Integer
+        smallIndex = smallNumberLength + 1
+        ' Works right to left over the larger magnitude's digits while smallIndex walks the smaller one in
+        ' step, reading 0 once it runs out. carry carries 1 when the signs match and borrow
         ' borrows 1 when they differ. Example 58 + 67: 8+7=15 writes 5 and carries, 5+1+6=12
         ' writes 2 and carries, giving "125".
-        For i = n3 To 1 Step -1
-            j2 -= 1
+        For i = bigNumberLength To 1 Step -1
+            smallIndex -= 1
 
             If strBig.Substring(i - 1, 1) = "" Then
-                sum1 = 0
+                bigDigit = 0
             Else
-                sum1 = CByte(strBig.Substring(i - 1, 1))
+                bigDigit = CByte(strBig.Substring(i - 1, 1))
             End If
-            If j2 < 1 Then
-                sum2 = 0
+            If smallIndex < 1 Then
+                smallDigit = 0
             Else
-                If strSmall.Substring(j2 - 1, 1) = "" Then
-                    sum2 = 0
+                If strSmall.Substring(smallIndex - 1, 1) = "" Then
+                    smallDigit = 0
                 Else
-                    sum2 = CByte(strSmall.Substring(j2 - 1, 1))
+                    smallDigit = CByte(strSmall.Substring(smallIndex - 1, 1))
                 End If
             End If
-            'deal with resume from next flag
-            If [next] Then
+            'deal with resume from borrow flag
+            If borrow Then
                 'just got to the 9 
-                If sum1 = 0 Then
-                    ' A 0 cannot pay the borrow, so it becomes 9 and [next] stays set for the next
+                If bigDigit = 0 Then
+                    ' A 0 cannot pay the borrow, so it becomes 9 and borrow stays set for the next
                     ' digit to the left.
-                    sum1 = 9
+                    bigDigit = 9
                 Else
                     ' Any nonzero digit pays the borrow and ends it.
-                    sum1 = sum1 - 1
-                    [next] = False
+                    bigDigit = bigDigit - 1
+                    borrow = False
                 End If
             End If
             'deal with send from current flag
-            If [char] Then
-                sum1 = sum1 + 1
-                [char] = False
+            If carry Then
+                bigDigit = bigDigit + 1
+                carry = False
             End If
             If same Then
-                If sum1 + sum2 > 9 Then
-                    sum = Str_Right(System.Convert.ToString(sum1 + sum2), 1) & sum
-                    [char] = True
+                If bigDigit + smallDigit > 9 Then
+                    sum = Str_Right(System.Convert.ToString(bigDigit + smallDigit), 1) & sum
+                    carry = True
                 Else
-                    sum = CStr(sum1 + sum2) & sum
+                    sum = CStr(bigDigit + smallDigit) & sum
                 End If
             Else
-                If sum2 <= sum1 Then
-                    sum = CStr(sum1 - sum2) & sum
+                If smallDigit <= bigDigit Then
+                    sum = CStr(bigDigit - smallDigit) & sum
                 Else
-                    sum = CStr(10 + sum1 - sum2) & sum
-                    [next] = True
+                    sum = CStr(10 + bigDigit - smallDigit) & sum
+                    borrow = True
                 End If
             End If
         Next i
         ' A carry out of the leftmost digit adds a new leading digit.
-        If [char] Then sum = "1" & sum
+        If carry Then sum = "1" & sum
         Return sign1 + sum
     End Function
     Public ReadOnly Property integerValue() As String
