@@ -736,7 +736,7 @@ Namespace Windows.Forms.PDF417Barcode
                 ' numberPDF417Columns - 1 from the column count. Example: 12 rows, 4 columns and
                 ' level 2 give rowInfo = 3, levelInfo = 2 * 3 + 2 = 8, and 3.
                 levelInfo = (PDF_ECLevel * 3) + ((runtimeRows - 1) Mod 3)
-                Dim rowInfo As Integer = (runtimeRows - 1) \ 3 'This is used to capture the last column bit at the end and the beginning of the row
+                Dim rowInfo As Integer = (runtimeRows - 1) \ 3
                 debugPixelCount = 1
 
                 Dim x, y As Integer
