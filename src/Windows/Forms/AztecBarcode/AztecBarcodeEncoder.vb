@@ -381,15 +381,15 @@ Namespace Windows.Forms.AztecBarcode
                             c = 256
                             xin += 1
                         End If
-                        If c = AscW(CType(".", Char)) AndAlso dataToEncode.Chars(xin) = " "c Then
+                        If c = AscW("."c) AndAlso dataToEncode.Chars(xin) = " "c Then
                             c = 257
                             xin += 1
                         End If
-                        If c = AscW(CType(",", Char)) AndAlso dataToEncode.Chars(xin) = " "c Then
+                        If c = AscW(","c) AndAlso dataToEncode.Chars(xin) = " "c Then
                             c = 258
                             xin += 1
                         End If
-                        If c = AscW(CType(":", Char)) AndAlso dataToEncode.Chars(xin) = " "c Then
+                        If c = AscW(":"c) AndAlso dataToEncode.Chars(xin) = " "c Then
                             c = 259
                             xin += 1
                         End If
@@ -482,8 +482,8 @@ Namespace Windows.Forms.AztecBarcode
                                         If (c >= 58) AndAlso (c <= 63) Then Return c - 58 + 22
                                         If c = 91 Then Return 28
                                         If c = 93 Then Return 29
-                                        If c = AscW(CType("{", Char)) Then Return 30
-                                        If c = AscW(CType("}", Char)) Then Return 31
+                                        If c = AscW("{"c) Then Return 30
+                                        If c = AscW("}"c) Then Return 31
                                     Else
                                         Return 2
                                     End If

@@ -60,7 +60,7 @@ Namespace Windows.Forms.AztecBarcode
                 Return retVal
             End Get
             Set(ByVal Value As Single)
-                Me.topMarginCM = CType(Value, Single)
+                Me.topMarginCM = Value
             End Set
         End Property
         ''' <summary>
@@ -74,7 +74,7 @@ Namespace Windows.Forms.AztecBarcode
                 Return retVal
             End Get
             Set(ByVal Value As Single)
-                Me.leftMarginCM = CType(Value, Single)
+                Me.leftMarginCM = Value
             End Set
         End Property
         ''' <summary>
@@ -115,11 +115,11 @@ Namespace Windows.Forms.AztecBarcode
                 ' Values below 0.0001 cm are ignored, and the mils value is recomputed from the
                 ' unchanged cm value.
                 If Value >= 0.0001 Then
-                    X_Dimension = CType(Value, Single)
-                    X_Dimension_Mils = CType(Value / 0.00254F, Single)
+                    X_Dimension = Value
+                    X_Dimension_Mils = Value / 0.00254F
                 Else
                     X_Dimension = oldVal
-                    X_Dimension_Mils = CType(X_Dimension / 0.00254F, Single)
+                    X_Dimension_Mils = X_Dimension / 0.00254F
                 End If
             End Set
         End Property
@@ -139,7 +139,7 @@ Namespace Windows.Forms.AztecBarcode
                 ' Values outside 0 to 3 are ignored without an exception, and the previous spacing
                 ' stays.
                 If Value >= 0 AndAlso Value <= 3 Then
-                    captionBottomSpace = CType(Value, Single)
+                    captionBottomSpace = Value
                 Else
                     captionBottomSpace = oldCaptionSpace
                 End If
@@ -159,7 +159,7 @@ Namespace Windows.Forms.AztecBarcode
             Set(ByVal Value As Single)
                 Dim oldCaptionSpace As Single = captionTopSpace
                 If Value >= 0 AndAlso Value <= 3 Then
-                    captionTopSpace = CType(Value, Single)
+                    captionTopSpace = Value
                 Else
                     captionTopSpace = oldCaptionSpace
                 End If
@@ -204,11 +204,11 @@ Namespace Windows.Forms.AztecBarcode
 
             ' These fields receive inches, not pixels: cm / 2.54, so 0.2 cm becomes about 0.0787.
             ' Nothing is rounded or clamped here.
-            captionTopSpacePixels = CType(captionTopSpace / 2.54F, Single)
-            captionBottomSpacePixels = CType(captionBottomSpace / 2.54F, Single)
-            XDimensionPixels = CType(X_Dimension / 2.54F, Single)
-            topMarginPixels = CType(topMarginCM / 2.54F, Single)
-            leftMarginPixels = CType(leftMarginCM / 2.54F, Single)
+            captionTopSpacePixels = captionTopSpace / 2.54F
+            captionBottomSpacePixels = captionBottomSpace / 2.54F
+            XDimensionPixels = X_Dimension / 2.54F
+            topMarginPixels = topMarginCM / 2.54F
+            leftMarginPixels = leftMarginCM / 2.54F
         End Sub
         ''' <summary>
         ''' Returns the pixels required to draw an above top caption if it exists
@@ -308,7 +308,7 @@ Namespace Windows.Forms.AztecBarcode
 
             ' So, to calculate the descent of the font, multiply the font size 
             ' by the font descent and divide by the font em Height.  
-            Return CType(Fix((CType(FontToCheck.Size, Single) * fontDesent) / FontToCheck.FontFamily.GetEmHeight(System.Drawing.FontStyle.Regular)), Integer)
+            Return CType(Fix((FontToCheck.Size * fontDesent) / FontToCheck.FontFamily.GetEmHeight(System.Drawing.FontStyle.Regular)), Integer)
         End Function
         Friend Function GetFontHeightPixels(ByVal inFont As Font, ByVal res As Single) As Integer
 
@@ -415,7 +415,7 @@ Namespace Windows.Forms.AztecBarcode
 
             ' Truncates toward zero: 0.2567 with 1000 gives Fix(256.7) = 256, then 0.256. Negative
             ' values also lose digits toward zero, so -0.2567 gives -0.256.
-            Return CType(CType(Fix(val * divI), Integer), Single) / divF
+            Return CType(Fix(val * divI), Integer) / divF
         End Function
         Friend Sub DrawTopCaption(ByVal grfx As System.Drawing.Graphics)
 

@@ -218,12 +218,12 @@ Partial Public Class frmBarcodeProperties
                 If units = MidaDex.supportedUnits.inch Then
                     ' In inches the X dimension is shown in mils, thousandths of an inch. Example:
                     ' 0.0254 cm is 0.01 in, shown as 10.
-                    Me.nbAztecXDim.Text = CSng(CMToUnits(CSng(mBarcode.XDimensionCM), units) * 1000).ToString
+                    Me.nbAztecXDim.Text = (CMToUnits(mBarcode.XDimensionCM, units) * 1000).ToString
                 Else
-                    Me.nbAztecXDim.Text = CMToUnits(CSng(mBarcode.XDimensionCM), units).ToString
+                    Me.nbAztecXDim.Text = CMToUnits(mBarcode.XDimensionCM, units).ToString
                 End If
-                Me.nbAztecLeftMargin.Text = CMToUnits(CSng(mBarcode.LeftMarginCM), units).ToString
-                Me.nbAztecTopMargin.Text = CMToUnits(CSng(mBarcode.TopMarginCM), units).ToString
+                Me.nbAztecLeftMargin.Text = CMToUnits(mBarcode.LeftMarginCM, units).ToString
+                Me.nbAztecTopMargin.Text = CMToUnits(mBarcode.TopMarginCM, units).ToString
 
                 If units = MidaDex.supportedUnits.inch Then
                     Me.lblAztecXDimUnits.Text = "mils"
@@ -385,8 +385,8 @@ Partial Public Class frmBarcodeProperties
         lblTopCaptionSpaceUnit.Text = UnitConverter.UnitsName(units)
 
         If units = MidaDex.supportedUnits.inch Then
-            Me.nbUpperSpace.Text = CMToUnits(CSng(mBarcode.CaptionTopSpace), units).ToString
-            Me.nbBottomSpace.Text = CMToUnits(CSng(mBarcode.CaptionBottomSpace), units).ToString
+            Me.nbUpperSpace.Text = CMToUnits(mBarcode.CaptionTopSpace, units).ToString
+            Me.nbBottomSpace.Text = CMToUnits(mBarcode.CaptionBottomSpace, units).ToString
         Else
             Me.nbUpperSpace.Text = mBarcode.CaptionTopSpace.ToString
             Me.nbBottomSpace.Text = mBarcode.CaptionBottomSpace.ToString
@@ -401,15 +401,15 @@ Partial Public Class frmBarcodeProperties
             tmpAlignment = "Right"
         End If
 
-        index = cboBottomAlignment.FindString(CStr(tmpAlignment))
+        index = cboBottomAlignment.FindString(tmpAlignment)
         cboBottomAlignment.SelectedIndex = index
 
         lblBottomCaptionColor.ForeColor = mBarcode.CaptionBottomColor
         lblBottomCaptionColor.BackColor = mBarcode.CaptionBottomColor
         ' Caption spaces are stored in centimetres, and apply_CaptionProperties converts back with
         ' UnitsToCM, so this conversion is used for every unit.
-        Me.nbBottomSpace.Text = CMToUnits(CSng(mBarcode.CaptionBottomSpace), units).ToString
-        toolTip1.SetToolTip(cmdCaptionFontBottom, "Currently bottom caption font is " & CStr((mBarcode.CaptionFontBelow.Name)) & ", " & CStr(mBarcode.CaptionFontBelow.Size))
+        Me.nbBottomSpace.Text = CMToUnits(mBarcode.CaptionBottomSpace, units).ToString
+        toolTip1.SetToolTip(cmdCaptionFontBottom, "Currently bottom caption font is " & mBarcode.CaptionFontBelow.Name & ", " & CStr(mBarcode.CaptionFontBelow.Size))
 
         Me.txtUpperCaption.Text = mBarcode.CaptionAbove
         tmpAlignment = mBarcode.CaptionTopAlignment.ToString()
@@ -418,12 +418,12 @@ Partial Public Class frmBarcodeProperties
         ElseIf tmpAlignment = "Far" Then
             tmpAlignment = "Right"
         End If
-        index = cboUpperAlignment.FindString(CStr(tmpAlignment))
+        index = cboUpperAlignment.FindString(tmpAlignment)
         cboUpperAlignment.SelectedIndex = index
         lblUpperCaptionColor.ForeColor = mBarcode.CaptionTopColor
         lblUpperCaptionColor.BackColor = mBarcode.CaptionTopColor
-        Me.nbUpperSpace.Text = CMToUnits(CSng(mBarcode.CaptionTopSpace), units).ToString
-        toolTip1.SetToolTip(cmdUpperCaptionFont, "Currently upper caption font is " & CStr((mBarcode.CaptionFontAbove.Name)) & ", " & CStr(mBarcode.CaptionFontAbove.Size))
+        Me.nbUpperSpace.Text = CMToUnits(mBarcode.CaptionTopSpace, units).ToString
+        toolTip1.SetToolTip(cmdUpperCaptionFont, "Currently upper caption font is " & mBarcode.CaptionFontAbove.Name & ", " & CStr(mBarcode.CaptionFontAbove.Size))
     End Sub
 
     'Hide the window when closing
@@ -564,7 +564,7 @@ Partial Public Class frmBarcodeProperties
         ' the barcode's own font.
         If TopFont Is Nothing = False Then
             mBarcode.CaptionFontAbove = TopFont
-            toolTip1.SetToolTip(cmdUpperCaptionFont, "Currently top caption font is " & CStr((mBarcode.CaptionFontAbove.Name)) & ", " & CStr(mBarcode.CaptionFontAbove.Size))
+            toolTip1.SetToolTip(cmdUpperCaptionFont, "Currently top caption font is " & mBarcode.CaptionFontAbove.Name & ", " & CStr(mBarcode.CaptionFontAbove.Size))
         End If
 
         mBarcode.CaptionBelow = txtBottomCaption.Text
@@ -583,7 +583,7 @@ Partial Public Class frmBarcodeProperties
 
         If BottomFont Is Nothing = False Then
             mBarcode.CaptionFontBelow = BottomFont
-            toolTip1.SetToolTip(cmdCaptionFontBottom, "Currently bottom caption font is " & CStr((mBarcode.CaptionFontBelow.Name)) & ", " & CStr(mBarcode.CaptionFontBelow.Size))
+            toolTip1.SetToolTip(cmdCaptionFontBottom, "Currently bottom caption font is " & mBarcode.CaptionFontBelow.Name & ", " & CStr(mBarcode.CaptionFontBelow.Size))
         End If
 
     End Sub
@@ -606,12 +606,12 @@ Partial Public Class frmBarcodeProperties
     'Converts a value in centimeters to another unit of measure
     Private Function CMToUnits(ByVal cmValue As Single, ByVal units As supportedUnits) As Single
         ' The conversion goes through points. Example: 2.54 cm is 72 pt, which is 1 in.
-        Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(cmValue), supportedUnits.cm), units)
+        Return UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(cmValue, supportedUnits.cm), units)
     End Function
 
     'Converts any unit of measure to centimeters, rounded to 4 places: the control truncates its sizes, so 0.19999 cm would stay 0.199
     Private Function UnitsToCM(ByVal unitsValue As Single, ByVal units As supportedUnits) As Single
-        Return CSng(Math.Round(UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(CSng(unitsValue), units), MidaDex.supportedUnits.cm), 4))
+        Return CSng(Math.Round(UnitConverter.PointsToUnits(UnitConverter.UnitsToPoints(unitsValue, units), MidaDex.supportedUnits.cm), 4))
 
     End Function
 
@@ -635,7 +635,7 @@ Partial Public Class frmBarcodeProperties
         ' This is stored even when the dialog is cancelled, because the dialog then still holds
         ' the barcode's font. The tooltip names the barcode's font, which changes only on Apply.
         TopFont = fontDialog1.Font
-        toolTip1.SetToolTip(cmdUpperCaptionFont, "Sets the font of the top caption. Currently font is " & CStr((mBarcode.CaptionFontAbove.Name)) & ", " & CStr(mBarcode.CaptionFontAbove.Size))
+        toolTip1.SetToolTip(cmdUpperCaptionFont, "Sets the font of the top caption. Currently font is " & mBarcode.CaptionFontAbove.Name & ", " & CStr(mBarcode.CaptionFontAbove.Size))
     End Sub
 
     Private Sub cmdSetLowerColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
@@ -651,7 +651,7 @@ Partial Public Class frmBarcodeProperties
         fontDialog1.ShowDialog()
 
         BottomFont = fontDialog1.Font
-        toolTip1.SetToolTip(cmdCaptionFontBottom, "Sets the font of the bottom caption. Currently font is " & CStr((mBarcode.CaptionFontBelow.Name)) & ", " & CStr(mBarcode.CaptionFontBelow.Size))
+        toolTip1.SetToolTip(cmdCaptionFontBottom, "Sets the font of the bottom caption. Currently font is " & mBarcode.CaptionFontBelow.Name & ", " & CStr(mBarcode.CaptionFontBelow.Size))
     End Sub
 
     'Keeps the buttons in position after resizing (no effect after designer view is closed)
