@@ -279,7 +279,6 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         Private Sub SwitchSets(ByVal src As Integer, ByVal des As Integer)
             Dim inc As Char() = New Char(4) {}
-            Dim istr As String
             Dim shft As String()() = New String(5)() {}
 
             shft(0) = New String() {"", "L", "M", "MP", "D", "B"}
@@ -293,8 +292,7 @@ Namespace Windows.Forms.AztecBarcode
             pat(des) = pat(src)
 
             If ndat(src) <> 0 Then
-                istr = ndat(src).ToString()
-                pat(des) = pat(des) & istr
+                pat(des) = pat(des) & ndat(src).ToString()
             End If
             pat(des) = pat(des) & s(des)
             ndat(des) = 0
@@ -307,12 +305,10 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         Private Sub SwitchShift(ByVal cset As Integer, ByVal s As String, ByVal v As Integer)
             Dim inc As Char() = New Char(4) {}
-            Dim istr As String
             fpat(cset) = pat(cset)
 
             If ndat(cset) <> 0 Then
-                istr = ndat(cset).ToString()
-                fpat(cset) = fpat(cset) & istr
+                fpat(cset) = fpat(cset) & ndat(cset).ToString()
             End If
             fpat(cset) = fpat(cset) & s
             fndat(cset) = 0
@@ -536,7 +532,6 @@ Namespace Windows.Forms.AztecBarcode
             Dim c As Integer = 0
             Dim k As Integer
             Dim newx As Integer
-            Dim istr As String
             Dim mapping As Integer()() = New Integer(5)() {}
 
             ' mapping(i)(j) is the latch cost in bits from set i to set j and matches the latch
@@ -672,8 +667,7 @@ Namespace Windows.Forms.AztecBarcode
                 j = 0
             Else
                 If ndat(j) <> 0 Then
-                    istr = ndat(j).ToString()
-                    pat(j) = pat(j) & istr
+                    pat(j) = pat(j) & ndat(j).ToString()
                 End If
                 Dim ib As Char() = New Char(2047) {}
                 ib = pat(j).ToCharArray()
@@ -1173,7 +1167,6 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         Private Function ReedSolomon() As Integer
             Dim i, j, k As Integer
-            Dim tmp As Integer = 0
             Dim check As Integer() = New Integer(ncheck) {}
             log(0) = 1 - gfield
             alog(0) = 1
@@ -1185,7 +1178,6 @@ Namespace Windows.Forms.AztecBarcode
 
                 log(alog(i)) = i
             Next
-            tmp = 1
             For i = 1 To ncheck
                 check(i) = 0
             Next
@@ -1218,7 +1210,7 @@ Namespace Windows.Forms.AztecBarcode
                 Next
             Next
 
-            Return tmp
+            Return 1
 
         End Function
 

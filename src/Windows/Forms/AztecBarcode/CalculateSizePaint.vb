@@ -56,8 +56,7 @@ Namespace Windows.Forms.AztecBarcode
             Get
                 ' Only the getter truncates; the full value is kept, so setting 0.23456 reads back
                 ' as 0.234 while sizes are still computed from 0.23456.
-                Dim retVal As Single = getDeci(topMarginCM, 1000, 1000)
-                Return retVal
+                Return getDeci(topMarginCM, 1000, 1000)
             End Get
             Set(ByVal Value As Single)
                 Me.topMarginCM = Value
@@ -70,8 +69,7 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         Friend Property inLeftMarginCM() As Single
             Get
-                Dim retVal As Single = getDeci(leftMarginCM, 1000, 1000)
-                Return retVal
+                Return getDeci(leftMarginCM, 1000, 1000)
             End Get
             Set(ByVal Value As Single)
                 Me.leftMarginCM = Value
@@ -84,8 +82,7 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         Friend Property inXDimensionMILS() As Single
             Get
-                Dim retVal As Single = getDeci(X_Dimension_Mils, 10000, 10000)
-                Return retVal
+                Return getDeci(X_Dimension_Mils, 10000, 10000)
             End Get
             Set(ByVal Value As Single)
                 Dim oldXmils As Single = X_Dimension_Mils
@@ -107,8 +104,7 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         Friend Property inXDimensionCM() As Single
             Get
-                Dim retVal As Single = getDeci(X_Dimension, 10000, 10000)
-                Return retVal
+                Return getDeci(X_Dimension, 10000, 10000)
             End Get
             Set(ByVal Value As Single)
                 Dim oldVal As Single = X_Dimension
@@ -131,8 +127,7 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         Friend Property inCaptionBottomSpace() As Single
             Get
-                Dim retVal As Single = getDeci(captionBottomSpace, 100, 100)
-                Return retVal
+                Return getDeci(captionBottomSpace, 100, 100)
             End Get
             Set(ByVal Value As Single)
                 Dim oldCaptionSpace As Single = captionBottomSpace
@@ -153,8 +148,7 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         Friend Property inCaptionTopSpace() As Single
             Get
-                Dim retVal As Single = getDeci(captionTopSpace, 100, 100)
-                Return retVal
+                Return getDeci(captionTopSpace, 100, 100)
             End Get
             Set(ByVal Value As Single)
                 Dim oldCaptionSpace As Single = captionTopSpace
@@ -170,7 +164,6 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         ''' <param name="PixelResolution">pixel resolution measured in cm or inches. If only the screen is drawn the resolution is 37.8 pixels/cm (96 pixels/inch)</param>
         Friend Sub CalculateSizesPixels(ByVal PixelResolution As Single)
-            Dim bcCord As Single
 
             ' Math.Round rounds halves to the nearest even number, so 23.5 becomes 24 but 22.5
             ' becomes 22.
@@ -185,8 +178,7 @@ Namespace Windows.Forms.AztecBarcode
 
             ' Example: 300 dpi gives 118.11 px/cm, so a 0.06 cm module is 7.09 and rounds to 7 px.
             ' The minimum of 1 px keeps the matrix from collapsing at low resolutions.
-            bcCord = X_Dimension * PixelResolution
-            XDimensionPixels = CType(Math.Round(bcCord, 0), Single)
+            XDimensionPixels = CType(Math.Round(X_Dimension * PixelResolution, 0), Single)
             If XDimensionPixels < 1 Then
                 XDimensionPixels = 1
             End If
