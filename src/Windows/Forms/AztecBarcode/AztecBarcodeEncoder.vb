@@ -691,17 +691,17 @@ Namespace Windows.Forms.AztecBarcode
         ''' 8 up to 2046, 10 up to 10234, else 12. For 500 bits this gives 500 - 500 Mod 8 = 496.
         ''' </summary>
         Private Shared Function BitCapacity(ByVal nbits As Integer) As Integer
-            Dim leftover As Integer
+            Dim codewordBits As Integer
             If nbits <= 382 Then
-                leftover = 6
+                codewordBits = 6
             ElseIf nbits <= 2046 Then
-                leftover = 8
+                codewordBits = 8
             ElseIf nbits <= 10234 Then
-                leftover = 10
+                codewordBits = 10
             Else
-                leftover = 12
+                codewordBits = 12
             End If
-            Return (nbits - (nbits Mod leftover))
+            Return (nbits - (nbits Mod codewordBits))
 
         End Function
 
@@ -711,7 +711,7 @@ Namespace Windows.Forms.AztecBarcode
         ''' success nwords holds the total bits in the layers.
         ''' </summary>
         Private Function FindSize() As Integer
-            Dim tmp As Integer
+            Dim bitsNeeded As Integer
 
             ' Each symbol in a sequence gets an even share plus 20 bits, and msgApp adds 10 bits
             ' plus 5 per character. symmax, 10 less than this, is the bit budget BestPattern gives
@@ -727,32 +727,32 @@ Namespace Windows.Forms.AztecBarcode
             nlayers = 0
             core = 0
 
-            ' tmp is the number of bits needed including checks. At level 0 it is (ndata + 18) /
+            ' bitsNeeded is the number of bits needed including checks. At level 0 it is (ndata + 18) /
             ' 0.77, so 100 bits need 153. Otherwise checks are ecLevel percent of the total,
             ' rounded up: level 23 with 100 bits adds (2300 + 76) \ 77 = 30, giving 130.
             If ecLevel < 100 Then
                 If 0 = ecLevel Then
-                    tmp = CInt(Fix(CSng(ndata + 18) / 0.77))
+                    bitsNeeded = CInt(Fix(CSng(ndata + 18) / 0.77))
                 Else
-                    tmp = ndata + ((ecLevel * ndata) + 99 - ecLevel) \ (100 - ecLevel)
+                    bitsNeeded = ndata + ((ecLevel * ndata) + 99 - ecLevel) \ (100 - ecLevel)
 
                 End If
 
-                ' Compact form is used when tmp is at most 102, or when none of these apply:
-                ' reader initialization, ndata over 512, or tmp over 608. Compact layer n holds (n
+                ' Compact form is used when bitsNeeded is at most 102, or when none of these apply:
+                ' reader initialization, ndata over 512, or bitsNeeded over 608. Compact layer n holds (n
                 ' + 2) * 32 + 8 bits, so the running totals are 104, 240, 408 and 608.
-                If Not ((readerIni OrElse ndata > 512 OrElse tmp > 608) AndAlso tmp > 102) Then
+                If Not ((readerIni OrElse ndata > 512 OrElse bitsNeeded > 608) AndAlso bitsNeeded > 102) Then
                     Do
                         nlayers += 1
                         nwords = nwords + ((nlayers + 2) * 32) + 8
-                    Loop While BitCapacity(nwords) < tmp
+                    Loop While BitCapacity(nwords) < bitsNeeded
                 Else
                     ' Full layer n holds (n + 3) * 32 bits. More than 32 layers fails, and so does
                     ' more than 22 with reader initialization.
                     Do
                         nlayers += 1
                         nwords = nwords + ((nlayers + 3) * 32)
-                    Loop While BitCapacity(nwords) < tmp
+                    Loop While BitCapacity(nwords) < bitsNeeded
 
                     If Not ((readerIni OrElse nlayers > 32) AndAlso nlayers > 22) Then
                         core = 1
@@ -1522,11 +1522,11 @@ Namespace Windows.Forms.AztecBarcode
             Dim dsave As Integer
             Dim tmpS As String = " "
             Dim tmpID As String = ""
-            Dim tmp1 As String
-            Dim tmp2 As Integer
+            Dim firstLetter As String
+            Dim secondLetterCode As Integer
 
             Dim ecLevelSave As Integer = ecLevel
-            Dim ibac As Integer() = Nothing
+            Dim bitmap As Integer() = Nothing
 
             For i = 0 To sah.Length - 1
                 sah(i) = ControlChars.NullChar
@@ -1582,11 +1582,11 @@ Namespace Windows.Forms.AztecBarcode
                                 Next
                             End If
 
-                            tmp1 = tmpID.Chars(0).ToString
-                            tmp2 = AscW(tmpID.Chars(1))
-                            tmp2 = tmp2 + (numOfSymbols - 1)
+                            firstLetter = tmpID.Chars(0).ToString
+                            secondLetterCode = AscW(tmpID.Chars(1))
+                            secondLetterCode = secondLetterCode + (numOfSymbols - 1)
 
-                            tmpID = tmp1 & ChrW(tmp2)
+                            tmpID = firstLetter & ChrW(secondLetterCode)
 
 
                             For j = 0 To sah.Length - 1
@@ -1669,7 +1669,7 @@ Namespace Windows.Forms.AztecBarcode
             End If
 
             ' Here err is FindSize's byte count, or 0 after a failure.
-            ibac = New Integer(err - 1) {}
+            bitmap = New Integer(err - 1) {}
             If (err <> 0) AndAlso (fill <> 0) Then
 
                 If nlayers <> 0 Then
@@ -1707,11 +1707,11 @@ Namespace Windows.Forms.AztecBarcode
                             Next
                         End If
 
-                        tmp1 = tmpID.Chars(0).ToString
-                        tmp2 = AscW(tmpID.Chars(1))
-                        tmp2 = tmp2 + (numOfSymbols - 1)
+                        firstLetter = tmpID.Chars(0).ToString
+                        secondLetterCode = AscW(tmpID.Chars(1))
+                        secondLetterCode = secondLetterCode + (numOfSymbols - 1)
 
-                        tmpID = tmp1 & ChrW(tmp2)
+                        tmpID = firstLetter & ChrW(secondLetterCode)
 
 
                         For j = 0 To sah.Length - 1
@@ -1752,20 +1752,20 @@ Namespace Windows.Forms.AztecBarcode
                             HLEncode()
                             If 0 <> ReedSolomon() Then
 
-                                CreateBitMap(ibac)
+                                CreateBitMap(bitmap)
 
                                 centerx += rows + 1
                                 'edit character postion that will be encoded for next symbol
-                                Dim insertIntoPos As Integer = 0
+                                Dim headerLetterCode As Integer = 0
                                 Dim tx As Integer = 0
                                 For tx = 0 To sah.Length - 1
 
                                     If sah(tx) = ControlChars.NullChar Then
                                         ' tx - 2 is the first of the two header letters, which
                                         ' counts up per symbol.
-                                        insertIntoPos = AscW(sah(tx - 2))
-                                        insertIntoPos += 1
-                                        sah(tx - 2) = ChrW(insertIntoPos)
+                                        headerLetterCode = AscW(sah(tx - 2))
+                                        headerLetterCode += 1
+                                        sah(tx - 2) = ChrW(headerLetterCode)
                                         Exit For
                                     End If
                                 Next
@@ -1786,14 +1786,14 @@ Namespace Windows.Forms.AztecBarcode
                 End If
                 If 0 <> err Then
 
-                    CreateBitMap(ibac)
+                    CreateBitMap(bitmap)
                 End If
 
             End If
 
             ecLevel = ecLevelSave
 
-            Return ibac
+            Return bitmap
         End Function
 
         ''' <summary>

@@ -328,12 +328,12 @@ Namespace Windows.Forms.AztecBarcode
                 ' The font size is treated as points and turned into pixels: size 10 gives 72 / 10
                 ' = 7.2, 96 / 7.2 = 13.33, and at 300 dpi the factor 300 / 96 = 3.125 gives 41.67,
                 ' truncated to 41 px. Below 96 dpi the factor is held at 1.
-                Dim fltPixelsPerInch As Single = CType(Fix(96.0! / intSizeAsInches * itemResAdj), Integer)
+                Dim fontSizeInPixels As Single = CType(Fix(96.0! / intSizeAsInches * itemResAdj), Integer)
 
                 Try
-                    actualCaptionFontAbove = New Font(captionFontAbove.Name, fltPixelsPerInch, captionFontAbove.Style, GraphicsUnit.Pixel)
+                    actualCaptionFontAbove = New Font(captionFontAbove.Name, fontSizeInPixels, captionFontAbove.Style, GraphicsUnit.Pixel)
                 Catch
-                    actualCaptionFontAbove = New Font("Arial", fltPixelsPerInch, GraphicsUnit.Pixel)
+                    actualCaptionFontAbove = New Font("Arial", fontSizeInPixels, GraphicsUnit.Pixel)
                 End Try
 
 
@@ -374,12 +374,12 @@ Namespace Windows.Forms.AztecBarcode
                 Dim intSizeAsInches As Single = 72.0! / intSize
                 Dim itemResAdj As Single = (fltResolution / 96.0!)
                 If itemResAdj < 1 Then itemResAdj = 1
-                Dim fltPixelsPerInch As Single = CType(Fix(96.0! / intSizeAsInches * itemResAdj), Integer)
+                Dim fontSizeInPixels As Single = CType(Fix(96.0! / intSizeAsInches * itemResAdj), Integer)
 
                 Try
-                    actualCaptionFontBelow = New Font(captionFontBelow.Name, fltPixelsPerInch, captionFontBelow.Style, GraphicsUnit.Pixel)
+                    actualCaptionFontBelow = New Font(captionFontBelow.Name, fontSizeInPixels, captionFontBelow.Style, GraphicsUnit.Pixel)
                 Catch
-                    actualCaptionFontBelow = New Font("Arial", fltPixelsPerInch, GraphicsUnit.Pixel)
+                    actualCaptionFontBelow = New Font("Arial", fontSizeInPixels, GraphicsUnit.Pixel)
                 End Try
 
 
@@ -592,9 +592,9 @@ Namespace Windows.Forms.AztecBarcode
 
             Me.CalculateSizesPixels(PixelResolution)
 
-            Dim t()() As Integer
+            Dim barcodeMatrix()() As Integer
 
-            t = Me.EncodeMatrix()
+            barcodeMatrix = Me.EncodeMatrix()
 
             ' A 1 by 1 bitmap at the target resolution only supplies a Graphics for measuring
             ' captions, because the canvas size is not known until fonts and caption heights
@@ -655,7 +655,7 @@ Namespace Windows.Forms.AztecBarcode
             End If
             grfx.PageUnit = GraphicsUnit.Pixel
             grfx.PageScale = 1.0F
-            Me.PaintMatrixBarcode(grfx, t, False)
+            Me.PaintMatrixBarcode(grfx, barcodeMatrix, False)
             If captionAbove <> "" Then Me.DrawTopCaption(grfx)
             If captionBelow <> "" Then Me.DrawBottomCaption(grfx)
             Me.PaintDemo(grfx, resolution)
@@ -679,7 +679,7 @@ Namespace Windows.Forms.AztecBarcode
         Friend Sub DrawErrorText(ByVal grfx As Graphics, ByVal TextToDraw As String, ByVal resolution As Integer, ByVal doPaint As Boolean)
 
 
-            Dim mob As Brush = New SolidBrush(Me.barColor)
+            Dim textBrush As Brush = New SolidBrush(Me.barColor)
             Me.SetCaptionFont(grfx, resolution)
             Dim lclFont As Font = actualCaptionFontAbove
             ' The canvas is resized to the measured text, replacing any barcode size calculated
@@ -696,11 +696,11 @@ Namespace Windows.Forms.AztecBarcode
                 Using bgBrush As New SolidBrush(Me.backgroundColor)
                     grfx.FillRectangle(bgBrush, lcr)
                 End Using
-                grfx.DrawString(TextToDraw, lclFont, mob, lcr)
+                grfx.DrawString(TextToDraw, lclFont, textBrush, lcr)
             End If
             grfx.PageUnit = oldPageUnit
-            mob.Dispose()
-            mob = Nothing
+            textBrush.Dispose()
+            textBrush = Nothing
             lclFont.Dispose()
             lclFont = Nothing
         End Sub

@@ -166,18 +166,18 @@ Partial Public Class frmBarcodeProperties
     'Return the rotation angle setting in degrees for the barcode
     Private Function GetRotationAngleValue() As String
         ' An angle outside the four known values is shown as 0.
-        Dim tmp As String = "0"
+        Dim angleText As String = "0"
 
         If mBarcode.RotationAngle = RotationAngles.Zero_Degrees Then
-            tmp = "0"
+            angleText = "0"
         ElseIf mBarcode.RotationAngle = RotationAngles.Ninety_Degrees Then
-            tmp = "90"
+            angleText = "90"
         ElseIf mBarcode.RotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
-            tmp = "180"
+            angleText = "180"
         ElseIf mBarcode.RotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
-            tmp = "270"
+            angleText = "270"
         End If
-        Return tmp
+        Return angleText
     End Function
 
     'Initializes the window's public values from the control's settings in "designer view"
