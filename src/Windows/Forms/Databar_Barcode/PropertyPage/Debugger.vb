@@ -10,16 +10,16 @@ Public Class Debugger
     ''' user.
     ''' </summary>
     Public Shared Sub errorOut(ByVal headerMesg As String, ByVal ex As Exception)
-        Dim tstr As String = ""
-        Dim tstr2 As String = ""
+        Dim stackTrace As String = ""
+        Dim innerEx As String = ""
         Try
             If Not ex Is Nothing Then
-                tstr = ex.StackTrace.ToString
-                tstr2 = String.Concat(ex.Source, " - ", ex.Message, " ", ex.InnerException)
+                stackTrace = ex.StackTrace.ToString
+                innerEx = String.Concat(ex.Source, " - ", ex.Message, " ", ex.InnerException)
             End If
         Catch
             ' If the exception's details cannot be read, the header stands in as the description.
-            tstr2 = headerMesg
+            innerEx = headerMesg
         End Try
         Try
             'log the error to a file
@@ -27,16 +27,16 @@ Public Class Debugger
             ' CreateText overwrites the file, so it holds only the latest error.
             fs.WriteLine(headerMesg & ex.TargetSite.ToString)
             fs.WriteLine("-------------------------------------------------------------")
-            fs.WriteLine(tstr2)
-            fs.WriteLine(tstr)
+            fs.WriteLine(innerEx)
+            fs.WriteLine(stackTrace)
             fs.WriteLine("-------------------------------------------------------------")
             fs.Close()
 
             'show the message to the user
-            MessageBox.Show(headerMesg & " unhandled error in (" & ex.TargetSite.ToString & ")" & vbLf & tstr2, "ERROR - " & headerMesg)
-        Catch error5 As Exception
+            MessageBox.Show(headerMesg & " unhandled error in (" & ex.TargetSite.ToString & ")" & vbLf & innerEx, "ERROR - " & headerMesg)
+        Catch ex2 As Exception
             ' Any failure while logging or showing ends in this simpler message.
-            MessageBox.Show("Error reporting error: " & tstr2 & vbLf & "in" & error5.Source & " - " & error5.Message & vbLf & error5.StackTrace.ToString)
+            MessageBox.Show("Error reporting error: " & innerEx & vbLf & "in" & ex2.Source & " - " & ex2.Message & vbLf & ex2.StackTrace.ToString)
         End Try
     End Sub
 End Class

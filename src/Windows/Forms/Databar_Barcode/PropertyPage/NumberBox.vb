@@ -84,14 +84,14 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
         End Get
         Set(ByVal Value As precisionNumber)
             original = Value
-            Dim tstr As String = ""
+            Dim preString As String = ""
             ' Adds a sign only when integerValue does not already carry one.
-            If Not Value.isPositive AndAlso Me.Str_Left(Value.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then tstr = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+            If Not Value.isPositive AndAlso Me.Str_Left(Value.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then preString = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             If Value.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                 ' The fraction is cut, not rounded: "1.23456" with 3 places shows "1.234".
-                dataTextBoxField.Text = tstr & Value.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(Convert.ToString(Value.fraction), numberOfDecimalPlaces)
+                dataTextBoxField.Text = preString & Value.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(Convert.ToString(Value.fraction), numberOfDecimalPlaces)
             Else
-                dataTextBoxField.Text = tstr & Value.integerValue
+                dataTextBoxField.Text = preString & Value.integerValue
             End If
 
             ' Must follow the text assignment, which fires TextChanged and sets changed to True.
@@ -121,12 +121,12 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
             Dim iPrecision As New precisionNumber(Value)
             original = iPrecision
             Try
-                Dim tstr As String = ""
-                If Not iPrecision.isPositive AndAlso Me.Str_Left(iPrecision.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then tstr = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+                Dim preString As String = ""
+                If Not iPrecision.isPositive AndAlso Me.Str_Left(iPrecision.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then preString = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 If iPrecision.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
-                    dataTextBoxField.Text = tstr & iPrecision.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(Convert.ToString(iPrecision.fraction), numberOfDecimalPlaces)
+                    dataTextBoxField.Text = preString & iPrecision.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(Convert.ToString(iPrecision.fraction), numberOfDecimalPlaces)
                 Else
-                    dataTextBoxField.Text = tstr & iPrecision.integerValue
+                    dataTextBoxField.Text = preString & iPrecision.integerValue
                 End If
                 changed = False
             Catch ex As Exception

@@ -357,13 +357,13 @@ Public Class precisionNumber
             j = n2out.Length
         End If
 
-        Dim bool1, bool2 As Boolean
-        bool1 = False
-        bool2 = False
+        Dim sameSign, carry As Boolean
+        sameSign = False
+        carry = False
 
-        Dim bool3 As Boolean = False
+        Dim borrow As Boolean = False
         If p1 = p2 Then
-            bool1 = True
+            sameSign = True
         End If
 
         Dim b1, b2 As Integer
@@ -389,22 +389,22 @@ Public Class precisionNumber
                 End If
             End If
             ' A pending borrow takes 1 from this digit; a 0 becomes 9 and the borrow moves on.
-            If bool3 = True Then
+            If borrow = True Then
                 If b1 = 0 Then
                     b1 = 9
                 Else
                     b1 -= Convert.ToByte(1)
-                    bool3 = False
+                    borrow = False
                 End If
             End If
-            If bool2 = True Then
+            If carry = True Then
                 b1 = b1 + Convert.ToByte(1)
-                bool2 = False
+                carry = False
             End If
-            If bool1 = True Then
+            If sameSign = True Then
                 If b1 + b2 > 9 Then
                     res = Me.Str_Right(Convert.ToString(b1 + b2), 1) & res
-                    bool2 = True
+                    carry = True
                 Else
                     res = b1 + b2 & res
                 End If
@@ -413,12 +413,12 @@ Public Class precisionNumber
                     res = b1 - b2 & res
                 Else
                     res = 10 + b1 - b2 & res
-                    bool3 = True
+                    borrow = True
                 End If
             End If
         Next
         ' A carry out of the top digit adds a leading 1.
-        If bool2 = True Then
+        If carry = True Then
             res = "1" & res
         End If
 
