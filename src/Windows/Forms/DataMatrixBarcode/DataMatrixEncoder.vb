@@ -237,15 +237,15 @@ Namespace Windows.Forms.DataMatrixBarcode
                 mvarDataToEncode = strTmpData
             End If
 
-            Dim mptarr() As String
+            Dim specialSymbols() As String
 
             ' ProcessTilde stores each escape's parameters here, indexed by the output position of
             ' its marker character.
-            mptarr = New String(4999) {}
+            specialSymbols = New String(4999) {}
 
             If applyTilde Then
 
-                mvarDataToEncode = ProcessTilde(mvarDataToEncode, mptarr)
+                mvarDataToEncode = ProcessTilde(mvarDataToEncode, specialSymbols)
 
             End If
 
@@ -573,7 +573,7 @@ nextloop:
             Dim TextExt As String
             Dim Tarr() As Byte
             Dim T1 As String = ""
-            Dim tmp11 As Integer
+            Dim setIndex As Integer
             Dim T2 As String
             Dim X As Integer
             Dim W As Integer
@@ -586,10 +586,10 @@ nextloop:
             Dim strPunct As String = "!""#$%&'()*+,-./:;<=>?@[\]^_"
 
             'C40
-            Dim mptarr1 As String = " 0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ"
+            Dim strC40Basic As String = " 0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ"
             ' Shift 3 set for C40, where the value is the index: '`' is 0 and 'a' is 1. Together
             ' with the basic set, control characters and strPunct, this covers every value 0-127.
-            Dim mptarr2 As String = "`abcdefghijklmnopqrstuvwxyz{|}~" & ChrW(127)
+            Dim strC40Shift3 As String = "`abcdefghijklmnopqrstuvwxyz{|}~" & ChrW(127)
 
             'Text
             Dim strASCLow As String = " 0123456789abcdefghijklmnopqrstuvwxyz"
@@ -619,8 +619,8 @@ nextloop:
                         TextExt = strPunct
 
                         If byDta = dmC40 Then
-                            T1 = mptarr1
-                            T2 = mptarr2
+                            T1 = strC40Basic
+                            T2 = strC40Shift3
                         ElseIf byDta = dmTXT Then
                             T1 = strASCLow
                             T2 = strASCHigh
@@ -643,13 +643,13 @@ nextloop:
 
                                 W += 2
                             End If
-                            tmp11 = T1.IndexOf(char1)
+                            setIndex = T1.IndexOf(char1)
 
-                            If (tmp11 >= 0) Then
+                            If (setIndex >= 0) Then
 
                                 ' Basic set values start at 3, because 0-2 are the shift codes.
-                                ' Example: 'A' is at index 11 of mptarr1, giving 14.
-                                Tarr(W) = CByte((tmp11 + 3) Mod 40)
+                                ' Example: 'A' is at index 11 of strC40Basic, giving 14.
+                                Tarr(W) = CByte((setIndex + 3) Mod 40)
                                 W += 1
 
                             Else
@@ -662,17 +662,17 @@ nextloop:
                                     W += 2
                                 Else
                                     '========= Shift 2:
-                                    tmp11 = TextExt.IndexOf(char1)
-                                    If (tmp11 >= 0) Then
+                                    setIndex = TextExt.IndexOf(char1)
+                                    If (setIndex >= 0) Then
                                         Tarr(W) = 1
-                                        Tarr(W + 1) = CByte(tmp11)
+                                        Tarr(W + 1) = CByte(setIndex)
                                         W += 2
                                     Else
                                         '========= Shift 3:
-                                        tmp11 = T2.IndexOf(char1)
-                                        If (tmp11 >= 0) Then
+                                        setIndex = T2.IndexOf(char1)
+                                        If (setIndex >= 0) Then
                                             Tarr(W) = 2
-                                            Tarr(W + 1) = CByte(tmp11)
+                                            Tarr(W + 1) = CByte(setIndex)
                                             W += 2
 
                                         Else
@@ -850,14 +850,14 @@ nextloop:
                         '========= Number of bytes..
 
                         Dim tcpt As Integer = 0
-                        Dim XtcptCL As Integer
+                        Dim lastIndex As Integer
 
 
-                        XtcptCL = mvarTextLength - 1
+                        lastIndex = mvarTextLength - 1
                         i = cpt
                         ' Counts the whole Base256 run ahead, because the length field must be
                         ' written before the bytes.
-                        Do While i <= XtcptCL AndAlso mvarEncoderByte(i) = dmBASE256 AndAlso tcpt < 1553
+                        Do While i <= lastIndex AndAlso mvarEncoderByte(i) = dmBASE256 AndAlso tcpt < 1553
                             tcpt += 1
                             i += 1
                         Loop
@@ -1692,20 +1692,20 @@ skip:
 
                             ' Example: 130 gives (3 \ 254) + 128 = 128 and (3 Mod 254) + 1 = 4.
                             If mvarnumber >= 127 AndAlso mvarnumber <= 16382 Then
-                                Dim cmstmp1 As Integer = CInt(Int((mvarnumber - 127) / 254)) + 128 ' The result needs 128 added to differ from 0-127
-                                Dim cmstmp2 As Integer = CInt(Int((mvarnumber - 127) Mod 254)) + 1 ' Minimum cmstmp2 = 1
+                                Dim eciCodeword1 As Integer = CInt(Int((mvarnumber - 127) / 254)) + 128 ' The result needs 128 added to differ from 0-127
+                                Dim eciCodeword2 As Integer = CInt(Int((mvarnumber - 127) Mod 254)) + 1 ' Minimum eciCodeword2 = 1
 
-                                specialSymbol(ReturnString.Length) = ChrW(cmstmp1) & ChrW(cmstmp2)
+                                specialSymbol(ReturnString.Length) = ChrW(eciCodeword1) & ChrW(eciCodeword2)
                                 ReturnString &= "ñ"
                             End If
 
                             If mvarnumber >= 16383 Then
-                                Dim cmstmp1 As Integer = CInt(Int(((mvarnumber) - 16383) / 64516)) + 192
-                                Dim cmstmp2 As Integer = CInt(Int(((mvarnumber) - 16383) / 254))
-                                cmstmp2 = (cmstmp2 Mod 254) + 1 ' Minimum cmstmp2 = 1
-                                Dim cmstmp3 As Integer = CInt(Int((mvarnumber - 16383) Mod 254)) + 1 ' Minimum cmstmp3 = 1
+                                Dim eciCodeword1 As Integer = CInt(Int(((mvarnumber) - 16383) / 64516)) + 192
+                                Dim eciCodeword2 As Integer = CInt(Int(((mvarnumber) - 16383) / 254))
+                                eciCodeword2 = (eciCodeword2 Mod 254) + 1 ' Minimum eciCodeword2 = 1
+                                Dim eciCodeword3 As Integer = CInt(Int((mvarnumber - 16383) Mod 254)) + 1 ' Minimum eciCodeword3 = 1
 
-                                specialSymbol(ReturnString.Length) = ChrW(cmstmp1) & ChrW(cmstmp2) & ChrW(cmstmp3)
+                                specialSymbol(ReturnString.Length) = ChrW(eciCodeword1) & ChrW(eciCodeword2) & ChrW(eciCodeword3)
 
                                 ReturnString &= "ñ"
 

@@ -336,13 +336,13 @@ Public Class precisionNumber
             totDig2 = nB.Length
         End If
 
-        Dim borrow, carry, subt As Boolean
+        Dim borrow, carry, sameSign As Boolean
         borrow = False
         carry = False
-        subt = False
+        sameSign = False
 
         If n1p = n2p Then
-            subt = True
+            sameSign = True
         End If
         Dim total As Integer
         total = totDig1
@@ -385,7 +385,7 @@ Public Class precisionNumber
                 carry = False
             End If
 
-            If subt Then
+            If sameSign Then
                 If num1 + num2 > 9 Then
                     sA = (Str_Right(Convert.ToString(num1 + num2), 1)) & sA
                     carry = True
