@@ -507,7 +507,7 @@ Public Class CalculateSizePaint
             yCoordCenter += CaptionTextFontHeightAbove + captionTopSpacePixels
         End If
 
-        Dim arrMaxicodeData As SByte() = DoMaxicodeStuff(Me.UserData)
+        Dim arrMaxicodeData As SByte() = EncodeCodewords(Me.UserData)
         ' DrawMaxicodeLayout must run before DrawFinderPattern, since it sets the CenterXPos and
         ' CenterYPos that the rings are centred on.
         DrawMaxicodeLayout(grfx, arrMaxicodeData, False, yCoordCenter, xCoordCenter)

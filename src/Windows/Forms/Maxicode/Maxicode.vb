@@ -498,7 +498,7 @@ Namespace Windows.Forms.Maxicode
         End If
 
 
-        Dim codewords() As SByte = DoMaxicodeStuff(UserData)
+        Dim codewords() As SByte = EncodeCodewords(UserData)
         DrawMaxicodeLayout(grfx, codewords, _
         DoAutoSize, YMod, XMod)
         DrawFinderPattern(grfx, dpi, True)

@@ -390,12 +390,12 @@ Public Class precisionNumber
             StrLen2 = gn2.Length
         End If
 
-        Dim bigLess As Boolean = False
+        Dim sameSign As Boolean = False
         Dim borrow As Boolean = False
-        Dim first As Boolean = False
+        Dim carry As Boolean = False
 
         If sn1 = sn2 Then
-            bigLess = True
+            sameSign = True
         End If
         'This may look confusing.  Take it easy
         'if one of the numbers has a negative and it's greater than the number of integers
@@ -430,16 +430,16 @@ Public Class precisionNumber
                     borrow = False
                 End If
             End If
-            ' first carries 1 into the next digit; a carry left over after the top digit becomes a
+            ' carry carries 1 into the next digit; a carry left over after the top digit becomes a
             ' leading 1.
-            If first = True Then
+            If carry = True Then
                 tempk += Convert.ToByte(1)
-                first = False
+                carry = False
             End If
-            If bigLess = True Then
+            If sameSign = True Then
                 If tempk + bn2 > 9 Then
                     tempStr = Me.Str_Right(Convert.ToString(tempk + bn2), 1) & tempStr
-                    first = True
+                    carry = True
                 Else
                     tempStr = (tempk + bn2) & tempStr
                 End If
@@ -452,7 +452,7 @@ Public Class precisionNumber
                 End If
             End If
         Next
-        If first = True Then
+        If carry = True Then
             tempStr = "1" & tempStr
         End If
         Return (sn1 & tempStr)

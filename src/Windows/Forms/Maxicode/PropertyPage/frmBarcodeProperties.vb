@@ -609,13 +609,13 @@ Namespace Windows.Forms.Maxicode.PropertyPage
             Dim format As StringFormat = New StringFormat()
             Dim rect As New RectangleF(0, 0, 1000, 1000)
             Dim ranges(0) As CharacterRange
-            Dim sizeable(0) As Region
+            Dim regions(0) As Region
             ranges(0) = New CharacterRange(0, text.Length)
             format.SetMeasurableCharacterRanges(ranges)
 
-            sizeable = graphics.MeasureCharacterRanges(text, font, rect, format)
-            rect = sizeable(0).GetBounds(graphics)
-            For Each rgn As Region In sizeable
+            regions = graphics.MeasureCharacterRanges(text, font, rect, format)
+            rect = regions(0).GetBounds(graphics)
+            For Each rgn As Region In regions
                 rgn.Dispose()
             Next
             format.Dispose()
@@ -624,71 +624,71 @@ Namespace Windows.Forms.Maxicode.PropertyPage
         End Function
 
         Private Shared Sub alignLabelLeftWithControl(ByVal ControlToSet As Label, ByVal SetterControl As Control)
-            Dim searchText As Integer = 0
+            Dim constantGapSize As Integer = 0
 
             'Only account for trailing spaces if text is right or top align and fixed size
             If Not ControlToSet.AutoSize And (ControlToSet.TextAlign = ContentAlignment.BottomRight Or ControlToSet.TextAlign = ContentAlignment.TopRight Or ControlToSet.TextAlign = ContentAlignment.MiddleRight) Then
                 Dim tmpLabel As Label = ControlToSet
                 Dim tmpGraphics As System.Drawing.Graphics = tmpLabel.CreateGraphics
-                searchText = tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)
+                constantGapSize = tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)
                 tmpGraphics.Dispose()
             ElseIf ControlToSet.AutoSize Or (Not ControlToSet.AutoSize And (ControlToSet.TextAlign = ContentAlignment.BottomCenter Or ControlToSet.TextAlign = ContentAlignment.TopCenter Or ControlToSet.TextAlign = ContentAlignment.MiddleCenter)) Then
                 Dim tmpLabel As Label = ControlToSet
                 Dim tmpGraphics As System.Drawing.Graphics = tmpLabel.CreateGraphics
-                searchText = tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font) \ 2
+                constantGapSize = tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font) \ 2
                 tmpGraphics.Dispose()
             End If
 
-            ControlToSet.Left = SetterControl.Left - searchText
+            ControlToSet.Left = SetterControl.Left - constantGapSize
         End Sub
 
         Private Shared Sub alignControlLeftWithLabel(ByVal ControlToSet As Control, ByVal SetterControl As Label)
-            Dim searchText As Integer = 0
+            Dim constantGapSize As Integer = 0
 
             'Only account for trailing spaces if text is right or top align and fixed size
             If Not SetterControl.AutoSize And (SetterControl.TextAlign = ContentAlignment.BottomRight Or SetterControl.TextAlign = ContentAlignment.TopRight Or SetterControl.TextAlign = ContentAlignment.MiddleRight) Then
                 Dim tmpLabel As Label = SetterControl
                 Dim tmpGraphics As System.Drawing.Graphics = tmpLabel.CreateGraphics
-                searchText = tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)
+                constantGapSize = tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)
                 tmpGraphics.Dispose()
             ElseIf SetterControl.AutoSize Or (Not SetterControl.AutoSize And (SetterControl.TextAlign = ContentAlignment.BottomCenter Or SetterControl.TextAlign = ContentAlignment.TopCenter Or SetterControl.TextAlign = ContentAlignment.MiddleCenter)) Then
                 Dim tmpLabel As Label = SetterControl
                 Dim tmpGraphics As System.Drawing.Graphics = tmpLabel.CreateGraphics
-                searchText = tmpLabel.Width - (frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font) \ 2)
+                constantGapSize = tmpLabel.Width - (frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font) \ 2)
                 tmpGraphics.Dispose()
             End If
 
-            ControlToSet.Left = SetterControl.Left + searchText
+            ControlToSet.Left = SetterControl.Left + constantGapSize
         End Sub
 
         Private Shared Sub alignControlLeftOfLabel(ByVal ControlToSet As Control, ByVal SetterControl As Label)
-            Dim searchText As Integer = frmBarcodeProperties.ConstantGapSizeBetweenControls
+            Dim constantGapSize As Integer = frmBarcodeProperties.ConstantGapSizeBetweenControls
 
             'Only account for trailing spaces if text is right or top align and fixed size
             If SetterControl.AutoSize Or (Not SetterControl.AutoSize And (SetterControl.TextAlign = ContentAlignment.BottomRight Or SetterControl.TextAlign = ContentAlignment.TopRight Or SetterControl.TextAlign = ContentAlignment.MiddleRight)) Then
                 Dim tmpLabel As Label = SetterControl
                 Dim tmpGraphics As System.Drawing.Graphics = tmpLabel.CreateGraphics
-                searchText = searchText + tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)
+                constantGapSize = constantGapSize + tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)
                 tmpGraphics.Dispose()
             End If
 
-            ControlToSet.Left = SetterControl.Left - ControlToSet.Width - searchText
+            ControlToSet.Left = SetterControl.Left - ControlToSet.Width - constantGapSize
         End Sub
 
         Private Shared Sub alignControlRightOfLabel(ByVal ControlToSet As Control, ByVal SetterControl As Label)
-            Dim searchText As Integer = frmBarcodeProperties.ConstantGapSizeBetweenControls
+            Dim constantGapSize As Integer = frmBarcodeProperties.ConstantGapSizeBetweenControls
 
             'Only account for trailing spaces if text is right or top align and fixed size
             If SetterControl.AutoSize Or (Not SetterControl.AutoSize And (SetterControl.TextAlign = ContentAlignment.BottomLeft Or SetterControl.TextAlign = ContentAlignment.TopLeft Or SetterControl.TextAlign = ContentAlignment.MiddleLeft)) Then
                 Dim tmpLabel As Label = SetterControl
                 Dim tmpGraphics As System.Drawing.Graphics = tmpLabel.CreateGraphics
-                searchText = searchText + frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)
+                constantGapSize = constantGapSize + frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)
                 tmpGraphics.Dispose()
             Else
-                searchText = searchText + SetterControl.Width
+                constantGapSize = constantGapSize + SetterControl.Width
             End If
 
-            ControlToSet.Left = SetterControl.Left + searchText
+            ControlToSet.Left = SetterControl.Left + constantGapSize
         End Sub
 
         ''' <summary>
@@ -699,28 +699,28 @@ Namespace Windows.Forms.Maxicode.PropertyPage
         ''' gap.
         ''' </summary>
         Private Shared Sub alignLabelLeftOfControl(ByVal ControlToSet As Label, ByVal SetterControl As Control)
-            Dim searchText As Integer = frmBarcodeProperties.ConstantGapSizeBetweenControls
+            Dim constantGapSize As Integer = frmBarcodeProperties.ConstantGapSizeBetweenControls
 
             'Take trailing spaces in label into account if auto-size
             If ControlToSet.AutoSize Then
                 Dim tmpLabel As Label = ControlToSet
                 Dim tmpGraphics As System.Drawing.Graphics = tmpLabel.CreateGraphics
                 Dim tmpWidth As Integer = frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)
-                searchText = searchText + tmpWidth + (tmpLabel.Width - tmpWidth) \ 2
+                constantGapSize = constantGapSize + tmpWidth + (tmpLabel.Width - tmpWidth) \ 2
                 tmpGraphics.Dispose()
             Else
-                searchText = searchText + ControlToSet.Width
+                constantGapSize = constantGapSize + ControlToSet.Width
             End If
 
-            ControlToSet.Left = SetterControl.Left - searchText
+            ControlToSet.Left = SetterControl.Left - constantGapSize
         End Sub
 
         Private Shared Sub alignLabelRightOfControl(ByVal ControlToSet As Label, ByVal SetterControl As Control)
-            Dim searchText As Integer = frmBarcodeProperties.ConstantGapSizeBetweenControls
+            Dim constantGapSize As Integer = frmBarcodeProperties.ConstantGapSizeBetweenControls
 
             Dim tmpLabel As Label = ControlToSet
             Dim tmpGraphics As System.Drawing.Graphics = tmpLabel.CreateGraphics
-            ControlToSet.Left = SetterControl.Left + SetterControl.Width + searchText - (tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)) \ 2
+            ControlToSet.Left = SetterControl.Left + SetterControl.Width + constantGapSize - (tmpLabel.Width - frmBarcodeProperties.MeasureDisplayStringWidth(tmpGraphics, tmpLabel.Text, tmpLabel.Font)) \ 2
             tmpGraphics.Dispose()
         End Sub
 
