@@ -334,13 +334,13 @@ Namespace Windows.Forms.DataMatrixBarcode
             Dim p As Byte = Marshal.ReadByte(bmd.Scan0, index)
             ' The most significant bit is the leftmost pixel. For example, x = 10 gives x And 7 =
             ' 2, so the mask is &H20.
-            Dim mask As Byte = CType(CInt(&H80) >> (x And &H7), Byte)
+            Dim mask As Byte = CType(&H80 >> (x And &H7), Byte)
             If pixel = True Then
-                p = CType(p Or mask, Byte)
+                p = p Or mask
             Else
                 ' Xor with &HFF inverts the mask, so this clears only this pixel's bit and leaves
                 ' the other seven unchanged.
-                p = CType(p And (mask Xor CType(&HFF, Byte)), Byte)
+                p = p And (mask Xor CType(&HFF, Byte))
             End If
             Marshal.WriteByte(bmd.Scan0, index, p)
         End Sub

@@ -268,7 +268,7 @@ Namespace Windows.Forms.DataMatrixBarcode
             Dim controlSize As Size = New Size(0, 0)
             ' At 90 and 270 degrees the width and height are swapped. Fix truncates, so a canvas
             ' 120.9 wide becomes 120.
-            If CInt(MyBase.rotationAngle) = CInt(RotationAngles.Zero_Degrees) OrElse MyBase.rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+            If MyBase.rotationAngle = RotationAngles.Zero_Degrees OrElse MyBase.rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
                 controlSize.Width = CInt(Fix(CanvasSize.Width))
                 controlSize.Height = CInt(Fix(CanvasSize.Height))
             Else
@@ -433,7 +433,7 @@ Namespace Windows.Forms.DataMatrixBarcode
             ' by 2.54, so 600 dpi gives 236.22. The saved value is put back afterwards.
             currentResolution = grfx.DpiX / 2.54!
 
-            PaintEntryPoint(grfx, CType(grfx.DpiX, Single), False, True)
+            PaintEntryPoint(grfx, grfx.DpiX, False, True)
 
             'put back resolution
             grfx.ResetTransform()
@@ -568,7 +568,7 @@ Namespace Windows.Forms.DataMatrixBarcode
                         DefaultPrinterResolution = pr.X
 
                         If DefaultPrinterResolution > 0 Then
-                            currentResolution = CType(DefaultPrinterResolution, Single)
+                            currentResolution = DefaultPrinterResolution
 
                             If Not mPrinterGraphics Is Nothing Then
                                 ' The old measurement Graphics is disposed before it is replaced
@@ -628,7 +628,7 @@ Namespace Windows.Forms.DataMatrixBarcode
                         End If
 
                         pr = pg.PrinterResolution
-                        DefaultPrinterResolution = CType(pr.X, Single)
+                        DefaultPrinterResolution = pr.X
 
                         If DefaultPrinterResolution > 0 Then
                             currentResolution = DefaultPrinterResolution
@@ -639,7 +639,7 @@ Namespace Windows.Forms.DataMatrixBarcode
                     Catch
                         pg.PrinterSettings.PrinterName = PresentPrinter
                         pr = pg.PrinterResolution
-                        DefaultPrinterResolution = CType(pr.X, Single)
+                        DefaultPrinterResolution = pr.X
 
                         If DefaultPrinterResolution > 0 Then
                             currentResolution = DefaultPrinterResolution
@@ -719,8 +719,8 @@ Namespace Windows.Forms.DataMatrixBarcode
                 ' height.
                 If MyBase.rotationAngle = RotationAngles.Zero_Degrees Then
                     grfx.FillRectangle(New SolidBrush(backgroundColor), _
-                            CSng(mXOffset), _
-                            CSng(mYOffset), _
+                            mXOffset, _
+                            mYOffset, _
                             CanvasSize.Width, _
                             CanvasSize.Height)
 
@@ -828,7 +828,7 @@ Namespace Windows.Forms.DataMatrixBarcode
                 Dim sngPrevious As Single = currentResolution
                 ' Outside Custom mode the assigned value is ignored, though the images are still
                 ' invalidated while DoPaint is on.
-                If CInt(UserResolution) = CInt(Resolutions.Printer) OrElse UserResolution = Resolutions.Screen Then
+                If UserResolution = Resolutions.Printer OrElse UserResolution = Resolutions.Screen Then
                     currentResolution = sngPrevious
                 Else
 
@@ -870,7 +870,7 @@ Namespace Windows.Forms.DataMatrixBarcode
                 Dim RErase As Boolean = False
                 ' A branch runs only when the mode actually changes. Setting the current mode
                 ' again does nothing and does not repaint.
-                If CInt(Value) = CInt(Resolutions.Printer) AndAlso Not UserResolution = Resolutions.Printer Then
+                If Value = Resolutions.Printer AndAlso Not UserResolution = Resolutions.Printer Then
                     RErase = True
                     UserResolution = Value
                     RefreshPrinterDPI()

@@ -124,7 +124,7 @@ Public Class NumberBox
             ' The fraction is truncated, not rounded. For example, 1.23456 with 3 places shows
             ' 1.234.
             If Value.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
-                dataTextBoxField.Text = preString & Value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(Value.fraction), numberOfDecimalPlaces)
+                dataTextBoxField.Text = preString & Value.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Value.fraction, numberOfDecimalPlaces)
             Else
                 dataTextBoxField.Text = preString & Value.integerValue
             End If
@@ -162,7 +162,7 @@ Public Class NumberBox
 
 
                 If mValue.fraction <> "0" AndAlso Me.numberOfDecimalPlaces <> 0 Then
-                    dataTextBoxField.Text = preString & mValue.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(Convert.ToString(mValue.fraction), Me.numberOfDecimalPlaces)
+                    dataTextBoxField.Text = preString & mValue.integerValue & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Left(mValue.fraction, Me.numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = preString & mValue.integerValue
                 End If

@@ -374,14 +374,14 @@ Public Class precisionNumber
                 ' A borrow from a 0 digit turns it into 9 and carries the borrow on to the next
                 ' digit.
                 If num1 <> 0 Then
-                    num1 -= System.Convert.ToByte(1)
+                    num1 -= 1
                     borrow = False
                 Else
                     num1 = 9
                 End If
             End If
             If carry Then
-                num1 += System.Convert.ToByte(1)
+                num1 += 1
                 carry = False
             End If
 
