@@ -491,7 +491,7 @@ Public Class CalculateSizePaint
         grfx = Nothing
         measureBitmap.Dispose()
 
-        grfx = Graphics.FromImage(CType(bmpPicture, Image))
+        grfx = Graphics.FromImage(bmpPicture)
         ' A transparent background is replaced with white.
         If backgroundColor <> Color.Transparent Then
             grfx.Clear(backgroundColor)

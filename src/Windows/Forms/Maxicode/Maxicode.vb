@@ -86,7 +86,7 @@ Namespace Windows.Forms.Maxicode
                     Dim grfx As Graphics = Me.CreateGraphics()
                     Dim newDPI As Single = grfx.DpiX
                     grfx.Dispose()
-                    displayResolution = CSng(newDPI / 2.54F)
+                    displayResolution = newDPI / 2.54F
                     myresolution = newDPI
                 ElseIf UserResolution = Resolutions.Custom Then
                     myresolution = 96.0F
@@ -587,7 +587,7 @@ Namespace Windows.Forms.Maxicode
                 Dim grfx As Graphics = Me.CreateGraphics()
                 Dim newDPI As Single = grfx.DpiX
                 grfx.Dispose()
-                displayResolution = CSng(newDPI / 2.54F)
+                displayResolution = newDPI / 2.54F
                 resolutionDPI = newDPI
             ElseIf Value = Resolutions.Custom AndAlso Me.UserResolution <> Resolutions.Custom Then
                 changed = True

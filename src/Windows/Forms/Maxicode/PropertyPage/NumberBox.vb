@@ -115,7 +115,7 @@ GetIt:
                 ' The fraction is cut, not rounded, to numberOfDecimalPlaces: 1.23456 with 3
                 ' places shows as 1.234.
                 Me.dataTextBoxField.Text = Neg & Value.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & _
-                Str_Left(Convert.ToString(Value.fraction), Me.numberOfDecimalPlaces)
+                Str_Left(Value.fraction, Me.numberOfDecimalPlaces)
             Else
                 Me.dataTextBoxField.Text = Neg & Value.integerValue
             End If
@@ -152,7 +152,7 @@ GetIt:
                 End If
                 If place.fraction <> "0" AndAlso Me.numberOfDecimalPlaces > 0 Then
                     Me.dataTextBoxField.Text = Neg & place.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & _
-                    Str_Left(Convert.ToString(place.fraction), Me.numberOfDecimalPlaces)
+                    Str_Left(place.fraction, Me.numberOfDecimalPlaces)
                 Else
                     Me.dataTextBoxField.Text = Neg & place.integerValue
                 End If

@@ -426,14 +426,14 @@ Public Class precisionNumber
                 If tempk = 0 Then
                     tempk = 9
                 Else
-                    tempk -= Convert.ToByte(1)
+                    tempk -= 1
                     borrow = False
                 End If
             End If
             ' carry carries 1 into the next digit; a carry left over after the top digit becomes a
             ' leading 1.
             If carry = True Then
-                tempk += Convert.ToByte(1)
+                tempk += 1
                 carry = False
             End If
             If sameSign = True Then

@@ -318,8 +318,8 @@ Namespace Windows.Forms.Maxicode.PropertyPage
             lblTopCaptionSpaceUnit.Text = UnitConverter.UnitsName(units)
 
             If units = supportedUnits.inch Then
-                txtUpperSpace.Text = Me.CMToUnits(Convert.ToSingle(mBarcode.CaptionTopSpace), units).ToString
-                txtBottomSpace.Text = Me.CMToUnits(Convert.ToSingle(mBarcode.CaptionBottomSpace), units).ToString
+                txtUpperSpace.Text = Me.CMToUnits(mBarcode.CaptionTopSpace, units).ToString
+                txtBottomSpace.Text = Me.CMToUnits(mBarcode.CaptionBottomSpace, units).ToString
             Else
                 txtUpperSpace.Text = mBarcode.CaptionTopSpace.ToString
                 txtBottomSpace.Text = mBarcode.CaptionBottomSpace.ToString
@@ -343,7 +343,7 @@ Namespace Windows.Forms.Maxicode.PropertyPage
             ' Caption spaces are stored in centimetres and shown in the dialog's units.
             ' apply_CaptionProperties converts them back with UnitsToCM, so both directions must
             ' stay in step.
-            txtBottomSpace.Text = Me.CMToUnits(Convert.ToSingle(mBarcode.CaptionBottomSpace), units).ToString
+            txtBottomSpace.Text = Me.CMToUnits(mBarcode.CaptionBottomSpace, units).ToString
             toolTip1.SetToolTip(cmdCaptionFontBottom, "Currently bottom caption font is " & mBarcode.CaptionFontBelow.Name & ", " & mBarcode.CaptionFontBelow.Size)
 
             txtUpperCaption.Text = mBarcode.CaptionAbove
@@ -359,7 +359,7 @@ Namespace Windows.Forms.Maxicode.PropertyPage
             lblUpperCaptionColor.ForeColor = mBarcode.CaptionTopColor
             lblUpperCaptionColor.BackColor = mBarcode.CaptionTopColor
 
-            txtUpperSpace.Text = Me.CMToUnits(Convert.ToSingle(mBarcode.CaptionTopSpace), units).ToString
+            txtUpperSpace.Text = Me.CMToUnits(mBarcode.CaptionTopSpace, units).ToString
             toolTip1.SetToolTip(cmdUpperCaptionFont, "Currently upper caption font is " & mBarcode.CaptionFontAbove.Name & ", " & mBarcode.CaptionFontAbove.Size)
         End Sub
 
