@@ -89,7 +89,7 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
             If Not Value.isPositive AndAlso Me.Str_Left(Value.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then preString = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             If Value.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
                 ' The fraction is cut, not rounded: "1.23456" with 3 places shows "1.234".
-                dataTextBoxField.Text = preString & Value.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(Convert.ToString(Value.fraction), numberOfDecimalPlaces)
+                dataTextBoxField.Text = preString & Value.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(Value.fraction, numberOfDecimalPlaces)
             Else
                 dataTextBoxField.Text = preString & Value.integerValue
             End If
@@ -124,7 +124,7 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
                 Dim preString As String = ""
                 If Not iPrecision.isPositive AndAlso Me.Str_Left(iPrecision.integerValue, 1) <> Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then preString = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 If iPrecision.fraction <> "0" AndAlso numberOfDecimalPlaces <> 0 Then
-                    dataTextBoxField.Text = preString & iPrecision.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(Convert.ToString(iPrecision.fraction), numberOfDecimalPlaces)
+                    dataTextBoxField.Text = preString & iPrecision.integerValue & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Me.Str_Left(iPrecision.fraction, numberOfDecimalPlaces)
                 Else
                     dataTextBoxField.Text = preString & iPrecision.integerValue
                 End If

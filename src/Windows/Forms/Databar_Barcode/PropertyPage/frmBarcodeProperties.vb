@@ -409,7 +409,7 @@ Public Class frmBarcodeProperties
 
                 'if we specifically set the UPCE Encoding then set the 0/1 based on the previous used 
                 'symbology and the value stored in UPCESystem 
-                Select Case CStr(mBarcode.UPCESystem)
+                Select Case mBarcode.UPCESystem
                     Case "0"
                         cmboUPCE.Text = "0"
                     Case "1"

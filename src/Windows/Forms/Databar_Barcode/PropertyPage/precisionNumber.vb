@@ -393,12 +393,12 @@ Public Class precisionNumber
                 If b1 = 0 Then
                     b1 = 9
                 Else
-                    b1 -= Convert.ToByte(1)
+                    b1 -= 1
                     borrow = False
                 End If
             End If
             If carry = True Then
-                b1 = b1 + Convert.ToByte(1)
+                b1 = b1 + 1
                 carry = False
             End If
             If sameSign = True Then
