@@ -189,7 +189,6 @@ Namespace Windows.Forms.DataMatrixBarcode
 
 #Region "CalculateSizesPixels"
         Friend Sub CalculateSizesPixels(ByVal PixelResolution As Single)
-            Dim vltSize As Single
 
             'Calculate the captionTopSpace value in Pixels
             captionTopSpacePixels = Math.Round(captionTopSpace * PixelResolution, 0)
@@ -205,8 +204,7 @@ Namespace Windows.Forms.DataMatrixBarcode
                 captionBottomSpacePixels = 0
             End If
 
-            vltSize = X_Dimension * PixelResolution 'Calculate X_Dimension into pixels
-            XDimensionPixels = Math.Round(vltSize, 0) 'Round the value for X_Dimension
+            XDimensionPixels = Math.Round(X_Dimension * PixelResolution, 0) 'Round the value for X_Dimension
 
             ' A module narrower than one pixel would disappear, so the X dimension is never less
             ' than 1 pixel.
@@ -351,8 +349,7 @@ Namespace Windows.Forms.DataMatrixBarcode
             Dim cellDescent As Integer = FontToCheck.FontFamily.GetCellDescent(FontStyle.Regular)
             ' The descent in design units is scaled by Size over em height, then truncated. For
             ' example, size 20, descent 400 and em 2048 give 3.9, which becomes 3.
-            Dim descentPixels As Integer = CInt(Fix(FontToCheck.Size * cellDescent / FontToCheck.FontFamily.GetEmHeight(FontStyle.Regular)))
-            Return descentPixels
+            Return CInt(Fix(FontToCheck.Size * cellDescent / FontToCheck.FontFamily.GetEmHeight(FontStyle.Regular)))
         End Function
 #End Region
 

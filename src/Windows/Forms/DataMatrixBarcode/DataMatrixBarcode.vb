@@ -819,8 +819,7 @@ Namespace Windows.Forms.DataMatrixBarcode
         Public Property ResolutionCustomDPI() As Single
             Get
                 ' The value is truncated to two decimals, so 236.2204 reads as 236.22.
-                Dim sng As Single = CInt(Fix(currentResolution * 100.0F)) / 100.0F
-                Return sng
+                Return CInt(Fix(currentResolution * 100.0F)) / 100.0F
 
             End Get
 

@@ -216,8 +216,7 @@ Public Class precisionNumber
         answer = sumWholeNumbers(n1, answer)
         answer = Str_Left(answer, answer.Length - len) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Str_Right(answer, len)
 
-        Dim js As New precisionNumber(answer)
-        Return js
+        Return New precisionNumber(answer)
     End Function
 
     ''' <summary>
