@@ -40,8 +40,7 @@ Public Class CompositeBarcode
     Public Sub New(ByVal strDataToEncode As String, ByVal NumCols As Integer)
         ' Parentheses around AIs are removed, so "(17)231015(10)AB" becomes "1723101510AB". The
         ' index checks below expect the AI digits at position 0 of this string.
-        Dim FixParaens As String = (strDataToEncode.Replace("(", ""))
-        UserDataToEncode = FixParaens.Replace(")", "")
+        UserDataToEncode = strDataToEncode.Replace("(", "").Replace(")", "")
         NumberColumns = NumCols
     End Sub
 
@@ -1210,9 +1209,8 @@ Public Class CompositeBarcode
            (IsNumericEncodingChar(CharArray(2))) AndAlso _
            (IsNumericEncodingChar(CharArray(3))) Then
 
-            Dim Num As Integer = 4
             Dim allNum As Boolean = True
-            For n As Integer = Num To CharsToCheck - 1
+            For n As Integer = 4 To CharsToCheck - 1
                 If (IsNumericEncodingChar(CharArray(n)) = False) AndAlso (IsAlphanumericEncodingChar(CharArray(n)) = False) Then
                     allNum = False
                     Exit For
@@ -1237,9 +1235,8 @@ Public Class CompositeBarcode
                    (IsAlphanumericEncodingChar(CharArray(3))) AndAlso _
                    (IsAlphanumericEncodingChar(CharArray(4))) Then
 
-                    Dim Num As Integer = 4
                     Dim allAlphaNum As Boolean = True
-                    Dim n As Integer = Num
+                    Dim n As Integer = 4
                     Do While n <= CharsToCheck
                         If n < 0 Then
                             Exit Do
