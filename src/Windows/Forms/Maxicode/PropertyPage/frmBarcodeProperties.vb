@@ -85,8 +85,7 @@ Namespace Windows.Forms.Maxicode.PropertyPage
         Private Sub butBackgroundColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBackgroundColor.Click
             Try
                 colorDialog1.Color = tmpBarBackColor
-                Dim answer As DialogResult = colorDialog1.ShowDialog(Me.ParentForm)
-                If answer = DialogResult.OK Then
+                If colorDialog1.ShowDialog(Me.ParentForm) = DialogResult.OK Then
                     ' Only OK replaces the pending color; it reaches the barcode on Apply through
                     ' apply_ColorProperites.
                     tmpBarBackColor = colorDialog1.Color
@@ -100,8 +99,7 @@ Namespace Windows.Forms.Maxicode.PropertyPage
         Private Sub butBarCodeColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBarCodeColor.Click
             Try
                 colorDialog1.Color = tmpBarColor
-                Dim answer As DialogResult = colorDialog1.ShowDialog(Me.ParentForm)
-                If answer = DialogResult.OK Then
+                If colorDialog1.ShowDialog(Me.ParentForm) = DialogResult.OK Then
                     tmpBarColor = colorDialog1.Color
                 End If
             Catch ex As System.Exception
@@ -112,8 +110,7 @@ Namespace Windows.Forms.Maxicode.PropertyPage
         Private Sub butTextColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
             Try
                 colorDialog1.Color = tmpTextColor
-                Dim answer As DialogResult = colorDialog1.ShowDialog(Me.ParentForm)
-                If answer = DialogResult.OK Then
+                If colorDialog1.ShowDialog(Me.ParentForm) = DialogResult.OK Then
                     tmpTextColor = colorDialog1.Color
                 End If
             Catch ex As System.Exception
@@ -547,14 +544,12 @@ Namespace Windows.Forms.Maxicode.PropertyPage
         ''' </summary>
         Private Function CMToUnits(ByVal cmValue As Single, ByVal units As supportedUnits) As Single
             Dim pointsValue As Single = UnitConverter.UnitsToPoints(cmValue, supportedUnits.cm)
-            Dim unitsValue As Single = UnitConverter.PointsToUnits(pointsValue, units)
-            Return unitsValue
+            Return UnitConverter.PointsToUnits(pointsValue, units)
         End Function
 
         Private Function UnitsToCM(ByVal unitsValue As Single, ByVal units As supportedUnits) As Single
             Dim points As Single = UnitConverter.UnitsToPoints(unitsValue, units)
-            Dim cm As Single = UnitConverter.PointsToUnits(points, supportedUnits.cm)
-            Return cm
+            Return UnitConverter.PointsToUnits(points, supportedUnits.cm)
         End Function
 
         Private Sub cmdSetUpperColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetUpperColor.Click
