@@ -274,7 +274,7 @@ Namespace Windows.Forms.DataMatrixBarcode
             mvarTextLength = mvarDataToEncode.Length
 
 
-            ' Auto reaches the cost search below only if its enum value is -1. C40 and Text are
+            ' Auto (-1) reaches the cost search below, since no mode number is -1. C40 and Text are
             ' cast straight to mode numbers, so their enum values must equal dmC40 and dmTXT.
             If encodingMode = EncodingModes.Ascii Then
                 mvarEncMode = dmASCII
@@ -287,13 +287,13 @@ Namespace Windows.Forms.DataMatrixBarcode
 
             ' An FNC1 in the first or second position forces ASCII for the whole message, whatever
             ' mode was requested.
-            If (System.Convert.ToInt32(mvarDataToEncode.Chars(0)) = &HE8) Then
+            If (System.Convert.ToInt32(mvarDataToEncode.Chars(0)) = FNC1) Then
                 mvarEncMode = dmASCII
             End If
 
             'You don't want to put FNC1 as first if number are following
             If (mvarTextLength > 1) Then
-                If (System.Convert.ToInt32(mvarDataToEncode.Chars(1)) = &HE8) Then
+                If (System.Convert.ToInt32(mvarDataToEncode.Chars(1)) = FNC1) Then
                     mvarEncMode = dmASCII
                 End If
 
@@ -310,7 +310,7 @@ Namespace Windows.Forms.DataMatrixBarcode
             Dim strTempByte(mvarTextLength) As Byte
 
             '========= Get the right encoding for each data
-            If (mvarEncMode = -1) Then
+            If (mvarEncMode = EncodingModes.Auto) Then
                 ' Backward dynamic programming pass. cost(i)(m) is the number of codewords needed
                 ' to encode from i to the end when position i is in mode m, with 0 meaning the
                 ' mode cannot start at i. prevMode(i)(m) is the number of characters that choice
@@ -337,7 +337,7 @@ Namespace Windows.Forms.DataMatrixBarcode
 
                     i -= 1
                     '========= If the current character is a digit..
-                    bestMode = 0
+                    bestMode = dmASCII
                     j = 1
                     l = 1
                     ' In ASCII a digit pair packs into one codeword (j = 2), and a char of 128 or
@@ -354,9 +354,9 @@ Namespace Windows.Forms.DataMatrixBarcode
                     ' If no mode follows, min stays 0 and the cost is the group's own codewords
                     ' only. Ties keep the lowest mode number.
                     If i + j < mvarTextLength Then
-                        For k = 0 To 3
+                        For k = dmASCII To dmMaxEncoding
                             If (cost(i + j)(k) > 0) Then
-                                tmp = cost(i + j)(k) + mvarSwitchCost(0)(k)
+                                tmp = cost(i + j)(k) + mvarSwitchCost(dmASCII)(k)
                                 If (tmp < min Or min = 0) Then
                                     min = tmp
                                     bestMode = k
@@ -365,11 +365,11 @@ Namespace Windows.Forms.DataMatrixBarcode
                         Next
                     End If
                     '========= ASCII encoding
-                    cost(i)(0) = l + min
-                    prevMode(i)(0) = j
+                    cost(i)(dmASCII) = l + min
+                    prevMode(i)(dmASCII) = j
                     ' Extending the run length lets the forward pass take a whole same-mode
                     ' stretch in one step.
-                    If (min > 0 And bestMode = 0) Then prevMode(i)(bestMode) += prevMode(i + j)(bestMode)
+                    If (min > 0 And bestMode = dmASCII) Then prevMode(i)(bestMode) += prevMode(i + j)(bestMode)
 
                     ' C40 cost. A space, digit or uppercase letter takes 1 value, any other char 2
                     ' (shift plus value), and a high-bit char 2 more for the upper shift. Three
@@ -402,13 +402,13 @@ Namespace Windows.Forms.DataMatrixBarcode
                     If (k = 0) Then
 
                         ' C40 gets a cost only when the group closes exactly on a three-value
-                        ' boundary. Otherwise cost(i)(1) stays 0 and the forward pass skips C40
+                        ' boundary. Otherwise cost(i)(dmC40) stays 0 and the forward pass skips C40
                         ' here.
                         min = 0
                         If (i + j < mvarTextLength) Then
-                            For k = 0 To 3
+                            For k = dmASCII To dmMaxEncoding
                                 If (cost(i + j)(k) > 0) Then
-                                    tmp = cost(i + j)(k) + mvarSwitchCost(1)(k)
+                                    tmp = cost(i + j)(k) + mvarSwitchCost(dmC40)(k)
                                     If (tmp < min Or min = 0) Then
                                         min = tmp
                                         bestMode = k
@@ -418,9 +418,9 @@ Namespace Windows.Forms.DataMatrixBarcode
                         End If
 
                         '========= C40 encoding
-                        cost(i)(1) = l + min
-                        prevMode(i)(1) = j
-                        If (min > 0 And bestMode = 1) Then prevMode(i)(bestMode) += prevMode(i + j)(bestMode)
+                        cost(i)(dmC40) = l + min
+                        prevMode(i)(dmC40) = j
+                        If (min > 0 And bestMode = dmC40) Then prevMode(i)(bestMode) += prevMode(i + j)(bestMode)
                     End If
 
                     k = 0
@@ -456,10 +456,10 @@ Namespace Windows.Forms.DataMatrixBarcode
                         min = 0
                         If i + j < mvarTextLength Then
 
-                            For k = 0 To 3
+                            For k = dmASCII To dmMaxEncoding
 
                                 If cost(i + j)(k) > 0 Then
-                                    tmp = cost(i + j)(k) + mvarSwitchCost(2)(k)
+                                    tmp = cost(i + j)(k) + mvarSwitchCost(dmTXT)(k)
                                     If (tmp < min Or min = 0) Then
                                         min = tmp
                                         bestMode = k
@@ -469,21 +469,21 @@ Namespace Windows.Forms.DataMatrixBarcode
                         End If
 
                         '========= Text encoding
-                        cost(i)(2) = l + min
-                        prevMode(i)(2) = j
-                        If (min > 0 And bestMode = 2) Then prevMode(i)(bestMode) += prevMode(i + j)(bestMode)
+                        cost(i)(dmTXT) = l + min
+                        prevMode(i)(dmTXT) = j
+                        If (min > 0 And bestMode = dmTXT) Then prevMode(i)(bestMode) += prevMode(i + j)(bestMode)
                     End If
 
                     ' Base256 costs one codeword per byte. prevMode is 1 so that consecutive
                     ' Base256 positions chain into one run.
                     min = 0
-                    For k = 0 To 3
+                    For k = dmASCII To dmMaxEncoding
 
                         If i < mvarTextLength - 1 Then
                             If cost(i + 1)(k) > 0 Then
                                 ' At 249 bytes ahead the run's length field would grow from one
                                 ' byte to two, so one more codeword is charged.
-                                tmp = cost(i + 1)(k) + mvarSwitchCost(3)(k) + If(k = 3 And cost(i + 1)(k) = 249, 1, 0)
+                                tmp = cost(i + 1)(k) + mvarSwitchCost(dmBASE256)(k) + If(k = dmBASE256 And cost(i + 1)(k) = 249, 1, 0)
 
                                 If (tmp < min Or min = 0) Then
                                     min = tmp
@@ -494,9 +494,9 @@ Namespace Windows.Forms.DataMatrixBarcode
                     Next
 
                     '========= Base 256 encoding
-                    cost(i)(3) = 1 + min
-                    prevMode(i)(3) = 1
-                    If (min > 0 And bestMode = 3) Then prevMode(i)(bestMode) += prevMode(i + 1)(bestMode)
+                    cost(i)(dmBASE256) = 1 + min
+                    prevMode(i)(dmBASE256) = 1
+                    If (min > 0 And bestMode = dmBASE256) Then prevMode(i)(bestMode) += prevMode(i + 1)(bestMode)
 
                 Loop
 
@@ -508,8 +508,8 @@ Namespace Windows.Forms.DataMatrixBarcode
                 Do While (i < mvarTextLength)
 
                     min = 0
-                    bestMode = 0
-                    For k = 0 To 3
+                    bestMode = dmASCII
+                    For k = dmASCII To dmMaxEncoding
 
                         If cost(i)(k) <= 0 Then
                             GoTo nextloop
@@ -568,7 +568,7 @@ nextloop:
 
             Dim byDta As Byte
 
-            Dim intMode As Integer = 0
+            Dim intMode As Integer = dmASCII
 
             Dim TextExt As String
             Dim Tarr() As Byte
@@ -820,10 +820,10 @@ nextloop:
 
                             cpt += 2
 
-                        ElseIf (Convert.ToInt32(mvarDataToEncode.Chars(cpt)) = 232) Then
+                        ElseIf (Convert.ToInt32(mvarDataToEncode.Chars(cpt)) = FNC1) Then
 
                             ' FNC1 is written with the same value as the char, with no +1.
-                            mvarCodeWords(outVal) = 232
+                            mvarCodeWords(outVal) = FNC1
                             cpt += 1
                             outVal += 1
 
@@ -1006,7 +1006,7 @@ nextloop:
                 neededLength = mvarDataCWCount(ConfigurationIndex)
                 ' Data must end in ASCII before padding, so an open C40/Text latch is closed if
                 ' there is room.
-                If outVal < neededLength And Not intMode = 0 Then
+                If outVal < neededLength And Not intMode = dmASCII Then
                     ' If intMode is not ASCII then unlatch from C40 or Text (254)
                     If intMode = dmC40 Or intMode = dmTXT Then
                         mvarCodeWords(outVal) = &HFE
