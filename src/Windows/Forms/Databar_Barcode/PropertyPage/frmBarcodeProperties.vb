@@ -297,10 +297,9 @@ Public Class frmBarcodeProperties
 
     Private Function GetRotationAngleValue() As String
         Dim retValue As String = ""
-        ' Compared with the literal 0 rather than a named member. Any value other than the four
-        ' angles gives "". That matches no Case in apply_PositionAndValueProperites, so the angle
-        ' is left unchanged.
-        If mBarcode.RotationAngle = 0 Then
+        ' Any value other than the four angles gives "". That matches no Case in
+        ' apply_PositionAndValueProperites, so the angle is left unchanged.
+        If mBarcode.RotationAngle = Databar.RotationAngles.Zero_Degrees Then
             retValue = "0"
         ElseIf mBarcode.RotationAngle = Databar.RotationAngles.Ninety_Degrees Then
             retValue = "90"
