@@ -421,11 +421,11 @@ L0:
         ' and 0.125 gives 12.5, which shows "Zoom: 12%".
         doc.sbPnlZoom.Text = "Zoom: " & Split(CStr(doc.DesignSpace1.Zoom * 100), Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0) & "%"
         ' The enable flags are recomputed after every step from the zoom the design space ended
-        ' on. The comparison is exact, so zoom in is disabled only when Zoom equals exactly 16.
-        If doc.DesignSpace1.Zoom = 16 Then zoomInEnabled = False Else zoomInEnabled = True
-        ' The literal is a Single, and the test is exact equality, so zoom out is disabled only
+        ' on. The comparison is exact, so zoom in is disabled only when Zoom equals MaxZoomRatio exactly.
+        If doc.DesignSpace1.Zoom = DesignSpace.MaxZoomRatio Then zoomInEnabled = False Else zoomInEnabled = True
+        ' MinZoomRatio is a Single, and the test is exact equality, so zoom out is disabled only
         ' when Zoom matches that Single value exactly.
-        If doc.DesignSpace1.Zoom = 0.1! Then zoomOutEnabled = False Else zoomOutEnabled = True
+        If doc.DesignSpace1.Zoom = DesignSpace.MinZoomRatio Then zoomOutEnabled = False Else zoomOutEnabled = True
         Exit Sub
 L0:
         Call Debugger.errorOut("frmMidaDexMain:miViewZoomIn_Click", False, True, 0, Nothing)
@@ -441,9 +441,9 @@ L0:
         ' shows "Zoom: 25%".
         doc.sbPnlZoom.Text = "Zoom: " & Split(CStr(doc.DesignSpace1.Zoom * 100), Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0) & "%"
         ' The limits are re-evaluated after zooming out, so the zoom in command turns back on once
-        ' Zoom leaves 16.
-        If doc.DesignSpace1.Zoom = 16 Then zoomInEnabled = False Else zoomInEnabled = True
-        If doc.DesignSpace1.Zoom = 0.1! Then zoomOutEnabled = False Else zoomOutEnabled = True
+        ' Zoom leaves MaxZoomRatio.
+        If doc.DesignSpace1.Zoom = DesignSpace.MaxZoomRatio Then zoomInEnabled = False Else zoomInEnabled = True
+        If doc.DesignSpace1.Zoom = DesignSpace.MinZoomRatio Then zoomOutEnabled = False Else zoomOutEnabled = True
         Exit Sub
 L0:
         Call Debugger.errorOut("frmMidaDexMain:miViewZoomOut_Click", False, True, 0, Nothing)

@@ -831,14 +831,14 @@ ContinueWithUserDefinedDoc:
         End If
 
         ' Both zoom limits are exact equality tests, so a button turns off only when Zoom lands
-        ' exactly on 16 or on 0.1F.
-        If localDesignSpace.Zoom = 16 Then
+        ' exactly on MaxZoomRatio or on MinZoomRatio.
+        If localDesignSpace.Zoom = DesignSpace.MaxZoomRatio Then
             zoomInEnabled = False
         Else
             zoomInEnabled = True
         End If
 
-        If localDesignSpace.Zoom = 0.1F Then
+        If localDesignSpace.Zoom = DesignSpace.MinZoomRatio Then
             zoomOutEnabled = False
         Else
             zoomOutEnabled = True
