@@ -41,7 +41,7 @@ errHandler:
     Public Overrides Sub ReInitializePropertyPageValues(ByVal ParentPagesToo As Boolean)
         If ParentPagesToo Then MyBase.ReInitializePropertyPageValues(ParentPagesToo)
 
-        mBarcodeForm.ReInitializePropertyPageValues(CType(myDDSubComponent.Units, supportedUnits))
+        mBarcodeForm.ReInitializePropertyPageValues(myDDSubComponent.Units)
 
         Me.TabControl1.SelectedTab = Me.tpValue
     End Sub

@@ -342,7 +342,7 @@ L0:
     Private Sub frmDDMicr_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
         ' The built-in preview sits 10 px below the trackbar. The font preview label takes the
         ' same bounds, and the visibility switch shows only one of them.
-        pbExampleMicr.Top = CInt(TrackBarSize.Top + TrackBarSize.Height + 10)
+        pbExampleMicr.Top = TrackBarSize.Top + TrackBarSize.Height + 10
 
         lblExampleText.Location = pbExampleMicr.Location
         lblExampleText.Size = pbExampleMicr.Size

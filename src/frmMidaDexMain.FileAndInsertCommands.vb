@@ -350,70 +350,70 @@ ErrorHandler:
                 If index = 1 Then
                     miFileRecentFiles1.Text = fullPath
                     ribOrbRecentItem1.Text = fullPath
-                    ribOrbRecentItem1.ToolTip = fullPath.ToString
+                    ribOrbRecentItem1.ToolTip = fullPath
                     miFileRecentFiles1.Visible = True
                     ribOrbRecentItem1.Enabled = True
 
                 ElseIf index = 2 Then
                     miFileRecentFiles2.Text = fullPath
                     ribOrbRecentItem2.Text = fullPath
-                    ribOrbRecentItem2.ToolTip = fullPath.ToString
+                    ribOrbRecentItem2.ToolTip = fullPath
                     miFileRecentFiles2.Visible = True
                     ribOrbRecentItem2.Enabled = True
 
                 ElseIf index = 3 Then
                     miFileRecentFiles3.Text = fullPath
                     ribOrbRecentItem3.Text = fullPath
-                    ribOrbRecentItem3.ToolTip = fullPath.ToString
+                    ribOrbRecentItem3.ToolTip = fullPath
                     miFileRecentFiles3.Visible = True
                     ribOrbRecentItem3.Enabled = True
 
                 ElseIf index = 4 Then
                     miFileRecentFiles4.Text = fullPath
                     ribOrbRecentItem4.Text = fullPath
-                    ribOrbRecentItem4.ToolTip = fullPath.ToString
+                    ribOrbRecentItem4.ToolTip = fullPath
                     miFileRecentFiles4.Visible = True
                     ribOrbRecentItem4.Enabled = True
 
                 ElseIf index = 5 Then
                     miFileRecentFiles5.Text = fullPath
                     ribOrbRecentItem5.Text = fullPath
-                    ribOrbRecentItem5.ToolTip = fullPath.ToString
+                    ribOrbRecentItem5.ToolTip = fullPath
                     miFileRecentFiles5.Visible = True
                     ribOrbRecentItem5.Enabled = True
 
                 ElseIf index = 6 Then
                     miFileRecentFiles6.Text = fullPath
                     ribOrbRecentItem6.Text = fullPath
-                    ribOrbRecentItem6.ToolTip = fullPath.ToString
+                    ribOrbRecentItem6.ToolTip = fullPath
                     miFileRecentFiles6.Visible = True
                     ribOrbRecentItem6.Enabled = True
 
                 ElseIf index = 7 Then
                     miFileRecentFiles7.Text = fullPath
                     ribOrbRecentItem7.Text = fullPath
-                    ribOrbRecentItem7.ToolTip = fullPath.ToString
+                    ribOrbRecentItem7.ToolTip = fullPath
                     miFileRecentFiles7.Visible = True
                     ribOrbRecentItem7.Enabled = True
 
                 ElseIf index = 8 Then
                     miFileRecentFiles8.Text = fullPath
                     ribOrbRecentItem8.Text = fullPath
-                    ribOrbRecentItem8.ToolTip = fullPath.ToString
+                    ribOrbRecentItem8.ToolTip = fullPath
                     miFileRecentFiles8.Visible = True
                     ribOrbRecentItem8.Enabled = True
 
                 ElseIf index = 9 Then
                     miFileRecentFiles9.Text = fullPath
                     ribOrbRecentItem9.Text = fullPath
-                    ribOrbRecentItem9.ToolTip = fullPath.ToString
+                    ribOrbRecentItem9.ToolTip = fullPath
                     miFileRecentFiles9.Visible = True
                     ribOrbRecentItem9.Enabled = True
 
                 ElseIf index = 10 Then
                     miFileRecentFiles10.Text = fullPath
                     ribOrbRecentItem10.Text = fullPath
-                    ribOrbRecentItem10.ToolTip = fullPath.ToString
+                    ribOrbRecentItem10.ToolTip = fullPath
                     miFileRecentFiles10.Visible = True
                     ribOrbRecentItem10.Enabled = True
                 ElseIf index = 11 Then
@@ -818,13 +818,13 @@ ContinueWithUserDefinedDoc:
         End With
         ' Undo and redo are driven through the undoEnabled and redoEnabled members, not through
         ' tbUndo and tbRedo directly.
-        If CType(localDesignSpace, DesignSpace).undoListCount = 0 Then
+        If localDesignSpace.undoListCount = 0 Then
             undoEnabled = False
         Else
             undoEnabled = True
         End If
 
-        If CType(localDesignSpace, DesignSpace).redoListCount = 0 Then
+        If localDesignSpace.redoListCount = 0 Then
             redoEnabled = False
         Else
             redoEnabled = True
