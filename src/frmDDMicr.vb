@@ -141,7 +141,6 @@ L0:
         Else
             d.UseFonts = True
 
-            fontSize = d.mFont.Size
             fontSize = TrackBarSize.Value / 100
             d.mFont.Dispose()
             ' The name and style come from lblExampleText, so the preview font must already match
@@ -262,9 +261,8 @@ L0:
 
         With lblExampleText
             If showAllFonts Then
-                Dim fontStyles As Integer = 0
-                ' Style 0 is Regular. The unit is kept from the label's current font.
-                lblExampleText.Font = New Font(fontName, TrackBarSize.Value / 100, CType(fontStyles, System.Drawing.FontStyle), .Font.Unit)
+                ' The unit is kept from the label's current font.
+                lblExampleText.Font = New Font(fontName, TrackBarSize.Value / 100, FontStyle.Regular, .Font.Unit)
             Else
                 If cmboIntensity.Text = "Maximum" Then
                     myMICRControl1.PrintIntensity = PrintCharacterIntensities.Maximum

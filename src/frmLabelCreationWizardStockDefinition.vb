@@ -404,8 +404,7 @@ WriteError:
         ' alternate fill mode, so only the ring between them is shaded Gainsboro and the print
         ' area stays white.
         Dim bgRegion As Drawing.Drawing2D.GraphicsPath = New Drawing2D.GraphicsPath()
-        Dim bbox As New RectangleF(0, 0, Me.Width, Me.Height)
-        bgRegion.AddRectangle(bbox)
+        bgRegion.AddRectangle(New RectangleF(0, 0, Me.Width, Me.Height))
 
         Dim printAreaWidth As Single = Me.pbExample.Width - RightMargin - LeftMargin
         Dim printAreaHeight As Single = Me.pbExample.Height - BottomMargin - TopMargin

@@ -88,12 +88,10 @@ errorHandler:
     Public Sub MAKE_Rounded()
         On Error GoTo errorHandler
 
-        Dim r As Region
         ' The window is clipped to this outline, so anything outside the rounded corners is
         ' neither drawn nor clickable. The form keeps using the region it is given, so it is not
         ' disposed here.
-        r = New Region(getRoundedPathForForm(10, Me.Width, Me.Height, True, True))
-        Me.Region = r
+        Me.Region = New Region(getRoundedPathForForm(10, Me.Width, Me.Height, True, True))
 
         Exit Sub
 errorHandler:

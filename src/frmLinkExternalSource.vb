@@ -733,8 +733,7 @@ ErrorHandler:
     End Sub
 
     Private Sub txSourcePath_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txSourcePath.TextChanged
-        Dim x As LinkedData.ExternalDataTypes = LinkedData.DataTypeFromName(cmboDataSourceType.Items(cmboDataSourceType.SelectedIndex).ToString.Trim())
-        If x = LinkedData.ExternalDataTypes.SQLServer Then
+        If LinkedData.DataTypeFromName(cmboDataSourceType.Items(cmboDataSourceType.SelectedIndex).ToString.Trim()) = LinkedData.ExternalDataTypes.SQLServer Then
             If Not txSourcePath.Text = "" Then
                 butFindData.Enabled = True
             Else

@@ -161,8 +161,7 @@ Partial Public Class frmMidaDexMain
 
         ' In the ribbon look the whole client area is filled for glass.
         If (Ribbon1.Visible) Then
-            Dim m = New Rectangle(0, 0, Width, Height)
-            WinApi.FillForGlass(e.Graphics, m)
+            WinApi.FillForGlass(e.Graphics, New Rectangle(0, 0, Width, Height))
         End If
 
     End Sub

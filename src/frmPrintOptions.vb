@@ -89,9 +89,7 @@ ErrorHandler:
         ' alternate fill mode, so only the band between them is painted gray and the print area
         ' stays white.
         Dim path As New System.Drawing.Drawing2D.GraphicsPath
-        Dim r As New System.Drawing.RectangleF(0, 0, Me.Width, Me.Height)
-
-        path.AddRectangle(r)
+        path.AddRectangle(New System.Drawing.RectangleF(0, 0, Me.Width, Me.Height))
 
         'print area
 

@@ -101,10 +101,9 @@ Err:
             regionWidth = ClientSize.Width : regionHeight = ClientSize.Height
         End If
         'rounds the dialog
-        Dim r As Region = New Region(getRoundedPathForForm(10, regionWidth, regionHeight, True, True))
         ' Refresh repaints the title bar and outline to match the new shape. The form keeps using
         ' the region it is given (Mono paints through it), so it is not disposed here.
-        Me.Region = r : Refresh()
+        Me.Region = New Region(getRoundedPathForForm(10, regionWidth, regionHeight, True, True)) : Refresh()
         Exit Sub
 Err:
         errorOut("frmSplash:MAKE_Rounded", False, True, 0, Nothing)

@@ -62,8 +62,7 @@ errorHandler:
 
     Public Sub MAKE_Rounded()
         On Error GoTo errorHandler
-        Dim r As New Region(getRoundedPathForForm(10, Me.Width, Me.Height, True, True))
-        Me.Region = r
+        Me.Region = New Region(getRoundedPathForForm(10, Me.Width, Me.Height, True, True))
         Exit Sub
 errorHandler:
         errorOut("frmSplash:MAKE_Rounded", False, True, 0, Nothing)
