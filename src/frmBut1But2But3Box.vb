@@ -54,7 +54,7 @@ Public Class frmBut1But2But3Box
     ''' <summary>
     ''' Draws the wrapped message at 10,10 in the same Arial 8 font used to measure it.
     ''' </summary>
-    Private Sub YesNoAlwayBox_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub frmBut1But2But3Box_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
         Dim f = StringFormat.GenericTypographic
         f.Alignment = StringAlignment.Near

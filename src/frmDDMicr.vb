@@ -102,7 +102,7 @@ L0:
 
             ' Runs after updateExampleText so that justification visibility follows the autosize
             ' choice and overrides what updateExampleText set.
-            ckAutoSizeText_CheckedChanged(Nothing, Nothing)
+            rbAutoSizeHorizontally_CheckedChanged(Nothing, Nothing)
         End With
     End Sub
 
@@ -230,28 +230,28 @@ L0:
 
         Dim fontName As String
         fontName = CStr(cmboFontNames.Items(cmboFontNames.SelectedIndex))
-        Dim showAllFonts As Boolean = False
+        Dim installedFontSelected As Boolean = False
         If fontName.StartsWith("MICR:") Then
-            showAllFonts = False
+            installedFontSelected = False
         Else
-            showAllFonts = True
+            installedFontSelected = True
         End If
 
-        lblExampleText.Visible = showAllFonts
-        TrackBarSize.Visible = showAllFonts
-        GroupBox2.Visible = showAllFonts
-        gbTextAlignment.Visible = showAllFonts
+        lblExampleText.Visible = installedFontSelected
+        TrackBarSize.Visible = installedFontSelected
+        GroupBox2.Visible = installedFontSelected
+        gbTextAlignment.Visible = installedFontSelected
 
-        nbFontSize.Visible = showAllFonts
-        lblFontSize.Visible = showAllFonts
-        lbl11.Visible = showAllFonts
-        lbl13.Visible = showAllFonts
+        nbFontSize.Visible = installedFontSelected
+        lblFontSize.Visible = installedFontSelected
+        lbl11.Visible = installedFontSelected
+        lbl13.Visible = installedFontSelected
 
-        cmboIntensity.Visible = Not showAllFonts
-        lblPrintIntensity.Visible = Not showAllFonts
-        lblCharacterSpacing.Visible = Not showAllFonts
-        nbCharacterSpacing.Visible = Not showAllFonts
-        pbExampleMicr.Visible = Not showAllFonts
+        cmboIntensity.Visible = Not installedFontSelected
+        lblPrintIntensity.Visible = Not installedFontSelected
+        lblCharacterSpacing.Visible = Not installedFontSelected
+        nbCharacterSpacing.Visible = Not installedFontSelected
+        pbExampleMicr.Visible = Not installedFontSelected
 
         If Not cmboIntensity.Visible Then
             Dim shift As Integer = nbFontSize.Top - cmboFontNames.Top
@@ -260,7 +260,7 @@ L0:
         End If
 
         With lblExampleText
-            If showAllFonts Then
+            If installedFontSelected Then
                 ' The unit is kept from the label's current font.
                 lblExampleText.Font = New Font(fontName, TrackBarSize.Value / 100, FontStyle.Regular, .Font.Unit)
             Else
@@ -294,7 +294,7 @@ L0:
     End Sub
 #End Region
 
-    Private Sub ckAutoSizeText_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbAutoSizeHorizontally.CheckedChanged
+    Private Sub rbAutoSizeHorizontally_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbAutoSizeHorizontally.CheckedChanged
         On Error GoTo L0
         debugger.traceOut("IN-frmDDText:ckAutoSizeText_CheckedChanged")
         gbTextAlignment.Visible = rbAutoSizeHorizontally.Checked
@@ -333,7 +333,7 @@ L0:
         updateExampleText()
     End Sub
 
-    Private Sub nbCharacterSpacing_Load(ByVal sender As Object, ByVal e As EventArgs) Handles nbCharacterSpacing.ValueChanged
+    Private Sub nbCharacterSpacing_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles nbCharacterSpacing.ValueChanged
         updateExampleText()
     End Sub
 

@@ -203,7 +203,7 @@ errorHandler:
         GC.Collect(GC.GetGeneration(mFrmDocument))
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGetForms.Click
+    Private Sub butGetForms_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGetForms.Click
     End Sub
 
     Private Sub frmDebug_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseClick

@@ -10,7 +10,7 @@ Partial Class frmExternalDataEditor
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
-            tmpds.Dispose()
+            editedTable.Dispose()
         End If
         MyBase.Dispose(disposing)
         Exit Sub

@@ -20,8 +20,8 @@ Public Class frmExternalDataEditor
             data.makeInternalDataTable()
             createdAInternalTable = True
         End If
-        tmpds = data.linkedDataTable
-        DataGrid1.DataSource = tmpds
+        editedTable = data.linkedDataTable
+        DataGrid1.DataSource = editedTable
         Text = data.FriendlyName
         fixColumnsWidths()
     End Sub
@@ -32,8 +32,8 @@ Public Class frmExternalDataEditor
             Exit Sub
         End If
         ' The width is sized for the column added on the next line.
-        fixColumnsWidths(tmpds.Columns.Count + 1)
-        tmpds.Columns.Add(New DataColumn(""))
+        fixColumnsWidths(editedTable.Columns.Count + 1)
+        editedTable.Columns.Add(New DataColumn(""))
         Exit Sub
 Err_:
         Debugger.errorOut("frmExternalDataEditor:butAddColumn_Click", False, True, 0, Nothing)
@@ -44,16 +44,16 @@ Err_:
         If DataGrid1.ReadOnly Then
             Exit Sub
         End If
-        If tmpds.Columns.Count > 0 Then
-            tmpds.Columns.RemoveAt(tmpds.Columns.Count - 1)
+        If editedTable.Columns.Count > 0 Then
+            editedTable.Columns.RemoveAt(editedTable.Columns.Count - 1)
         End If
-        fixColumnsWidths(tmpds.Columns.Count)
+        fixColumnsWidths(editedTable.Columns.Count)
         Exit Sub
 Err_:
         Debugger.errorOut("frmExternalDataEditor:butRemoveColumn_Click", False, True, 0, Nothing)
     End Sub
 
-    Dim tmpds As DataTable
+    Dim editedTable As DataTable
     Dim OKorCancelPressed As Boolean
     Dim eDataSet As LinkedDataSet
     Dim id As Integer
@@ -66,11 +66,11 @@ Err_:
         id = indexOfTable
     End Sub
     Private Sub rejectChanges()
-        tmpds.RejectChanges()
+        editedTable.RejectChanges()
         If eDataSet IsNot Nothing Then eDataSet.Remove(id, False)
     End Sub
     Private Sub saveChanges()
-        tmpds.AcceptChanges()
+        editedTable.AcceptChanges()
         If mLinkedData IsNot Nothing Then mLinkedData.broadcastChanges()
     End Sub
     Private Sub butCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butCancel.Click
@@ -115,8 +115,8 @@ Err_:
     End Sub
     Private Sub saveToFile(ByVal filename As String)
         On Error GoTo Err_
-        ' Writes the whole DataSet that holds tmpds, not just this table.
-        tmpds.DataSet.WriteXml(filename)
+        ' Writes the whole DataSet that holds editedTable, not just this table.
+        editedTable.DataSet.WriteXml(filename)
         Exit Sub
 Err_:
         Debugger.errorOut("frmExternalDataEditor:saveToFile", False, True, 0, Nothing)
@@ -136,8 +136,8 @@ Err_:
         If DataGrid1.ReadOnly Then
             Exit Sub
         End If
-        If tmpds.Columns.Count > 0 Then
-            tmpds.Columns.RemoveAt(hti.Column)
+        If editedTable.Columns.Count > 0 Then
+            editedTable.Columns.RemoveAt(hti.Column)
         End If
         fixColumnsWidths()
         Exit Sub
@@ -150,7 +150,7 @@ Err_:
         If DataGrid1.ReadOnly Then
             Exit Sub
         End If
-        If tmpds.Columns.Count > 0 Then
+        If editedTable.Columns.Count > 0 Then
             Dim res As String
             ' InputBox returns an empty string on Cancel, so Cancel and a blank entry both leave
             ' the name unchanged.
@@ -159,12 +159,12 @@ Err_:
                 ' If the new name matches the current one ignoring case, the column first gets a
                 ' temporary name with "x" appended. The next assignment is then always a real
                 ' change of name.
-                If UCase(res) = UCase(tmpds.Columns.Item(hti.Column).ColumnName) Then
-                    tmpds.Columns.Item(hti.Column).ColumnName = tmpds.Columns.Item(hti.Column).ColumnName & "x"
+                If UCase(res) = UCase(editedTable.Columns.Item(hti.Column).ColumnName) Then
+                    editedTable.Columns.Item(hti.Column).ColumnName = editedTable.Columns.Item(hti.Column).ColumnName & "x"
                 End If
                 ' A name already used by another column raises an error here, which goes to the
                 ' handler below.
-                tmpds.Columns.Item(hti.Column).ColumnName = res
+                editedTable.Columns.Item(hti.Column).ColumnName = res
             End If
         End If
         Exit Sub
@@ -179,8 +179,8 @@ Err_:
         End If
         ' A row index equal to the view's count is the grid's empty append row, which has no
         ' DataRow behind it, so it is never removed.
-        If tmpds.DefaultView.Count > 0 And Not (hti.Row = tmpds.DefaultView.Count) Then
-            tmpds.DefaultView.Item(hti.Row).Delete()
+        If editedTable.DefaultView.Count > 0 And Not (hti.Row = editedTable.DefaultView.Count) Then
+            editedTable.DefaultView.Item(hti.Row).Delete()
         End If
         Exit Sub
 Err_:
@@ -223,7 +223,7 @@ On Error GoTo Err_
         ' A cols value of 0 means use the current column count. Removing the last column passes 0
         ' and still ends at one column's width.
         If cols = 0 Then
-            tm = tmpds.Columns.Count
+            tm = editedTable.Columns.Count
         Else
             tm = cols
         End If

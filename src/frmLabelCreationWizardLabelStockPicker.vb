@@ -154,7 +154,7 @@ L0:
 L0:
         Debugger.errorOut("frmLabelCreationWizardLabelStockPicker:loadinPredefinedLabels", False, True, 0, Nothing)
     End Sub
-    Private Sub loadinCustoLabel1s()
+    Private Sub loadinCustomLabels()
         ' Runs after the predefined stocks are loaded, so a custom file with the same product and
         ' label name raises the clash prompt against the predefined one.
         On Error GoTo L0
@@ -274,7 +274,7 @@ L0:
         ' get the given list of all known stock definitions
         allKnownStockDefs = New Microsoft.VisualBasic.Collection
         loadinPredefinedLabels()
-        loadinCustoLabel1s()
+        loadinCustomLabels()
 
         populateLabelStockCombo()
         ' Preselects the second product only when at least two exist; with one product nothing is

@@ -343,40 +343,40 @@ WriteError:
 
         Dim LabelHGap As Single = RulerConverter.UnitsToPoints(CType(Me.nbHorizontalSpacing.Text, Single) * scaleX, Me.mUnits)
         Dim LabelVGap As Single = RulerConverter.UnitsToPoints(CType(Me.nbVerticalSpacing.Text, Single) * scaleY, Me.mUnits)
-        Dim lh, lw As Single 'real label value
+        Dim calcWidth, calcHeight As Single 'real label value
         Dim LabelHeight, LabelWidth As Single ' value in pixals
         ' For a predefined stock with the automatic box off, the right and bottom margins are
         ' passed as 0, so the fit test measures from the left or top margin to the paper edge.
         If txLabelName.Enabled = False And Me.ckLabelSizeAutomatic.Checked = False Then
-            lh = Me.mStockValue.calcLabelDimension(CType(Me.nudColsPerPage.Text, Integer), CType(Me.nbHorizontalSpacing.Text, Decimal), CType(Me.nbLeftMargin.Text, Decimal), 0, CType(Me.nbPaperWidth.Text, Decimal))
-            lw = Me.mStockValue.calcLabelDimension(CType(Me.nudRowsPerPage.Text, Integer), CType(Me.nbVerticalSpacing.Text, Decimal), CType(Me.nbTopMargin.Text, Decimal), 0, CType(Me.nbPaperHeight.Text, Decimal))
+            calcWidth = Me.mStockValue.calcLabelDimension(CType(Me.nudColsPerPage.Text, Integer), CType(Me.nbHorizontalSpacing.Text, Decimal), CType(Me.nbLeftMargin.Text, Decimal), 0, CType(Me.nbPaperWidth.Text, Decimal))
+            calcHeight = Me.mStockValue.calcLabelDimension(CType(Me.nudRowsPerPage.Text, Integer), CType(Me.nbVerticalSpacing.Text, Decimal), CType(Me.nbTopMargin.Text, Decimal), 0, CType(Me.nbPaperHeight.Text, Decimal))
         Else
-            lh = Me.mStockValue.calcLabelDimension(CType(Me.nudColsPerPage.Text, Integer), CType(Me.nbHorizontalSpacing.Text, Decimal), CType(Me.nbLeftMargin.Text, Decimal), CType(Me.nbRightMargin.Text, Decimal), CType(Me.nbPaperWidth.Text, Decimal))
-            lw = Me.mStockValue.calcLabelDimension(CType(Me.nudRowsPerPage.Text, Integer), CType(Me.nbVerticalSpacing.Text, Decimal), CType(Me.nbTopMargin.Text, Decimal), CType(Me.nbBottomMargin.Text, Decimal), CType(Me.nbPaperHeight.Text, Decimal))
+            calcWidth = Me.mStockValue.calcLabelDimension(CType(Me.nudColsPerPage.Text, Integer), CType(Me.nbHorizontalSpacing.Text, Decimal), CType(Me.nbLeftMargin.Text, Decimal), CType(Me.nbRightMargin.Text, Decimal), CType(Me.nbPaperWidth.Text, Decimal))
+            calcHeight = Me.mStockValue.calcLabelDimension(CType(Me.nudRowsPerPage.Text, Integer), CType(Me.nbVerticalSpacing.Text, Decimal), CType(Me.nbTopMargin.Text, Decimal), CType(Me.nbBottomMargin.Text, Decimal), CType(Me.nbPaperHeight.Text, Decimal))
         End If
         ' Set when an entered label width or height is larger than the calculated space. Labels
         ' are then drawn at full size without trimming, and a red cross marks the preview.
-        Dim lwIsPoint As Boolean
+        Dim labelTooLarge As Boolean
         ' The size boxes are overwritten only when the caller asks for it; the parameterless
         ' updateExample passes False, so a repaint never changes the entered label size.
         If Me.ckLabelSizeAutomatic.Checked = True And NoIgnoreCalAuto = True Then
             ' The boxes end disabled because their values are calculated.
             Me.nbLabelWidth.Enabled = True
             Me.nbLabelHeight.Enabled = True
-            Me.nbLabelWidth.Text = lh
-            Me.nbLabelHeight.Text = lw
+            Me.nbLabelWidth.Text = calcWidth
+            Me.nbLabelHeight.Text = calcHeight
             Me.nbLabelWidth.Enabled = False
             Me.nbLabelHeight.Enabled = False
-            LabelWidth = RulerConverter.UnitsToPoints(lh * scaleX, Me.mUnits)
-            LabelHeight = RulerConverter.UnitsToPoints(lw * scaleY, Me.mUnits)
+            LabelWidth = RulerConverter.UnitsToPoints(calcWidth * scaleX, Me.mUnits)
+            LabelHeight = RulerConverter.UnitsToPoints(calcHeight * scaleY, Me.mUnits)
         Else
             LabelWidth = RulerConverter.UnitsToPoints(CType(Me.nbLabelWidth.Text, Single) * scaleX, Me.mUnits)
-            If lh < CType(Me.nbLabelWidth.Text, Single) Then
-                lwIsPoint = True 'the label width is to large for this location
+            If calcWidth < CType(Me.nbLabelWidth.Text, Single) Then
+                labelTooLarge = True 'the label width is to large for this location
             End If
             LabelHeight = RulerConverter.UnitsToPoints(CType(Me.nbLabelHeight.Text, Single) * scaleY, Me.mUnits)
-            If lw < CType(Me.nbLabelHeight.Text, Single) Then
-                lwIsPoint = True 'the label height is to large for this location
+            If calcHeight < CType(Me.nbLabelHeight.Text, Single) Then
+                labelTooLarge = True 'the label height is to large for this location
             End If
         End If
         Dim yPos As Single = TopMargin
@@ -439,12 +439,12 @@ WriteError:
                 Dim ThisLabelWidth As Single
                 ' The last label in a row or column is trimmed to the edge of the print area,
                 ' unless the size is already flagged as too large.
-                If printAreaWidth + LeftMargin < xPos + LabelWidth And lwIsPoint = False Then
+                If printAreaWidth + LeftMargin < xPos + LabelWidth And labelTooLarge = False Then
                     ThisLabelWidth = printAreaWidth + LeftMargin - xPos
                 Else
                     ThisLabelWidth = LabelWidth
                 End If
-                If printAreaHeight + TopMargin < yPos + LabelHeight And lwIsPoint = False Then
+                If printAreaHeight + TopMargin < yPos + LabelHeight And labelTooLarge = False Then
                     ThisLabelHeight = printAreaHeight + TopMargin - yPos
                 Else
                     ThisLabelHeight = LabelHeight
@@ -473,7 +473,7 @@ WriteError:
         textBrush.Dispose()
         textFormat.Dispose()
         blackPen.Dispose()
-        If lwIsPoint = True Then
+        If labelTooLarge = True Then
             'this is just to show if something is wrong - remove if Not needed
             Dim redPen As New Drawing.Pen(Drawing.Color.Red)
             bGrafx.DrawLine(redPen, 0, 0, Me.pbExample.Width, Me.pbExample.Height)
@@ -610,7 +610,7 @@ WriteError:
     ''' normal mode - yes name and update button
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub frmWizardLabelStockDefinition_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmLabelCreationWizardStockDefinition_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         On Error GoTo WriteError
 
         ' A new definition in wizard mode starts with zero spacing. Default margins are set only

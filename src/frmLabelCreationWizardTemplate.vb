@@ -3,7 +3,7 @@ Public Class frmLabelCreationWizardTemplate
     Inherits MidaDex.frmBaseForm
 
 
-    Private Sub frmLabelCreationWizard1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmLabelCreationWizardTemplate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo errorHandler
 
 

@@ -163,11 +163,11 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' parameter1 is the file path, server name or DSN, depending on the selected type. parameter2
+    ''' source is the file path, server name or DSN, depending on the selected type. databaseName
     ''' is the database name and is only used for SQL Server. The table list is cleared first, so
     ''' any failure leaves it empty.
     ''' </summary>
-    Private Sub fillTables(ByVal parameter1 As String, Optional ByVal parameter2 As String = "")
+    Private Sub fillTables(ByVal source As String, Optional ByVal databaseName As String = "")
         Dim connData As LinkedData.genericConnection
         Dim connOpened As Boolean
         Dim data As System.Data.DataTable
@@ -191,31 +191,31 @@ startOver:
                 ' Jumps straight to 3, so a failure here goes to the ACE check in the Catch
                 ' instead of the plain retry at 2.
                 attempt += 2 '3
-                connData = externalData.getConnectionAccess(parameter1)
+                connData = externalData.getConnectionAccess(source)
             ElseIf dataType = LinkedData.ExternalDataTypes.Access And attempt = 3 Then
                 attempt += 10
-                connData = externalData.getConnectionAccess2007(parameter1)
+                connData = externalData.getConnectionAccess2007(source)
             ElseIf dataType = LinkedData.ExternalDataTypes.Access2007 Then
-                connData = externalData.getConnectionAccess2007(parameter1)
+                connData = externalData.getConnectionAccess2007(source)
             ElseIf dataType = LinkedData.ExternalDataTypes.Excel2007 Then
-                connData = externalData.getConnectionExcel2007(parameter1, False)
+                connData = externalData.getConnectionExcel2007(source, False)
             ElseIf dataType = LinkedData.ExternalDataTypes.Excel And attempt = 1 Then
                 attempt += 1 '2
-                connData = externalData.getConnectionExcel(parameter1, False)
+                connData = externalData.getConnectionExcel(source, False)
             ElseIf dataType = LinkedData.ExternalDataTypes.Excel And attempt = 2 Then
                 attempt += 1 '3
-                connData = externalData.getConnectionExcelAlt(parameter1, False)
+                connData = externalData.getConnectionExcelAlt(source, False)
             ElseIf dataType = LinkedData.ExternalDataTypes.Excel And attempt = 3 Then
                 attempt += 10
-                connData = externalData.getConnectionExcel2007(parameter1, False)
+                connData = externalData.getConnectionExcel2007(source, False)
             ElseIf dataType = LinkedData.ExternalDataTypes.SQLServer Then
-                connData = externalData.getConnectionSQLServer(parameter1, parameter2)
+                connData = externalData.getConnectionSQLServer(source, databaseName)
             ElseIf dataType = LinkedData.ExternalDataTypes.Oracle Then
-                connData = externalData.getConnectionOracle(parameter1)
+                connData = externalData.getConnectionOracle(source)
             ElseIf dataType = LinkedData.ExternalDataTypes.ODBC_DSN Then
-                connData = externalData.getConnectionODBCDSN(parameter1)
+                connData = externalData.getConnectionODBCDSN(source)
             ElseIf dataType = LinkedData.ExternalDataTypes.ODBC_FileDSN Then
-                connData = externalData.getConnectionODBCFileDSN(parameter1)
+                connData = externalData.getConnectionODBCFileDSN(source)
             Else
                 ' Reached for any type and attempt combination not matched above. No connection is
                 ' opened.

@@ -462,10 +462,9 @@ Partial Public Class frmMidaDexMain
 
 
     ''' <summary>
-    ''' Fires on ActiveTabChanged, not on TabIndexChanged as its name suggests. The controls are
-    ''' mirrored again for every tab change while a document is active.
+    ''' The controls are mirrored again for every tab change while a document is active.
     ''' </summary>
-    Private Sub Ribbon1_TabIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Ribbon1.ActiveTabChanged
+    Private Sub mirrorLabelNumberControlsOnTabChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles Ribbon1.ActiveTabChanged
         If TypeOf ActiveMdiChild Is frmMidaDexDocument Then
             addLabelNumberControls(CType(ActiveMdiChild, frmMidaDexDocument))
         End If

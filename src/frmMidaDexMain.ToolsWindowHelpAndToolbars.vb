@@ -237,7 +237,7 @@ ErrorHandler:
         Debugger.errorOut("frmMidaDexMain:miToolsConfigurePrinter_Click", False, True, 0, Nothing)
     End Sub
     
-    Private Sub miToolsNoDirectX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ribButAdvancedToolsRenderingOptions.Click, miToolsAdvancedRenderingOptions.Click
+    Private Sub miToolsAdvancedRenderingOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ribButAdvancedToolsRenderingOptions.Click, miToolsAdvancedRenderingOptions.Click
         On Error GoTo ErrorHandler
         ' Does nothing while the main window is hidden.
         If Me.Visible = False Then Exit Sub

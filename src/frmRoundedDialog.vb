@@ -22,7 +22,7 @@ Public Class frmRoundedDialog
     Public Function ThumbnailCallback() As Boolean
         Return False
     End Function
-    Private Sub frmLabelCreationWizard1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRoundedDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo Err
         'update app Icon and logo
         If ParentForm IsNot Nothing AndAlso ParentForm.Icon IsNot Nothing Then Icon = ParentForm.Icon
