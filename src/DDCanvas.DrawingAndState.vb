@@ -576,7 +576,7 @@ L0:
             Dim drawHeight As Single = (RulerConverter.PointsToUnits(Me.componentWidth, supportedUnits.inch) * dpix)
             Dim drawWidth As Single = RulerConverter.PointsToUnits(Me.componentHeight, supportedUnits.inch) * dpiy
 
-            'fix for QA-247; originally code draws metafile with wrong offset; it should draw metafile from 0 to infinity (width and height) based on scroll position;
+            'The metafile is drawn from 0 to infinity (width and height) based on the scroll position.
             If noMetafileRecording Then
                 ' The parts draw themselves where the metafile would have put them: zoomed,
                 ' scrolled and cut at the label's edges. The cut is set in pixels before the
