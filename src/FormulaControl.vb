@@ -30,7 +30,7 @@ Partial Public Class FormulaControl
     Friend WithEvents myHelpProvider1 As myHelpProvider
     Friend WithEvents txFormula As System.Windows.Forms.RichTextBox
 
-    Dim lastErrorTypeIndex As Integer = 47
+    Dim lastErrorTypeIndex As Integer = ErrorTypes.GeneralError
 
 
     Public WriteOnly Property setCanvas() As DDCanvas
