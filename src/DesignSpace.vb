@@ -858,8 +858,8 @@ ErrorHandler:
   Private Sub DDCanvas1_NewComponentAdded(ByRef c As DDSubComponent) Handles DDCanvas1.NewComponentAdded
     ' Exact float match: only a component still at this start position on both axes is moved into
     ' the scrolled view. Any other start position is left alone.
-    If c.componentLeft = 7.086614! And _
-        c.componentTop = 7.086614! Then
+    If c.componentLeft = DDSubComponent.defaultLocation And _
+        c.componentTop = DDSubComponent.defaultLocation Then
       Dim g As Graphics = Me.CreateGraphics
       Dim ScrollX_Offset As Single = RulerConverter.UnitsToPoints(HScrollBar1.Value / g.DpiX, supportedUnits.inch)
       Dim ScrollY_Offset As Single = RulerConverter.UnitsToPoints(VScrollBar1.Value / g.DpiY, supportedUnits.inch)
@@ -867,8 +867,8 @@ ErrorHandler:
       ' The scroll offset is in zoomed view units, so the sum is divided by zoom. For example,
       ' Value 96 at 96 DPI and zoom 2 adds half an inch of label space.
       c.componentLocation(False) = _
-            New exactPoint((ScrollX_Offset + 7.086614!) / Me.Zoom, _
-                           (ScrollY_Offset + 7.086614!) / Me.Zoom)
+            New exactPoint((ScrollX_Offset + DDSubComponent.defaultLocation) / Me.Zoom, _
+                           (ScrollY_Offset + DDSubComponent.defaultLocation) / Me.Zoom)
     End If
 
   End Sub
