@@ -37,7 +37,7 @@ Public Class DDBarCode_Databar
             mBarcodeTextMargins = Value
             ' The margin is kept in points and the control takes centimetres, at 28.346457
             ' points per cm. For example, 14.17 points becomes 0.5 cm.
-            Barcode1.TextMarginCM = Value / 28.346457F
+            Barcode1.TextMarginCM = Value / RulerConverter.CMtoPoints_ConversionFactor
         End Set
     End Property
     Public Property BarcodeFont() As Drawing.Font

@@ -154,9 +154,9 @@ Public Class DDBarcode_Linear
             If mBarHeight <> Value Then
                 metaFileValid = False
                 mBarHeight = Value
-                ' 28.346456693 is points per centimetre (72 / 2.54). The control takes centimetres
+                ' CMtoPoints_ConversionFactor is points per centimetre (72 / 2.54). The control takes centimetres
                 ' while this class keeps points, so 56.69 pt gives BarHeightCM 2.0.
-                Barcode1.BarHeightCM = mBarHeight / 28.346456693!
+                Barcode1.BarHeightCM = mBarHeight / RulerConverter.CMtoPoints_ConversionFactor
             End If
         End Set
     End Property
@@ -169,7 +169,7 @@ Public Class DDBarcode_Linear
             If mBarcodeLeftMargin <> Value Then
                 metaFileValid = False
                 mBarcodeLeftMargin = Value
-                Barcode1.LeftMarginCM = mBarcodeLeftMargin / 28.346456693!
+                Barcode1.LeftMarginCM = mBarcodeLeftMargin / RulerConverter.CMtoPoints_ConversionFactor
             End If
         End Set
     End Property
@@ -182,7 +182,7 @@ Public Class DDBarcode_Linear
             If mBarcodeTopMargin <> Value Then
                 metaFileValid = False
                 mBarcodeTopMargin = Value
-                Barcode1.TopMarginCM = mBarcodeTopMargin / 28.346456693!
+                Barcode1.TopMarginCM = mBarcodeTopMargin / RulerConverter.CMtoPoints_ConversionFactor
             End If
         End Set
     End Property
@@ -195,7 +195,7 @@ Public Class DDBarcode_Linear
             If mBarXDimension <> Value Then
                 metaFileValid = False
                 mBarXDimension = Value
-                Barcode1.XDimensionCM = mBarXDimension / 28.346456693!
+                Barcode1.XDimensionCM = mBarXDimension / RulerConverter.CMtoPoints_ConversionFactor
             End If
         End Set
     End Property
@@ -309,7 +309,7 @@ Public Class DDBarcode_Linear
             If mBarcodeTextMargins <> Value Then
                 metaFileValid = False
                 mBarcodeTextMargins = Value
-                Barcode1.TextMarginCM = Value / 28.346456693!
+                Barcode1.TextMarginCM = Value / RulerConverter.CMtoPoints_ConversionFactor
             End If
         End Set
     End Property
