@@ -1626,7 +1626,7 @@ errorHandler:
             End If
         End If
 
-        If e.KeyValue = 46 Then
+        If e.KeyValue = Keys.Delete Then
             'User has pressed delete
             If Not Me.getCanvas Is Nothing Then
                 Me.getCanvas.deleteSelected()
@@ -1798,7 +1798,7 @@ errorHandler:
         On Error GoTo errorHandler
         Dim movementSize As Single = 1
         If e.Control Or e.Shift Then movementSize = 0.1
-        If e.KeyValue = 37 Then
+        If e.KeyValue = Keys.Left Then
             'User has pressed left
             If Not Me.getCanvas Is Nothing Then
                 Me.getCanvas.dropSelected(-movementSize, 0)
@@ -1806,21 +1806,21 @@ errorHandler:
             End If
         End If
 
-        If e.KeyValue = 38 Then
+        If e.KeyValue = Keys.Up Then
             'User has pressed Up
             If Not Me.getCanvas Is Nothing Then
                 Me.getCanvas.dropSelected(0, -movementSize)
                 Exit Sub
             End If
         End If
-        If e.KeyValue = 39 Then
+        If e.KeyValue = Keys.Right Then
             'User has pressed Right
             If Not Me.getCanvas Is Nothing Then
                 Me.getCanvas.dropSelected(movementSize, 0)
                 Exit Sub
             End If
         End If
-        If e.KeyValue = 40 Then
+        If e.KeyValue = Keys.Down Then
             'User has pressed Down
             If Not Me.getCanvas Is Nothing Then
                 Me.getCanvas.dropSelected(0, movementSize)

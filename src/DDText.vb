@@ -1096,7 +1096,7 @@ Err_Renamed:
                     Else
                         Text = "0"
                     End If
-                Case 8 'backspace
+                Case Keys.Back 'backspace
                     isBackSpace = True
                 Case Else
                     Exit Sub
