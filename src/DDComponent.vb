@@ -700,7 +700,7 @@ errorHandler:
                 'Assuming the left handle is drawn from right to left
                 If e.X >= Me.endPoint.Width Then
                     'C
-                    If CType(sender, Object) Is Me.originPoint Then
+                    If sender Is Me.originPoint Then
                         Me.originPoint.Location = brdd.Location
                         Me.endPoint.Location = tlDD.Location
                     Else
@@ -710,7 +710,7 @@ errorHandler:
                     needMouseMove = True
                 Else
                     If e.Y < 0 Then
-                        If CType(sender, Object) Is Me.originPoint Then
+                        If sender Is Me.originPoint Then
                             Me.originPoint.Location = bldd.Location
                             Me.endPoint.Location = trdd.Location
                         Else
@@ -805,7 +805,7 @@ errorHandler:
                 'Assuming the left handle is drawn from right to left
                 If e.X >= Me.endPoint.Width Then
                     'D
-                    If CType(sender, Object) Is Me.originPoint Then
+                    If sender Is Me.originPoint Then
                         Me.originPoint.Location = trdd.Location
                         Me.endPoint.Location = bldd.Location
                     Else
@@ -815,7 +815,7 @@ errorHandler:
                     needMouseMove = True
                 Else
                     If e.Y < 0 Then
-                        If CType(sender, Object) Is Me.originPoint Then
+                        If sender Is Me.originPoint Then
                             Me.originPoint.Location = tlDD.Location
                             Me.endPoint.Location = brdd.Location
                         Else
@@ -902,7 +902,7 @@ errorHandler:
                 'Assuming the left handle is drawn from right to left
                 If e.Y >= Me.endPoint.Height Then
                     'C
-                    If CType(sender, Object) Is Me.originPoint Then
+                    If sender Is Me.originPoint Then
                         Me.originPoint.Location = brdd.Location
                         Me.endPoint.Location = tlDD.Location
 
@@ -914,7 +914,7 @@ errorHandler:
                     needMouseMove = True
 
                 ElseIf e.Y < 0 Then
-                    If CType(sender, Object) Is Me.originPoint Then
+                    If sender Is Me.originPoint Then
                         Me.originPoint.Location = trdd.Location
                         Me.endPoint.Location = bldd.Location
 
@@ -1009,7 +1009,7 @@ errorHandler:
                 'Assuming the left handle is drawn from right to left
                 If e.Y >= Me.endPoint.Height Then
                     'A
-                    If CType(sender, Object) Is Me.originPoint Then
+                    If sender Is Me.originPoint Then
                         Me.originPoint.Location = bldd.Location
                         Me.endPoint.Location = trdd.Location
                     Else
@@ -1020,7 +1020,7 @@ errorHandler:
                 Else
                     If e.Y < 0 Then
                         'B
-                        If CType(sender, Object) Is Me.originPoint Then
+                        If sender Is Me.originPoint Then
                             Me.originPoint.Location = tlDD.Location
                             Me.endPoint.Location = brdd.Location
                         Else
@@ -1109,7 +1109,7 @@ errorHandler:
                 h = Me.DdSubComponent1.componentHeight + (UnitC_H / Me.DdSubComponent1.Zoom)
             Else
                 If Me.isLine Then
-                    If CType(sender, Object) Is Me.originPoint Then
+                    If sender Is Me.originPoint Then
                         Me.originPoint.Location = rdd.Location
                         Me.endPoint.Location = ldd.Location
 
@@ -1141,7 +1141,7 @@ errorHandler:
                 Else
                     If Me.isLine Then
                         'A
-                        If CType(sender, Object) Is Me.originPoint Then
+                        If sender Is Me.originPoint Then
                             Me.originPoint.Location = bdd.Location
                             Me.endPoint.Location = tdd.Location
                         Else
@@ -1236,7 +1236,7 @@ errorHandler:
                 h = Me.DdSubComponent1.componentHeight + (UnitC_H / Me.DdSubComponent1.Zoom)
             Else
                 If Me.isLine Then
-                    If CType(sender, Object) Is Me.originPoint Then
+                    If sender Is Me.originPoint Then
                         Me.originPoint.Location = ldd.Location
                         Me.endPoint.Location = rdd.Location
                     Else
@@ -1268,7 +1268,7 @@ errorHandler:
                 Else
                     If Me.isLine Then
                         'A
-                        If CType(sender, Object) Is Me.originPoint Then
+                        If sender Is Me.originPoint Then
                             Me.originPoint.Location = bdd.Location
                             Me.endPoint.Location = tdd.Location
                         Else
@@ -1371,7 +1371,7 @@ errorHandler:
                 Else
                     If Me.isLine Then
                         'C
-                        If CType(sender, Object) Is Me.originPoint Then
+                        If sender Is Me.originPoint Then
                             Me.originPoint.Location = rdd.Location
                             Me.endPoint.Location = ldd.Location
                         Else
@@ -1396,7 +1396,7 @@ errorHandler:
             Else
                 If Me.isLine Then
                     'B
-                    If CType(sender, Object) Is Me.originPoint Then
+                    If sender Is Me.originPoint Then
                         Me.originPoint.Location = tdd.Location
                         Me.endPoint.Location = bdd.Location
                     Else
@@ -1493,7 +1493,7 @@ errorHandler:
                     h = Me.DdSubComponent1.minHeight
                 Else
                     If Me.isLine Then
-                        If CType(sender, Object) Is Me.originPoint Then
+                        If sender Is Me.originPoint Then
                             Me.originPoint.Location = ldd.Location
                             Me.endPoint.Location = rdd.Location
                         Else
@@ -1524,7 +1524,7 @@ errorHandler:
                 Else
                     If Me.isLine Then
                         'A
-                        If CType(sender, Object) Is Me.originPoint Then
+                        If sender Is Me.originPoint Then
                             Me.originPoint.Location = tdd.Location
                             Me.endPoint.Location = bdd.Location
                         Else
