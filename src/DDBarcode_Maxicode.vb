@@ -61,10 +61,10 @@ Partial Public Class DDBarcode_Maxicode
             attribute.Value = CStr(Barcode1.BackColor.ToArgb())
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CaptionAbove")
-            attribute.Value = CStr(Barcode1.CaptionAbove)
+            attribute.Value = Barcode1.CaptionAbove
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CaptionBelow")
-            attribute.Value = CStr(Barcode1.CaptionBelow)
+            attribute.Value = Barcode1.CaptionBelow
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CaptionBottomAlignment")
             attribute.Value = CStr(Barcode1.CaptionBottomAlignment)
@@ -75,15 +75,15 @@ Partial Public Class DDBarcode_Maxicode
             attribute = myDoc.CreateAttribute("CaptionBottomSpace")
             ' CI_US fixes the decimal separator to a period whatever the machine's culture; the
             ' reader parses with the same culture.
-            attribute.Value = CStr(Barcode1.CaptionBottomSpace.ToString(CI_US))
+            attribute.Value = Barcode1.CaptionBottomSpace.ToString(CI_US)
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CaptionFontAbove")
             ' Fonts are stored as name::size::style. The reader splits on "::" and needs exactly
             ' these three parts in this order, so a font name must not contain "::".
-            attribute.Value = CStr(Barcode1.CaptionFontAbove.Name) & "::" & CStr(Barcode1.CaptionFontAbove.Size.ToString(CI_US)) & "::" & CStr(Barcode1.CaptionFontAbove.Style)
+            attribute.Value = Barcode1.CaptionFontAbove.Name & "::" & Barcode1.CaptionFontAbove.Size.ToString(CI_US) & "::" & CStr(Barcode1.CaptionFontAbove.Style)
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CaptionFontBelow")
-            attribute.Value = CStr(Barcode1.CaptionFontBelow.Name) & "::" & CStr(Barcode1.CaptionFontBelow.Size.ToString(CI_US)) & "::" & CStr(Barcode1.CaptionFontBelow.Style)
+            attribute.Value = Barcode1.CaptionFontBelow.Name & "::" & Barcode1.CaptionFontBelow.Size.ToString(CI_US) & "::" & CStr(Barcode1.CaptionFontBelow.Style)
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CaptionTopAlignment")
             attribute.Value = CStr(Barcode1.CaptionTopAlignment)
@@ -92,7 +92,7 @@ Partial Public Class DDBarcode_Maxicode
             attribute.Value = CStr(Barcode1.CaptionTopColor.ToArgb())
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CaptionTopSpace")
-            attribute.Value = CStr(Barcode1.CaptionTopSpace.ToString(CI_US))
+            attribute.Value = Barcode1.CaptionTopSpace.ToString(CI_US)
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("EncodingMode")
             ' CStr on an enum writes its numeric value; the reader assigns that string back to the
@@ -106,7 +106,7 @@ Partial Public Class DDBarcode_Maxicode
             attribute.Value = CStr(Barcode1.Resolution)
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CountryCode")
-            attribute.Value = CStr(Barcode1.CountryCode)
+            attribute.Value = Barcode1.CountryCode
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("NumberOfCodes")
             attribute.Value = CStr(Barcode1.NumberOfCodes)
@@ -115,10 +115,10 @@ Partial Public Class DDBarcode_Maxicode
             attribute.Value = CStr(Barcode1.PositionOfCode)
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("ServiceClass")
-            attribute.Value = CStr(Barcode1.ServiceClass)
+            attribute.Value = Barcode1.ServiceClass
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("ZipCode")
-            attribute.Value = CStr(Barcode1.ZipCode)
+            attribute.Value = Barcode1.ZipCode
             mainNode.Attributes.Append(attribute)
             ' The element is attached before the base call so the base can write its own child
             ' node inside it.
