@@ -1924,7 +1924,7 @@ TABLE_MACRO_Done:
                                                 Do While orig > (convN - 1)
                                                     digit = orig Mod convN
                                                     Rem64 = CStr(digit) & Rem64
-                                                    orig = CInt(orig \ convN)
+                                                    orig = orig \ convN
                                                 Loop
                                                 ' A value of 0 never enters the loop; the remaining
                                                 ' digit is always prepended, so it gives "0".
@@ -2022,7 +2022,7 @@ TABLE_MACRO_Done:
                                                 Do While orig > (convN - 1)
                                                     digit = orig Mod convN
                                                     Rem64 = CStr(digit) & Rem64
-                                                    orig = CInt(orig \ convN)
+                                                    orig = orig \ convN
                                                 Loop
                                                 ' As with BASE4, a value of 0 yields the zero
                                                 ' digit.
