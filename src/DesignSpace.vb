@@ -804,7 +804,7 @@ ErrorHandler:
     blockScrollEvent = True
 
 
-    Dim ScrollX_Offset As Integer = CInt((If(HScrollBar1.Visible, HScrollBar1.Value, 0)))
+    Dim ScrollX_Offset As Integer = If(HScrollBar1.Visible, HScrollBar1.Value, 0)
     Dim g As Graphics = Me.CreateGraphics()
     ' Converts zoomed screen pixels to unzoomed label inches. For example, Value 192 at 96 DPI and
     ' zoom 2 gives 1 inch, and ScrollX_Offset_px becomes 96.
@@ -832,7 +832,7 @@ ErrorHandler:
     On Error GoTo ErrorHandler
     If blockScrollEvent Then Exit Sub
 
-    Dim ScrollY_Offset As Integer = CInt((If(VScrollBar1.Visible, VScrollBar1.Value, 0)))
+    Dim ScrollY_Offset As Integer = If(VScrollBar1.Visible, VScrollBar1.Value, 0)
     Dim g As Graphics = Me.CreateGraphics()
     Dim sourceLocationY_px As Single = ScrollY_Offset / g.DpiY / Zoom
     g.Dispose()
