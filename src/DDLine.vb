@@ -95,8 +95,8 @@ Public Class DDLine
 
                     Dim x As Integer, y As Integer
                     If locationToUpdateOnNextDrawing Is Nothing Then
-                        x = CInt(Left)
-                        y = CInt(Top)
+                        x = Left
+                        y = Top
                     Else
                         ' A pending location in points is converted to pixels at the current zoom.
                         ' For example, 72 points is 1 inch, which is 96 pixels at 96 DPI and zoom
