@@ -571,7 +571,7 @@ errorHandle:
             If mNextSerialNumber Is Nothing Then
                 xAttr.Value = "1"
             Else
-                xAttr.Value = mNextSerialNumber.Value.ToString
+                xAttr.Value = mNextSerialNumber.Value
             End If
             ourNode.Attributes.Append(xAttr)
 
