@@ -519,7 +519,7 @@ L0:
             Dim labelHeightPix As Single = RulerConverter.PointsToUnits(labelsVertRight, supportedUnits.inch) * backgroundGraphics.DpiY * canvasZoom
 
             If labelHeightPix > 0 And labelWidthPix > 0 Then
-                Dim labelRectangle As New RectangleF(labelLeftPix, labelTopPix, CDbl(labelWidthPix), CDbl(labelHeightPix))
+                Dim labelRectangle As New RectangleF(labelLeftPix, labelTopPix, labelWidthPix, labelHeightPix)
                 ' Both rectangles sit in one path with the default alternate fill mode, so the
                 ' label rectangle becomes a hole and only the area around the printable label is
                 ' filled gray. If the label size is zero or negative, the whole canvas turns gray.
