@@ -438,8 +438,7 @@ Partial Public Class FormulaControl
                             ' DAY()
                             makeColor(colorOffset + charIndex - 1, 3, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim iDay As Integer = Now.Day
-                            returnNode.value = iDay.ToString
+                            returnNode.value = Now.Day.ToString
                             expressionCollection.Add((returnNode))
                             tempExpression = ""
                             charIndex = charIndex + 4
@@ -524,8 +523,7 @@ Partial Public Class FormulaControl
                             ' HOUR24() is the plain 0 to 23 hour from the clock.
                             makeColor(colorOffset + charIndex - 1, 6, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim tempint As Integer = Now.Hour
-                            returnNode.value = tempint.ToString
+                            returnNode.value = Now.Hour.ToString
                             expressionCollection.Add((returnNode))
                             tempExpression = ""
                             charIndex = charIndex + 7
@@ -550,8 +548,7 @@ Partial Public Class FormulaControl
                         If UCase(Mid(expression, charIndex, 8)) = "SECOND()" Then
                             makeColor(colorOffset + charIndex - 1, 6, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim tempstring As String = Now.Second.ToString
-                            returnNode.value = tempstring
+                            returnNode.value = Now.Second.ToString
                             expressionCollection.Add(returnNode)
                             tempExpression = ""
                             charIndex = charIndex + 7
@@ -681,8 +678,7 @@ Partial Public Class FormulaControl
                             ' ToShortTimeString follows the current culture's short time
                             ' pattern, so the hour format and AM/PM markers vary with regional
                             ' settings.
-                            Dim tempstring As String = TimeOfDay.ToShortTimeString.ToString
-                            returnNode.value = tempstring
+                            returnNode.value = TimeOfDay.ToShortTimeString
                             expressionCollection.Add((returnNode))
                             tempExpression = ""
                             charIndex = charIndex + 5
@@ -1175,8 +1171,7 @@ TABLE_MACRO_Done:
                                     ' characters push the total below zero, Mod keeps the
                                     ' sign, the array index throws, and the general error
                                     ' handler returns the exception text.
-                                    Dim modVal As Integer = total Mod 43
-                                    returnNode.value = myCharArray(modVal)
+                                    returnNode.value = myCharArray(total Mod 43)
 
                                     tempExpression = ""
                                     expressionCollection.Add((returnNode))
@@ -1190,8 +1185,7 @@ TABLE_MACRO_Done:
                         ElseIf UCase(Mid(expression, charIndex, 7)) = "MONTH()" Then
                             makeColor(colorOffset + charIndex - 1, 5, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim tempstring As String = Now.Month.ToString
-                            returnNode.value = tempstring
+                            returnNode.value = Now.Month.ToString
                             expressionCollection.Add((returnNode))
                             tempExpression = ""
                             charIndex = charIndex + 6
@@ -1216,8 +1210,7 @@ TABLE_MACRO_Done:
                         ElseIf UCase(Mid(expression, charIndex, 8)) = "MINUTE()" Then
                             makeColor(colorOffset + charIndex - 1, 6, EntityColor_ReservedWord)
                             returnNode = New formulaNode
-                            Dim tempstring As String = Now.Minute.ToString
-                            returnNode.value = tempstring
+                            returnNode.value = Now.Minute.ToString
                             expressionCollection.Add(returnNode)
                             tempExpression = ""
                             charIndex = charIndex + 7
