@@ -342,8 +342,7 @@ L0:
                 ' data, unless SkipDataRefresh is set.
                 For Each CompRef As DDComponent In containedDDComponents()
                     If TypeOf CompRef.DdSubComponent1 Is DDLinkedSubComponent Then
-                        Dim drawComp As DDLinkedSubComponent = CType(CompRef.DdSubComponent1, DDLinkedSubComponent)
-                        drawComp.invalidateCachedLinkedDataValues()
+                        CType(CompRef.DdSubComponent1, DDLinkedSubComponent).invalidateCachedLinkedDataValues()
                     End If
                 Next
             End If
