@@ -1746,8 +1746,7 @@ errorHandler:
             If selectedCollection.Count = 1 Then
                 Dim aDD As DDComponent = CType(selectedCollection.Item(1), DDComponent)
                 If TypeOf aDD.DdSubComponent1 Is DDText Then
-                    Dim ddt As DDText = CType(aDD.DdSubComponent1, DDText)
-                    ddt.DDText_KeyDown(sender, e)
+                    CType(aDD.DdSubComponent1, DDText).DDText_KeyDown(sender, e)
                     Exit Sub
                 End If
             End If
@@ -1767,8 +1766,7 @@ errorHandler:
                 End If
                 If Not returnDD Is Nothing Then
                     If TypeOf returnDD Is DDText Then
-                        Dim ddt As DDText = CType(returnDD, DDText)
-                        ddt.DDText_KeyDown(sender, e)
+                        CType(returnDD, DDText).DDText_KeyDown(sender, e)
                         Exit Sub
                     End If
                 End If
