@@ -10,8 +10,7 @@ Public Class DDControlHandles
 
         ' This style must be set before BackColor is made transparent; a plain UserControl refuses
         ' a transparent back color without it.
-        Dim flag As ControlStyles = ControlStyles.SupportsTransparentBackColor
-        SetStyle(flag, True)
+        SetStyle(ControlStyles.SupportsTransparentBackColor, True)
         Me.BackColor = Color.Transparent
         Me.Width = 8
         Me.Height = 8
