@@ -49,7 +49,6 @@ Public Class DDMicr
             If Not Value.HasChildNodes Then Return
 
             Dim i As Integer
-            Dim arg1 As String
             ' This local shadows the field, so the parsed value is copied to Me.UseFonts
             ' explicitly.
             Dim UseFonts As Boolean = True
@@ -59,8 +58,7 @@ Public Class DDMicr
                 ' Attribute names are compared in upper case, so the stored casing does not
                 ' matter.
                 For i = 0 To startNode.Attributes.Count - 1
-                    arg1 = UCase(startNode.Attributes.Item(i).Name)
-                    Select Case arg1
+                    Select Case UCase(startNode.Attributes.Item(i).Name)
                         Case UCase("UseFonts")
                             UseFonts = startNode.Attributes.Item(i).Value
                             ' The attribute stays on the node but its value is cleared before the
@@ -310,8 +308,7 @@ JUSTWARMTHEROOM:
 
                 ' The component is resized only when the image size actually changed.
                 If componentWidth <> newWidth Or componentHeight <> newHeight Then
-                    Dim newSize As New exactSize(newWidth, newHeight)
-                    componentSize = newSize
+                    componentSize = New exactSize(newWidth, newHeight)
                 End If
 
                 updateMetaFile()
