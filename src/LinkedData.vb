@@ -1175,8 +1175,7 @@ Cancel_Connection:
             linkedDataTable.Dispose()
         End If
         dr = Nothing
-        Dim msgboxres As MsgBoxResult = MsgBox("Would you like to link another data source to this project?", MsgBoxStyle.YesNoCancel)
-        Select Case msgboxres
+        Select Case MsgBox("Would you like to link another data source to this project?", MsgBoxStyle.YesNoCancel)
             Case MsgBoxResult.Yes
                 Me.linkExternalData()
             Case MsgBoxResult.No
