@@ -544,9 +544,6 @@ Err_Renamed:
                     End Select
 
 
-                    prettySF = New StringFormat(StringFormatFlags.FitBlackBox)
-
-
                     prettySF = StringFormat.GenericTypographic
                     prettySF.Alignment = StringAlignment.Near
 
@@ -576,7 +573,6 @@ Err_Renamed:
                             newYOffset = xOffset + (componentWidthInPixels - measuredWidth) / 2
                     End Select
 
-                    prettySF = New StringFormat(StringFormatFlags.FitBlackBox)
                     prettySF = StringFormat.GenericTypographic
                     prettySF.Alignment = StringAlignment.Center
 
@@ -609,7 +605,6 @@ Err_Renamed:
                     Dim prettySF As StringFormat
 
 
-                    prettySF = New StringFormat(StringFormatFlags.FitBlackBox)
                     prettySF = StringFormat.GenericTypographic
                     prettySF.Alignment = StringAlignment.Far
                     g.DrawString(stringToDraw, mFont, textBrush, newXOffset, newYOffset, prettySF)
@@ -648,7 +643,6 @@ Err_Renamed:
             Dim prettySF As StringFormat
 
 
-            prettySF = New StringFormat(StringFormatFlags.FitBlackBox)
             prettySF = StringFormat.GenericTypographic
             prettySF.Alignment = StringAlignment.Near
             g.DrawString(ValueToDraw, mFont, textBrush, newXOffset, newYOffset, prettySF)
@@ -795,7 +789,6 @@ Err_Renamed:
                 getSizeAndValue(g, measuredSize, stringToDraw, 2)
             End If
         Else
-            Dim prettySF As New StringFormat(StringFormatFlags.FitBlackBox)
 
 
             measuredSize = g.MeasureString(ValueToDraw, mFont, New PointF(0.0!, 0.0!), StringFormat.GenericTypographic)
