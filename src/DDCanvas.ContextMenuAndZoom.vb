@@ -62,7 +62,7 @@ ErrorHandler:
 	Private Sub miAddBarcodeRSS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miAddBarcodeRSS.Click
 		On Error GoTo ErrorHandler
 
-		aDDBarCode_Databar()
+		addBarcode_Databar()
 
 		Exit Sub
 ErrorHandler:

@@ -181,7 +181,7 @@ errorH:
             Case "barcode_pdf417"
                 Return Me.addBarcode_PDF417(blueprint, UnSelectAllFirst)
             Case "barcode_rss", "barcode_databar"
-                Return Me.aDDBarCode_Databar(blueprint, UnSelectAllFirst)
+                Return Me.addBarcode_Databar(blueprint, UnSelectAllFirst)
             Case Else
                 MsgBox("DDCanvas:addItem-can't add item " & blueprint.Name)
         End Select
@@ -500,16 +500,16 @@ errorH:
         errorOut("DDCanvas:addBarcode_DataMatrix")
     End Function
 
-    Public Function aDDBarCode_Databar() As DDBarCode_Databar
+    Public Function addBarcode_Databar() As DDBarCode_Databar
         On Error GoTo errorH
         RaiseEvent ActionOccured("Adding GS1 DataBar Barcode")
-        Return Me.aDDBarCode_Databar(Nothing, True)
+        Return Me.addBarcode_Databar(Nothing, True)
         Exit Function
 errorH:
         errorOut("DDCanvas:aDDBarCode_Databar")
     End Function
 
-    Public Function aDDBarCode_Databar(ByVal mblueprint As Xml.XmlNode, Optional ByVal UnSelectAllFirst As Boolean = True) As DDBarCode_Databar
+    Public Function addBarcode_Databar(ByVal mblueprint As Xml.XmlNode, Optional ByVal UnSelectAllFirst As Boolean = True) As DDBarCode_Databar
 
         On Error GoTo errorH
 

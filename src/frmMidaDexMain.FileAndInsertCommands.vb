@@ -1070,8 +1070,8 @@ ErrorHandler:
             Return
         Else
             If TypeOf Me.ActiveMdiChild Is frmMidaDexDocument Then
-                ' The RSS menu item and ribbon button both insert through aDDBarCode_Databar.
-                CType(Me.ActiveMdiChild, frmMidaDexDocument).DesignSpace1.LabelComponent1.DDCanvas1.aDDBarCode_Databar()
+                ' The RSS menu item and ribbon button both insert through addBarcode_Databar.
+                CType(Me.ActiveMdiChild, frmMidaDexDocument).DesignSpace1.LabelComponent1.DDCanvas1.addBarcode_Databar()
 
 
                 Return

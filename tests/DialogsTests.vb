@@ -168,7 +168,7 @@ Public Class DialogsTests
             Case "Aztec" : Return c.addBarcode_Aztec()
             Case "DataMatrix" : Return c.addBarcode_DataMatrix()
             Case "Linear" : Return c.addBarcode_Linear()
-            Case Else : Return c.aDDBarCode_Databar()
+            Case Else : Return c.addBarcode_Databar()
         End Select
     End Function
 
