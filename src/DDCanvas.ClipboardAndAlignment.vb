@@ -33,7 +33,7 @@ Partial Public Class DDCanvas
             Dim canProportionalyStretch As Boolean
 
             'set the original size
-            Dim hasImages As Boolean = False
+            Dim stretchPending As Boolean = False
             Dim CanStretchSmaller As Boolean = True
             ' dw, dh, dcleft and dctop are single values that every qualifying component
             ' overwrites, so the last one visited sets the deltas applied to all in the next loop.
@@ -50,7 +50,7 @@ Partial Public Class DDCanvas
                 If dsc.isDraggable Then
                     With dsc.DdSubComponent1
                         If Not .sizeToUpdateOnNextDrawing Is Nothing And dsc.stretchMode Then
-                            hasImages = True
+                            stretchPending = True
                             canProportionalyStretch = True
                             If .sizeToUpdateOnNextDrawing.width > 0 Then
                                 ' dw and dh are start size minus pending size, so they are
@@ -163,11 +163,11 @@ Partial Public Class DDCanvas
                     ' A component stretchable on one axis only gets a zero delta on the other
                     ' axis.
                     If dsc.isVerticallyStretchable And Not dsc.isHorizontallyStretchable Then
-                        dci.drawStretched(g, hasImages, 0, dh, dcleft, dctop, g.DpiX, g.DpiY)
+                        dci.drawStretched(g, stretchPending, 0, dh, dcleft, dctop, g.DpiX, g.DpiY)
                     ElseIf Not dsc.isVerticallyStretchable And dsc.isHorizontallyStretchable Then
-                        dci.drawStretched(g, hasImages, dw, 0, dcleft, dctop, g.DpiX, g.DpiY)
+                        dci.drawStretched(g, stretchPending, dw, 0, dcleft, dctop, g.DpiX, g.DpiY)
                     Else
-                        dci.drawStretched(g, hasImages, dw, dh, dcleft, dctop, g.DpiX, g.DpiY)
+                        dci.drawStretched(g, stretchPending, dw, dh, dcleft, dctop, g.DpiX, g.DpiY)
                     End If
                     dsc.refreshHandles(g, False)
                     If resizeImagesToo Then
@@ -435,9 +435,9 @@ errorout:
     End Sub
     Public Sub alignVerticalMiddleto(ByVal setter As DDComponent)
         On Error GoTo errorout
-        Dim dt As Single
+        Dim dl As Single
         If setter.DdSubComponent1 Is Me Then
-            dt = (setter.Left) / Me.Zoom
+            dl = (setter.Left) / Me.Zoom
         End If
         Dim colc As New Collection
         For Each dc As DDComponent In Me.selectedDDComponents()
@@ -452,7 +452,7 @@ errorout:
             ' Example: setter at 100 wide 40 and an item wide 10 give a left of 115, centred on
             ' 120.
             dc.componentLeft = (setter.DdSubComponent1.componentLeft + setter.DdSubComponent1.componentWidth / 2) _
-            - (dc.componentWidth / 2) - dt
+            - (dc.componentWidth / 2) - dl
         Next
         For i As Integer = 1 To colc.Count
             colc.Remove(1)
@@ -466,9 +466,9 @@ errorout:
     End Sub
     Public Sub alignHorizontalMiddleto(ByVal setter As DDComponent)
         On Error GoTo errorout
-        Dim dl As Single
+        Dim dt As Single
         If setter.DdSubComponent1 Is Me Then
-            dl = (setter.Top) / Me.Zoom
+            dt = (setter.Top) / Me.Zoom
         End If
         Dim colc As New Collection
         For Each dc As DDComponent In Me.selectedDDComponents()
@@ -481,7 +481,7 @@ errorout:
         End If
         For Each dc As DDSubComponent In colc
             dc.componentTop = (setter.DdSubComponent1.componentTop + setter.DdSubComponent1.componentHeight / 2) _
-            - (dc.componentHeight / 2) - dl
+            - (dc.componentHeight / 2) - dt
         Next
 
         For i As Integer = 1 To colc.Count
@@ -590,19 +590,19 @@ errorout:
     End Sub
     Public Function canExecuteAnEvenSpacingOperation() As Boolean
         Dim haveCanvas As Boolean = False
-        Dim kount As Integer = 0
+        Dim itemCount As Integer = 0
         For Each dc As DDComponent In selectedDDComponents()
             If TypeOf dc.DdSubComponent1 Is DDCanvas Then
                 haveCanvas = True
             Else
-                kount = kount + 1
+                itemCount = itemCount + 1
             End If
         Next
-        Dim anOk As Integer = 3
-        If haveCanvas Then anOk = 2
+        Dim requiredCount As Integer = 3
+        If haveCanvas Then requiredCount = 2
         ' Three items are needed so at least one sits between the two fixed ends. With the canvas
         ' selected its edges serve as the ends, so two suffice.
-        If kount >= anOk Then
+        If itemCount >= requiredCount Then
             Return True
         Else
             Return False
@@ -708,28 +708,28 @@ errorout:
         ' Each pass places the remaining item with the smallest left edge, so the original
         ' left-to-right order is kept. On a tie the earlier item in the collection wins.
         Do While tempColl.Count > 0
-            Dim ifw As Integer = 0
+            Dim leftmostIndex As Integer = 0
 
             For i As Integer = 1 To tempColl.Count
                 If i = 1 Then
-                    ifw = 1
+                    leftmostIndex = 1
                 Else
 
 
-                    If DirectCast(tempColl(i), DDSubComponent).componentLeft < DirectCast(tempColl(ifw), DDSubComponent).componentLeft Then
-                        ifw = i
+                    If DirectCast(tempColl(i), DDSubComponent).componentLeft < DirectCast(tempColl(leftmostIndex), DDSubComponent).componentLeft Then
+                        leftmostIndex = i
                     End If
                 End If
             Next
-            DirectCast(tempColl(ifw), DDSubComponent).componentLeft = initialPosWas + space
+            DirectCast(tempColl(leftmostIndex), DDSubComponent).componentLeft = initialPosWas + space
             ' Equal spacing advances past the placed item's width; even distribution advances by
             ' the step alone, so items may overlap.
             If typeToMake = spacingTypes.equalSpacing Then
-                initialPosWas = initialPosWas + space + DirectCast(tempColl(ifw), DDSubComponent).componentWidth
+                initialPosWas = initialPosWas + space + DirectCast(tempColl(leftmostIndex), DDSubComponent).componentWidth
             Else
                 initialPosWas += space
             End If
-            tempColl.Remove(ifw)
+            tempColl.Remove(leftmostIndex)
         Loop
 
         For i As Integer = 1 To dctrColl.Count

@@ -175,8 +175,8 @@ L0:
         Dim tempCanvasGraphics As Graphics = Me.getCanvasGraphicsGDI
         ' The HDC stays held until ReleaseHdc below, and the new metafile takes its reference
         ' resolution from this device context.
-        Dim pDesktopDC As IntPtr = tempCanvasGraphics.GetHdc()
-        Dim tempMetafile As New Imaging.Metafile(pDesktopDC, EmfType.EmfPlusOnly)
+        Dim canvasHdc As IntPtr = tempCanvasGraphics.GetHdc()
+        Dim tempMetafile As New Imaging.Metafile(canvasHdc, EmfType.EmfPlusOnly)
         Dim metafileGraphics As Graphics = Graphics.FromImage(tempMetafile)
         metafileGraphics.PageUnit = GraphicsUnit.Pixel
 
@@ -296,7 +296,7 @@ ContinueLoop:
         Next
 
         metafileGraphics.Dispose()
-        tempCanvasGraphics.ReleaseHdc(pDesktopDC)
+        tempCanvasGraphics.ReleaseHdc(canvasHdc)
         metafileToUpdate = tempMetafile
         Me.Cursor = Cursors.Default
         Return tempMetafile
@@ -572,8 +572,8 @@ L0:
         If Not bs Is Nothing Then
 
             backgroundGraphics.PageUnit = GraphicsUnit.Pixel
-            Dim drawHeight As Single = (RulerConverter.PointsToUnits(Me.componentWidth, supportedUnits.inch) * dpix)
-            Dim drawWidth As Single = RulerConverter.PointsToUnits(Me.componentHeight, supportedUnits.inch) * dpiy
+            Dim drawWidth As Single = (RulerConverter.PointsToUnits(Me.componentWidth, supportedUnits.inch) * dpix)
+            Dim drawHeight As Single = RulerConverter.PointsToUnits(Me.componentHeight, supportedUnits.inch) * dpiy
 
             'The metafile is drawn from 0 to infinity (width and height) based on the scroll position.
             If noMetafileRecording Then
@@ -581,14 +581,14 @@ L0:
                 ' scrolled and cut at the label's edges. The cut is set in pixels before the
                 ' zoom, as libgdiplus works a clip out again in the page unit of the moment when
                 ' a part changes the transform, and the parts draw in pixels.
-                backgroundGraphics.SetClip(New RectangleF(-offsetX * canvasZoom, -offsetY * canvasZoom, drawHeight * canvasZoom, drawWidth * canvasZoom))
+                backgroundGraphics.SetClip(New RectangleF(-offsetX * canvasZoom, -offsetY * canvasZoom, drawWidth * canvasZoom, drawHeight * canvasZoom))
                 backgroundGraphics.PageUnit = GraphicsUnit.Point
                 backgroundGraphics.ScaleTransform(canvasZoom, canvasZoom)
                 drawPartsDirectly(backgroundGraphics, -mDesignSpace.ScrollX_Offset_pts, -mDesignSpace.ScrollY_Offset_pts)
                 backgroundGraphics.ResetClip()
                 backgroundGraphics.ResetTransform()
             Else
-                backgroundGraphics.DrawImage(bs, -offsetX * canvasZoom, -offsetY * canvasZoom, (drawHeight - 1) * Me.Zoom + 1, (drawWidth - 1) * Zoom + 1)
+                backgroundGraphics.DrawImage(bs, -offsetX * canvasZoom, -offsetY * canvasZoom, (drawWidth - 1) * Me.Zoom + 1, (drawHeight - 1) * Zoom + 1)
             End If
 
         Else

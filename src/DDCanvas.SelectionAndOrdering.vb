@@ -38,29 +38,29 @@ Partial Public Class DDCanvas
         Dim tMaxBottom As DDSubComponent
         Dim tMinTop As DDSubComponent
         Dim tPreSelectedComponents As Collection
-        Dim tOnlyOneSelected As Boolean
+        Dim tCanvasSelected As Boolean
         Dim tSelectedComponents As Collection
-        Dim tTotalHeightNoIntermediate As Single
-        Dim tNumberOfContainers As Integer
+        Dim tTotalHeight As Single
+        Dim tNumberOfGaps As Integer
         Dim tHeightBetweenBottomAndTop As Single
         Dim tComponentHeight As Single
         Dim tAddDistance As Single
         Dim tStartPosition As Single
         Dim tThisComponent As DDComponent
         Dim tComponent As DDSubComponent
-        Dim tCurrentMax As Integer
+        Dim tTopmostIndex As Integer
         Dim tI As Integer
         Dim tJ As Integer
         tDistributionType = spacingTypes.equalSpacing
 
         tPreSelectedComponents = New Collection
-        tOnlyOneSelected = False
+        tCanvasSelected = False
         ' The canvas entry is never moved. It only switches on whole-canvas mode.
         For Each tThisComponent In selectedDDComponents()
             If Not TypeOf tThisComponent.DdSubComponent1 Is DDCanvas Then
                 tPreSelectedComponents.Add(tThisComponent.DdSubComponent1)
             Else
-                tOnlyOneSelected = True
+                tCanvasSelected = True
             End If
         Next
         ' State is saved before any position changes so that undo restores the original layout.
@@ -70,7 +70,7 @@ Partial Public Class DDCanvas
         tMinTop = tPreSelectedComponents.Item(1)
         tMaxBottom = tPreSelectedComponents.Item(1)
 
-        If Not tOnlyOneSelected Then
+        If Not tCanvasSelected Then
             For Each tComponent In tPreSelectedComponents
                 ' The top element is chosen by componentTop and the bottom element by top plus
                 ' height, so they can be different elements. On ties, the earlier one is kept.
@@ -85,9 +85,9 @@ Partial Public Class DDCanvas
         For Each tComponent In tPreSelectedComponents
             ' The end elements are excluded unless in whole-canvas mode. The running total holds
             ' only the heights of the elements that will move.
-            If tOnlyOneSelected Or (Not tMinTop Is tComponent And Not tMaxBottom Is tComponent) Then
+            If tCanvasSelected Or (Not tMinTop Is tComponent And Not tMaxBottom Is tComponent) Then
                 tSelectedComponents.Add(tComponent)
-                tTotalHeightNoIntermediate += tComponent.componentHeight
+                tTotalHeight += tComponent.componentHeight
             End If
         Next
 
@@ -95,7 +95,7 @@ Partial Public Class DDCanvas
         tStartPosition = tMinTop.componentTop + tMinTop.componentHeight
         tHeightBetweenBottomAndTop = Math.Abs(tMaxBottom.componentTop + tMaxBottom.componentHeight - tMinTop.componentTop)
 
-        If tOnlyOneSelected Then
+        If tCanvasSelected Then
             tStartPosition = 0
             tHeightBetweenBottomAndTop = getCanvas.componentHeight
         Else
@@ -109,12 +109,12 @@ Partial Public Class DDCanvas
                 ' moved elements. For example, with the top at 0 (height 10), the bottom at 90
                 ' (height 10), and two middle elements of height 10, the gap is (100 - 40) / 3 =
                 ' 20, and the middle tops become 30 and 60.
-                tTotalHeightNoIntermediate = tTotalHeightNoIntermediate + tMinTop.componentHeight + tMaxBottom.componentHeight
+                tTotalHeight = tTotalHeight + tMinTop.componentHeight + tMaxBottom.componentHeight
             End If
         End If
 
-        tNumberOfContainers = tSelectedComponents.Count + 1
-        tAddDistance = (tHeightBetweenBottomAndTop - tTotalHeightNoIntermediate) / tNumberOfContainers
+        tNumberOfGaps = tSelectedComponents.Count + 1
+        tAddDistance = (tHeightBetweenBottomAndTop - tTotalHeight) / tNumberOfGaps
 
         ' A negative gap means the elements do not fit. If the overlap is larger than any
         ' element's height, the heights are ignored and the tops are stepped evenly instead: the
@@ -124,12 +124,12 @@ Partial Public Class DDCanvas
             For Each tComponent In tSelectedComponents
                 If Math.Abs(tAddDistance) > tComponent.componentHeight Then
                     tDistributionType = spacingTypes.distributeItemEvenly
-                    If Not tOnlyOneSelected And Not tMinTop Is tMaxBottom Then tStartPosition = tMinTop.componentTop
-                    For Each tComponenttt As DDSubComponent In tSelectedComponents
+                    If Not tCanvasSelected And Not tMinTop Is tMaxBottom Then tStartPosition = tMinTop.componentTop
+                    For Each tCandidate As DDSubComponent In tSelectedComponents
                         ' tComponentHeight starts at 0 and ends as the tallest moved height.
-                        If tComponentHeight < tComponenttt.componentHeight Then tComponentHeight = tComponenttt.componentHeight
+                        If tComponentHeight < tCandidate.componentHeight Then tComponentHeight = tCandidate.componentHeight
                     Next
-                    tAddDistance = (tHeightBetweenBottomAndTop - tComponentHeight) / tNumberOfContainers
+                    tAddDistance = (tHeightBetweenBottomAndTop - tComponentHeight) / tNumberOfGaps
                 End If
             Next
         End If
@@ -137,25 +137,25 @@ Partial Public Class DDCanvas
         ' Each pass takes the remaining element with the smallest componentTop, places it, and
         ' removes it, so the original vertical order is kept.
         While tSelectedComponents.Count > 0
-            tCurrentMax = 0
+            tTopmostIndex = 0
             For tI = 1 To tSelectedComponents.Count
                 If tI = 1 Then
-                    tCurrentMax = tI
+                    tTopmostIndex = tI
                 Else
-                    If DirectCast(tSelectedComponents.Item(tI), DDSubComponent).componentTop < DirectCast(tSelectedComponents.Item(tCurrentMax), DDSubComponent).componentTop Then
-                        tCurrentMax = tI
+                    If DirectCast(tSelectedComponents.Item(tI), DDSubComponent).componentTop < DirectCast(tSelectedComponents.Item(tTopmostIndex), DDSubComponent).componentTop Then
+                        tTopmostIndex = tI
                     End If
                 End If
             Next
-            DirectCast(tSelectedComponents.Item(tCurrentMax), DDSubComponent).componentTop = tStartPosition + tAddDistance
+            DirectCast(tSelectedComponents.Item(tTopmostIndex), DDSubComponent).componentTop = tStartPosition + tAddDistance
             ' Equal spacing advances past each element's height as well. Even distribution
             ' advances by the step alone.
             If tDistributionType = spacingTypes.equalSpacing Then
-                tStartPosition = tStartPosition + tAddDistance + DirectCast(tSelectedComponents.Item(tCurrentMax), DDSubComponent).componentHeight
+                tStartPosition = tStartPosition + tAddDistance + DirectCast(tSelectedComponents.Item(tTopmostIndex), DDSubComponent).componentHeight
             Else
                 tStartPosition = tStartPosition + tAddDistance
             End If
-            tSelectedComponents.Remove(tCurrentMax)
+            tSelectedComponents.Remove(tTopmostIndex)
         End While
 
         'Clean Up
@@ -274,32 +274,32 @@ hell:
             ' The bounds are shifted by 1 pixel and strict. With left 10 and width 20, a hit needs
             ' 11 < x < 31.
             If tThisLeft + 1 < dx And (tThisLeft + tThisWidth + 1) > dx AndAlso tThisTop + 1 < dy And (tThisTop + tThisHeight + 1) > dy Then
-                Dim tHHH As New ClickedVirtualControl.HandleTypes
-                tHHH = ClickedVirtualControl.HandleTypes.None
+                Dim tHitHandle As New ClickedVirtualControl.HandleTypes
+                tHitHandle = ClickedVirtualControl.HandleTypes.None
                 ' Handles are tested only on selected elements. The first matching test wins, so
                 ' line endpoints take priority over corners, and corners over edge midpoints.
                 ' ldd's size is the handle size.
                 If tThisComponent.Selected Then
                     If tThisComponent.isLine And dx > tThisComponent.originPoint.Location.X And dx < tThisComponent.originPoint.Location.X + tThisComponent.originPoint.Width And dy > tThisComponent.originPoint.Location.Y And dy < tThisComponent.originPoint.Location.Y + tThisComponent.originPoint.Height Then
-                        tHHH = ClickedVirtualControl.HandleTypes.originPointLineHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.originPointLineHandle
                     ElseIf tThisComponent.isLine And dx > tThisComponent.endPoint.Location.X And dx < tThisComponent.endPoint.Location.X + tThisComponent.endPoint.Width And dy > tThisComponent.endPoint.Location.Y And dy < tThisComponent.endPoint.Location.Y + tThisComponent.endPoint.Height Then
-                        tHHH = ClickedVirtualControl.HandleTypes.endPointLineHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.endPointLineHandle
                     ElseIf dx < tThisLeft + tThisComponent.ldd.Width And dy <= tThisTop + tThisComponent.ldd.Height Then
-                        tHHH = ClickedVirtualControl.HandleTypes.TopLeftHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.TopLeftHandle
                     ElseIf dy <= tThisTop + tThisComponent.ldd.Height And ((tThisLeft + tThisWidth) - dx <= (tThisComponent.ldd.Width / 2)) Then
-                        tHHH = ClickedVirtualControl.HandleTypes.TopRightHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.TopRightHandle
                     ElseIf (tThisLeft + tThisWidth - (tThisComponent.ldd.Width / 2) - 1) <= dx And (tThisTop + tThisHeight - (tThisComponent.ldd.Height / 2) - 1) <= dy Then
-                        tHHH = ClickedVirtualControl.HandleTypes.BottomRightHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.BottomRightHandle
                     ElseIf dx > tThisLeft + 2 And dx < tThisLeft + tThisComponent.ldd.Width And (tThisTop + tThisHeight - (tThisComponent.ldd.Height / 2) - 1) <= dy Then
-                        tHHH = ClickedVirtualControl.HandleTypes.BottomLeftHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.BottomLeftHandle
                     ElseIf (tThisLeft + (tThisWidth / 2) - (tThisComponent.ldd.Width / 2) < dx) And (tThisLeft + (tThisWidth / 2) + (tThisComponent.ldd.Width / 2) >= dx) And dy <= tThisTop + tThisComponent.ldd.Height Then
-                        tHHH = ClickedVirtualControl.HandleTypes.TopHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.TopHandle
                     ElseIf dx < tThisLeft + tThisComponent.ldd.Width And (tThisTop + (tThisHeight / 2) - (tThisComponent.ldd.Height / 2) <= dy) And (tThisTop + (tThisHeight / 2) + (tThisComponent.ldd.Height / 2) >= dy) Then
-                        tHHH = ClickedVirtualControl.HandleTypes.LeftHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.LeftHandle
                     ElseIf (tThisLeft + (tThisWidth / 2) - (tThisComponent.ldd.Width / 2) < dx) And (tThisLeft + (tThisWidth / 2) + (tThisComponent.ldd.Width / 2) >= dx) And (tThisTop + tThisHeight - (tThisComponent.ldd.Height / 2) - 1) <= dy Then
-                        tHHH = ClickedVirtualControl.HandleTypes.BottomHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.BottomHandle
                     ElseIf (tThisTop + (tThisHeight / 2) - (tThisComponent.ldd.Height / 2) <= dy) And (tThisTop + (tThisHeight / 2) + (tThisComponent.ldd.Height / 2) >= dy) And (tThisLeft + tThisWidth - (tThisComponent.ldd.Width / 2) - 1) <= dx Then
-                        tHHH = ClickedVirtualControl.HandleTypes.RightHandle
+                        tHitHandle = ClickedVirtualControl.HandleTypes.RightHandle
                     End If
                 End If
 
@@ -308,14 +308,14 @@ hell:
                 '  select the smallest one as it is "on top."
                 If tResult Is Nothing Then
                     tResult = tThisComponent
-                    tHandle = tHHH
+                    tHandle = tHitHandle
                 Else
                     ' An element with a handle hit replaces one without. Among elements without a
                     ' handle hit, one of smaller or equal area replaces the current one, so later
                     ' elements win ties. Once a handle is found, no later element replaces it.
-                    If (tResult.Width * tResult.Height >= tThisComponent.Width * tThisComponent.Height And tHandle = ClickedVirtualControl.HandleTypes.None) Or (tHHH <> ClickedVirtualControl.HandleTypes.None And tHandle = ClickedVirtualControl.HandleTypes.None) Then
+                    If (tResult.Width * tResult.Height >= tThisComponent.Width * tThisComponent.Height And tHandle = ClickedVirtualControl.HandleTypes.None) Or (tHitHandle <> ClickedVirtualControl.HandleTypes.None And tHandle = ClickedVirtualControl.HandleTypes.None) Then
                         tResult = tThisComponent
-                        tHandle = tHHH
+                        tHandle = tHitHandle
                     End If
                 End If
             End If
@@ -624,7 +624,7 @@ hell:
         Me.Cursor = Cursors.WaitCursor
 
         Dim tThisComponent As DDComponent
-        Dim tAtTop As Boolean = False
+        Dim tCanMove As Boolean = False
 
 
         For Each tThisComponent In Me.layeredDDComponents
@@ -635,12 +635,12 @@ hell:
                     Me.Cursor = Cursors.Default
                     Exit Sub
                 Else
-                    tAtTop = True
+                    tCanMove = True
                 End If
             End If
         Next
 
-        If tAtTop Then
+        If tCanMove Then
             saveOrdering()
         End If
 
@@ -666,30 +666,30 @@ hell:
 
         Me.Cursor = Cursors.WaitCursor
         Dim tThisComponent As DDComponent
-        Dim tSelectedComponents As Microsoft.VisualBasic.Collection = Me.layeredDDComponents
+        Dim tLayered As Microsoft.VisualBasic.Collection = Me.layeredDDComponents
         Dim tComponentCount As Integer = 0
-        Dim tAtTop As Boolean = False
+        Dim tCanMove As Boolean = False
 
 
-        For Each tThisComponent In tSelectedComponents
+        For Each tThisComponent In tLayered
             tComponentCount = tComponentCount + 1
             If tThisComponent.Selected Then
                 ' The last position in layeredDDComponents is the front. If any selected element
                 ' is already there, the command does nothing.
-                If tComponentCount = tSelectedComponents.Count Then
+                If tComponentCount = tLayered.Count Then
                     Me.Cursor = Cursors.Default
                     Exit Sub
                 Else
-                    tAtTop = True
+                    tCanMove = True
                 End If
             End If
         Next
 
 
-        If tAtTop Then
+        If tCanMove Then
             saveOrdering()
         End If
-        For Each tThisComponent In tSelectedComponents
+        For Each tThisComponent In tLayered
             If tThisComponent.Selected Then
                 tThisComponent.orderingMoveFront()
             End If
