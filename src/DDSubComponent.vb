@@ -298,26 +298,26 @@ Public Class DDSubComponent
                 If pxX < 1 Then pxX = 1
                 If pxY < 1 Then pxY = 1
 
-                Dim newleft, newTop As Long
+                Dim newWidthPx, newHeightPx As Long
 
                 Try ' if the scale gives problems, then try to fix it.
-                    newleft = pxX * Zoom
+                    newWidthPx = pxX * Zoom
                     ' Keeps the parent's size, both borders included, within Int32. The Catch
                     ' covers a zoomed size that does not fit in Long.
-                    If newleft + 2 * ParentDDComponent.ldd.Width > Int32.MaxValue Then
-                        newleft = Int32.MaxValue - 2 * ParentDDComponent.ldd.Width
+                    If newWidthPx + 2 * ParentDDComponent.ldd.Width > Int32.MaxValue Then
+                        newWidthPx = Int32.MaxValue - 2 * ParentDDComponent.ldd.Width
                     End If
                 Catch
-                    newleft = Int32.MaxValue - 2 * ParentDDComponent.ldd.Width
+                    newWidthPx = Int32.MaxValue - 2 * ParentDDComponent.ldd.Width
                 End Try
 
                 Try ' if the scale gives problems, then try to fix it.
-                    newTop = pxY * Zoom
-                    If newTop + 2 * ParentDDComponent.ldd.Height > Int32.MaxValue Then
-                        newTop = Int32.MaxValue - 2 * ParentDDComponent.ldd.Height
+                    newHeightPx = pxY * Zoom
+                    If newHeightPx + 2 * ParentDDComponent.ldd.Height > Int32.MaxValue Then
+                        newHeightPx = Int32.MaxValue - 2 * ParentDDComponent.ldd.Height
                     End If
                 Catch ex As Exception
-                    newTop = Int32.MaxValue - 2 * ParentDDComponent.ldd.Height
+                    newHeightPx = Int32.MaxValue - 2 * ParentDDComponent.ldd.Height
                 End Try
 
                 ' Anchoring shifts the element so the anchored edge stays put. The shift is
@@ -340,11 +340,11 @@ Public Class DDSubComponent
                 ' The parent gets the full size plus one border on each side, while the control
                 ' itself is capped below to the canvas's displayable size, so the control can be
                 ' smaller than the parent's interior.
-                ParentDDComponent.Size = New Size(newleft + 2 * ParentDDComponent.ldd.Width, newTop + 2 * ParentDDComponent.ldd.Height)
+                ParentDDComponent.Size = New Size(newWidthPx + 2 * ParentDDComponent.ldd.Width, newHeightPx + 2 * ParentDDComponent.ldd.Height)
 
-                If CInt(newleft) > getCanvas.maxDisplayableCanvasWidth Then newleft = CInt(getCanvas.maxDisplayableCanvasWidth)
-                If CInt(newTop) > getCanvas.maxDisplayableCanvasHeight Then newTop = CInt(getCanvas.maxDisplayableCanvasHeight)
-                MyBase.Size = New Size(newleft, newTop)
+                If CInt(newWidthPx) > getCanvas.maxDisplayableCanvasWidth Then newWidthPx = CInt(getCanvas.maxDisplayableCanvasWidth)
+                If CInt(newHeightPx) > getCanvas.maxDisplayableCanvasHeight Then newHeightPx = CInt(getCanvas.maxDisplayableCanvasHeight)
+                MyBase.Size = New Size(newWidthPx, newHeightPx)
             End If
             If DoFixStartAndEndPoints Then fixStartAndEndPoints()
             If exactWidth <> value.width Or exactHeight <> value.height Then
@@ -954,14 +954,14 @@ L0:
         ' Elements other than lines get a light gray outline at the new place, widened by half a
         ' border on each side.
         If Not (TypeOf Me Is DDLine) Then
-            Dim d1X2 As Integer = RulerConverter.PointsToUnits(locationToDraw.x, supportedUnits.inch) * DPIX * Zoom - ParentDDComponent.ldd.Width \ 2S
-            Dim d1Y2 As Integer = RulerConverter.PointsToUnits(locationToDraw.y, supportedUnits.inch) * DPIY * Zoom - ParentDDComponent.ldd.Width \ 2S
-            Dim d2X2 As Integer = RulerConverter.PointsToUnits(sizeToDraw.width, supportedUnits.inch) * DPIX * Zoom + ParentDDComponent.ldd.Width
-            Dim d2Y2 As Integer = RulerConverter.PointsToUnits(sizeToDraw.height, supportedUnits.inch) * DPIY * Zoom + ParentDDComponent.ldd.Width
+            Dim outlineLeft As Integer = RulerConverter.PointsToUnits(locationToDraw.x, supportedUnits.inch) * DPIX * Zoom - ParentDDComponent.ldd.Width \ 2S
+            Dim outlineTop As Integer = RulerConverter.PointsToUnits(locationToDraw.y, supportedUnits.inch) * DPIY * Zoom - ParentDDComponent.ldd.Width \ 2S
+            Dim outlineWidth As Integer = RulerConverter.PointsToUnits(sizeToDraw.width, supportedUnits.inch) * DPIX * Zoom + ParentDDComponent.ldd.Width
+            Dim outlineHeight As Integer = RulerConverter.PointsToUnits(sizeToDraw.height, supportedUnits.inch) * DPIY * Zoom + ParentDDComponent.ldd.Width
             If getCanvas.RenderingMethod = RenderingTypes.GDI Then
-                csubgr.DrawRectangle(g_rectPen, New Rectangle(d1X2, d1Y2, d2X2, d2Y2))
+                csubgr.DrawRectangle(g_rectPen, New Rectangle(outlineLeft, outlineTop, outlineWidth, outlineHeight))
             Else
-                g.DrawRectangle(g_rectPen, New Rectangle(d1X2, d1Y2, d2X2, d2Y2))
+                g.DrawRectangle(g_rectPen, New Rectangle(outlineLeft, outlineTop, outlineWidth, outlineHeight))
             End If
         End If
         g_rectPen.Dispose()
