@@ -84,14 +84,14 @@ Public Class DDLine
                     Dim radians As Double = value * Math.PI / 180.0
 
                     Dim g As Graphics = Me.CreateGraphics
-                    Dim pointsTop As New Point
-                    Dim pointsBottom As New Point
-                    Dim pointsLeft As New Point
-                    Dim pointsRight As New Point
-                    Dim pointsMiddleHorizontal As New Point
-                    Dim pointsMiddle As New Point
-                    Dim pointsMiddleVertical As New Point
-                    Dim masterBottom As New Point
+                    Dim bottomLeft As New Point
+                    Dim bottomRight As New Point
+                    Dim topLeft As New Point
+                    Dim topRight As New Point
+                    Dim leftMiddle As New Point
+                    Dim rightMiddle As New Point
+                    Dim topMiddle As New Point
+                    Dim bottomMiddle As New Point
 
                     Dim x As Integer, y As Integer
                     If locationToUpdateOnNextDrawing Is Nothing Then
@@ -113,18 +113,18 @@ Public Class DDLine
                         width = CInt((UnitConverter.PointsToUnits(sizeToUpdateOnNextDrawing.Width, supportedUnits.inch) * g.DpiX * Zoom)) + .tlDD.Width
                         height = CInt((UnitConverter.PointsToUnits(sizeToUpdateOnNextDrawing.Height, supportedUnits.inch) * g.DpiY * Zoom)) + .tlDD.Height
                     End If
-                    ' Corner positions: pointsLeft is (x, y), pointsRight is (x + width, y),
-                    ' pointsTop is (x, y + height), pointsBottom is (x + width, y + height).
-                    pointsLeft = New Point(x, y)
-                    pointsRight = New Point(x + width, y)
-                    pointsTop = New Point(x, y + height)
-                    pointsBottom = New Point(x + width, y + height)
+                    ' Corner positions: topLeft is (x, y), topRight is (x + width, y),
+                    ' bottomLeft is (x, y + height), bottomRight is (x + width, y + height).
+                    topLeft = New Point(x, y)
+                    topRight = New Point(x + width, y)
+                    bottomLeft = New Point(x, y + height)
+                    bottomRight = New Point(x + width, y + height)
 
                     ' Edge midpoints, used by the near-vertical and near-horizontal cases.
-                    pointsMiddleHorizontal = New Point(x, y + height \ 2)
-                    pointsMiddle = New Point(x + width, y + height \ 2)
-                    pointsMiddleVertical = New Point(x + width \ 2, y)
-                    masterBottom = New Point(x + width \ 2, y + height)
+                    leftMiddle = New Point(x, y + height \ 2)
+                    rightMiddle = New Point(x + width, y + height \ 2)
+                    topMiddle = New Point(x + width \ 2, y)
+                    bottomMiddle = New Point(x + width \ 2, y + height)
 
                     ' The graphics object was only needed for DpiX and DpiY.
                     g.Dispose()
@@ -133,45 +133,45 @@ Public Class DDLine
                     ' the top and bottom edges.
                     If Math.Abs(Math.Cos(radians) * componentWidth) < lineThickness Then       'vertical slope
                         'choose origin and end if necessary
-                        If (masterBottom.X - .originPoint.Left) ^ 2 + (masterBottom.Y - .originPoint.Top) ^ 2 < (masterBottom.X - .endPoint.Left) ^ 2 + (masterBottom.Y - .endPoint.Top) ^ 2 Then  'We need to switch the origin
+                        If (bottomMiddle.X - .originPoint.Left) ^ 2 + (bottomMiddle.Y - .originPoint.Top) ^ 2 < (bottomMiddle.X - .endPoint.Left) ^ 2 + (bottomMiddle.Y - .endPoint.Top) ^ 2 Then  'We need to switch the origin
                             ' The handle already nearer the bottom middle keeps that end, so
                             ' re-setting the angle does not swap origin and end.
-                            .originPoint.Location = masterBottom
-                            .endPoint.Location = pointsMiddleVertical
+                            .originPoint.Location = bottomMiddle
+                            .endPoint.Location = topMiddle
                         Else
-                            .originPoint.Location = pointsMiddleVertical
-                            .endPoint.Location = masterBottom
+                            .originPoint.Location = topMiddle
+                            .endPoint.Location = bottomMiddle
                         End If
                     ElseIf Math.Abs(Math.Sin(radians) * componentHeight) < lineThickness Then 'horizontal slope
 
                         'choose origin and end if necessary
-                        If (pointsMiddle.X - .originPoint.Left) ^ 2 + (pointsMiddle.Y - .originPoint.Top) ^ 2 < (pointsMiddle.X - .endPoint.Left) ^ 2 + (pointsMiddle.Y - .endPoint.Top) ^ 2 Then  'We need to switch the origin
+                        If (rightMiddle.X - .originPoint.Left) ^ 2 + (rightMiddle.Y - .originPoint.Top) ^ 2 < (rightMiddle.X - .endPoint.Left) ^ 2 + (rightMiddle.Y - .endPoint.Top) ^ 2 Then  'We need to switch the origin
                             ' The handle already nearer the right middle keeps that end.
-                            .originPoint.Location = pointsMiddle
-                            .endPoint.Location = pointsMiddleHorizontal
+                            .originPoint.Location = rightMiddle
+                            .endPoint.Location = leftMiddle
                         Else
-                            .originPoint.Location = pointsMiddleHorizontal
-                            .endPoint.Location = pointsMiddle
+                            .originPoint.Location = leftMiddle
+                            .endPoint.Location = rightMiddle
                         End If
                     Else
                         'Top Right Vector
                         If value < 90 And value >= 0 Then
-                            .originPoint.Location = pointsTop
-                            .endPoint.Location = pointsRight
+                            .originPoint.Location = bottomLeft
+                            .endPoint.Location = topRight
                             'Bottom Right Vector
                         ElseIf (value < 180 And value > 90) Or (value < -180 And value > -270) Then
-                            .originPoint.Location = pointsBottom
-                            .endPoint.Location = pointsLeft
+                            .originPoint.Location = bottomRight
+                            .endPoint.Location = topLeft
                             'Bottom Left Vector
                         ElseIf (value < 270 And value > 180) Or (value < -90 And value > -180) Then
-                            .originPoint.Location = pointsRight
-                            .endPoint.Location = pointsTop
+                            .originPoint.Location = topRight
+                            .endPoint.Location = bottomLeft
                             'Top Left Vector
                         Else
                             ' Every angle not matched above falls here, including -90 to 0, exact
                             ' multiples of 90 and values beyond plus or minus 270.
-                            .originPoint.Location = pointsLeft
-                            .endPoint.Location = pointsBottom
+                            .originPoint.Location = topLeft
+                            .endPoint.Location = bottomRight
                         End If
                     End If
                 End With
