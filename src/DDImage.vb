@@ -229,16 +229,16 @@ errHandler:
     Public Overloads Function getZoomedBMP(ByVal g As Graphics) As Bitmap
         If mBMP Is Nothing Then
             Dim b1 As Bitmap
-            Dim g1 As Single = 0
+            Dim w1 As Single = 0
             Dim h1 As Single = 0
             If Me.Angle = RotationAngles.angle_0 Or Me.Angle = RotationAngles.angle_180 Then
-                g1 = RulerConverter.PointsToUnits(Me.componentWidth, supportedUnits.inch) * g.DpiX
+                w1 = RulerConverter.PointsToUnits(Me.componentWidth, supportedUnits.inch) * g.DpiX
                 h1 = RulerConverter.PointsToUnits(Me.componentHeight, supportedUnits.inch) * g.DpiY
             Else
                 h1 = RulerConverter.PointsToUnits(Me.componentWidth, supportedUnits.inch) * g.DpiY
-                g1 = RulerConverter.PointsToUnits(Me.componentHeight, supportedUnits.inch) * g.DpiX
+                w1 = RulerConverter.PointsToUnits(Me.componentHeight, supportedUnits.inch) * g.DpiX
             End If
-            b1 = New Bitmap(CInt(g1 * zoom), CInt(h1 * zoom))
+            b1 = New Bitmap(CInt(w1 * zoom), CInt(h1 * zoom))
 
             Using gb As Graphics = Graphics.FromImage(b1)
                 Me.drawSelfZoomed(gb, 0, 0)
@@ -272,8 +272,8 @@ errHandler:
 
         Dim width As Single
         Dim height As Single
-        Dim ddd As Single
-        Dim xxx As Single
+        Dim drawX As Single
+        Dim drawY As Single
         width = Me.componentWidth
         height = Me.componentHeight
 
@@ -281,17 +281,17 @@ errHandler:
         ' after rotation. At 90 degrees, local (y, -x) maps back to page (componentWidth + x, y).
         Select Case Me.Angle
             Case RotationAngles.angle_0
-                ddd = xOffset
-                xxx = yOffset
+                drawX = xOffset
+                drawY = yOffset
             Case RotationAngles.angle_90
-                ddd = yOffset
-                xxx = -xOffset
+                drawX = yOffset
+                drawY = -xOffset
             Case RotationAngles.angle_180
-                ddd = -xOffset
-                xxx = -yOffset
+                drawX = -xOffset
+                drawY = -yOffset
             Case RotationAngles.angle_270
-                ddd = -yOffset
-                xxx = xOffset
+                drawX = -yOffset
+                drawY = xOffset
         End Select
 
 
@@ -325,7 +325,7 @@ errHandler:
             End If
 
 
-            g.DrawImage(Me.img(False), ddd * tmpZoom, xxx * tmpZoom, width * tmpZoom, height * tmpZoom)
+            g.DrawImage(Me.img(False), drawX * tmpZoom, drawY * tmpZoom, width * tmpZoom, height * tmpZoom)
 
         Else
             Dim b As SolidBrush = New SolidBrush(Color.Black)
@@ -336,7 +336,7 @@ errHandler:
             Dim sf As StringFormat = System.Drawing.StringFormat.GenericTypographic
             sf.Alignment = StringAlignment.Near
             Dim f As Font = New Font("Arial", 10)
-            g.DrawString("Image file cannot be loaded: '" & Me(1) & "'", f, b, ddd * tmpZoom, xxx * tmpZoom, sf)
+            g.DrawString("Image file cannot be loaded: '" & Me(1) & "'", f, b, drawX * tmpZoom, drawY * tmpZoom, sf)
             f.Dispose()
             sf.Dispose()
             b.Dispose()
