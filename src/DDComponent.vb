@@ -2361,47 +2361,47 @@ errorHandler:
         If current Is Nothing Then Exit Sub
         If current.nextComponentForward Is Nothing Then Exit Sub
 
-        Dim previous As LayeredDDComponent = Nothing
-        Dim newPrevious As LayeredDDComponent = Nothing
-        Dim beforePrevious As LayeredDDComponent = Nothing
-        ' newPrevious starts at the bottom node, so beforePrevious equals previous when the target
+        Dim target As LayeredDDComponent = Nothing
+        Dim frontNode As LayeredDDComponent = Nothing
+        Dim behindTarget As LayeredDDComponent = Nothing
+        ' frontNode starts at the bottom node, so behindTarget equals target when the target
         ' is the bottom node. That case is tested during the reorder below.
-        newPrevious = current
-        ' The walk covers the whole list. previous ends as the target node, beforePrevious as the
-        ' node behind it, and newPrevious as the front-most node. If orderedIDs repeat, the last
+        frontNode = current
+        ' The walk covers the whole list. target ends as the matching node, behindTarget as the
+        ' node behind it, and frontNode as the front-most node. If orderedIDs repeat, the last
         ' match wins.
         While Not current Is Nothing
             If current.component.orderedID = Me.orderedID Then
-                beforePrevious = newPrevious
-                previous = current
+                behindTarget = frontNode
+                target = current
             End If
-            newPrevious = current
+            frontNode = current
             current = current.nextComponentForward
         End While
 
 
-        If previous Is Nothing Then
+        If target Is Nothing Then
             MsgBox("Error:DDComponent(moveFront) Item not found-OrderedId " & Me.orderedID)
             Exit Sub
         End If
 
         ' reorder
-        If previous.nextComponentForward IsNot Nothing Then
+        If target.nextComponentForward IsNot Nothing Then
             ' This is reached only when the target is not already the front node.
-            Dim temp As LayeredDDComponent = previous
+            Dim temp As LayeredDDComponent = target
 
             ' When the target is the bottom node, the bottom moves up to the node above it.
             ' Otherwise the node behind is linked past the target.
-            If beforePrevious.component.orderedID = previous.component.orderedID Then
-                getCanvas.bottomDDComponent = previous.nextComponentForward
+            If behindTarget.component.orderedID = target.component.orderedID Then
+                getCanvas.bottomDDComponent = target.nextComponentForward
             Else
-                beforePrevious.nextComponentForward = temp.nextComponentForward
+                behindTarget.nextComponentForward = temp.nextComponentForward
             End If
 
             ' Appends the target at the front end and terminates the list there, because temp
             ' still pointed at its old neighbour.
-            newPrevious.nextComponentForward = temp
-            newPrevious.nextComponentForward.nextComponentForward = Nothing
+            frontNode.nextComponentForward = temp
+            frontNode.nextComponentForward.nextComponentForward = Nothing
         End If
         ' Invalidating the canvas metafile makes the next paint draw the components in the new
         ' order.
@@ -2481,13 +2481,13 @@ errorHandler:
 
         Dim temp As LayeredDDComponent = Nothing
         Dim previous As LayeredDDComponent = getCanvas.bottomDDComponent
-        Dim prevprevprev As LayeredDDComponent = Nothing
+        Dim behindTarget As LayeredDDComponent = Nothing
 
-        ' The walk starts from the back-most node, and prevprevprev ends as the node directly
+        ' The walk starts from the back-most node, and behindTarget ends as the node directly
         ' behind the target. An orderedID that is not in the list runs current to Nothing, and the
         ' next comparison raises an error into the handler.
         While current.component.orderedID <> Me.orderedID
-            prevprevprev = current
+            behindTarget = current
             current = current.nextComponentForward
         End While
         temp = current
@@ -2506,16 +2506,16 @@ errorHandler:
                 getCanvas.bottomDDComponent.nextComponentForward = temp
             Else
                 'Reordering
-                Dim PrevprevprevNext As LayeredDDComponent = temp.nextComponentForward.nextComponentForward
-                prevprevprev.nextComponentForward = temp.nextComponentForward
+                Dim twoAboveTarget As LayeredDDComponent = temp.nextComponentForward.nextComponentForward
+                behindTarget.nextComponentForward = temp.nextComponentForward
                 'Reordering
-                prevprevprev.nextComponentForward.nextComponentForward = temp
+                behindTarget.nextComponentForward.nextComponentForward = temp
                 ' temp.nextComponentForward is still the node that was above temp, and that node's
                 ' next now points back at temp, so this chain resolves to
                 ' temp.nextComponentForward. The net effect links temp to the node that was two
                 ' places above it. Example: with A, B, C, D and B moving forward, A links to C, C
                 ' to B and B to D, giving A, C, B, D.
-                temp.nextComponentForward.nextComponentForward.nextComponentForward = PrevprevprevNext
+                temp.nextComponentForward.nextComponentForward.nextComponentForward = twoAboveTarget
 
             End If
         End If
