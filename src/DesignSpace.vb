@@ -808,9 +808,9 @@ ErrorHandler:
     Dim g As Graphics = Me.CreateGraphics()
     ' Converts zoomed screen pixels to unzoomed label inches. For example, Value 192 at 96 DPI and
     ' zoom 2 gives 1 inch, and ScrollX_Offset_px becomes 96.
-    Dim sourceLocationX_px As Single = ScrollX_Offset / g.DpiX / Zoom
+    Dim scrollXInches As Single = ScrollX_Offset / g.DpiX / Zoom
     g.Dispose()
-    ScrollX_Offset_pts = RulerConverter.UnitsToPoints(sourceLocationX_px, supportedUnits.inch)
+    ScrollX_Offset_pts = RulerConverter.UnitsToPoints(scrollXInches, supportedUnits.inch)
     ScrollX_Offset_px = ScrollX_Offset / Zoom
 
     ' Only a user scroll redraws here; callers such as Resize do their own redraw afterwards.
@@ -834,9 +834,9 @@ ErrorHandler:
 
     Dim ScrollY_Offset As Integer = If(VScrollBar1.Visible, VScrollBar1.Value, 0)
     Dim g As Graphics = Me.CreateGraphics()
-    Dim sourceLocationY_px As Single = ScrollY_Offset / g.DpiY / Zoom
+    Dim scrollYInches As Single = ScrollY_Offset / g.DpiY / Zoom
     g.Dispose()
-    ScrollY_Offset_pts = RulerConverter.UnitsToPoints(sourceLocationY_px, supportedUnits.inch)
+    ScrollY_Offset_pts = RulerConverter.UnitsToPoints(scrollYInches, supportedUnits.inch)
     ScrollY_Offset_px = ScrollY_Offset / Zoom
 
     If sender Is VScrollBar1 Then
