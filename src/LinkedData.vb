@@ -577,10 +577,10 @@ Public Class LinkedData
             If isOLE Then
                 Dim dbNames() As String
                 Dim row As DataRow
-                Dim tabletypes As DataTable = oleConn.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Catalogs, New Object() {Nothing})
-                ReDim dbNames(tabletypes.Rows.Count - 1)
+                Dim catalogs As DataTable = oleConn.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Catalogs, New Object() {Nothing})
+                ReDim dbNames(catalogs.Rows.Count - 1)
                 Dim ctr As Integer = 0
-                For Each row In tabletypes.Rows
+                For Each row In catalogs.Rows
                     dbNames(ctr) = row(0).ToString
                     ctr = ctr + 1
                 Next
@@ -992,16 +992,16 @@ err:
         mExternalDataTableName = ""
         mExternalServerName = ""
         mExternalDataHasHeader = hasHeader
-        Dim separator As Integer
+        Dim lastBackslash As Integer
         ' The scan starts one short of the end, so a trailing "\" is ignored. With no "\" at all,
-        ' separator ends at 0, the folder is "" and the whole spec is the table name.
-        For separator = Len(fileSpec) - 1 To 1 Step -1
-            If Mid(fileSpec, separator, 1) = "\" Then
+        ' lastBackslash ends at 0, the folder is "" and the whole spec is the table name.
+        For lastBackslash = Len(fileSpec) - 1 To 1 Step -1
+            If Mid(fileSpec, lastBackslash, 1) = "\" Then
                 Exit For
             End If
         Next
-        linkData("Select * From [" & Replace(Right(fileSpec, Len(fileSpec) - separator), "]", "]]") & "]", _
-            getConnectionTextCSV(Left(fileSpec, separator), hasHeader), embed)
+        linkData("Select * From [" & Replace(Right(fileSpec, Len(fileSpec) - lastBackslash), "]", "]]") & "]", _
+            getConnectionTextCSV(Left(fileSpec, lastBackslash), hasHeader), embed)
         Exit Sub
 err:
         Debugger.errorOut("LinkedData:linkExternalCSVTextFile", False, True, 0, Nothing)
@@ -1054,7 +1054,7 @@ err:
     ''' they show a Critical box whose only answer, OK, takes the Ignore branch.
     ''' </summary>
     Private Sub linkData(ByVal sqlSelection As String, ByRef myConnection As genericConnection, ByVal embed As Boolean)
-poparison:
+retryConnect:
         Try
             If myConnection Is Nothing Then
                 ' The last table is dropped first so that reading the file does not leave a stale
@@ -1094,7 +1094,7 @@ poparison:
             Select Case MsgBox("Unable to connect to external data source:" + Chr(13) + ex.Message, msg, "Linked Data Source Error")
                 Case MsgBoxResult.Retry
                     ' Retry jumps back to the start and repeats the whole connect attempt.
-                    GoTo poparison
+                    GoTo retryConnect
                 Case MsgBoxResult.Abort
                     GoTo Cancel_Connection
                 Case MsgBoxResult.Ignore, MsgBoxResult.Ok
@@ -1203,7 +1203,7 @@ Cancel_Connection:
 
             On Error GoTo err
             Dim attribCounter As Integer
-            Dim loadedFromFileName As String = ""
+            Dim loadedDataTypeName As String = ""
             Dim loadedFromRelativePath As String = ""
 
             With Value
@@ -1213,7 +1213,7 @@ Cancel_Connection:
                         thisattribute = UCase(.Attributes(attribCounter).Name)
 
                         If thisattribute = UCase("ExternalDataType") Then
-                            loadedFromFileName = (Trim(.Attributes(attribCounter).Value))
+                            loadedDataTypeName = (Trim(.Attributes(attribCounter).Value))
 
                         ElseIf thisattribute = UCase("ExternalServerName") Then
                             mExternalServerName = .Attributes(attribCounter).Value
@@ -1279,10 +1279,10 @@ Cancel_Connection:
             End If
             ' An empty or missing ExternalDataType attribute leaves the link unloaded. Types that
             ' DataTypeNameFromType cannot name are saved as "", so they come back unlinked.
-            If loadedFromFileName <> "" Then
+            If loadedDataTypeName <> "" Then
                 ' Names saved as "Access2007" or "Excel2007" map to Access and Excel. Those
                 ' entries are then relinked through the paths that try ACE first.
-                mExternalDataType = DataTypeFromName(loadedFromFileName)
+                mExternalDataType = DataTypeFromName(loadedDataTypeName)
 
                 Select Case mExternalDataType
                     Case ExternalDataTypes.Access
@@ -1356,46 +1356,46 @@ err:
             xa = targetDoc.CreateAttribute("ExternalDataFileSpecRelative")
             Dim strPath = ""
             If File.Exists(mExternalDataFileSpec) Then
-                Dim folderArray() As String = Split(saveLocation, "\")
-                Dim labelArray() As String = Split(mExternalDataFileSpec, "\")
+                Dim labelPathParts() As String = Split(saveLocation, "\")
+                Dim dataPathParts() As String = Split(mExternalDataFileSpec, "\")
                 Dim checking As Boolean = True
-                If UBound(folderArray) < UBound(labelArray) Then
-                    For c = 0 To UBound(labelArray) - 1
-                        If c <= UBound(folderArray) - 1 Then
-                            If StrComp(folderArray(c), labelArray(c), CompareMethod.Text) <> 0 Then
+                If UBound(labelPathParts) < UBound(dataPathParts) Then
+                    For c = 0 To UBound(dataPathParts) - 1
+                        If c <= UBound(labelPathParts) - 1 Then
+                            If StrComp(labelPathParts(c), dataPathParts(c), CompareMethod.Text) <> 0 Then
                                 checking = False
                             End If
                             If checking Then
 
                             Else
                                 If strPath <> "" Then
-                                    strPath = "..\" & strPath & "\" & labelArray(c)
+                                    strPath = "..\" & strPath & "\" & dataPathParts(c)
                                 Else
-                                    strPath = "..\" & labelArray(c)
+                                    strPath = "..\" & dataPathParts(c)
                                 End If
                             End If
                         Else
                             If strPath <> "" Then
-                                strPath = strPath & "\" & labelArray(c)
+                                strPath = strPath & "\" & dataPathParts(c)
                             Else
-                                strPath = labelArray(c)
+                                strPath = dataPathParts(c)
                             End If
 
                         End If
                     Next c
                 Else
-                    For c = 0 To UBound(folderArray) - 1
-                        If c <= UBound(labelArray) - 1 Then
-                            If StrComp(folderArray(c), labelArray(c), CompareMethod.Text) <> 0 Then
+                    For c = 0 To UBound(labelPathParts) - 1
+                        If c <= UBound(dataPathParts) - 1 Then
+                            If StrComp(labelPathParts(c), dataPathParts(c), CompareMethod.Text) <> 0 Then
                                 checking = False
                             End If
                             If checking Then
 
                             Else
                                 If strPath <> "" Then
-                                    strPath = "..\" & strPath & "\" & labelArray(c)
+                                    strPath = "..\" & strPath & "\" & dataPathParts(c)
                                 Else
-                                    strPath = "..\" & labelArray(c)
+                                    strPath = "..\" & dataPathParts(c)
                                 End If
                             End If
                         Else
@@ -1411,9 +1411,9 @@ err:
                 ' The file name itself is always the last segment. When no folder steps were
                 ' built, the relative path is just the bare file name.
                 If strPath <> "" Then
-                    strPath = strPath & "\" & labelArray(UBound(labelArray))
+                    strPath = strPath & "\" & dataPathParts(UBound(dataPathParts))
                 Else
-                    strPath = labelArray(UBound(labelArray))
+                    strPath = dataPathParts(UBound(dataPathParts))
                 End If
             Else
                 strPath = mExternalDataFileSpec
