@@ -347,7 +347,7 @@ ErrorHandler:
     
     ''' <summary>
     ''' Shows or hides the toolbar separator, the toolbar refresh button and the ribbon sync button
-    ''' together, based on AnyNonExternalDataSets. If the document or anything in its chain down to
+    ''' together, based on AnyExternalDataSets. If the document or anything in its chain down to
     ''' ExternalDataSet is Nothing, it leaves the visibility unchanged.
     ''' </summary>
     Private Sub updateDB_RefreshIcon(ByVal f As frmMidaDexDocument)
@@ -357,7 +357,7 @@ ErrorHandler:
         If f.DesignSpace1.LabelComponent1 Is Nothing Then Exit Sub
         If f.DesignSpace1.LabelComponent1.ExternalDataSet Is Nothing Then Exit Sub
 
-        If f.DesignSpace1.LabelComponent1.ExternalDataSet.AnyNonExternalDataSets Then
+        If f.DesignSpace1.LabelComponent1.ExternalDataSet.AnyExternalDataSets Then
             Me.tbSeparator7.Visible = True
             Me.tbDBRefresh.Visible = True
 			Me.ribButDataSetsSync.Visible = True

@@ -32,8 +32,8 @@ Public Class LinkedDataSet '' mainly here to create new LinkedData objects, and 
         Dim anIndexer As System.Reflection.PropertyInfo = m_itemsList.GetType.GetProperty("Item", bflags)
         ' Collection counts from 1 but its internal list counts from 0, so Index 1 reads element
         ' 0.
-        Dim DictnXist As Object = (anIndexer.GetValue(m_itemsList, New Object() {Index - 1}))
-        Return DictnXist.GetType.GetField("m_Key", bflags).GetValue(DictnXist)
+        Dim listItem As Object = (anIndexer.GetValue(m_itemsList, New Object() {Index - 1}))
+        Return listItem.GetType.GetField("m_Key", bflags).GetValue(listItem)
 
     End Function
     Public Sub broadcastChanges(ByVal tableKey As String)
@@ -170,7 +170,7 @@ Public Class LinkedDataSet '' mainly here to create new LinkedData objects, and 
     ''' <summary>
     ''' Returns True as soon as any entry is neither Embedded nor None.
     ''' </summary>
-    Public Function AnyNonExternalDataSets() As Boolean
+    Public Function AnyExternalDataSets() As Boolean
         For x As Integer = 1 To AllLinkedData.Count
             Dim ld As LinkedData = LinkedData(x)
             If ld IsNot Nothing Then
