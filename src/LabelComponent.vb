@@ -50,7 +50,7 @@ errorHandle:
         errorOut("DesignSpace:Dispose", False, True, 0, Nothing)
     End Sub
 
-    Private Sub ExternalDataSet_dataChanged(ByVal tableIndex As String) Handles ExternalDataSet.dataChanged
+    Private Sub ExternalDataSet_dataChanged(ByVal tableKey As String) Handles ExternalDataSet.dataChanged
         On Error GoTo errorHandle
         If DDCanvas1 Is Nothing Then Exit Sub
         ' The document is marked unsaved before anything else. The cast needs ParentForm to be a
@@ -74,7 +74,7 @@ errorHandle:
         Next
 
         ' find out if the external data has been successfully linked
-        Dim mEds As LinkedData = ExternalDataSet.LinkedData(tableIndex)
+        Dim mEds As LinkedData = ExternalDataSet.LinkedData(tableKey)
         ' A table that no longer resolves is handled like a lost link, and its linked items are
         ' reset to constants.
         If mEds Is Nothing Then GoTo leaveEDS
@@ -98,13 +98,13 @@ leaveEDS:
         For Each ddc In DDCanvas1.containedDDComponents
             If TypeOf ddc.DdSubComponent1 Is DDLinkedSubComponent Then
                 For valueloop = 1 To CType(ddc.DdSubComponent1, DDLinkedSubComponent).LinkedDataValuesCount
-                    ' Only values of type linked whose tableKey equals tableIndex are reset.
+                    ' Only values of type linked whose tableKey equals the tableKey passed in are reset.
                     ' Formula values and links to other tables stay as they are. And evaluates
                     ' both sides.
                     If _
                       CType(ddc.DdSubComponent1, DDLinkedSubComponent). _
                       LinkedDataValues(valueloop).mValueType = linkedValueTypes.linked And _
-                      tableIndex = CType(ddc.DdSubComponent1, DDLinkedSubComponent). _
+                      tableKey = CType(ddc.DdSubComponent1, DDLinkedSubComponent). _
                       LinkedDataValues(valueloop).tableKey Then
                         CType(ddc.DdSubComponent1, DDLinkedSubComponent). _
                         LinkedDataValues(valueloop).mValueType = linkedValueTypes.standard
@@ -120,11 +120,11 @@ leaveEDS:
         If resetCount > 1 Then
             MsgBox("There were " & _
               CStr(resetCount) & " items linked to Table " & _
-              tableIndex & "." & vbCrLf & "They have been set back to a constant 'standard' value." _
+              tableKey & "." & vbCrLf & "They have been set back to a constant 'standard' value." _
               , MsgBoxStyle.Information, "Linked Item Value Reset")
         ElseIf resetCount = 1 Then
             MsgBox("There was 1 item linked to Table " & _
-              tableIndex & "." & vbCrLf & "It has been set back to a constant 'standard' value." _
+              tableKey & "." & vbCrLf & "It has been set back to a constant 'standard' value." _
               , MsgBoxStyle.Information, "Linked Item Value Reset")
         End If
         ' This is raised even when resetCount is 0, so listeners refresh after any lost link.
