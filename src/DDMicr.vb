@@ -239,10 +239,10 @@ errorOut:
                     metaFileValid = False
                     updateMetaFile()
                     metaFileValid = False
-                    GoTo JUSTWARMTHEROOM
+                    GoTo rebuildAndResize
                 Else
                     doNotDrawMe = False
-                    GoTo JUSTWARMTHEROOM
+                    GoTo rebuildAndResize
                 End If
             Else
                 ' For "NULL", painting stops. If the element was already hidden, there is nothing
@@ -270,7 +270,7 @@ errorOut:
         End Try
 
         Exit Sub
-JUSTWARMTHEROOM:
+rebuildAndResize:
         Try
             ' Without a canvas there is nothing to size against, so the rebuild is skipped.
             If getCanvas Is Nothing Then Exit Sub
