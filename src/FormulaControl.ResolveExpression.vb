@@ -16,7 +16,7 @@ Partial Public Class FormulaControl
         ' description is returned as the formula value. Examples are CInt overflowing on a
         ' large argument, a lookup with an unknown key, or a table that is Nothing.
         On Error GoTo generalErrorHander
-        Dim exitLoop As Boolean
+        Dim inStringLiteral As Boolean
 
         Dim elementString As String = ""
         Dim tempExpression As String = ""
@@ -64,7 +64,7 @@ Partial Public Class FormulaControl
             ' tempExpression as plain text.
             Select Case elementString
                 Case "$"
-                    If exitLoop = False Then
+                    If inStringLiteral = False Then
                         If UCase(Mid(expression, charIndex, 2)) = "$(" Then
                             makeColor(colorOffset + charIndex - 1, 1, EntityColor_ReservedWord)
                             evaulationString = "varValue"
@@ -105,18 +105,18 @@ Partial Public Class FormulaControl
                     Else
                         tempExpression = tempExpression & elementString
                     End If
-                ' A quote toggles exitLoop, which every other Case checks first, so operators,
+                ' A quote toggles inStringLiteral, which every other Case checks first, so operators,
                 ' parentheses, commas and keyword letters inside a string are kept as text.
                 ' The literal is pushed at the closing quote even when it is empty. A doubled
                 ' quote inside a string ends one literal and starts the next, so "a""b" yields
                 ' two nodes that end up joined as ab.
                 Case """"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         returnNode = New formulaNode
                         returnNode.value = tempExpression
                         expressionCollection.Add((returnNode))
                         tempExpression = ""
-                        exitLoop = False
+                        inStringLiteral = False
                         ' -1 marks that no string literal is open.
                         startOfStringIndex = -1
                     Else
@@ -126,12 +126,12 @@ Partial Public Class FormulaControl
                             currentError = ErrorTypes.UnTerminatedStringConstant
                             GoTo RETURN_Parse_Error
                         Else
-                            exitLoop = True
+                            inStringLiteral = True
                             startOfStringIndex = charIndex
                         End If
                     End If
                 Case "("
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         ' ****************  Function sub-call
@@ -249,7 +249,7 @@ Partial Public Class FormulaControl
                         '*************************************************************
                     End If
                 Case ")"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         ' A ")" with no open group at this level is an error only while index
@@ -265,7 +265,7 @@ Partial Public Class FormulaControl
                 ' Outside a string these characters become operator nodes. Two-character forms
                 ' are read first, so "<=" is not split into "<" and "=".
                 Case "/", "*", "-", "+", "&", "=", ">", "<", "!"
-                    If exitLoop Or (elementString = "!" And Mid(expression, charIndex, 2) <> "!=") Then
+                    If inStringLiteral Or (elementString = "!" And Mid(expression, charIndex, 2) <> "!=") Then
                         tempExpression = tempExpression & elementString
                     Else
                         ' "==" is the only spelling the comparison pass accepts for equality.
@@ -338,7 +338,7 @@ Partial Public Class FormulaControl
                 ' with "$"; any other bare word here is a parse error, so text has to be
                 ' quoted.
                 Case " ", vbTab
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If Trim(tempExpression) <> "" Then
@@ -354,7 +354,7 @@ Partial Public Class FormulaControl
                 ' whitespace, and evaluateAllVariables runs on everything collected so far
                 ' before the rest of the text is scanned.
                 Case ";", vbCr, vbLf
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If Trim(tempExpression) <> "" Then
@@ -367,7 +367,7 @@ Partial Public Class FormulaControl
                         evaluateAllVariables(expressionCollection)
                     End If
                 Case "A", "a"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 6)) = "AMPM()" Then
@@ -382,7 +382,7 @@ Partial Public Class FormulaControl
                         End If
                     End If
                 Case "V", "v"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         ' Outside a string, the word VBCRLF in any letter case becomes a
@@ -401,7 +401,7 @@ Partial Public Class FormulaControl
                         End If
                     End If
                 Case "Y", "y"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         ' The keyword highlight length covers the name without its
@@ -419,7 +419,7 @@ Partial Public Class FormulaControl
                     End If
 
                 Case "D", "d"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         ' DATE()
@@ -475,7 +475,7 @@ Partial Public Class FormulaControl
                         End If
                     End If
                 Case "H", "h"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 6)) = "HOUR()" Then
@@ -542,7 +542,7 @@ Partial Public Class FormulaControl
                         End If
                     End If
                 Case "S", "s"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 8)) = "SECOND()" Then
@@ -569,7 +569,7 @@ Partial Public Class FormulaControl
                         End If
                     End If
                 Case "T", "t"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         ' T# and L# are two-character tokens without parentheses. charIndex
@@ -1041,7 +1041,7 @@ TABLE_MACRO_Done:
                         End If
                     End If
                 Case "M", "m"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 6)) = "MOD10(" Then
@@ -1331,7 +1331,7 @@ TABLE_MACRO_Done:
                         End If
                     End If
                 Case "N", "n"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 7)) = "NUMBER(" Then
@@ -1462,7 +1462,7 @@ TABLE_MACRO_Done:
                         End If
                     End If
                 Case "L", "l"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 2)) = "L#" Then
@@ -1648,7 +1648,7 @@ TABLE_MACRO_Done:
                         End If
                     End If
                 Case "F", "f"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 10)) = "FIELDNAME(" Then
@@ -1671,9 +1671,9 @@ TABLE_MACRO_Done:
                                 Exit For
                             End If
                             Dim tempNode2 As New formulaNode
-                            ' colName holds "1", which selects the linked data entry the
+                            ' tableKey holds "1", which selects the linked data entry the
                             ' column is read from.
-                            Dim colName As String = "1"
+                            Dim tableKey As String = "1"
                             Dim evalString As String = "colIndex"
                             breakLoop = 1
                             For i = charIndex + 10 To Len(expression)
@@ -1706,14 +1706,14 @@ TABLE_MACRO_Done:
                                     Else
                                         ' The argument is a column name, matched through
                                         ' Columns.IndexOf.
-                                        If CType(mLinkedDataSet.AllLinkedData.Item(colName), LinkedData).linkedDataTable.Columns.IndexOf(evalString) = -1 Then
+                                        If CType(mLinkedDataSet.AllLinkedData.Item(tableKey), LinkedData).linkedDataTable.Columns.IndexOf(evalString) = -1 Then
                                             tempNode2.value = ErrorMessageFromErrorType(ErrorTypes.FieldName_DoesNotExist, silent)
                                         Else
                                             If isFinite(rowName) Then
-                                                Dim iCol As Integer = CType(mLinkedDataSet.AllLinkedData.Item(colName), LinkedData).linkedDataTable.Columns.IndexOf(evalString) + 1
+                                                Dim iCol As Integer = CType(mLinkedDataSet.AllLinkedData.Item(tableKey), LinkedData).linkedDataTable.Columns.IndexOf(evalString) + 1
                                                 Dim iRow As Integer = CInt(rowName)
 
-                                                With CType(mLinkedDataSet.AllLinkedData.Item(colName), LinkedData).linkedDataTable
+                                                With CType(mLinkedDataSet.AllLinkedData.Item(tableKey), LinkedData).linkedDataTable
                                                     If iCol > 0 And iCol <= .Columns.Count Then
                                                         If iRow > 0 And iRow <= .Rows.Count Then
                                                             If .Rows(iRow - 1).IsNull(iCol - 1) Then
@@ -1786,9 +1786,9 @@ TABLE_MACRO_Done:
                                     evalString = resolveExpression(Mid(expression, charIndex + 6, i - (charIndex + 6)), silent, colorOffset + charIndex + 5).value
 
                                     index = breakLoop
-                                    ' colName holds the label number, which is used as the
+                                    ' rowName holds the label number, which is used as the
                                     ' row.
-                                    Dim colName As String = labelNumber.ToString
+                                    Dim rowName As String = labelNumber.ToString
 
                                     If IsExpressionValueSetAsError(evalString) Then Return New formulaNode(evalString, False)
                                     If UBound(Split(evalString, ",")) > 0 Then
@@ -1798,10 +1798,10 @@ TABLE_MACRO_Done:
 
                                     If mLinkedDataSet Is Nothing Then
                                         tempNode2.value = ErrorMessageFromErrorType(ErrorTypes.No_Data_Linked, silent)
-                                    ElseIf isFinite(colName) And isFinite(evalString) Then
+                                    ElseIf isFinite(rowName) And isFinite(evalString) Then
                                         ' field = col
                                         Dim iCol As Integer = CInt(evalString)
-                                        Dim iRow As Integer = CInt(colName)
+                                        Dim iRow As Integer = CInt(rowName)
                                         ' FIELD always reads from the first linked data entry.
                                         With CType(mLinkedDataSet.AllLinkedData.Item(1), LinkedData).linkedDataTable
                                             If iCol > 0 And iCol <= .Columns.Count Then
@@ -1840,7 +1840,7 @@ TABLE_MACRO_Done:
                         End If
                     End If
                 Case "B", "b"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
 
@@ -2100,7 +2100,7 @@ TABLE_MACRO_Done:
                         End If
                     End If
                 Case "I", "i"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 3)) = "IF(" Then
@@ -2280,11 +2280,11 @@ TABLE_MACRO_Done:
                                     ' before the check is computed.
                                     Dim hasValidChar As Boolean = False
                                     For i2 As Integer = 1 To Len(evaulationString)
-                                        Dim tempowski As Integer = Asc(Mid(evaulationString, i2, 1))
-                                        If tempowski < 58 And tempowski > 47 Then
+                                        Dim charCode As Integer = Asc(Mid(evaulationString, i2, 1))
+                                        If charCode < 58 And charCode > 47 Then
                                             hasValidChar = True
                                             Exit For
-                                        ElseIf tempowski < 91 And tempowski > 64 Then
+                                        ElseIf charCode < 91 And charCode > 64 Then
                                             hasValidChar = True
                                             Exit For
                                         End If
@@ -2293,11 +2293,11 @@ TABLE_MACRO_Done:
                                     Dim innerString As String = evaulationString
                                     If hasValidChar = True Then
                                         For i2 As Integer = 1 To Len(innerString)
-                                            Dim tempowski As Integer = Asc(Mid(innerString, i2, 1))
-                                            If tempowski < 58 And tempowski > 47 Then
+                                            Dim charCode As Integer = Asc(Mid(innerString, i2, 1))
+                                            If charCode < 58 And charCode > 47 Then
                                                 tempstring = tempstring & Mid(innerString, i2, 1)
                                             End If
-                                            If tempowski < 91 And tempowski > 64 Then
+                                            If charCode < 91 And charCode > 64 Then
                                                 tempstring = tempstring & Mid(innerString, i2, 1)
                                             End If
                                         Next
@@ -2307,12 +2307,12 @@ TABLE_MACRO_Done:
                                         Dim tl As Integer = 0
                                         For i2 As Integer = 1 To Len(tempstring)
                                             Dim tempint As Integer
-                                            Dim tempowski As Integer = Asc(Mid(tempstring, i2, 1))
-                                            If tempowski < 58 And tempowski > 47 Then
-                                                tempint = tempowski - 48
+                                            Dim charCode As Integer = Asc(Mid(tempstring, i2, 1))
+                                            If charCode < 58 And charCode > 47 Then
+                                                tempint = charCode - 48
                                             End If
-                                            If tempowski < 91 And tempowski > 64 Then
-                                                tempint = tempowski - 55
+                                            If charCode < 91 And charCode > 64 Then
+                                                tempint = charCode - 55
                                             End If
                                             tl = ((tl + tempint) * 2) Mod 37
                                         Next
@@ -2351,7 +2351,7 @@ TABLE_MACRO_Done:
                     End If
 
                 Case "C", "c"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 4)) = "CHR(" Then
@@ -2492,7 +2492,7 @@ TABLE_MACRO_Done:
                     End If
                     ' **************************************************************
                 Case "R", "r"
-                    If exitLoop Then
+                    If inStringLiteral Then
                         tempExpression = tempExpression & elementString
                     Else
                         If UCase(Mid(expression, charIndex, 6)) = "RIGHT(" Then
@@ -2578,7 +2578,7 @@ TABLE_MACRO_Done:
                 ' check and adds a "," operator node for the comma pass.
                 Case ","
 
-                    If (exitLoop) Then
+                    If (inStringLiteral) Then
                         tempExpression = tempExpression & elementString
                     Else
                         If tempExpression <> "" Then
@@ -2595,7 +2595,7 @@ TABLE_MACRO_Done:
                         tempExpression = ""
                     End If
                 Case Else
-                    If (exitLoop) Then
+                    If (inStringLiteral) Then
                         tempExpression = tempExpression & elementString
                     Else
                         If Asc(elementString) <> 13 And Asc(elementString) <> 10 Then
@@ -2609,7 +2609,7 @@ TABLE_MACRO_Done:
         ' The string was never closed. The collected text is replaced by the
         ' unterminated-string message, which is then pushed as a value like any other text.
         ' The dialog quotes at most the first five characters of the string.
-        If exitLoop Then
+        If inStringLiteral Then
             If Not silent And displaySyntaxError Then
                 MsgBox("Formula syntax error:  Unterminated String Constant" & vbCr & "No closing "" found for: """ & Strings.Left(tempExpression, 5))
             End If

@@ -372,7 +372,7 @@ Partial Public Class FormulaControl
 
         Dim t As formulaNode
         Dim formulaText As String
-        Dim dataLen As Integer
+        Dim caretPosition As Integer
 
         ' Reset on every call so a failure from an earlier evaluation does not carry over to this
         ' one.
@@ -407,7 +407,7 @@ Partial Public Class FormulaControl
 
         ' The caret position is saved before recoloring and resolution change the selection, and
         ' restored after them.
-        dataLen = txFormula.SelectionStart
+        caretPosition = txFormula.SelectionStart
         ' The parse position is 1-based and starts again at 1 on each call.
         index = 1
 
@@ -419,7 +419,7 @@ Partial Public Class FormulaControl
 
         ' Restores the caret only when a position was captured and it is still within the text.
         ' The text may have got shorter.
-        If dataLen <> -1 And dataLen <= Len(txFormula.Text) Then txFormula.SelectionStart = dataLen
+        If caretPosition <> -1 And caretPosition <= Len(txFormula.Text) Then txFormula.SelectionStart = caretPosition
 
         ' A Nothing result from resolveExpression becomes "" so callers always get a string on
         ' this path.
