@@ -250,11 +250,11 @@ Err_Renamed:
     ''' inserts line feeds so that each line fits the available width. Any other mode leaves ts and
     ''' newValue unchanged.
     ''' </summary>
-    Public Overridable Sub getSizeAndValue(ByVal g As Graphics, ByRef ts As SizeF, ByRef newValue As String, ByVal stretchTypeangle_0None_1Horizontal_2Vertical As Integer)
-        If stretchTypeangle_0None_1Horizontal_2Vertical = 1 Then
+    Public Overridable Sub getSizeAndValue(ByVal g As Graphics, ByRef ts As SizeF, ByRef newValue As String, ByVal stretchType0None_1Horizontal_2Vertical As Integer)
+        If stretchType0None_1Horizontal_2Vertical = 1 Then
             ts = g.MeasureString(ValueToDraw, mFont, New PointF(0.0!, 0.0!), StringFormat.GenericTypographic)
             newValue = ValueToDraw
-        ElseIf stretchTypeangle_0None_1Horizontal_2Vertical = 2 Then
+        ElseIf stretchType0None_1Horizontal_2Vertical = 2 Then
             Dim i As Integer = 0
             Dim line As String = ""
             Dim newString As String = ""
