@@ -303,19 +303,19 @@ errorHandler:
     End Sub
 
     Protected Overrides Function updateMetaFile() As System.Drawing.Imaging.Metafile
-        Dim tempString As String
+        Dim currentCodeLine As String
         Dim noPaint As Boolean
         updateMetaFile = Nothing
-        tempString = ""
+        currentCodeLine = ""
 
         Try
-            ' tempString records the step about to run, so the message below names the line that
+            ' currentCodeLine records the step about to run, so the message below names the line that
             ' failed.
-            tempString = "If Not mMetaFile Is Nothing Then mMetaFile.Dispose()"
+            currentCodeLine = "If Not mMetaFile Is Nothing Then mMetaFile.Dispose()"
             If Not mMetaFile Is Nothing Then mMetaFile.Dispose()
 
             Try
-                tempString = "If Barcode1.IndependentEMF.Width > 0 Then"
+                currentCodeLine = "If Barcode1.IndependentEMF.Width > 0 Then"
 
                 ' Reading the width only checks that the image can be produced. If it throws, the
                 ' metafile is still built but left empty.
@@ -326,40 +326,40 @@ errorHandler:
                 doNotDrawMe = True
             End Try
 
-            tempString = "Dim newGraphics As Graphics = Me.CreateGraphics()"
+            currentCodeLine = "Dim newGraphics As Graphics = Me.CreateGraphics()"
             Dim newGraphics As Graphics = Me.CreateGraphics
-            tempString = "Dim hdc As IntPtr = newGraphics.GetHdc()"
+            currentCodeLine = "Dim hdc As IntPtr = newGraphics.GetHdc()"
             Dim hdc As IntPtr = newGraphics.GetHdc
-            tempString = "Dim metaFile1 As New Metafile(hdc, EmfType.EmfPlusOnly)"
+            currentCodeLine = "Dim metaFile1 As New Metafile(hdc, EmfType.EmfPlusOnly)"
             ' The metafile is referenced to this control's screen device context.
             Dim metaFile1 As New System.Drawing.Imaging.Metafile(hdc, System.Drawing.Imaging.EmfType.EmfPlusOnly)
-            tempString = "Dim metaGraphics As Graphics = Graphics.FromImage(metaFile1)"
+            currentCodeLine = "Dim metaGraphics As Graphics = Graphics.FromImage(metaFile1)"
             Dim g As Graphics = Graphics.FromImage(metaFile1)
-            tempString = "metaGraphics.PageUnit = GraphicsUnit.Point"
+            currentCodeLine = "metaGraphics.PageUnit = GraphicsUnit.Point"
             ' Point units match componentWidth and componentHeight, which validateSettings sets in
             ' points.
             g.PageUnit = GraphicsUnit.Point
-            tempString = "If Me.Value = ""NULL"" Or skipImage = False Then"
+            currentCodeLine = "If Me.Value = ""NULL"" Or skipImage = False Then"
             If Me(1) <> "NULL" And Not noPaint Then
-                tempString = "metaGraphics.DrawImage(Barcode1.IndependentEMF , 0, 0, componentWidth, componentHeight)"
+                currentCodeLine = "metaGraphics.DrawImage(Barcode1.IndependentEMF , 0, 0, componentWidth, componentHeight)"
                 g.DrawImage(Barcode1.IndependentEMF, 0, 0, Me.componentWidth, Me.componentHeight)
             End If
-            tempString = "metaGraphics.Dispose()"
+            currentCodeLine = "metaGraphics.Dispose()"
             ' Order matters here. Recording ends when the metafile graphics is disposed, and the
             ' HDC from GetHdc must be released before its Graphics is disposed.
             g.Dispose()
-            tempString = "newGraphics.ReleaseHdc(hdc)"
+            currentCodeLine = "newGraphics.ReleaseHdc(hdc)"
             newGraphics.ReleaseHdc(hdc)
-            tempString = "newGraphics.Dispose()"
+            currentCodeLine = "newGraphics.Dispose()"
             newGraphics.Dispose()
-            tempString = "mMetaFile = metaFile1"
+            currentCodeLine = "mMetaFile = metaFile1"
             mMetaFile = metaFile1
-            tempString = "Return metaFile1"
+            currentCodeLine = "Return metaFile1"
             ' The metafile is marked valid even when it was left empty on purpose.
             metaFileValid = True
             updateMetaFile = metaFile1
         Catch
-            MsgBox("An error occured executing the following line of code" & vbCr & tempString & vbCr & Err.Source & "-" & Err.Description, MsgBoxStyle.Critical, "DDBarcode_QRCode:updateMetafile  - ERROR")
+            MsgBox("An error occured executing the following line of code" & vbCr & currentCodeLine & vbCr & Err.Source & "-" & Err.Description, MsgBoxStyle.Critical, "DDBarcode_QRCode:updateMetafile  - ERROR")
             Err.Clear()
         End Try
     End Function

@@ -351,16 +351,16 @@ Public Class DDBarcode_Linear
 
             Dim fFontName As Boolean
 
-            Dim minFont As New System.Drawing.Text.InstalledFontCollection
+            Dim installedFonts As New System.Drawing.Text.InstalledFontCollection
             Dim FF As FontFamily
-            For Each FF In minFont.Families()
+            For Each FF In installedFonts.Families()
                 ' Case-insensitive match against installed family names in the neutral language.
                 If String.Compare(FF.GetName(0), Value, True) = 0 Then
                     fFontName = True
                     Exit For
                 End If
             Next
-            minFont.Dispose()
+            installedFonts.Dispose()
 
             If fFontName = True Then
                 If Barcode1.Font.FontFamily.Name <> Value Then
@@ -739,7 +739,7 @@ errorHandler:
     ''' component size in points. Returns Nothing on failure and leaves metaFileValid unchanged.
     ''' </summary>
     Protected Overrides Function updateMetaFile() As Imaging.Metafile
-        Dim notDrawSmall As Boolean
+        Dim skipImage As Boolean
         Dim retVal As Imaging.Metafile = Nothing
 
         ' Holds a label for the current step so the error box can name it. The labels are never
@@ -756,7 +756,7 @@ errorHandler:
                 If Barcode1.IndependentEMF.Width > 0 Then
                 End If
             Catch ex As Exception
-                notDrawSmall = True
+                skipImage = True
                 doNotDrawMe = True
             End Try
 
@@ -773,7 +773,7 @@ errorHandler:
             ' directly.
             metaGraphics.PageUnit = GraphicsUnit.Point
             currentProcess = "If Me.Value = ""NULL"" Or skipImage = False Then"
-            If Me.Value <> "NULL" And Not notDrawSmall Then
+            If Me.Value <> "NULL" And Not skipImage Then
                 currentProcess = "metaGraphics.DrawImage(Barcode1.IndependentEMF , 0, 0, componentWidth, componentHeight)"
                 metaGraphics.DrawImage(Barcode1.IndependentEMF, 0, 0, Me.componentWidth, Me.componentHeight)
             End If
