@@ -337,7 +337,7 @@ Public Class precisionNumber
         Dim FractionSigDigits As Integer
         Dim Fdif As Integer
         Dim i As Integer
-        Dim final_out As String
+        Dim paddedOperand As String
         Dim SecondInt As String
         Dim FirstInt, FirstFrac As String
         Dim NegativeSign1 As String
@@ -388,26 +388,26 @@ Public Class precisionNumber
         Fdif = Len(pn.fraction) - Len(Me.fraction)
 
         ' The operand with the longer fraction goes into x1 unchanged, and the other is padded
-        ' with zeros below. Example, 1.5 + 2.25: x1 = "225", final_out = "15" padded to "150", and
+        ' with zeros below. Example, 1.5 + 2.25: x1 = "225", paddedOperand = "15" padded to "150", and
         ' the sum 375 becomes "3.75".
         If Fdif >= 0 Then
             FractionSigDigits = Len(x2)
             x1 = NegativeSign2 & SecondInt & x2
-            final_out = NegativeSign1 & FirstInt & FirstFrac
+            paddedOperand = NegativeSign1 & FirstInt & FirstFrac
         Else
             FractionSigDigits = Len(FirstFrac)
             x1 = NegativeSign1 & FirstInt & FirstFrac
-            final_out = NegativeSign2 & SecondInt & x2
+            paddedOperand = NegativeSign2 & SecondInt & x2
         End If
 
 
         'Add Any needed zeroes to the decimal to keep the format right.
         For i = 0 To Math.Abs(Fdif) - 1
-            final_out = final_out & "0"
+            paddedOperand = paddedOperand & "0"
         Next i
 
         'Sum the two values.
-        sum = sumWholeNumbers(final_out, x1)
+        sum = sumWholeNumbers(paddedOperand, x1)
 
         'Add the decimal place to the end of the output.
         sum = Left(sum, Len(sum) - FractionSigDigits) & NumberFormatInfo.CurrentInfo.NumberDecimalSeparator & Right(sum, FractionSigDigits)
@@ -432,16 +432,16 @@ Public Class precisionNumber
         Dim sh As Integer
         Dim sl As Integer
         Dim sum As String
-        Dim SecondFrac As String
-        Dim FirstFrac As String
+        Dim smallerOperand As String
+        Dim largerOperand As String
         Dim NegativeSign1 As String
         Dim NegativeSign2 As String
 
         sum = ""
         NegativeSign1 = ""
         NegativeSign2 = ""
-        FirstFrac = ""
-        SecondFrac = "" 'make sure these variables are empty before we start.
+        largerOperand = ""
+        smallerOperand = "" 'make sure these variables are empty before we start.
 
         'make the numbers positive if they are negative
         Dim uAbsN1 As String
@@ -468,29 +468,29 @@ Public Class precisionNumber
         ' Magnitudes decide which operand goes first. On a tie the second argument goes first,
         ' which only affects the sign of a zero result.
         If p1.greaterThan(p2) Then
-            FirstFrac = n1
-            SecondFrac = n2
+            largerOperand = n1
+            smallerOperand = n2
         Else
-            FirstFrac = n2
-            SecondFrac = n1
+            largerOperand = n2
+            smallerOperand = n1
         End If
 
 
-        If Left(FirstFrac, 1) = NumberFormatInfo.CurrentInfo.NegativeSign Then 'Remove the negative sign.
-            LastRunCounter = Len(FirstFrac) - 1
-            FirstFrac = Right(FirstFrac, LastRunCounter)
+        If Left(largerOperand, 1) = NumberFormatInfo.CurrentInfo.NegativeSign Then 'Remove the negative sign.
+            LastRunCounter = Len(largerOperand) - 1
+            largerOperand = Right(largerOperand, LastRunCounter)
             NegativeSign1 = NumberFormatInfo.CurrentInfo.NegativeSign
         Else
-            LastRunCounter = Len(FirstFrac)
+            LastRunCounter = Len(largerOperand)
 
         End If
 
-        If Left(SecondFrac, 1) = NumberFormatInfo.CurrentInfo.NegativeSign Then 'Remove the negative sign.
-            jCounter = Len(SecondFrac) - 1
-            SecondFrac = Right(SecondFrac, jCounter)
+        If Left(smallerOperand, 1) = NumberFormatInfo.CurrentInfo.NegativeSign Then 'Remove the negative sign.
+            jCounter = Len(smallerOperand) - 1
+            smallerOperand = Right(smallerOperand, jCounter)
             NegativeSign2 = NumberFormatInfo.CurrentInfo.NegativeSign
         Else
-            jCounter = Len(SecondFrac)
+            jCounter = Len(smallerOperand)
         End If
 
         ' Both unsigned or both negative means digit addition. Otherwise the smaller magnitude is
@@ -502,10 +502,10 @@ Public Class precisionNumber
             kCounter = kCounter - 1
 
 
-            If Mid(FirstFrac, i, 1) = "" Then
+            If Mid(largerOperand, i, 1) = "" Then
                 sh = 0
             Else
-                sh = CByte(Mid(FirstFrac, i, 1))
+                sh = CByte(Mid(largerOperand, i, 1))
             End If
 
 
@@ -513,10 +513,10 @@ Public Class precisionNumber
             ' from the shorter operand count as zero.
             If kCounter < 1 Then
                 sl = 0
-            ElseIf Mid(SecondFrac, kCounter, 1) = "" Then
+            ElseIf Mid(smallerOperand, kCounter, 1) = "" Then
                 sl = 0
             Else
-                sl = CByte(Mid(SecondFrac, kCounter, 1))
+                sl = CByte(Mid(smallerOperand, kCounter, 1))
             End If
 
 
