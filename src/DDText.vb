@@ -676,7 +676,7 @@ Err_Renamed:
 
         MWGraphics = Graphics.FromImage(myMetafile)
         ' Mono records nothing into a metafile and its metafile graphics have no DPI (DpiX 0), so
-        ' there the text is not drawn into it: the canvas has it draw itself (DDCanvas.3.vb).
+        ' there the text is not drawn into it: the canvas has it draw itself (DDCanvas.DrawingAndState.vb).
         If Not DDCanvas.noMetafileRecording Then drawSelf(MWGraphics, 0, 0, False)
 
         MWGraphics.Dispose()

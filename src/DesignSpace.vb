@@ -607,7 +607,7 @@ ErrorHandler:
         bg.Clear(DDCanvas1.labelColor)
 
         ' The canvas metafile is stretched to fill the whole bitmap over the label colour. Mono
-        ' records no metafile (DDCanvas.3.vb), so there the parts draw themselves, in points.
+        ' records no metafile (DDCanvas.DrawingAndState.vb), so there the parts draw themselves, in points.
         If Not DDCanvas.noMetafileRecording Then
           bg.DrawImage(DDCanvas1.getMetafile, 0, 0, myBitmap.Width, myBitmap.Height)
         Else

@@ -203,7 +203,7 @@ Public Class EditingTests
 
     ''' <summary>
     ''' Each barcode inserted from the Edit menu gets the size of its symbol and draws it as the
-    ''' canvas does (under Mono, DDCanvas.3.vb has each part draw itself); zxing reads it back.
+    ''' canvas does (under Mono, DDCanvas.DrawingAndState.vb has each part draw itself); zxing reads it back.
     ''' The linear default (Code 39) can't take the lower case of the default value and draws its
     ''' message instead. A symbol the demo marks is drawn again in the next second.
     ''' </summary>
