@@ -164,6 +164,7 @@ Namespace Windows.Forms.AztecBarcode
         ''' </summary>
         ''' <param name="PixelResolution">pixel resolution measured in cm or inches. If only the screen is drawn the resolution is 37.8 pixels/cm (96 pixels/inch)</param>
         Friend Sub CalculateSizesPixels(ByVal PixelResolution As Single)
+            Dim bcCord As Single
 
             ' Math.Round rounds halves to the nearest even number, so 23.5 becomes 24 but 22.5
             ' becomes 22.
@@ -178,7 +179,8 @@ Namespace Windows.Forms.AztecBarcode
 
             ' Example: 300 dpi gives 118.11 px/cm, so a 0.06 cm module is 7.09 and rounds to 7 px.
             ' The minimum of 1 px keeps the matrix from collapsing at low resolutions.
-            XDimensionPixels = CType(Math.Round(X_Dimension * PixelResolution, 0), Single)
+            bcCord = X_Dimension * PixelResolution
+            XDimensionPixels = CType(Math.Round(bcCord, 0), Single)
             If XDimensionPixels < 1 Then
                 XDimensionPixels = 1
             End If

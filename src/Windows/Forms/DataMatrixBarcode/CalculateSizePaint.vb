@@ -189,6 +189,7 @@ Namespace Windows.Forms.DataMatrixBarcode
 
 #Region "CalculateSizesPixels"
         Friend Sub CalculateSizesPixels(ByVal PixelResolution As Single)
+            Dim vltSize As Single
 
             'Calculate the captionTopSpace value in Pixels
             captionTopSpacePixels = Math.Round(captionTopSpace * PixelResolution, 0)
@@ -204,7 +205,8 @@ Namespace Windows.Forms.DataMatrixBarcode
                 captionBottomSpacePixels = 0
             End If
 
-            XDimensionPixels = Math.Round(X_Dimension * PixelResolution, 0) 'Round the value for X_Dimension
+            vltSize = X_Dimension * PixelResolution 'Calculate X_Dimension into pixels
+            XDimensionPixels = Math.Round(vltSize, 0) 'Round the value for X_Dimension
 
             ' A module narrower than one pixel would disappear, so the X dimension is never less
             ' than 1 pixel.

@@ -27,7 +27,7 @@ Partial Public Class Barcode
     <System.ComponentModel.Description("Integer that determines the specific resolution, in DPI, to use when displaying the barcode.")> _
     Public Property ResolutionCustomDPI() As Single
         Get
-            Return CInt(Fix(currentResolution * 100.0F)) / 100.0F
+            Return CSng(CInt(Fix(currentResolution * 100.0F)) / 100.0F)
         End Get
         Set(ByVal Value As Single)
             Dim oldRes As Single = currentResolution

@@ -340,9 +340,9 @@ Partial Public Class MICRControl
 		leftMarginPixels = CInt(Fix(leftMarginIN * 96S))
 		' Uses the raw data length plus one spare character. For 26 characters with a 9 px margin
 		' and 1 px spacing: 18 + 12.96*27 + 27 = 394.92, giving 394 px.
-		Dim totalWidth As Single = (leftMarginPixels * 2) + (cWidth * (UserData.Length + 1)) + (charSpacingPixels * (UserData.Length + 1))
+		Dim totalWidth As Single = CSng(((leftMarginPixels * 2) + (cWidth * (UserData.Length + 1)) + (charSpacingPixels * (UserData.Length + 1))))
 		' For example, a 9 px top margin gives (18 + 10) * 1 = 28 px.
-		Dim totalHeight As Single = (topMarginPixels * 2 + 10) * characterHeight
+		Dim totalHeight As Single = CSng((topMarginPixels * 2 + 10) * characterHeight)
 		Dim z As Size = ClientSize
 		If mRotationAngle = Global.RotationAngles.Zero_Degrees OrElse mRotationAngle = Global.RotationAngles.One_Hundred_Eighty_Degrees Then
 			z.Width = CInt(Fix(totalWidth))

@@ -137,8 +137,9 @@ Namespace Windows.Forms.PDF417Barcode
             ' PixelResolution is pixels per centimetre here, because CreateBitmap passes dpi /
             ' 2.54. Example: at 300 dpi that is 118.11 px/cm, and an X dimension of 0.03 cm gives
             ' 3.54, rounded to 4 px.
+            Dim tmpXDimensionPixels As Single = X_Dimension * PixelResolution
             ' Math.Round sends halves to the even neighbour, so 2.5 becomes 2.
-            XDimensionPixels = System.Math.Round(X_Dimension * PixelResolution, 0)
+            XDimensionPixels = System.Math.Round(tmpXDimensionPixels, 0)
             ' The width is held at one pixel or more so bars never vanish at low resolutions.
             If XDimensionPixels < 1 Then XDimensionPixels = 1
 

@@ -157,7 +157,8 @@ Namespace Windows.Forms.QRCodeBarcode
                 Me.captionBottomSpacePixels = 0
             End If
 
-            Me.XDimensionPixels = Math.Round(Me.X_Dimension * PixelResolution, 0)
+            Dim Xdim As Single = Me.X_Dimension * CSng(PixelResolution)
+            Me.XDimensionPixels = Math.Round(Xdim, 0)
 
             ' A module is at least 1 pixel, so a small X dimension at low resolution still draws
             ' something.
@@ -165,13 +166,13 @@ Namespace Windows.Forms.QRCodeBarcode
                 Me.XDimensionPixels = 1
             End If
 
-            Me.topMarginPixels = Math.Round(Me.topMarginCM * PixelResolution, 0)
+            Me.topMarginPixels = Math.Round(CSng(Me.topMarginCM * PixelResolution), 0)
 
             If Me.topMarginPixels < 0 Then
                 Me.topMarginPixels = 0
             End If
 
-            Me.leftMarginPixels = Math.Round(Me.leftMarginCM * PixelResolution, 0)
+            Me.leftMarginPixels = Math.Round(CSng(Me.leftMarginCM * PixelResolution), 0)
             If Me.leftMarginPixels < 0 Then
                 Me.leftMarginPixels = 0
             End If
@@ -383,7 +384,7 @@ Namespace Windows.Forms.QRCodeBarcode
                                 ByVal divF As Single, _
                                 ByVal divI As Integer) As Single
 
-            Return CInt(Fix(val * divI)) / divF
+            Return CSng(CInt(Fix(val * divI)) / divF)
 
         End Function
 
