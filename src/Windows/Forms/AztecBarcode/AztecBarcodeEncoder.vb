@@ -1526,7 +1526,7 @@ Namespace Windows.Forms.AztecBarcode
             Dim secondLetterCode As Integer
 
             Dim ecLevelSave As Integer = ecLevel
-            Dim bitmap As Integer() = Nothing
+            Dim symbolBits As Integer() = Nothing
 
             For i = 0 To sah.Length - 1
                 sah(i) = ControlChars.NullChar
@@ -1669,7 +1669,7 @@ Namespace Windows.Forms.AztecBarcode
             End If
 
             ' Here err is FindSize's byte count, or 0 after a failure.
-            bitmap = New Integer(err - 1) {}
+            symbolBits = New Integer(err - 1) {}
             If (err <> 0) AndAlso (fill <> 0) Then
 
                 If nlayers <> 0 Then
@@ -1752,7 +1752,7 @@ Namespace Windows.Forms.AztecBarcode
                             HLEncode()
                             If 0 <> ReedSolomon() Then
 
-                                CreateBitMap(bitmap)
+                                CreateBitMap(symbolBits)
 
                                 centerx += rows + 1
                                 'edit character postion that will be encoded for next symbol
@@ -1786,14 +1786,14 @@ Namespace Windows.Forms.AztecBarcode
                 End If
                 If 0 <> err Then
 
-                    CreateBitMap(bitmap)
+                    CreateBitMap(symbolBits)
                 End If
 
             End If
 
             ecLevel = ecLevelSave
 
-            Return bitmap
+            Return symbolBits
         End Function
 
         ''' <summary>

@@ -675,10 +675,10 @@ Public Class CompositeBarcode
 
             'Setup variables and get the numeric part of the encoded
             Dim NumberString As String = UserDataToEncode.Substring(2)
-            Dim Fnc1Location = NumberString.IndexOf("Ê"c)
-            If Fnc1Location >= 0 Then
+            Dim fnc1Location = NumberString.IndexOf("Ê"c)
+            If fnc1Location >= 0 Then
                 ' Cuts at the first FNC1, keeping it as the last character of NumberString.
-                NumberString = NumberString.Substring(0, Fnc1Location + 1)
+                NumberString = NumberString.Substring(0, fnc1Location + 1)
             End If
 
 
@@ -714,7 +714,7 @@ Public Class CompositeBarcode
             ', or maximum to 4 characters to the next starting area
             'Set the cutoff if 17 or 11 is found
 
-            If Fnc1Location >= 0 Then
+            If fnc1Location >= 0 Then
                 Dim TruncToCheck As String = UserDataToEncode.Substring(2 + NumberString.Length)
             Else
                 ' When no FNC1 follows the 90 data, an extra 0 bit is written.
