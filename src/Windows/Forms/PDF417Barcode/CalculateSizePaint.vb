@@ -26,7 +26,7 @@ Namespace Windows.Forms.PDF417Barcode
 
         Dim leftMarginCM As Single = 0.2, topMarginCM As Single = 0.2
         Dim captionTopSpace As Single = 0.1, captionBottomSpace As Single = 0.1
-        Dim X_Dimension As Single = 0.03, X_Dimension_Mils As Single = 0.03F / 0.00254F
+        Dim X_Dimension As Single = 0.03, X_Dimension_Mils As Single = X_Dimension / 0.00254F
 
         Friend DemoFont As Font = New Font("Arial", 10, GraphicsUnit.Pixel)
         Friend mXOffset, mYOffset, IMBTextXCoord As Single
@@ -546,9 +546,6 @@ Namespace Windows.Forms.PDF417Barcode
             ' setup.
             CalculateCanvasSize(grfx)
 
-            Dim measureBm As Bitmap = bm
-            bm = Nothing
-
             'Size the image
             Try
                 ' The Bitmap constructor throws for sizes GDI+ cannot allocate. The catch then
@@ -560,7 +557,7 @@ Namespace Windows.Forms.PDF417Barcode
                 Dim sHeight As Single = grfx.MeasureString(strError, captionFontBelow).Height
                 Dim sWidth As Single = grfx.MeasureString(strError, captionFontBelow).Width
                 grfx.Dispose()
-                measureBm.Dispose()
+                bm.Dispose()
 
                 bm = New Bitmap(CInt(Fix(sWidth)), CInt(Fix(sHeight)))
                 bm.SetResolution(resolution, resolution)
@@ -582,7 +579,7 @@ Namespace Windows.Forms.PDF417Barcode
             'Draw the image
             grfx.Dispose()
             grfx = Nothing
-            measureBm.Dispose()
+            bm.Dispose()
             grfx = Graphics.FromImage(bmpPicture)
             If backgroundColor <> Color.Transparent Then
                 grfx.Clear(backgroundColor)

@@ -49,7 +49,7 @@ Namespace Windows.Forms.QRCodeBarcode
         Private captionTopSpace As Single = 0.1!
         Private captionBottomSpace As Single = 0.1!
         Private X_Dimension As Single = 0.06!
-        Private X_Dimension_Mils As Single = 0.06! / 0.00254!
+        Private X_Dimension_Mils As Single = X_Dimension / 0.00254!
         Friend DemoFont As Font = New Font("Arial", 10, GraphicsUnit.Pixel)
 
         Friend Property inTopMarginCM() As Single
