@@ -121,7 +121,6 @@ Partial Public Class Barcode
         grfx.PageScale = 1
         PaintEntryPoint(grfx, grfx.DpiX, autoSize, False)
         SizeControlArea(grfx)
-        grfx = Nothing
         MyBase.OnPaint(e)
 
     End Sub

@@ -280,7 +280,6 @@ Partial Public Class MICRControl
 		grfx.PageScale = 1.0F
 
 		PaintEntryPoint(grfx, mAutoSize)
-		grfx = Nothing
 	End Sub
 
 	''' <summary>

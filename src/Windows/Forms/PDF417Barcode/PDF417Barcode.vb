@@ -1002,7 +1002,6 @@ Partial Public Class PDF417Barcode
         g.PageScale = 1
         PaintEntryPoint(g, g.DpiX, autoSize, False)
         SizeControlArea(g)
-        g = Nothing
         MyBase.OnPaint(e)
     End Sub
     ''' <summary>

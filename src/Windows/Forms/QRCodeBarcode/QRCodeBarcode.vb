@@ -1094,7 +1094,6 @@ Public Class QRCodeBarcode
         PaintEntryPoint(grfx, grfx.DpiX, autoSize, False)
 
         SizeControlArea(grfx)
-        grfx = Nothing
     End Sub
 
     Public Shadows Function FontEncode(ByVal DataToEncode As String, ByVal ProcessTilde As Boolean, ByVal EncMode As EncodingModes, ByVal Version As Versions, ByVal ECLevel As ErrorCorrectionLevels, ByVal BestMask As Boolean, ByVal QuietZone As Integer) As String
