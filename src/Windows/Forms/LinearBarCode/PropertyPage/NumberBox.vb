@@ -432,12 +432,9 @@ VALUE_FINISH:
         Dim lFractionNumber As String
         Dim rFractionNumber As String
 
-        Dim rNegitiveSign As String = ""
-        Dim lNegitiveSign As String = ""
         lWholeNumber = integerValue
         lFractionNumber = fraction
         If Not Me.isPositive Then
-            lNegitiveSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             If Str_Left(lFractionNumber, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                 lFractionNumber = Str_Right(lFractionNumber, lFractionNumber.Length - 1)
             End If
@@ -449,7 +446,6 @@ VALUE_FINISH:
         rWholeNumber = pn.integerValue
         rFractionNumber = pn.fraction
         If Not pn.isPositive Then
-            rNegitiveSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             If Str_Left(rFractionNumber, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                 rFractionNumber = Str_Right(rFractionNumber, rFractionNumber.Length - 1)
             End If

@@ -466,12 +466,9 @@ Public Class precisionNumber
     End Function
     Public Shadows Function op_Multiply(ByVal pn As precisionNumber) As precisionNumber
         Dim n1 As String = integerValue
-        Dim n1prefix As String = ""
         Dim n1f As String = fraction
         Dim n2, n2f As String
-        Dim n2prefix As String = ""
         If Not isPositive() Then
-            n1prefix = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             If Str_Left(n1f, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                 n1f = Str_Right(n1f, n1f.Length - 1)
             End If
@@ -483,7 +480,6 @@ Public Class precisionNumber
         n2f = pn.fraction
 
         If Not pn.isPositive Then
-            n2prefix = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
             If Str_Left(n2f, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                 n2f = Str_Right(n2f, n2f.Length - 1)
             End If

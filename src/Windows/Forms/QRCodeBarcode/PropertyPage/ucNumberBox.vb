@@ -528,12 +528,10 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
         ''' digit, so 3.0, stored as 3. The work grows with N; an N of 0 returns 0 at once.
         ''' </summary>
         Public Function op_Multiply(ByVal pn As precisionNumber) As precisionNumber
-            Dim nPositiveSign As String
-            Dim wholeLeft, wholeRight, fractionLeft, fractionRight, lhsPositiveSign As String
+            Dim wholeLeft, wholeRight, fractionLeft, fractionRight As String
             wholeLeft = integerValue
             fractionLeft = fraction
             If isPositive() = False Then
-                lhsPositiveSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 If Str_Left(fractionLeft, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                     fractionLeft = Str_Right(fractionLeft, fractionLeft.Length - 1)
                 End If
@@ -545,7 +543,6 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
             wholeRight = pn.integerValue
             fractionRight = pn.fraction
             If pn.isPositive = False Then
-                nPositiveSign = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
                 If Str_Left(fractionRight, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
                     fractionRight = Str_Right(fractionRight, fractionRight.Length - 1)
                 End If
