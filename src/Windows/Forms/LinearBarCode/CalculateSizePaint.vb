@@ -1092,8 +1092,9 @@ Public Class CalculateSizePaint
                     "Xdimension, or the Image Resolution."
             ' The message is drawn on its own small white image in the below-caption font and
             ' returned at once.
-            Dim errorHeight As Single = grfx.MeasureString(errorDescription, captionFontBelow).Height
-            Dim errorWidth As Single = grfx.MeasureString(errorDescription, captionFontBelow).Width
+            Dim errorSize As SizeF = grfx.MeasureString(errorDescription, captionFontBelow)
+            Dim errorHeight As Single = errorSize.Height
+            Dim errorWidth As Single = errorSize.Width
             grfx.Dispose()
             smallImage.Dispose()
             smallImage = New Bitmap(CInt(Fix(errorWidth)), CInt(Fix(errorHeight)))
@@ -1205,8 +1206,9 @@ Public Class CalculateSizePaint
             grfx.PageUnit = GraphicsUnit.Pixel
         End If
 
-        CanvasSize.Width = grfx.MeasureString(TextToDraw, errorFont).Width
-        CanvasSize.Height = grfx.MeasureString(TextToDraw, errorFont).Height
+        Dim textSize As SizeF = grfx.MeasureString(TextToDraw, errorFont)
+        CanvasSize.Width = textSize.Width
+        CanvasSize.Height = textSize.Height
 
         Dim textRect As System.Drawing.RectangleF = New RectangleF( _
                 mXOffset, _

@@ -554,8 +554,9 @@ Namespace Windows.Forms.PDF417Barcode
                 bmpPicture.SetResolution(resolution, resolution)
             Catch
                 Dim strError As String = "The pixel size of the image has been exceeded. Please reduce the values of either the Xdimension, or the Image Resolution."
-                Dim sHeight As Single = grfx.MeasureString(strError, captionFontBelow).Height
-                Dim sWidth As Single = grfx.MeasureString(strError, captionFontBelow).Width
+                Dim errorSize As SizeF = grfx.MeasureString(strError, captionFontBelow)
+                Dim sHeight As Single = errorSize.Height
+                Dim sWidth As Single = errorSize.Width
                 grfx.Dispose()
                 bm.Dispose()
 
@@ -634,8 +635,9 @@ Namespace Windows.Forms.PDF417Barcode
 
             ' The canvas takes the size of the message, measured in pixels after any switch from
             ' inches.
-            CanvasSize.Width = grfx.MeasureString(TextToDraw, CaptionFont).Width
-            CanvasSize.Height = grfx.MeasureString(TextToDraw, CaptionFont).Height
+            Dim textSize As SizeF = grfx.MeasureString(TextToDraw, CaptionFont)
+            CanvasSize.Width = textSize.Width
+            CanvasSize.Height = textSize.Height
 
             Dim rect As New RectangleF(mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
             If doPaint Then

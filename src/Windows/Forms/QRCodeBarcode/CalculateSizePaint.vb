@@ -628,8 +628,9 @@ Namespace Windows.Forms.QRCodeBarcode
                 Dim msg As String = _
                 "The pixel size of the image has been exceeded. " & _
                 "Please reduce the values of either the Xdimension, or the Image Resolution."
-                heightNeeded = grfx.MeasureString(msg, captionFontBelow).Height
-                widthNeeded = grfx.MeasureString(msg, captionFontBelow).Width
+                Dim errorSize As SizeF = grfx.MeasureString(msg, captionFontBelow)
+                heightNeeded = errorSize.Height
+                widthNeeded = errorSize.Width
                 grfx.Dispose()
                 tBMP.Dispose()
 
@@ -711,8 +712,9 @@ Namespace Windows.Forms.QRCodeBarcode
             Dim myFont As Font = actualCaptionFontAbove
             ' Only inch mode is switched to pixels, and the switch happens before measuring.
             If grfx.PageUnit = GraphicsUnit.Inch Then grfx.PageUnit = GraphicsUnit.Pixel
-            CanvasSize.Width = grfx.MeasureString(TextToDraw, myFont).Width
-            CanvasSize.Height = grfx.MeasureString(TextToDraw, myFont).Height
+            Dim textSize As SizeF = grfx.MeasureString(TextToDraw, myFont)
+            CanvasSize.Width = textSize.Width
+            CanvasSize.Height = textSize.Height
             Dim rect As New RectangleF(mXOffset, mYOffset, CanvasSize.Width, CanvasSize.Height)
 
             If doPaint = True Then
