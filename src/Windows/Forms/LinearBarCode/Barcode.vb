@@ -357,11 +357,7 @@ Partial Public Class Barcode
                     If mPrinterGraphics Is Nothing Then
                         mPrinterGraphics = tpagesettings.PrinterSettings.CreateMeasurementGraphics
                     End If
-                    If Me.DefaultPrinterResolution > 0 Then
-                        currentResolution = Me.DefaultPrinterResolution
-                    Else
-                        currentResolution = 600
-                    End If
+                    currentResolution = If(Me.DefaultPrinterResolution > 0, Me.DefaultPrinterResolution, 600.0F)
                 End If
             Else
                 Dim oldPrinterName As String = tpagesettings.PrinterSettings.PrinterName
@@ -380,20 +376,12 @@ Partial Public Class Barcode
                     End If
                     tprinterresolution = tpagesettings.PrinterResolution
                     DefaultPrinterResolution = tprinterresolution.X
-                    If DefaultPrinterResolution > 0 Then
-                        currentResolution = DefaultPrinterResolution
-                    Else
-                        currentResolution = 600.0
-                    End If
+                    currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 Catch
                     tpagesettings.PrinterSettings.PrinterName = oldPrinterName
                     tprinterresolution = tpagesettings.PrinterResolution
                     DefaultPrinterResolution = tprinterresolution.X
-                    If DefaultPrinterResolution > 0 Then
-                        currentResolution = DefaultPrinterResolution
-                    Else
-                        currentResolution = 600.0
-                    End If
+                    currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 End Try
                 If Me.doPaint Then
                     Me.imagesValid = False

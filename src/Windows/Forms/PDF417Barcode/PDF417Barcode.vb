@@ -374,11 +374,7 @@ Partial Public Class PDF417Barcode
                     If doPaintEnabled Then imagesValid = False
                 Else
                     If mPrinterGraphics Is Nothing Then mPrinterGraphics = ps.PrinterSettings.CreateMeasurementGraphics()
-                    If DefaultPrinterResolution > 0 Then
-                        currentResolution = DefaultPrinterResolution
-                    Else
-                        currentResolution = 600
-                    End If
+                    currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 End If
             Else
                 ' If the named printer is not valid, the previous name is restored and the
@@ -398,20 +394,12 @@ Partial Public Class PDF417Barcode
                     End If
                     pr = ps.PrinterResolution
                     DefaultPrinterResolution = pr.X
-                    If DefaultPrinterResolution > 0 Then
-                        currentResolution = DefaultPrinterResolution
-                    Else
-                        currentResolution = 600
-                    End If
+                    currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 Catch
                     ps.PrinterSettings.PrinterName = prevPrinterName
                     pr = ps.PrinterResolution
                     DefaultPrinterResolution = pr.X
-                    If DefaultPrinterResolution > 0 Then
-                        currentResolution = DefaultPrinterResolution
-                    Else
-                        currentResolution = 600
-                    End If
+                    currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 End Try
                 If doPaintEnabled Then imagesValid = False
             End If

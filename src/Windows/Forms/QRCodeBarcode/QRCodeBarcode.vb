@@ -403,11 +403,7 @@ Public Class QRCodeBarcode
                         'create a new one
                         mPrinterGraphics = ps.PrinterSettings.CreateMeasurementGraphics
                     End If
-                    If DefaultPrinterResolution > 0 Then
-                        currentResolution = DefaultPrinterResolution
-                    Else
-                        currentResolution = 600
-                    End If
+                    currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 End If
             Else
                 'they have other page setups, and we want this one
@@ -431,22 +427,14 @@ Public Class QRCodeBarcode
 
                     pr = ps.PrinterResolution
                     DefaultPrinterResolution = pr.X
-                    If DefaultPrinterResolution > 0 Then
-                        currentResolution = DefaultPrinterResolution
-                    Else
-                        currentResolution = 600
-                    End If
+                    currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 Catch
                     ' Any failure with the named printer falls back to the previous printer's
                     ' resolution.
                     ps.PrinterSettings.PrinterName = savePrinterName
                     pr = ps.PrinterResolution
                     DefaultPrinterResolution = pr.X
-                    If DefaultPrinterResolution > 0 Then
-                        currentResolution = DefaultPrinterResolution
-                    Else
-                        currentResolution = 600
-                    End If
+                    currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 End Try
 
                 ' With a named printer, the images are always invalidated, even when the
