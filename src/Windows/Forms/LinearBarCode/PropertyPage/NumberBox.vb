@@ -184,8 +184,11 @@ Public Class NumberBox
             ' Group separators are removed only for checking, so "1,234" is tested as 1234 while
             ' the box keeps the comma.
             Dim s As String = dataTextBoxField.Text.Replace(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
-            If (IsNumeric(s) OrElse (s.Length > 1 AndAlso Str_Right(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(s, s.Length - 1)))) AndAlso Not (positiveNumbersOnly AndAlso Str_Left(s.Trim, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
-                If Str_Right(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
+            Dim negSign As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+            Dim trailingSign As Boolean = s.Length > 1 AndAlso Str_Right(s, 1) = negSign AndAlso IsNumeric(Str_Left(s, s.Length - 1))
+            Dim negativeRefused As Boolean = positiveNumbersOnly AndAlso Str_Left(s.Trim, 1) = negSign
+            If (IsNumeric(s) OrElse trailingSign) AndAlso Not negativeRefused Then
+                If trailingSign Then
                     dataTextBoxField.Text = Str_Left(s, s.Length - 1)
                     Exit Sub
                 End If

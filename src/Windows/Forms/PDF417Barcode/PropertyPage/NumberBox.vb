@@ -187,8 +187,11 @@ Namespace Windows.Forms.PDF417Barcode.PropertyPage
             ' Group separators are ignored for validation only.
             Dim s As String = dataTextBoxField.Text.Replace(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
 
-            If (IsNumeric(s) OrElse (s.Length > 1 AndAlso Str_Right(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(s, s.Length - 1)))) AndAlso Not (positiveNumbersOnly AndAlso Str_Left(s.Trim, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
-                If Str_Right(s, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
+            Dim negSign As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+            Dim trailingSign As Boolean = s.Length > 1 AndAlso Str_Right(s, 1) = negSign AndAlso IsNumeric(Str_Left(s, s.Length - 1))
+            Dim negativeRefused As Boolean = positiveNumbersOnly AndAlso Str_Left(s.Trim, 1) = negSign
+            If (IsNumeric(s) OrElse trailingSign) AndAlso Not negativeRefused Then
+                If trailingSign Then
                     dataTextBoxField.Text = Str_Left(s, s.Length - 1)
                     Exit Sub
                 End If

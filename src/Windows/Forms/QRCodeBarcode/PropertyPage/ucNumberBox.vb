@@ -213,9 +213,12 @@ Namespace Windows.Forms.QRCodeBarcode.PropertyPage
                 ' Only the parsed copy drops group separators; the box keeps them.
                 numnoComma = dataTextBoxField.Text.Replace(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
 
-                If (IsNumeric(numnoComma) OrElse (numnoComma.Length > 1 AndAlso Str_Right(numnoComma, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(numnoComma, numnoComma.Length - 1)))) AndAlso Not (positiveNumbersOnly AndAlso Str_Left(numnoComma.Trim, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
+                Dim negSign As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+                Dim trailingSign As Boolean = numnoComma.Length > 1 AndAlso Str_Right(numnoComma, 1) = negSign AndAlso IsNumeric(Str_Left(numnoComma, numnoComma.Length - 1))
+                Dim negativeRefused As Boolean = positiveNumbersOnly AndAlso Str_Left(numnoComma.Trim, 1) = negSign
+                If (IsNumeric(numnoComma) OrElse trailingSign) AndAlso Not negativeRefused Then
                     ' if user lets the character be a negative sign at the end - remove it for them
-                    If Str_Right(numnoComma, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
+                    If trailingSign Then
                         dataTextBoxField.Text = Str_Left(numnoComma, numnoComma.Length - 1)
                         Exit Sub
                     End If
