@@ -1102,8 +1102,11 @@ Public Class CalculateSizePaint
             grfx = Graphics.FromImage(smallImage)
             grfx.PageUnit = GraphicsUnit.Pixel
             grfx.PageScale = 1
-            grfx.FillRectangle(New SolidBrush(Color.White), 0, 0, errorWidth, errorHeight)
-            grfx.DrawString(errorDescription, captionFontBelow, New SolidBrush(Color.Black), 0, 0)
+            Using whiteBrush As New SolidBrush(Color.White), blackBrush As New SolidBrush(Color.Black)
+                grfx.FillRectangle(whiteBrush, 0, 0, errorWidth, errorHeight)
+                grfx.DrawString(errorDescription, captionFontBelow, blackBrush, 0, 0)
+            End Using
+            grfx.Dispose()
             inCheckCharacterInText = existingCheckDigitSetting
             checkCharacter = existingCheckCharacterENabled
             ClearTableValues()
