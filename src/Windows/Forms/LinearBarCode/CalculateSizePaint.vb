@@ -495,7 +495,7 @@ Public Class CalculateSizePaint
         ByVal bmpPicture As Bitmap) As Bitmap
 
         Dim blnIndexedBitmap As Bitmap = bmpPicture
-        Dim blnPargbBitmap As Bitmap
+        Dim blnPargbBitmap As Bitmap = Nothing
         Dim blnPargbBitmapGraphics As Graphics
         Dim blnPargbBitmapData As BitmapData
         Dim blnIndexedBitmapData As BitmapData
@@ -565,6 +565,7 @@ Public Class CalculateSizePaint
 
         bm.UnlockBits(blnIndexedBitmapData)
         blnIndexedBitmap.UnlockBits(blnPargbBitmapData)
+        If blnPargbBitmap IsNot Nothing Then blnPargbBitmap.Dispose()
 
         'return result
         OneBitPerPixel = bm

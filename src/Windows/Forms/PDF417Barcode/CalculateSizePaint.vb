@@ -182,6 +182,7 @@ Namespace Windows.Forms.PDF417Barcode
         Friend Function OneBitPerPixel(ByVal bmpPicture As System.Drawing.Bitmap) As Bitmap
             'Paste the original image into the base image. Fix for indexed pictures
             Dim grOriginalPicture As Graphics, bmpOriginalPicture As Bitmap = bmpPicture
+            Dim convertedPicture As Bitmap = Nothing
 
             ' Any other format, indexed ones included, is redrawn into a 32bppPArgb copy so the
             ' byte reading below can assume 4 bytes per pixel. In that case the bitmap passed in
@@ -194,6 +195,7 @@ Namespace Windows.Forms.PDF417Barcode
                 bmpOriginalPicture.Dispose()
                 grOriginalPicture.Dispose()
                 bmpOriginalPicture = bmpPicture
+                convertedPicture = bmpPicture
             End If
 
             ' End of paste of original image
@@ -228,6 +230,7 @@ Namespace Windows.Forms.PDF417Barcode
 
             bm.UnlockBits(bd)
             bmpOriginalPicture.UnlockBits(br)
+            If convertedPicture IsNot Nothing Then convertedPicture.Dispose()
             ' The result is also kept in the field bm.
             Return bm
         End Function
