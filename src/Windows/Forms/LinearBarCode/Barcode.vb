@@ -435,23 +435,23 @@ Partial Public Class Barcode
             ' for 90 and 270 degrees.
             If IsImageObject = True AndAlso backgroundColor <> Color.Transparent Then 'need to correct clearing the graphics here, seems to do both ways confusingly.
                 Using bgBrush As New SolidBrush(backgroundColor)
-                If rotationAngle = RotationAngles.Normal Then
-                    grfx.FillRectangle(bgBrush, _
-                        mXOffset, mYOffset, _
-                        CanvasSize.Width, CanvasSize.Height)
-                ElseIf rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
-                    grfx.FillRectangle(bgBrush, _
-                        -mXOffset, -mYOffset, _
-                        CanvasSize.Width, CanvasSize.Height)
-                ElseIf rotationAngle = RotationAngles.Ninety_Degrees Then
-                    grfx.FillRectangle(bgBrush, _
-                        -mYOffset, mXOffset, _
-                        CanvasSize.Height, CanvasSize.Width)
-                ElseIf rotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
-                    grfx.FillRectangle(bgBrush, _
-                        mYOffset, -mXOffset, _
-                        CanvasSize.Height, CanvasSize.Width)
-                End If
+                    If rotationAngle = RotationAngles.Normal Then
+                        grfx.FillRectangle(bgBrush, _
+                            mXOffset, mYOffset, _
+                            CanvasSize.Width, CanvasSize.Height)
+                    ElseIf rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+                        grfx.FillRectangle(bgBrush, _
+                            -mXOffset, -mYOffset, _
+                            CanvasSize.Width, CanvasSize.Height)
+                    ElseIf rotationAngle = RotationAngles.Ninety_Degrees Then
+                        grfx.FillRectangle(bgBrush, _
+                            -mYOffset, mXOffset, _
+                            CanvasSize.Height, CanvasSize.Width)
+                    ElseIf rotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
+                        grfx.FillRectangle(bgBrush, _
+                            mYOffset, -mXOffset, _
+                            CanvasSize.Height, CanvasSize.Width)
+                    End If
                 End Using
 
             End If

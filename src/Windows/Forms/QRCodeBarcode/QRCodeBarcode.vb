@@ -490,19 +490,19 @@ Public Class QRCodeBarcode
             ' The canvas sides are swapped at 90 and 270 degrees.
             If IsImageObject AndAlso backgroundColor <> Color.Transparent Then
                 Using bgBrush As New SolidBrush(backgroundColor)
-                If rotationAngle = RotationAngles.Zero_Degrees Then
-                    grfx.FillRectangle(bgBrush, mXOffset, mYOffset, _
-                    CanvasSize.Width, CanvasSize.Height)
-                ElseIf rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
-                    grfx.FillRectangle(bgBrush, -mXOffset, -mYOffset, _
-                    CanvasSize.Width, CanvasSize.Height)
-                ElseIf rotationAngle = RotationAngles.Ninety_Degrees Then
-                    grfx.FillRectangle(bgBrush, -mYOffset, mXOffset, _
-                    CanvasSize.Height, CanvasSize.Width)
-                ElseIf rotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
-                    grfx.FillRectangle(bgBrush, mYOffset, -mXOffset, _
-                    CanvasSize.Height, CanvasSize.Width)
-                End If
+                    If rotationAngle = RotationAngles.Zero_Degrees Then
+                        grfx.FillRectangle(bgBrush, mXOffset, mYOffset, _
+                        CanvasSize.Width, CanvasSize.Height)
+                    ElseIf rotationAngle = RotationAngles.One_Hundred_Eighty_Degrees Then
+                        grfx.FillRectangle(bgBrush, -mXOffset, -mYOffset, _
+                        CanvasSize.Width, CanvasSize.Height)
+                    ElseIf rotationAngle = RotationAngles.Ninety_Degrees Then
+                        grfx.FillRectangle(bgBrush, -mYOffset, mXOffset, _
+                        CanvasSize.Height, CanvasSize.Width)
+                    ElseIf rotationAngle = RotationAngles.Two_Hundred_Seventy_Degrees Then
+                        grfx.FillRectangle(bgBrush, mYOffset, -mXOffset, _
+                        CanvasSize.Height, CanvasSize.Width)
+                    End If
                 End Using
             End If
 

@@ -669,21 +669,21 @@ Public Class frmBarcodeProperties
         mBarcode.DoPaint = False
         Try
 
-        ' Cleared on every Apply; only apply_PositionAndValueProperites sets it again, so the
-        ' preview message reflects the latest value only.
-        blnInvalidDataToEncode = False
+            ' Cleared on every Apply; only apply_PositionAndValueProperites sets it again, so the
+            ' preview message reflects the latest value only.
+            blnInvalidDataToEncode = False
 
-        apply_SizeProperites()
-        apply_EncodingProperites()
-        apply_TextProperites()
-        apply_ColorProperites()
-        ' Position and value go last because the numeric check below reads mBarcode.SymbologyID,
-        ' which apply_EncodingProperites has just set; run earlier, the data would be tested
-        ' against the previous symbology.
-        apply_PositionAndValueProperites()
-        If blnShowCaptions Then apply_CaptionProperties()
+            apply_SizeProperites()
+            apply_EncodingProperites()
+            apply_TextProperites()
+            apply_ColorProperites()
+            ' Position and value go last because the numeric check below reads mBarcode.SymbologyID,
+            ' which apply_EncodingProperites has just set; run earlier, the data would be tested
+            ' against the previous symbology.
+            apply_PositionAndValueProperites()
+            If blnShowCaptions Then apply_CaptionProperties()
 
-        updateComponentPreviewAngle()
+            updateComponentPreviewAngle()
         Catch ex As Exception
             MessageBox.Show("Error: Bad input: " & ex.Message)
         Finally
