@@ -422,10 +422,7 @@ L0:
         doc.sbPnlZoom.Text = "Zoom: " & Split(CStr(doc.DesignSpace1.Zoom * 100), Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0) & "%"
         ' The enable flags are recomputed after every step from the zoom the design space ended
         ' on. The comparison is exact, so zoom in is disabled only when Zoom equals MaxZoomRatio exactly.
-        If doc.DesignSpace1.Zoom = DesignSpace.MaxZoomRatio Then zoomInEnabled = False Else zoomInEnabled = True
-        ' MinZoomRatio is a Single, and the test is exact equality, so zoom out is disabled only
-        ' when Zoom matches that Single value exactly.
-        If doc.DesignSpace1.Zoom = DesignSpace.MinZoomRatio Then zoomOutEnabled = False Else zoomOutEnabled = True
+        updateZoomEnabled(doc.DesignSpace1.Zoom)
         Exit Sub
 L0:
         Call Debugger.errorOut("frmMidaDexMain:miViewZoomIn_Click", False, True, 0, Nothing)
@@ -442,8 +439,7 @@ L0:
         doc.sbPnlZoom.Text = "Zoom: " & Split(CStr(doc.DesignSpace1.Zoom * 100), Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)(0) & "%"
         ' The limits are re-evaluated after zooming out, so the zoom in command turns back on once
         ' Zoom leaves MaxZoomRatio.
-        If doc.DesignSpace1.Zoom = DesignSpace.MaxZoomRatio Then zoomInEnabled = False Else zoomInEnabled = True
-        If doc.DesignSpace1.Zoom = DesignSpace.MinZoomRatio Then zoomOutEnabled = False Else zoomOutEnabled = True
+        updateZoomEnabled(doc.DesignSpace1.Zoom)
         Exit Sub
 L0:
         Call Debugger.errorOut("frmMidaDexMain:miViewZoomOut_Click", False, True, 0, Nothing)
@@ -480,7 +476,14 @@ L0:
 L0:
         Call Debugger.errorOut("frmMidaDexMain:miViewUnitsInCentimeters_Click", False, True, 0, Nothing)
     End Sub
-    Private gridLinesUpdating As Boolean = False
+    ''' <summary>
+    ''' The limits are exact equality tests: zoom in turns off only at MaxZoomRatio and zoom out
+    ''' only at MinZoomRatio.
+    ''' </summary>
+    Private Sub updateZoomEnabled(ByVal zoom As Single)
+        zoomInEnabled = zoom <> DesignSpace.MaxZoomRatio
+        zoomOutEnabled = zoom <> DesignSpace.MinZoomRatio
+    End Sub
     Private Sub miViewShowGridLines_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ribCbShowGridLines.CheckBoxCheckChanged, ribCbShowGridLines.Click, _
                                                                                                                miViewShowGridLines.Click
         On Error GoTo L0
@@ -492,8 +495,6 @@ L0:
         ' taken from the ribbon checkbox, then copied to the ribbon checkbox and the canvas, so
         ' all three end up with the same value. This handler serves the ribbon checkbox's click
         ' and check change events as well as the menu click.
-        If gridLinesUpdating Then Exit Sub
-        gridLinesUpdating = True
         If sender Is ribCbShowGridLines Then
             miViewShowGridLines.Checked = ribCbShowGridLines.Checked
         Else
@@ -501,10 +502,8 @@ L0:
         End If
         ribCbShowGridLines.Checked = miViewShowGridLines.Checked
         doc.DesignSpace1.LabelComponent1.DDCanvas1.showGridLines = miViewShowGridLines.Checked
-        gridLinesUpdating = False
         Exit Sub
 L0:
-        gridLinesUpdating = False
         Call Debugger.errorOut("frmMidaDexMain:miViewShowGridLines_Click", False, True, 0, Nothing)
     End Sub
 #End Region

@@ -120,20 +120,8 @@ ErrorHandler:
     Private Sub ribOrbButExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ribOrbButExit.Click
         On Error GoTo ErrorHandlerFileClose
 
-        ' With no document open, this handler closes the main window straight away.
-        If Me.ActiveMdiChild Is Nothing Then
-            Me.Close()
-            Return
-        End If
-
-        Dim lastClosedChild As Form = Nothing
-        While Me.ActiveMdiChild IsNot Nothing AndAlso Me.ActiveMdiChild IsNot lastClosedChild
-            lastClosedChild = Me.ActiveMdiChild
-            Me.ActiveMdiChild.Close()
-        End While
-        ' A document whose save prompt was cancelled stays open, and so does the main window.
-        If Not lastClosedChild.IsDisposed Then Return
-
+        ' As miFileExit_Click: closing the main window closes the documents first, and a
+        ' document whose save prompt is cancelled keeps both open.
         Me.Close()
         Return
 
@@ -832,17 +820,7 @@ ContinueWithUserDefinedDoc:
 
         ' Both zoom limits are exact equality tests, so a button turns off only when Zoom lands
         ' exactly on MaxZoomRatio or on MinZoomRatio.
-        If localDesignSpace.Zoom = DesignSpace.MaxZoomRatio Then
-            zoomInEnabled = False
-        Else
-            zoomInEnabled = True
-        End If
-
-        If localDesignSpace.Zoom = DesignSpace.MinZoomRatio Then
-            zoomOutEnabled = False
-        Else
-            zoomOutEnabled = True
-        End If
+        updateZoomEnabled(localDesignSpace.Zoom)
 
 
         ' The database refresh icon is updated for the same document the controls were computed

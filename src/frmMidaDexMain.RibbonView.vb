@@ -120,11 +120,7 @@ Partial Public Class frmMidaDexMain
         ' The mirrored label-number controls are dropped only when the active document is not
         ' maximized and they are still on the ribbon.
         If Not activeDocumentState AndAlso (Not activeDocumentLabelNumber_Label Is Nothing And Ribbon1.Controls.Contains(activeDocumentLabelNumber_Label)) Then
-            Ribbon1.Controls.Remove(activeDocumentLabelNumber_Label)
-            Ribbon1.Controls.Remove(activeDocumentLabelNumber_NumericUpDown)
-            Ribbon1.Controls.Remove(activeDocument_MinimizeView)
-            Ribbon1.Controls.Remove(activeDocument_NormalView)
-            Ribbon1.Controls.Remove(activeDocument_Close)
+            hideLabelNumberControls()
             activeDocumentLabelNumber_Label = Nothing
             activeDocumentLabelNumber_NumericUpDown = Nothing
         End If
