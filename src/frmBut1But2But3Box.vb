@@ -56,12 +56,10 @@ Public Class frmBut1But2But3Box
     ''' </summary>
     Private Sub frmBut1But2But3Box_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
-        Dim f = StringFormat.GenericTypographic
-        f.Alignment = StringAlignment.Near
-        Using fnt As New Font("Arial", 8), br As New SolidBrush(Color.Black)
-            e.Graphics.DrawString(newMessage, fnt, br, 10, 10, f)
+        Using f As StringFormat = StringFormat.GenericTypographic, fnt As New Font("Arial", 8)
+            f.Alignment = StringAlignment.Near
+            e.Graphics.DrawString(newMessage, fnt, Brushes.Black, 10, 10, f)
         End Using
-        f.Dispose()
 
     End Sub
     Public Shared Function YesNoAlwaysBox(ByVal message As String, Optional ByVal title As String = "") As But1But2But3Results

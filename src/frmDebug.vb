@@ -142,10 +142,8 @@ errorHandler:
             orderString &= "," & currentLayeredComponent.component.orderedID
         End While
         Dim mFont As New Font("Arial", 11)
-        Dim mBrush As New SolidBrush(Color.Black)
-        formGraphics.DrawString(orderString, mFont, mBrush, 200, mlocation)
+        formGraphics.DrawString(orderString, mFont, Brushes.Black, 200, mlocation)
         mFont.Dispose()
-        mBrush.Dispose()
         formGraphics.Dispose()
         Exit Sub
 errorHandler:
@@ -169,10 +167,8 @@ errorHandler:
             orderString &= "," & currentComponent.Name & " (" & currentComponent.setter & ")-" & currentComponent.orderedID
         Next
         Dim mFont As New Font("Arial", 11)
-        Dim mBrush As New SolidBrush(Color.Black)
-        formGraphics.DrawString(orderString, mFont, mBrush, 200, mlocation)
+        formGraphics.DrawString(orderString, mFont, Brushes.Black, 200, mlocation)
         mFont.Dispose()
-        mBrush.Dispose()
         formGraphics.Dispose()
         Exit Sub
 errorHandler:

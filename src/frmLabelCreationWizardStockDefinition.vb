@@ -417,16 +417,10 @@ WriteError:
             printAreaWidth = Me.pbExample.Width
             printAreaHeight = Me.pbExample.Height
         End If
-        Dim bgBrush As New SolidBrush(Drawing.Color.Gainsboro)
-        bGrafx.FillPath(bgBrush, bgRegion)
-        bgBrush.Dispose()
+        bGrafx.FillPath(Brushes.Gainsboro, bgRegion)
         bgRegion.Dispose()
-        Dim outlinePen As New Drawing.Pen(Drawing.Color.Gray)
-        Dim labelBrush As New SolidBrush(Drawing.Color.LightGray)
         Dim textFont As New Font("Arial", 6)
-        Dim textBrush As New SolidBrush(Drawing.Color.Black)
         Dim textFormat As New StringFormat(Drawing.StringFormatFlags.FitBlackBox)
-        Dim blackPen As New Drawing.Pen(Drawing.Color.Black)
         Dim xPos As Single
         Dim ThisLabelHeight As Single
         For cy As Integer = 1 To nudRowsPerPage.Text
@@ -455,11 +449,11 @@ WriteError:
                 If mPrintOptions Is Nothing = False Then
                     'draw the picture
                     mPrintOptions.LabelComponent1.DDCanvas1.drawLabel(bGrafx, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
-                    bGrafx.DrawRectangle(outlinePen, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
+                    bGrafx.DrawRectangle(Pens.Gray, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
                 Else
-                    bGrafx.FillRectangle(labelBrush, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
-                    bGrafx.DrawString("Label " & li, textFont, textBrush, New RectangleF(xPos, yPos, ThisLabelWidth, ThisLabelHeight), textFormat)
-                    bGrafx.DrawRectangle(blackPen, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
+                    bGrafx.FillRectangle(Brushes.LightGray, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
+                    bGrafx.DrawString("Label " & li, textFont, Brushes.Black, New RectangleF(xPos, yPos, ThisLabelWidth, ThisLabelHeight), textFormat)
+                    bGrafx.DrawRectangle(Pens.Black, xPos, yPos, ThisLabelWidth, ThisLabelHeight)
                 End If
                 xPos = xPos + ThisLabelWidth + LabelHGap
             Next
@@ -467,18 +461,12 @@ WriteError:
             ' trimmed one.
             yPos = yPos + ThisLabelHeight + LabelVGap
         Next
-        outlinePen.Dispose()
-        labelBrush.Dispose()
         textFont.Dispose()
-        textBrush.Dispose()
         textFormat.Dispose()
-        blackPen.Dispose()
         If labelTooLarge = True Then
             'this is just to show if something is wrong - remove if Not needed
-            Dim redPen As New Drawing.Pen(Drawing.Color.Red)
-            bGrafx.DrawLine(redPen, 0, 0, Me.pbExample.Width, Me.pbExample.Height)
-            bGrafx.DrawLine(redPen, 0, Me.pbExample.Height, Me.pbExample.Width, 0)
-            redPen.Dispose()
+            bGrafx.DrawLine(Pens.Red, 0, 0, Me.pbExample.Width, Me.pbExample.Height)
+            bGrafx.DrawLine(Pens.Red, 0, Me.pbExample.Height, Me.pbExample.Width, 0)
         End If
         ' Only one kind of gap is highlighted, and horizontal wins. The pen is as wide as the gap
         ' and starts at the gap's centre. With a 50 pixel label, a 10 pixel left margin and a 4

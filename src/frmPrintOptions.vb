@@ -124,6 +124,8 @@ ErrorHandler:
 
         Dim newH As Single 'reduced sizes for labels so that they don't print on the margins
         Dim newW As Single
+        Dim numFont As New Font("Arial", 6)
+        Dim numFormat As New StringFormat(StringFormatFlags.FitBlackBox)
         For rC As Single = 1 To vertLabels
             For cC As Single = 1 To horzLabels
                 labelNum = labelNum + 1
@@ -153,13 +155,9 @@ ErrorHandler:
                         g.DrawRectangle(Pens.Gray, newX, newY, newW, newH)
                     End If
                 Else
-                    Dim numFont As New Font("Arial", 6)
-                    Dim numFormat As New StringFormat(StringFormatFlags.FitBlackBox)
                     g.FillRectangle(Brushes.LightGray, newX, newY, newW, newH)
                     g.DrawString(CStr(labelNum), numFont, Brushes.Black, New System.Drawing.RectangleF(newX, newY, newW, newH), numFormat)
                     g.DrawRectangle(Pens.Black, newX, newY, newW, newH)
-                    numFormat.Dispose()
-                    numFont.Dispose()
                 End If
 
                 If rbHorizontal.Checked = True Then
@@ -177,6 +175,8 @@ ErrorHandler:
                 newY = marTop
             End If
         Next
+        numFormat.Dispose()
+        numFont.Dispose()
         ' The bitmap is copied to the screen only when the form is taller than 320 pixels;
         ' otherwise it waits for the next Paint. With the panel collapsed, the client height works
         ' out to 285 + 24 + 10 = 319.
@@ -684,38 +684,33 @@ ErrorHandler:
         errorOut("frmPrintOptions:OnKeyUp", False, True, 0, Nothing)
     End Sub
 
-    Private Sub nudFirstLabel_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudFirstLabel.TextChanged
-        If IsNumeric(nudFirstLabel.Text) AndAlso Math.Abs(CDbl(nudFirstLabel.Text)) <= Integer.MaxValue Then
-            ' Writing Text here raises TextChanged once more. That second pass finds a numeric
-            ' text and leaves it unchanged, so the handler does not loop. CInt rounds fractions,
-            ' so "2.5" becomes 2.
-            nudFirstLabel.Text = CStr(Math.Abs(CInt(nudFirstLabel.Text)))
+    ''' <summary>
+    ''' Numeric text within the Integer range becomes its rounded absolute value, anything else
+    ''' fallback. Writing Text raises TextChanged once more; that second pass finds a numeric text
+    ''' and leaves it unchanged, so the handlers do not loop. CInt rounds fractions, so "2.5"
+    ''' becomes 2.
+    ''' </summary>
+    Private Shared Sub keepWholeNumber(ByVal box As Control, ByVal fallback As String)
+        If IsNumeric(box.Text) AndAlso Math.Abs(CDbl(box.Text)) <= Integer.MaxValue Then
+            box.Text = CStr(Math.Abs(CInt(box.Text)))
         Else
-            nudFirstLabel.Text = "1"
+            box.Text = fallback
         End If
     End Sub
+
+    Private Sub nudFirstLabel_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudFirstLabel.TextChanged
+        keepWholeNumber(nudFirstLabel, "1")
+    End Sub
     Private Sub nudLastLabel_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudLastLabel.TextChanged
-        If IsNumeric(nudLastLabel.Text) AndAlso Math.Abs(CDbl(nudLastLabel.Text)) <= Integer.MaxValue Then
-            nudLastLabel.Text = CStr(Math.Abs(CInt(nudLastLabel.Text)))
-        Else
-            nudLastLabel.Text = "1"
-        End If
+        keepWholeNumber(nudLastLabel, "1")
     End Sub
 
     Private Sub nudDuplicates_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudDuplicates.TextChanged
-        If IsNumeric(nudDuplicates.Text) AndAlso Math.Abs(CDbl(nudDuplicates.Text)) <= Integer.MaxValue Then
-            nudDuplicates.Text = CStr(Math.Abs(CInt(nudDuplicates.Text)))
-        Else
-            nudDuplicates.Text = "0"
-        End If
+        keepWholeNumber(nudDuplicates, "0")
     End Sub
 
     Private Sub nudCopies_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudCopies.TextChanged
-        If IsNumeric(nudCopies.Text) AndAlso Math.Abs(CDbl(nudCopies.Text)) <= Integer.MaxValue Then
-            nudCopies.Text = CStr(Math.Abs(CInt(nudCopies.Text)))
-        Else
-            nudCopies.Text = "1"
-        End If
+        keepWholeNumber(nudCopies, "1")
 
         If nudCopies.Text = "1" Then
             ckCollate.Enabled = False
