@@ -873,13 +873,8 @@ errorOut:
         updatePageSettings()
         Dim mForm As New frmPrintOptions(Me)
         mForm.MdiParent = Nothing
-        If showAsPrintPreview Then
-            mForm.butPrint.Text = "Print Preview"
-            showPrintOptions = mForm.ShowDialog()
-            mForm.Dispose()
-            Exit Function
-        ElseIf showAsPrint Then
-            mForm.butPrint.Text = "Print"
+        If showAsPrintPreview Or showAsPrint Then
+            mForm.butPrint.Text = If(showAsPrintPreview, "Print Preview", "Print")
             showPrintOptions = mForm.ShowDialog()
             mForm.Dispose()
             Exit Function

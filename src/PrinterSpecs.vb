@@ -510,7 +510,8 @@ Public Class PrinterSpecs
         myHorzRes = GetDeviceCaps(hDC, HORZRES)
         myVertRes = GetDeviceCaps(hDC, VERTRES)
 
-        If myLogPixelsX > 0 And myLogPixelsY > 0 Then
+        Dim resolutionKnown As Boolean = myLogPixelsX > 0 And myLogPixelsY > 0
+        If resolutionKnown Then
             ' GDI reports device pixels. Dividing by pixels per inch and multiplying by 1000 gives
             ' thousandths of an inch. With 600 pixels per inch and an X offset of 100, the left
             ' margin is CInt(100 / 600 * 1000) = 167.
@@ -555,7 +556,7 @@ Public Class PrinterSpecs
         PrinterSpecToUpdate.mPaperSizes = PrinterSpecToUpdate.SourcePrintDocument.PrinterSettings.PaperSizes
         PrinterSpecToUpdate.mDefaultPaperSize = PrinterSpecToUpdate.SourcePrintDocument.PrinterSettings.DefaultPageSettings.PaperSize
 
-        Return myLogPixelsX > 0 And myLogPixelsY > 0
+        Return resolutionKnown
         'Return without saving.  This is a nonfatal error state, and the printer driver is suspected to be corrupt.
 ErrorHandler:
         ' Only error 5 takes the fixed fallback values. Any other error leaves the fields as they

@@ -753,30 +753,24 @@ errorOut:
                 lbWizard.Owner = mPrintOptions.LabelComponent1.DDCanvas1.DesignSpaceParent.ParentForm
             End If
         End If
-        If lbWizard.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            If Not lbWizard.selectedStockDefinition Is Nothing Then
-                Dim xmldoc As New System.Xml.XmlDocument
-                Dim xmlDefinitionRoot As Xml.XmlNode
+        Dim chosen As Boolean = False
+        If lbWizard.ShowDialog() = System.Windows.Forms.DialogResult.OK AndAlso Not lbWizard.selectedStockDefinition Is Nothing Then
+            Dim xmldoc As New System.Xml.XmlDocument
+            Dim xmlDefinitionRoot As Xml.XmlNode
 
-                xmldoc.CreateNode(Xml.XmlNodeType.Element, "Document", "")
-                xmlDefinitionRoot = xmldoc.CreateElement("Label_Stock_Definition")
+            xmldoc.CreateNode(Xml.XmlNodeType.Element, "Document", "")
+            xmlDefinitionRoot = xmldoc.CreateElement("Label_Stock_Definition")
 
-                ' The selection is copied by writing it to a detached element and reading it back,
-                ' so this instance does not share it. The copied LabelID becomes 0 and this
-                ' instance keeps its own file name.
-                blueprint = lbWizard.selectedStockDefinition.bluePrint(xmlDefinitionRoot)
+            ' The selection is copied by writing it to a detached element and reading it back,
+            ' so this instance does not share it. The copied LabelID becomes 0 and this
+            ' instance keeps its own file name.
+            blueprint = lbWizard.selectedStockDefinition.bluePrint(xmlDefinitionRoot)
 
-                xmldoc = Nothing
-                lbWizard.Dispose()
-                Return True
-            Else
-                lbWizard.Dispose()
-                Return False
-            End If
-        Else
-            lbWizard.Dispose()
-            Return False
+            xmldoc = Nothing
+            chosen = True
         End If
+        lbWizard.Dispose()
+        Return chosen
 
         Exit Function
 errorOut:

@@ -230,12 +230,7 @@ L0:
 
         Dim fontName As String
         fontName = CStr(cmboFontNames.Items(cmboFontNames.SelectedIndex))
-        Dim installedFontSelected As Boolean = False
-        If fontName.StartsWith("MICR:") Then
-            installedFontSelected = False
-        Else
-            installedFontSelected = True
-        End If
+        Dim installedFontSelected As Boolean = Not fontName.StartsWith("MICR:")
 
         lblExampleText.Visible = installedFontSelected
         TrackBarSize.Visible = installedFontSelected

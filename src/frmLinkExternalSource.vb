@@ -75,14 +75,13 @@ ErrorHandler:
 
     Private Sub butFindData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butFindData.Click
         On Error GoTo ErrorHandler
-        Dim openedConn As LinkedData.genericConnection = Nothing
+        Dim tempConn As LinkedData.genericConnection = Nothing
         ' For SQL Server, connect to "master" to list the server's databases. Search then stays
         ' disabled until the server name is edited, which re-enables it in
         ' txSourcePath_TextChanged.
         If LinkedData.DataTypeFromName(cmboDataSourceType.Items(cmboDataSourceType.SelectedIndex).ToString.Trim()) = LinkedData.ExternalDataTypes.SQLServer Then
-            Dim tempConn As LinkedData.genericConnection = externalData.getConnectionSQLServer(txSourcePath.Text, "master")
+            tempConn = externalData.getConnectionSQLServer(txSourcePath.Text, "master")
             tempConn.Open()
-            openedConn = tempConn
             cmboDataBaseName.Items.Clear()
             Dim DBName As String
             For Each DBName In tempConn.AllDatabaseNames
@@ -158,7 +157,7 @@ ErrorHandler:
         End If
         Exit Sub
 ErrorHandler:
-        If Not openedConn Is Nothing Then openedConn.Close()
+        If Not tempConn Is Nothing Then tempConn.Close()
         Call Debugger.errorOut("frmLinkExternalSource:butFindData_Click", False, True, 0, Nothing)
     End Sub
 
@@ -168,8 +167,7 @@ ErrorHandler:
     ''' any failure leaves it empty.
     ''' </summary>
     Private Sub fillTables(ByVal source As String, Optional ByVal databaseName As String = "")
-        Dim connData As LinkedData.genericConnection
-        Dim connOpened As Boolean
+        Dim connData As LinkedData.genericConnection = Nothing
         Dim data As System.Data.DataTable
         Dim rowI As Integer
         Dim dataType As LinkedData.ExternalDataTypes
@@ -223,7 +221,6 @@ startOver:
                 Exit Sub
             End If
             connData.Open()
-            connOpened = True
             data = connData.GetDBSchemaTable
 
             With data
@@ -258,10 +255,7 @@ startOver:
             End With
 
         Catch ex As Exception
-            If connOpened Then
-                connOpened = False
-                connData.Close()
-            End If
+            If Not connData Is Nothing Then connData.Close()
             ' The GoTo out of the Catch re-enters the Try with the new attempt value. Err.Clear
             ' resets the Err object left over from the failed pass.
             If attempt = 2 Then

@@ -269,10 +269,10 @@ Err:
         ' The range comes from the largest row count among the linked tables, with 1 as the floor
         ' to match Minimum. For example, tables of 3 and 7 rows give a Maximum of 7. Tables that
         ' are Nothing are skipped, and ExternalDataSet is indexed from 1.
-        If (Not DesignSpace1.LabelComponent1.ExternalDataSet Is Nothing) AndAlso DesignSpace1.LabelComponent1.ExternalDataSet.AllLinkedData.Count > 0 Then
+        Dim iNumRows As Integer = 1
+        Dim bAnyTable As Boolean = False
+        If Not DesignSpace1.LabelComponent1.ExternalDataSet Is Nothing Then
             Dim i As Integer = 1
-            Dim iNumRows As Integer = 1
-            Dim bAnyTable As Boolean = False
             For i = 1 To DesignSpace1.LabelComponent1.ExternalDataSet.AllLinkedData.Count Step 1
                 If (Not DesignSpace1.LabelComponent1.ExternalDataSet(i).linkedDataTable Is Nothing) Then
                     bAnyTable = True
@@ -281,13 +281,11 @@ Err:
                     End If
                 End If
             Next
-            ' NumericUpDown pulls Value down to a lowered Maximum, so a label number past the last
-            ' data row is clamped here.
-            If bAnyTable Then
-                nudCurrentLabelNumber.Maximum = iNumRows
-            Else
-                nudCurrentLabelNumber.Maximum = 1000000
-            End If
+        End If
+        ' NumericUpDown pulls Value down to a lowered Maximum, so a label number past the last
+        ' data row is clamped here.
+        If bAnyTable Then
+            nudCurrentLabelNumber.Maximum = iNumRows
         Else
             nudCurrentLabelNumber.Maximum = 1000000
         End If
