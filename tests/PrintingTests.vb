@@ -93,8 +93,11 @@ Public Class PrintingTests
         Return layout
     End Function
 
-    ''' <summary>Fills the print options as a user: range first to last, copies, first position, duplicates, ordering.</summary>
-    Private Shared Function Options(ByVal first As String, ByVal last As String, Optional ByVal copies As Integer = 1, Optional ByVal position As Integer = 1, Optional ByVal duplicates As Integer = 0, Optional ByVal vertical As Boolean = False) As Action(Of Form, Integer)
+    ''' <summary>
+    ''' Fills the print options as a user: range first to last, copies, first position, duplicates,
+    ''' ordering; beforePrint, where given, runs just before Print is pressed.
+    ''' </summary>
+    Private Shared Function Options(ByVal first As String, ByVal last As String, Optional ByVal copies As Integer = 1, Optional ByVal position As Integer = 1, Optional ByVal duplicates As Integer = 0, Optional ByVal vertical As Boolean = False, Optional ByVal beforePrint As Action(Of Form) = Nothing) As Action(Of Form, Integer)
         Return Sub(f, n)
                    If n > 1 Then ' the dialog came back after a refused range: the user gives up
                        CType(Find(f, "butCancel"), Button).PerformClick()
@@ -107,6 +110,7 @@ Public Class PrintingTests
                    Find(f, "nudDuplicates").Text = CStr(duplicates)
                    CType(Find(f, If(vertical, "rbVertical", "rbHorizontal")), RadioButton).Checked = True
                    CType(Find(f, "nudFirstLabelPositionToPrintOn"), NumericUpDown).Value = position
+                   If beforePrint IsNot Nothing Then beforePrint(f)
                    CType(Find(f, "butPrint"), Button).PerformClick()
                End Sub
     End Function
@@ -205,17 +209,10 @@ Public Class PrintingTests
         Dim printed As Integer = 0
         Dim first As String = Nothing
         AddHandler layout.PrintDocument1.PrintPage, Sub() printed += 1
-        Dim seen = AsUser(Sub() layout.Print(False), Sub(f, n)
-                                                         If n > 1 Then
-                                                             CType(Find(f, "butCancel"), Button).PerformClick()
-                                                             Return
-                                                         End If
-                                                         CType(Find(f, "rbRange"), RadioButton).Checked = True
-                                                         Find(f, "nudFirstLabel").Text = "99999999999"
-                                                         first = Find(f, "nudFirstLabel").Text
-                                                         CType(Find(f, "cmboPrinter"), ComboBox).SelectedIndex = -1
-                                                         CType(Find(f, "butPrint"), Button).PerformClick()
-                                                     End Sub)
+        Dim seen = AsUser(Sub() layout.Print(False), Options("99999999999", "1", beforePrint:=Sub(f)
+                                                                                                    first = Find(f, "nudFirstLabel").Text
+                                                                                                    CType(Find(f, "cmboPrinter"), ComboBox).SelectedIndex = -1
+                                                                                                End Sub))
         Assert.Equal("1", first)
         Assert.Equal({"First select a valid printer."}, seen)
         Assert.Equal(0, printed)

@@ -164,15 +164,7 @@ Public Class RibbonTests
         doc.bAllDesignChangesSaved = False
         Dim prompts As Integer = 0, bothOpen As Boolean
         Try
-            WhileTicking(Sub()
-                             For Each f As Form In Application.OpenForms
-                                 If f.Modal AndAlso Not TypeOf f Is DemoForm.frmDemo Then
-                                     prompts += 1
-                                     f.DialogResult = DialogResult.Cancel
-                                     Exit For
-                                 End If
-                             Next
-                         End Sub, Sub() main.ribOrbButExit.PerformClick({}, Nothing))
+            prompts = AnsweringDialogs(Sub() main.ribOrbButExit.PerformClick({}, Nothing), DialogResult.Cancel).Count
             bothOpen = Not doc.IsDisposed AndAlso Not main.IsDisposed
             doc.bAllDesignChangesSaved = True
             AnsweringDialogs(Sub()
