@@ -457,23 +457,9 @@ Public Class CompositeBarcode
 
         'Check for CCA and CCB modes
 
+        ' A leading 10, 11 or 17 selects "10". An AI 11 or 17 that does not lead the data does not.
         If (UserDataToEncode.IndexOf("10") = 0) OrElse (UserDataToEncode.IndexOf("11") = 0) OrElse (UserDataToEncode.IndexOf("17") = 0) Then
-            ' A leading 10, 11 or 17 selects "10".
             cc = "10"
-        Else
-            Dim IndexOf11 = (UserDataToEncode.IndexOf("11"))
-            Dim IndexOf10 = (UserDataToEncode.IndexOf("10"))
-            ' IndexOf gives -1 when absent. With no 10 the < test fails, and the = 0 test only
-            ' passes when the AI leads the data, so method 10 needs a leading 11 or 17.
-            If (IndexOf11 < IndexOf10) AndAlso (IndexOf11 = 0) Then
-                cc = "10"
-            Else
-                IndexOf11 = (UserDataToEncode.IndexOf("17"))
-                IndexOf10 = (UserDataToEncode.IndexOf("10"))
-                If (IndexOf11 < IndexOf10) AndAlso (IndexOf11 = 0) Then
-                    cc = "10"
-                End If
-            End If
         End If
 
         'Check the conditions for CCC
