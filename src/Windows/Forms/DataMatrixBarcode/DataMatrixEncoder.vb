@@ -1413,10 +1413,6 @@ nextloop:
                     ' borders. Row R-1 and column 0 are the solid L.
                     If ((col Mod (colsRegionCW + 2) = 0) Or row Mod (rowsRegionCW + 2) = (rowsRegionCW + 1)) Then ' solid edges are dark
                         finalArray(row + quietZone)(col + quietZone) = 1
-                    ElseIf ((col Mod (colsRegionCW + 2) = colsRegionCW) And (row Mod (rowsRegionCW + 2) = rowsRegionCW)) Then
-                        finalArray(row + quietZone)(col + quietZone) = Matrix(row - 1 - 2 * (row \ (rowsRegionCW + 2)))(col - 1 - 2 * ((col) \ (colsRegionCW + 2)))
-                    ElseIf ((col Mod (colsRegionCW + 2) = colsRegionCW - 1) And (row Mod (rowsRegionCW + 2) = (rowsRegionCW - 1))) Then
-                        finalArray(row + quietZone)(col + quietZone) = Matrix(row - 1 - 2 * (row \ (rowsRegionCW + 2)))(col - 1 - 2 * ((col) \ (colsRegionCW + 2)))
                     ElseIf (row Mod (rowsRegionCW + 2) = 0) Then ' alternating pattern start with dark
                         finalArray(row + quietZone)(col + quietZone) = If(col Mod 2 <> 0, 0, 1)
                     ElseIf (col Mod (colsRegionCW + 2) = colsRegionCW + 1) Then ' alternating pattern start with light
