@@ -325,18 +325,10 @@ Partial Public Class frmBarcodeProperties
         'get width and height of displayed image
         If mBarcode.IndependentEMF.Width <= mBarcode.IndependentEMF.Height Then
             tmpHeight = PictureBox1.Height
-            If tmpHeight > mBarcode.Height Then
-                tmpWidth = tmpHeight * mBarcode.IndependentEMF.Width / mBarcode.IndependentEMF.Height
-            Else
-                tmpWidth = tmpHeight * mBarcode.IndependentEMF.Width / mBarcode.IndependentEMF.Height
-            End If
+            tmpWidth = tmpHeight * mBarcode.IndependentEMF.Width / mBarcode.IndependentEMF.Height
         Else
             tmpWidth = PictureBox1.Width
-            If tmpWidth > mBarcode.Width Then
-                tmpHeight = tmpWidth * mBarcode.IndependentEMF.Height / mBarcode.IndependentEMF.Width
-            Else
-                tmpHeight = tmpWidth * mBarcode.IndependentEMF.Height / mBarcode.IndependentEMF.Width
-            End If
+            tmpHeight = tmpWidth * mBarcode.IndependentEMF.Height / mBarcode.IndependentEMF.Width
         End If
 
         tmpPictureBoxBitmap = New Bitmap(PictureBox1.Width, PictureBox1.Height)
