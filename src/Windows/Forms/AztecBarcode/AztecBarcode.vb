@@ -393,9 +393,7 @@ Partial Public Class AztecBarcode
             Else
                 ' The 1-bit conversion replaces the cached bitmap while it stays flagged valid.
                 If imageFmt Is ImageFormat.Bmp AndAlso MyBase.oneBitPerPixelImage Then
-                    Dim originalBmp As Bitmap = mBmpPicture
-                    mBmpPicture = OneBitPerPixel(originalBmp)
-                    If originalBmp IsNot mBmpPicture Then originalBmp.Dispose()
+                    mBmpPicture = OneBitPerPixel(mBmpPicture)
                 End If
                 mBmpPicture.Save(FileNameAndPath, imageFmt)
             End If

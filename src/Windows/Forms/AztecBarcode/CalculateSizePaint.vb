@@ -220,8 +220,8 @@ Namespace Windows.Forms.AztecBarcode
         Friend Function OneBitPerPixel(ByVal bmpPicture As Bitmap) As Bitmap
 
             ' A bitmap in any other format is redrawn into a 32bppPArgb copy so the byte offsets
-            ' below hold. The bitmap passed in is disposed in that case, so the caller must not
-            ' use it afterwards.
+            ' below hold. The bitmap passed in is disposed in either case (with the copy, if one
+            ' was made), so the caller must not use it afterwards.
             If bmpPicture.PixelFormat <> Imaging.PixelFormat.Format32bppPArgb Then
                 Dim bmpClone As New System.Drawing.Bitmap(bmpPicture.Width, bmpPicture.Height, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
                 Dim grClone As Graphics = Graphics.FromImage(bmpClone)
@@ -260,6 +260,7 @@ Namespace Windows.Forms.AztecBarcode
 
             bm.UnlockBits(bmd2)
             bmpPicture.UnlockBits(bmd)
+            bmpPicture.Dispose()
 
             Return bm
         End Function

@@ -262,7 +262,7 @@ Namespace Windows.Forms.DataMatrixBarcode
 #Region "OneBitpPerPixel"
         Friend Function OneBitPerPixel(ByVal bmpPicture As Bitmap) As Bitmap
             Dim mySource As Bitmap = bmpPicture
-            Dim myTemp As Bitmap = Nothing
+            Dim myTemp As Bitmap
             Dim myGraphic As Graphics
             Dim bmData As BitmapData
             Dim bmData1 As BitmapData
@@ -270,8 +270,8 @@ Namespace Windows.Forms.DataMatrixBarcode
             Dim iYTraverse As Integer
 
             ' Any other format is redrawn into 32bpp premultiplied ARGB, so every pixel is exactly
-            ' 4 bytes in B, G, R, A order. The bitmap that was passed in is disposed here, so the
-            ' caller must not use it afterwards.
+            ' 4 bytes in B, G, R, A order. The bitmap that was passed in is disposed in either
+            ' case, so the caller must not use it afterwards.
             If mySource.PixelFormat <> PixelFormat.Format32bppPArgb Then
                 myTemp = New Bitmap(mySource.Width, mySource.Height, PixelFormat.Format32bppPArgb)
                 myGraphic = Graphics.FromImage(myTemp)
@@ -317,10 +317,7 @@ Namespace Windows.Forms.DataMatrixBarcode
 
             bm.UnlockBits(bmData1)
             mySource.UnlockBits(bmData)
-
-            If myTemp IsNot Nothing Then
-                myTemp.Dispose()
-            End If
+            mySource.Dispose()          ' the PArgb copy, or the PArgb input itself
 
             Return bm
         End Function

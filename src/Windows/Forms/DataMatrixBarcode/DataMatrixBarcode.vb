@@ -520,11 +520,7 @@ Namespace Windows.Forms.DataMatrixBarcode
 
                     ' The cached bitmap is replaced, so BMPPicture returns the monochrome image
                     ' until it is rebuilt.
-                    Dim oldBmp As Bitmap = mBmpPicture
-                    mBmpPicture = OneBitPerPixel(oldBmp)
-                    If Not oldBmp Is mBmpPicture Then
-                        oldBmp.Dispose()
-                    End If
+                    mBmpPicture = OneBitPerPixel(mBmpPicture)
                     mBmpPicture.Save(FileNameAndPath, imageFmt)
 
                 Else
