@@ -200,11 +200,13 @@ Partial Public Class AztecBarcode
 
     ''' <summary>
     ''' In Printer mode the metafile uses the printer measurement graphics as its reference device,
-    ''' so its frame matches printer DPI. Otherwise the control's screen surface is used. If printer
-    ''' graphics cannot be obtained, the method returns without building, and mPicture keeps its
-    ''' previous value.
+    ''' so its frame matches printer DPI. Otherwise the control's screen surface is used. The
+    ''' previous mPicture is disposed first. If printer graphics cannot be obtained, the method
+    ''' returns without building, and mPicture stays Nothing.
     ''' </summary>
     Friend Sub CreateImageObject()
+        If mPicture IsNot Nothing Then mPicture.Dispose()
+        mPicture = Nothing
         Dim GR As Graphics = Nothing
         Dim stream As MemoryStream = Nothing
         Dim emf As Metafile = Nothing
@@ -250,9 +252,11 @@ Partial Public Class AztecBarcode
     ''' <summary>
     ''' Always painted at 96 DPI, whatever the Resolution setting is, so the output depends only on
     ''' the user-chosen dimensions. If the first CreateGraphics throws, one retry is made, and a
-    ''' second failure propagates to the caller.
+    ''' second failure propagates to the caller. The previous mIndependentEMF is disposed first.
     ''' </summary>
     Friend Sub CreateIndependentEMF()
+        If mIndependentEMF IsNot Nothing Then mIndependentEMF.Dispose()
+        mIndependentEMF = Nothing
         Dim GR As Graphics = Nothing
 
         Try
@@ -337,8 +341,6 @@ Partial Public Class AztecBarcode
     ''' </summary>
     Public Function SaveMetafile(ByVal FileNameAndPath As String) As Boolean
         Try
-            If mPicture IsNot Nothing Then mPicture.Dispose()
-            mPicture = Nothing
             CreateImageObject()
             mPicture.Save(FileNameAndPath)
             Return True
@@ -352,8 +354,6 @@ Partial Public Class AztecBarcode
     ''' </summary>
     Public Function SaveIndependentEMF(ByVal FileNameAndPath As String) As Boolean
         Try
-            If mIndependentEMF IsNot Nothing Then mIndependentEMF.Dispose()
-            mIndependentEMF = Nothing
             CreateIndependentEMF()
             mIndependentEMF.Save(FileNameAndPath)
             Return True
@@ -736,11 +736,6 @@ Partial Public Class AztecBarcode
     Public Shadows ReadOnly Property Picture() As Metafile
         Get
             If bPictureValid = False OrElse mPicture Is Nothing Then
-                If Not mPicture Is Nothing Then
-                    mPicture.Dispose()
-                    mPicture = Nothing
-                End If
-
                 CreateImageObject()
                 bPictureValid = True
             End If
@@ -757,11 +752,6 @@ Partial Public Class AztecBarcode
             ' metafile is disposed.
             If Not bIndependentEMFValid OrElse mIndependentEMF Is Nothing Then
 
-                If mIndependentEMF IsNot Nothing Then
-                    mIndependentEMF.Dispose()
-                End If
-
-                mIndependentEMF = Nothing
                 CreateIndependentEMF()
                 bIndependentEMFValid = True
 

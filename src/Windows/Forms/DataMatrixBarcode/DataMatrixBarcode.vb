@@ -284,6 +284,12 @@ Namespace Windows.Forms.DataMatrixBarcode
 
         Friend Sub CreateImageObject()
 
+            ' The previous metafile is released before it is rebuilt.
+            If Not mPicture Is Nothing Then
+                mPicture.Dispose()
+            End If
+            mPicture = Nothing
+
             Dim grfx As Graphics = Nothing
             Dim hdc As IntPtr
             Dim s As MemoryStream = Nothing
@@ -303,8 +309,8 @@ Namespace Windows.Forms.DataMatrixBarcode
                     bMeta = New Metafile(s, hdc)
                     mPrinterGraphics.ReleaseHdc(hdc)
                 Catch
-                    ' On failure mPicture is left as it was. SaveMetafile clears it first, so its
-                    ' Save call then throws and it returns False.
+                    ' On failure mPicture stays Nothing, as cleared above, so SaveMetafile's Save
+                    ' call then throws and it returns False.
                     Return
                 End Try
             Else
@@ -345,6 +351,12 @@ Namespace Windows.Forms.DataMatrixBarcode
         End Sub
 
         Friend Sub CreateIndependentEMF()
+            ' The previous metafile is released before it is rebuilt.
+            If Not mIndependentEMF Is Nothing Then
+                mIndependentEMF.Dispose()
+            End If
+            mIndependentEMF = Nothing
+
             Dim grfx As Graphics = Nothing
 
             ' Creating the Graphics is tried a second time. An error on the retry is passed to the
@@ -450,11 +462,6 @@ Namespace Windows.Forms.DataMatrixBarcode
 
         Public Function SaveMetafile(ByVal FileNameAndPath As String) As Boolean
             Try
-                'set local variable to nothing
-                If Not mPicture Is Nothing Then
-                    mPicture.Dispose()
-                End If
-                mPicture = Nothing
                 'from class level
                 CreateImageObject()
                 mPicture.Save(FileNameAndPath)
@@ -467,12 +474,6 @@ Namespace Windows.Forms.DataMatrixBarcode
 
         Public Function SaveIndependentEMF(ByVal FileNameAndPath As String) As Boolean
             Try
-                'set local variable to nothing
-                If Not mIndependentEMF Is Nothing Then
-                    mIndependentEMF.Dispose()
-                End If
-                mIndependentEMF = Nothing
-
                 'from class level
                 CreateIndependentEMF()
 
@@ -934,10 +935,6 @@ Namespace Windows.Forms.DataMatrixBarcode
                 ' Rebuilding disposes the previous metafile, so a reference returned earlier is
                 ' disposed once the picture is regenerated.
                 If Not bPictureValid OrElse mPicture Is Nothing Then
-                    If Not mPicture Is Nothing Then
-                        mPicture.Dispose()
-                        mPicture = Nothing
-                    End If
                     CreateImageObject()
                     bPictureValid = True
                 End If
@@ -954,10 +951,6 @@ Namespace Windows.Forms.DataMatrixBarcode
                 ' The previous metafile is disposed before it is rebuilt, which invalidates
                 ' earlier references to it.
                 If Not bIndependentEMFValid OrElse mIndependentEMF Is Nothing Then
-                    If Not mIndependentEMF Is Nothing Then
-                        mIndependentEMF.Dispose()
-                    End If
-                    mIndependentEMF = Nothing
                     CreateIndependentEMF()
                     bIndependentEMFValid = True
                 End If

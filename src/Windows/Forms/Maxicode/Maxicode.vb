@@ -116,18 +116,20 @@ Namespace Windows.Forms.Maxicode
     End Sub
     ''' <summary>
     ''' Builds the device-referenced metafile behind Picture, using the printer HDC in Printer mode
-    ''' and the screen HDC otherwise.
+    ''' and the screen HDC otherwise. The previous mPicture is disposed first.
     ''' </summary>
     Friend Sub CreateImageObject()
 
+        If mPicture IsNot Nothing Then mPicture.Dispose()
+        mPicture = Nothing
         Dim picGrfx As Graphics = Nothing
         Dim memStream As System.IO.MemoryStream = Nothing
         Dim nativeMetafile As System.Drawing.Imaging.Metafile = Nothing
         Dim hdc As IntPtr
 
 
-        ' Any failure in the printer branch returns without touching mPicture. SaveMetafile clears
-        ' mPicture first, so it then fails on Nothing and returns False.
+        ' Any failure in the printer branch returns with mPicture still Nothing, as cleared above,
+        ' so SaveMetafile then fails on Nothing and returns False.
         If UserResolution = Resolutions.Printer Then
             Try
                 If mPrinterGraphics Is Nothing Then
@@ -177,9 +179,12 @@ Namespace Windows.Forms.Maxicode
     End Sub
     ''' <summary>
     ''' Builds the metafile behind IndependentEMF. It always paints at 96 DPI whatever the
-    ''' Resolution setting, so its size follows only the user's measurements.
+    ''' Resolution setting, so its size follows only the user's measurements. The previous
+    ''' mIndependentEMF is disposed first.
     ''' </summary>
     Friend Sub CreateIndependentEMF()
+        If mIndependentEMF IsNot Nothing Then mIndependentEMF.Dispose()
+        mIndependentEMF = Nothing
         Dim picGrfx As Graphics = Nothing
         Try
             ' CreateGraphics is tried a second time; a second failure propagates to the caller.
@@ -278,10 +283,8 @@ Namespace Windows.Forms.Maxicode
     ''' <remarks></remarks>
     Public Function SaveMetafile(ByVal FileNameAndPath As String) As Boolean
         Try
-            ' Cleared first, so a silent failure inside CreateImageObject surfaces here as a False
-            ' result rather than saving a stale image.
-            If mPicture IsNot Nothing Then mPicture.Dispose()
-            mPicture = Nothing
+            ' CreateImageObject clears mPicture first, so a silent failure inside it surfaces here
+            ' as a False result rather than saving a stale image.
             CreateImageObject()
             mPicture.Save(FileNameAndPath)
             Return True
@@ -298,8 +301,6 @@ Namespace Windows.Forms.Maxicode
     ''' <remarks></remarks>
     Public Function SaveIndependentEMF(ByVal FileNameAndPath As String) As Boolean
         Try
-            If mIndependentEMF IsNot Nothing Then mIndependentEMF.Dispose()
-            mIndependentEMF = Nothing
             CreateIndependentEMF()
             mIndependentEMF.Save(FileNameAndPath)
             Return True
@@ -631,10 +632,6 @@ Namespace Windows.Forms.Maxicode
             ' Rebuilt when invalid or missing. If CreateImageObject bails out this returns Nothing
             ' and the next read tries again.
             If Not bPictureValid OrElse mPicture Is Nothing Then
-                If mPicture IsNot Nothing Then
-                    mPicture.Dispose()
-                    mPicture = Nothing
-                End If
                 CreateImageObject()
                 bPictureValid = True
             End If
@@ -652,8 +649,6 @@ Namespace Windows.Forms.Maxicode
             ' The same lazy rebuild as Picture; the old metafile is disposed before it is
             ' replaced.
             If Not bIndependentEMFValid OrElse mIndependentEMF Is Nothing Then
-                If mIndependentEMF IsNot Nothing Then mIndependentEMF.Dispose()
-                mIndependentEMF = Nothing
                 CreateIndependentEMF()
                 bIndependentEMFValid = True
             End If
