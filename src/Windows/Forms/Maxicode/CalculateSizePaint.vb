@@ -584,6 +584,8 @@ Public Class CalculateSizePaint
     ''' </summary>
     Friend Sub DrawMaxicodeLayout(ByVal grfx As Graphics, ByVal DataToPaint As SByte(), ByVal SizeArea As Boolean, ByVal YCoordCenter As Single, ByVal XCoordCenter As Single)
 
+        ' One brush fills every dark hexagon of the layout.
+        Dim hexBrush As New SolidBrush(barColor)
         For StringRowNumber As Integer = 1 To 33
 
             ' The centre moves down before the first row is drawn, so row 1 sits one module pitch
@@ -608,7 +610,7 @@ Public Class CalculateSizePaint
 
                 If ShouldDrawHexagon(StringRowNumber, ModuleNumber) Then
                     If layout(ModuleNumber - 1)(StringRowNumber - 1) = -1 Then 'is separator
-                        DrawHexagon(grfx, XCoordCenter, YCoordCenter, HexHeightPixels - MidaDex.Windows.Forms.Maxicode.MaxicodeEncoder.HEX_SEPARATOR, True)
+                        DrawHexagon(grfx, hexBrush, XCoordCenter, YCoordCenter, HexHeightPixels - MidaDex.Windows.Forms.Maxicode.MaxicodeEncoder.HEX_SEPARATOR)
                     ElseIf layout(ModuleNumber - 1)(StringRowNumber - 1) > 0 Then 'is bit color
                         'Find the bit value and set the color according to its value
                         'i represents the index of the array
@@ -626,7 +628,7 @@ Public Class CalculateSizePaint
 
                         'Module is black if the pattern of its 1's equals the value of currbitValue
                         If (DataToPaint(i) And currbitValue) > 0 Then
-                            DrawHexagon(grfx, XCoordCenter, YCoordCenter, HexHeightPixels, True)
+                            DrawHexagon(grfx, hexBrush, XCoordCenter, YCoordCenter, HexHeightPixels)
                         End If
                     End If
                 ElseIf StringRowNumber = 17 AndAlso ModuleNumber = 15 Then
@@ -642,6 +644,7 @@ Public Class CalculateSizePaint
             Next
 
         Next
+        hexBrush.Dispose()
 
         YCoordCenter = YCoordCenter + HexHeightPixels
 
@@ -855,7 +858,7 @@ Public Class CalculateSizePaint
     End Sub
 
     'draw the color Hexagons that do not correspond to the Maxicode finder pattern area
-    Private Sub DrawHexagon(ByVal grfx As Graphics, ByVal fltPox As Single, ByVal fltPoy As Single, ByVal fltH As Single, ByVal FillHexagon As Boolean)
+    Private Sub DrawHexagon(ByVal grfx As Graphics, ByVal hexBrush As Brush, ByVal fltPox As Single, ByVal fltPoy As Single, ByVal fltH As Single)
         ' This is a pointed-top hexagon whose top and bottom vertices lie fltH / 2 from the
         ' centre. The side vertices sit fltH / 2 * cos 30° out and fltH / 4 up or down; for
         ' example, fltH = 20 gives 8.66 and 5.
@@ -867,15 +870,7 @@ Public Class CalculateSizePaint
         New PointF(fltPox - fltH / 2 * CSng(Math.Cos(Math.PI / 6)), fltPoy + fltH / 4), _
         New PointF(fltPox - fltH / 2 * CSng(Math.Cos(Math.PI / 6)), fltPoy - fltH / 4)}
 
-        If FillHexagon Then
-            Using hexBrush As New SolidBrush(barColor)
-                grfx.FillPolygon(hexBrush, points)
-            End Using
-        Else
-            Using hexPen As New Pen(barColor, HEX_SEPARATOR)
-                grfx.DrawPolygon(hexPen, points)
-            End Using
-        End If
+        grfx.FillPolygon(hexBrush, points)
     End Sub
 
     ''' <summary>
