@@ -436,11 +436,7 @@ Partial Public Class AztecBarcode
                     If mPrinterGraphics Is Nothing Then
                         mPrinterGraphics = pageSet.PrinterSettings.CreateMeasurementGraphics()
                     End If
-                    If DefaultPrinterResolution > 0 Then
-                        CurrentResolution = DefaultPrinterResolution
-                    Else
-                        CurrentResolution = 600
-                    End If
+                    CurrentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 End If
             Else
                 previousPrinter = pageSet.PrinterSettings.PrinterName
@@ -457,20 +453,12 @@ Partial Public Class AztecBarcode
                     End If
                     printerRes = pageSet.PrinterResolution
                     DefaultPrinterResolution = printerRes.X
-                    If DefaultPrinterResolution > 0 Then
-                        CurrentResolution = DefaultPrinterResolution
-                    Else
-                        CurrentResolution = 600
-                    End If
+                    CurrentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 Catch
                     pageSet.PrinterSettings.PrinterName = previousPrinter
                     printerRes = pageSet.PrinterResolution
                     DefaultPrinterResolution = printerRes.X
-                    If DefaultPrinterResolution > 0 Then
-                        CurrentResolution = DefaultPrinterResolution
-                    Else
-                        CurrentResolution = 600
-                    End If
+                    CurrentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 End Try
                 If mDoPaint Then imagesValid = False
             End If

@@ -596,11 +596,7 @@ Namespace Windows.Forms.DataMatrixBarcode
 
                         End If
 
-                        If DefaultPrinterResolution > 0 Then
-                            currentResolution = DefaultPrinterResolution
-                        Else
-                            currentResolution = 600
-                        End If
+                        currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
 
                     End If
                 Else
@@ -627,22 +623,14 @@ Namespace Windows.Forms.DataMatrixBarcode
                         pr = pg.PrinterResolution
                         DefaultPrinterResolution = pr.X
 
-                        If DefaultPrinterResolution > 0 Then
-                            currentResolution = DefaultPrinterResolution
-                        Else
-                            currentResolution = 600
-                        End If
+                        currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
 
                     Catch
                         pg.PrinterSettings.PrinterName = PresentPrinter
                         pr = pg.PrinterResolution
                         DefaultPrinterResolution = pr.X
 
-                        If DefaultPrinterResolution > 0 Then
-                            currentResolution = DefaultPrinterResolution
-                        Else
-                            currentResolution = 600
-                        End If
+                        currentResolution = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
 
                     End Try
 

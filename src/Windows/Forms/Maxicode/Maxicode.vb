@@ -392,11 +392,7 @@ Namespace Windows.Forms.Maxicode
                     If mPrinterGraphics Is Nothing Then
                         mPrinterGraphics = pageSetup.PrinterSettings.CreateMeasurementGraphics()
                     End If
-                    If DefaultPrinterResolution > 0 Then
-                        resolutionDPI = DefaultPrinterResolution
-                    Else
-                        resolutionDPI = 600
-                    End If
+                    resolutionDPI = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
 
                 End If
             Else
@@ -421,22 +417,14 @@ Namespace Windows.Forms.Maxicode
 
                     pr = pageSetup.PrinterResolution
                     DefaultPrinterResolution = pr.X
-                    If DefaultPrinterResolution > 0 Then
-                        resolutionDPI = DefaultPrinterResolution
-                    Else
-                        resolutionDPI = 600
-                    End If
+                    resolutionDPI = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 Catch
                     ' On any error the original printer is restored and its resolution is used,
                     ' with the same 600 fallback.
                     pageSetup.PrinterSettings.PrinterName = origPrinterName
                     pr = pageSetup.PrinterResolution
                     DefaultPrinterResolution = pr.X
-                    If DefaultPrinterResolution > 0 Then
-                        resolutionDPI = DefaultPrinterResolution
-                    Else
-                        resolutionDPI = 600
-                    End If
+                    resolutionDPI = If(DefaultPrinterResolution > 0, DefaultPrinterResolution, 600.0F)
                 End Try
                 If mDoPaint Then
                     imagesValid = False
