@@ -308,8 +308,8 @@ Public Class precisionNumber
             rval = New precisionNumber(StrInt)
             gdl -= 1
         End If
-        If num1.Value = "0" Then rval = New precisionNumber("0")
-        While num1.Value <> "0" AndAlso num1.integerValue <> "1"
+        If num1.Value = "0" Then Return New precisionNumber("0")
+        While num1.integerValue <> "1"
             rval = rval.op_Add(num2)
             num1 = num1.op_Add(New precisionNumber("-1"))
         End While
