@@ -1541,12 +1541,9 @@ skip:
             Dim nrChar As Integer
             Dim charActual As Integer
             Dim charNext As Integer
-            Dim leftOverChar As Integer
             Dim e As Char
 
             nrChar = UserDataToEncode.Length
-
-            leftOverChar = 0
 
             charActual = 0
 
@@ -1566,9 +1563,9 @@ skip:
                         Dim outTotal As Integer
                         Dim outTripplet As Integer
                         Dim lastChar As Integer = 0
+                        Dim leftOverChar As Integer = 0
                         Dim newUpper As Integer = ReturnString.Length
                         Dim strProcessed As String = ""
-                        leftOverChar = 0
 
                         ' Mod-10 check digit with weights 3, 1, 3... from the right. Example:
                         ' "12345~m05" gives 15+4+9+2+3 = 33, so "7" is appended.
