@@ -1163,9 +1163,9 @@ Namespace Windows.Forms.AztecBarcode
         ''' <summary>
         ''' Rebuilds the log tables for the current gfield and ppoly, then builds the generator
         ''' polynomial with roots alog(1) to alog(ncheck). Dividing the ndata data words by it
-        ''' leaves ncheck check words from word(ndata) on. Returns 1 in every path.
+        ''' leaves ncheck check words from word(ndata) on.
         ''' </summary>
-        Private Function ReedSolomon() As Integer
+        Private Sub ReedSolomon()
             Dim i, j, k As Integer
             Dim check As Integer() = New Integer(ncheck) {}
             log(0) = 1 - gfield
@@ -1177,9 +1177,6 @@ Namespace Windows.Forms.AztecBarcode
                 If alog(i) >= gfield Then alog(i) = alog(i) Xor ppoly
 
                 log(alog(i)) = i
-            Next
-            For i = 1 To ncheck
-                check(i) = 0
             Next
             check(0) = 1
 
@@ -1210,9 +1207,7 @@ Namespace Windows.Forms.AztecBarcode
                 Next
             Next
 
-            Return 1
-
-        End Function
+        End Sub
 
         ''' <summary>
         ''' Sets one module in the packed bitmap, with x and y as offsets from the symbol centre.
@@ -1750,27 +1745,26 @@ Namespace Windows.Forms.AztecBarcode
                         For i = 1 To numOfSymbols - 1
                             BestPattern(symmax)
                             HLEncode()
-                            If 0 <> ReedSolomon() Then
+                            ReedSolomon()
 
-                                CreateBitMap(symbolBits)
+                            CreateBitMap(symbolBits)
 
-                                centerx += rows + 1
-                                'edit character postion that will be encoded for next symbol
-                                Dim headerLetterCode As Integer = 0
-                                Dim tx As Integer = 0
-                                For tx = 0 To sah.Length - 1
+                            centerx += rows + 1
+                            'edit character postion that will be encoded for next symbol
+                            Dim headerLetterCode As Integer = 0
+                            Dim tx As Integer = 0
+                            For tx = 0 To sah.Length - 1
 
-                                    If sah(tx) = ControlChars.NullChar Then
-                                        ' tx - 2 is the first of the two header letters, which
-                                        ' counts up per symbol.
-                                        headerLetterCode = AscW(sah(tx - 2))
-                                        headerLetterCode += 1
-                                        sah(tx - 2) = ChrW(headerLetterCode)
-                                        Exit For
-                                    End If
-                                Next
+                                If sah(tx) = ControlChars.NullChar Then
+                                    ' tx - 2 is the first of the two header letters, which
+                                    ' counts up per symbol.
+                                    headerLetterCode = AscW(sah(tx - 2))
+                                    headerLetterCode += 1
+                                    sah(tx - 2) = ChrW(headerLetterCode)
+                                    Exit For
+                                End If
+                            Next
 
-                            End If
                         Next
                         ' The last symbol takes all remaining data.
                         BestPattern(20000)
@@ -1778,11 +1772,7 @@ Namespace Windows.Forms.AztecBarcode
 
                     HLEncode()
 
-                    If 0 = ReedSolomon() Then
-
-                        err = 0
-
-                    End If
+                    ReedSolomon()
                 End If
                 If 0 <> err Then
 
