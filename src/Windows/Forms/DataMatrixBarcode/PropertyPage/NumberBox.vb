@@ -196,8 +196,11 @@ Public Class NumberBox
             ' that uses commas.
             newString = dataTextBoxField.Text.Replace(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
 
-            If (IsNumeric(newString) OrElse (newString.Length > 1 AndAlso Str_Right(newString, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(newString, (newString.Length - 1))))) AndAlso Not (Me.positiveNumbersOnly AndAlso Str_Left(newString.Trim, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
-                If Str_Right(newString, 1) = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
+            Dim negSign As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+            Dim trailingSign As Boolean = newString.Length > 1 AndAlso Str_Right(newString, 1) = negSign AndAlso IsNumeric(Str_Left(newString, newString.Length - 1))
+            Dim negativeRefused As Boolean = Me.positiveNumbersOnly AndAlso Str_Left(newString.Trim, 1) = negSign
+            If (IsNumeric(newString) OrElse trailingSign) AndAlso Not negativeRefused Then
+                If trailingSign Then
                     dataTextBoxField.Text = Str_Left(newString, (newString.Length - 1))
                     Exit Sub
                 End If

@@ -158,8 +158,11 @@ Namespace Windows.Forms.Databar_Barcode.PropertyPage
                 Exit Sub
             End If
             Dim istrNoThousands As String = dataTextBoxField.Text.Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
-            If (IsNumeric(istrNoThousands) OrElse (istrNoThousands.Length > 1 AndAlso Me.Str_Right(istrNoThousands, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Me.Str_Left(istrNoThousands, istrNoThousands.Length - 1)))) AndAlso Not (Me.positiveNumbersOnly AndAlso Me.Str_Left(istrNoThousands.Trim, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
-                If Me.Str_Right(istrNoThousands, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
+            Dim negSign As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+            Dim trailingSign As Boolean = istrNoThousands.Length > 1 AndAlso Me.Str_Right(istrNoThousands, 1) = negSign AndAlso IsNumeric(Me.Str_Left(istrNoThousands, istrNoThousands.Length - 1))
+            Dim negativeRefused As Boolean = Me.positiveNumbersOnly AndAlso Me.Str_Left(istrNoThousands.Trim, 1) = negSign
+            If (IsNumeric(istrNoThousands) OrElse trailingSign) AndAlso Not negativeRefused Then
+                If trailingSign Then
                     dataTextBoxField.Text = Me.Str_Left(istrNoThousands, istrNoThousands.Length - 1)
                     Exit Sub
                 End If

@@ -191,8 +191,11 @@ GetIt:
             If dataTextBoxField.Text = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator AndAlso numberOfDecimalPlaces <> 0 Then Exit Sub
             Dim temp As String = dataTextBoxField.Text.Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
             'Dictates what characters can be typed
-            If (IsNumeric(temp) = True OrElse (temp.Length > 1 AndAlso Str_Right(temp, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign AndAlso IsNumeric(Str_Left(temp, temp.Length - 1)))) AndAlso Not (positiveNumbersOnly AndAlso Str_Left(temp.Trim, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign) Then
-                If Str_Right(temp, 1) = Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign Then
+            Dim negSign As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
+            Dim trailingSign As Boolean = temp.Length > 1 AndAlso Str_Right(temp, 1) = negSign AndAlso IsNumeric(Str_Left(temp, temp.Length - 1))
+            Dim negativeRefused As Boolean = positiveNumbersOnly AndAlso Str_Left(temp.Trim, 1) = negSign
+            If (IsNumeric(temp) OrElse trailingSign) AndAlso Not negativeRefused Then
+                If trailingSign Then
                     dataTextBoxField.Text = Str_Left(temp, temp.Length - 1)
                     Exit Sub
                 End If
