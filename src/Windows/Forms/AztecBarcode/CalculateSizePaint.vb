@@ -612,8 +612,6 @@ Namespace Windows.Forms.AztecBarcode
             ' and the actual caption fonts it sets.
             Me.SetCaptionFont(grfx, resolution)
             Me.CalculateCanvasSize(grfx)
-            Dim measureBmp As Bitmap = imgDraw
-            imgDraw = Nothing
 
             Dim s As String
 
@@ -627,7 +625,7 @@ Namespace Windows.Forms.AztecBarcode
                 Dim h As Single = grfx.MeasureString(s, Me.captionFontBelow).Height
                 Dim w As Single = grfx.MeasureString(s, Me.captionFontBelow).Width
                 grfx.Dispose()
-                measureBmp.Dispose()
+                imgDraw.Dispose()
                 imgDraw = New Bitmap(CType(Fix(w), Integer), _
                             CType(Fix(h), Integer))
                 imgDraw.SetResolution(resolution, resolution)
@@ -647,7 +645,7 @@ Namespace Windows.Forms.AztecBarcode
 
             grfx.Dispose()
             grfx = Nothing
-            measureBmp.Dispose()
+            imgDraw.Dispose()
             grfx = Graphics.FromImage(bmpPicture)
             ' A transparent background is cleared to white, so the returned bitmap never has a
             ' transparent background.

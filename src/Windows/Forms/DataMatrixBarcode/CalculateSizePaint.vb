@@ -783,12 +783,12 @@ Namespace Windows.Forms.DataMatrixBarcode
             Dim bitmapToDraw()() As Integer = EncodeMatrix()
 
             'Create the image temporarily
-            bmpPicture = New Bitmap(1, 1)
+            Dim measureBitmap As New Bitmap(1, 1)
             'Set the bitmap resolution
-            bmpPicture.SetResolution(resolution, resolution)
+            measureBitmap.SetResolution(resolution, resolution)
 
             'Create an object to do the drawing
-            grfx = Graphics.FromImage(bmpPicture)
+            grfx = Graphics.FromImage(measureBitmap)
 
             'Set the units of measure ie. Inches, Pixels, etc.
             'Setting to pixels should prevent anti-aliasing issues
@@ -801,9 +801,6 @@ Namespace Windows.Forms.DataMatrixBarcode
 
             'Set the canvasSize
             CalculateCanvasSize(grfx)
-
-            Dim measureBitmap As Bitmap = bmpPicture
-            bmpPicture = Nothing
 
             'Create the actual bitmap
             Try

@@ -460,8 +460,6 @@ Public Class CalculateSizePaint
         Dim yCoordCenter As Single = TopQuietAreaPixels + mYOffset
         Dim xCoordCenter As Single = mXOffset
 
-        Dim measureBitmap As Bitmap = b
-        b = Nothing
         ' Whatever bitmap was passed in is replaced. If a canvas of this size cannot be created, a
         ' bitmap showing an error message is returned instead of an exception.
         Try
@@ -472,7 +470,7 @@ Public Class CalculateSizePaint
             Dim textHeight As Single = grfx.MeasureString(drawText, captionFontBelow).Height
             Dim textWidth As Single = grfx.MeasureString(drawText, captionFontBelow).Width
             grfx.Dispose()
-            measureBitmap.Dispose()
+            b.Dispose()
             b = New Bitmap(CInt(Fix(textWidth)), CInt(Fix(textHeight)))
             b.SetResolution(resolution, resolution)
             grfx = Graphics.FromImage(b)
@@ -489,7 +487,7 @@ Public Class CalculateSizePaint
         End Try
         grfx.Dispose()
         grfx = Nothing
-        measureBitmap.Dispose()
+        b.Dispose()
 
         grfx = Graphics.FromImage(bmpPicture)
         ' A transparent background is replaced with white.
