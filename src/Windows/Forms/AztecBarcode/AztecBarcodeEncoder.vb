@@ -94,7 +94,7 @@ Namespace Windows.Forms.AztecBarcode
                         Else
                             userDataTilde &= ChrW(inData)
                         End If
-                    Catch ex As Exception
+                    Catch
                         userDataTilde &= ChrW(inData)
                     End Try
                 Else
