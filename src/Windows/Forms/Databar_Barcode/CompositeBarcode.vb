@@ -698,14 +698,9 @@ Public Class CompositeBarcode
             'for code 11
 
             ', or maximum to 4 characters to the next starting area
-            'Set the cutoff if 17 or 11 is found
 
-            If fnc1Location >= 0 Then
-                Dim TruncToCheck As String = UserDataToEncode.Substring(2 + NumberString.Length)
-            Else
-                ' When no FNC1 follows the 90 data, an extra 0 bit is written.
-                CompressedDataField.Append("0")
-            End If
+            ' When no FNC1 follows the 90 data, an extra 0 bit is written.
+            If fnc1Location < 0 Then CompressedDataField.Append("0")
 
             Dim CodedNumbers As New StringBuilder
             Dim orgLetter As String = ""
