@@ -44,7 +44,7 @@ Namespace Windows.Forms.AztecBarcode
         Private captionTopSpace As Single = 0.1F
         Private captionBottomSpace As Single = 0.1F
         Private X_Dimension As Single = 0.06F
-        Private X_Dimension_Mils As Single = 0.06F / 0.00254F
+        Private X_Dimension_Mils As Single = X_Dimension / 0.00254F
         Friend DemoFont As New System.Drawing.Font("Arial", 10, GraphicsUnit.Pixel)
         Private bm As Bitmap
         ''' <summary>

@@ -83,7 +83,7 @@ Namespace Windows.Forms.DataMatrixBarcode
         'Private variable for the X_Dimension in CM
         Private X_Dimension As Single = 0.06 'Initialize with X_Dimension of .06 CM
         'Private variable for the Xdimension in Mils
-        Private X_Dimension_Mils As Single = 0.06F / 0.00254F
+        Private X_Dimension_Mils As Single = X_Dimension / 0.00254F
 
 #Region "Xdimension MILS"
         'Public accessors for the X_Dimension in Mils

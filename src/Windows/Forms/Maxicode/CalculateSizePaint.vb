@@ -26,7 +26,7 @@ Public Class CalculateSizePaint
     Private captionTopSpace As Single = 0.1
     Private captionBottomSpace As Single = 0.1
     Private X_Dimension As Single = 0.03
-    Private X_Dimension_Mils As Single = 0.03 / 0.00254
+    Private X_Dimension_Mils As Single = X_Dimension / 0.00254
     Private L As Single = 25.5
 
     Friend DemoFont As New Font("Arial", 10, GraphicsUnit.Pixel)
