@@ -745,9 +745,6 @@ err:
     End Function
 #End Region
     Private GUIMode As Boolean = False
-    ' Set while another provider remains to be tried, so linkData passes connect failures back to
-    ' the caller instead of handling them itself.
-    Private mFallbackPending As Boolean = False
     ''' <summary>
     ''' GUIMode is on while the link dialog runs, so errors in linkData show an OK-only box instead
     ''' of Abort/Retry/Ignore.
@@ -798,10 +795,8 @@ err:
                 Try
                     ' "]" is doubled so a name can sit inside the [ ] identifier quotes. Example:
                     ' "Sheet]1" becomes "[Sheet]]1]".
-                    mFallbackPending = True
-                    linkData("Select * From [" + Replace(tableName, "]", "]]") + "]", getConnectionAccess2007(fileSpec), embed)
+                    linkData("Select * From [" + Replace(tableName, "]", "]]") + "]", getConnectionAccess2007(fileSpec), embed, True)
                 Catch ex1 As Exception
-                    mFallbackPending = False
                     Try
                         linkData("Select * From [" + Replace(tableName, "]", "]]") + "]", getConnectionAccess(fileSpec), embed)
                     Catch ex3 As Exception
@@ -812,8 +807,7 @@ err:
 
             Else
                 Try
-                    mFallbackPending = MidaDexApp.isAdmin
-                    linkData("Select * From [" + Replace(tableName, "]", "]]") + "]", getConnectionAccess(fileSpec), embed)
+                    linkData("Select * From [" + Replace(tableName, "]", "]]") + "]", getConnectionAccess(fileSpec), embed, MidaDexApp.isAdmin)
                 Catch ex1 As Exception
                     If MidaDexApp.isAdmin Then
                         ACE_Validation_And_Install(True)
@@ -825,8 +819,6 @@ err:
             End If
         Catch ex As Exception
             Debugger.errorOut("LinkedData:linkExternalAccessFile", False, True, 0, Nothing)
-        Finally
-            mFallbackPending = False
         End Try
     End Sub
     Public Sub linkExternalAccess2007File(ByVal fileSpec As String, ByVal tableName As String, ByVal embed As Boolean)
@@ -911,14 +903,12 @@ err:
 
             If isACEInstalled() Then
                 Try
-                    mFallbackPending = True
-                    linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcel2007(fileSpec, hasHeader), embed)
+                    linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcel2007(fileSpec, hasHeader), embed, True)
                 Catch ex1 As Exception
                     Try
-                        linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcel(fileSpec, hasHeader), embed)
+                        linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcel(fileSpec, hasHeader), embed, True)
                     Catch ex2 As Exception
                         Try
-                            mFallbackPending = False
                             linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcelAlt(fileSpec, hasHeader), embed)
                         Catch ex3 As Exception
                             Debugger.errorOut("LinkedData:linkExternalExcelFile", False, True, 0, Nothing)
@@ -928,12 +918,10 @@ err:
                 End Try
             Else
                 Try
-                    mFallbackPending = True
-                    linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcel(fileSpec, hasHeader), embed)
+                    linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcel(fileSpec, hasHeader), embed, True)
                 Catch ex1 As Exception
                     Try
-                        mFallbackPending = MidaDexApp.isAdmin
-                        linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcelAlt(fileSpec, hasHeader), embed)
+                        linkData("Select * From [" + Replace(sheetName, "]", "]]") + "]", getConnectionExcelAlt(fileSpec, hasHeader), embed, MidaDexApp.isAdmin)
                     Catch ex2 As Exception
                         If MidaDexApp.isAdmin Then
                             ACE_Validation_And_Install(True)
@@ -947,8 +935,6 @@ err:
             End If
         Catch ex As Exception
             Debugger.errorOut("LinkedData:linkExternalExcelFile", False, True, 0, Nothing)
-        Finally
-            mFallbackPending = False
         End Try
     End Sub
     Public Sub linkExternalExcel2007File(ByVal fileSpec As String, ByVal sheetName As String, ByVal hasHeader As Boolean, ByVal embed As Boolean)
@@ -1051,9 +1037,12 @@ err:
     ''' Connects, fills linkedDataTable and broadcasts the change. A Nothing connection means
     ''' sqlSelection is the path of an XML data file, which is read straight into
     ''' dataSetForEmeddedData. Outside GUI mode, errors offer Abort, Retry or Ignore. In GUI mode
-    ''' they show a Critical box whose only answer, OK, takes the Ignore branch.
+    ''' they show a Critical box whose only answer, OK, takes the Ignore branch. The caller sets
+    ''' rethrowConnectFailure while another provider remains to be tried, so a connect failure is
+    ''' passed back to it instead of being handled here.
     ''' </summary>
-    Private Sub linkData(ByVal sqlSelection As String, ByRef myConnection As genericConnection, ByVal embed As Boolean)
+    Private Sub linkData(ByVal sqlSelection As String, ByRef myConnection As genericConnection, ByVal embed As Boolean, _
+                         Optional ByVal rethrowConnectFailure As Boolean = False)
 retryConnect:
         Try
             If myConnection Is Nothing Then
@@ -1079,7 +1068,7 @@ retryConnect:
             End If
         Catch ex As Exception
             ' While another provider remains to be tried, the caller handles the failure.
-            If mFallbackPending Then
+            If rethrowConnectFailure Then
                 If Not myConnection Is Nothing Then
                     myConnection.Close()
                 End If
