@@ -308,9 +308,6 @@ errorHandler:
                     Barcode1.DataToEncode = Me.Value(1)
                     Me.metaFileValid = False
 
-                    updateMetaFile()
-                    metaFileValid = False
-
                 Else
                     doNotDrawMe = False
                 End If

@@ -616,8 +616,6 @@ err_:
                     Barcode1.DataToEncode = Me(1)
                     Barcode1.CompositeData = Me(2)
                     metaFileValid = False
-                    Me.updateMetaFile()
-                    Me.metaFileValid = False
                 Else
                     doNotDrawMe = False
                 End If

@@ -378,14 +378,12 @@ errorHandler:
             ' ***************************  added due to large barcode exception (Ver 2.0.2145.39869)
             If Me(1) <> "NULL" Then
                 ' Coming back from a suppressed state, the angle and data are reassigned and the
-                ' metafile is rebuilt before sizing.
+                ' metafile is marked invalid, so sizing rebuilds it.
                 Me.stopPaint = False
                 If doNotDrawMe Then
                     doNotDrawMe = False
                     Me.Barcode1.RotationAngle = Me.Barcode1.RotationAngle
                     Me.Barcode1.DataToEncode = Me(1)
-                    Me.metaFileValid = False
-                    Me.updateMetaFile()
                     Me.metaFileValid = False
                     GoTo [continue]
                 Else

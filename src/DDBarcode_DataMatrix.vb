@@ -413,8 +413,6 @@ errorOut:
                     Me.Barcode1.RotationAngle = Me.Barcode1.RotationAngle
                     Me.Barcode1.DataToEncode = Me.Value(1)
                     Me.metaFileValid = False
-                    Me.updateMetaFile()
-                    Me.metaFileValid = False
                 Else
                     Me.doNotDrawMe = False
 

@@ -829,8 +829,6 @@ errorHandler:
                     Barcode1.RotationAngle = Barcode1.RotationAngle
                     Barcode1.DataToEncode = Me.Value
                     Me.metaFileValid = False
-                    Me.updateMetaFile()
-                    Me.metaFileValid = False
                 Else
                     Me.doNotDrawMe = False
                 End If

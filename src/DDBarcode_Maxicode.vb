@@ -320,7 +320,7 @@ errorHandler:    barcode1.DoPaint = True
 
                 stopPaint = False
                 ' If the barcode was marked undrawable and now encodes, the flag is cleared and
-                ' the metafile is rebuilt at once.
+                ' the metafile is marked invalid, so the sizing below rebuilds it.
                 If Not doNotDrawMe Then
                     doNotDrawMe = False
                 Else
@@ -328,7 +328,6 @@ errorHandler:    barcode1.DoPaint = True
                     Barcode1.RotationAngle = Barcode1.RotationAngle
                     Barcode1.DataToEncode = Me.Value
                     metaFileValid = False
-                    updateMetaFile()
                 End If
             Else
                 ' With a NULL value painting stops, the component is flagged as not drawn, and

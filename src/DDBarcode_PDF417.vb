@@ -300,8 +300,6 @@ errorHandler:
                     Barcode1.RotationAngle = Barcode1.RotationAngle 'by changing the data to encode i set meta file invalid
                     Barcode1.DataToEncode = Me.Value 'by changing the data to encode i set meta file invalid
                     metaFileValid = False
-                    updateMetaFile()
-                    metaFileValid = False
                 Else
                     doNotDrawMe = False
                 End If
