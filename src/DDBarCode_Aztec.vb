@@ -198,14 +198,13 @@ errorHandler:
             End If
 
             Barcode1.PaintOnGraphics(g, xOffset, yOffset)
-
-            ' The caller's page unit is restored so that its later drawing is unaffected.
-            g.PageUnit = oldPageUnit
         Catch ex As Exception
             ' When painting fails, the error text is drawn where the barcode would be.
             Using errFont As New System.Drawing.Font("ARIAL", 12), errBrush As New SolidBrush(Color.Black)
                 g.DrawString(ex.Message, errFont, errBrush, xOffset, yOffset)
             End Using
+        Finally
+            ' The caller's page unit is restored so that its later drawing is unaffected.
             g.PageUnit = oldPageUnit
 
         End Try

@@ -512,12 +512,12 @@ err_:
 
 
             Barcode1.PaintOnGraphics(g, xOffset, yOffset)
-            ' The caller's page unit is put back here, or in the Catch once the error text is drawn.
-            g.PageUnit = oldUnit
         Catch exp As Exception
             Using errFont As New Drawing.Font("ARIAL", 12), errBrush As New SolidBrush(System.Drawing.Color.Black)
                 g.DrawString(exp.Message, errFont, errBrush, xOffset, yOffset)
             End Using
+        Finally
+            ' The caller's page unit is put back on every exit, after any error text is drawn.
             g.PageUnit = oldUnit
         End Try
     End Sub

@@ -254,8 +254,6 @@ errorHandler:
             ' A value of "NULL" means there is nothing to draw.
             If Me(1) = "NULL" Then Exit Sub
 
-            ' The caller's page unit is put back at the end, after painting in pixels.
-            originalPageUnit = g.PageUnit
             ' Do not allow this routine to function when the page unit is not set to pixels
             ' it should be pixel based to properly render component locations.
             If g.PageUnit <> GraphicsUnit.Pixel Then
@@ -289,7 +287,6 @@ errorHandler:
             End If
 
             Me.Barcode1.PaintOnGraphics(g, xOffset, yOffset)
-            g.PageUnit = originalPageUnit
 
         Catch ex As Exception
             ' A failure is drawn as text where the barcode would be, instead of stopping the rest
@@ -297,6 +294,8 @@ errorHandler:
             Using errorFont As New Font("ARIAL", 12), errorBrush As New SolidBrush(Color.Black)
                 g.DrawString(ex.Message, errorFont, errorBrush, xOffset, yOffset)
             End Using
+        Finally
+            ' The caller's page unit is put back at the end, after painting in pixels.
             g.PageUnit = originalPageUnit
         End Try
 

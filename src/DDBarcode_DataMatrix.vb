@@ -291,9 +291,6 @@ errorOut:
 
             Barcode1.PaintOnGraphics(g, xOffset, yOffset)
 
-            ' The caller's page unit is put back after the barcode paints in pixels.
-            g.PageUnit = originalPageUnit
-
         Catch ex As Exception
             ' Rendering errors are drawn as text at the component's position instead of the
             ' barcode.

@@ -723,9 +723,6 @@ errorHandler:
                 Exit Sub
             End If
             Barcode1.PaintOnGraphics(g, xOffset, yOffset)
-            ' Not reached if PaintOnGraphics throws. The error text is then drawn with the page
-            ' unit still switched to Pixel.
-            g.PageUnit = ptOriginal
         Catch ex As Exception
             Using errFont As New Font("ARIAL", 12), errBrush As New SolidBrush(Color.Black)
                 g.DrawString(ex.Message, errFont, errBrush, xOffset, yOffset)

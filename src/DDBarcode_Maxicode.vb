@@ -235,9 +235,6 @@ errorHandler:    barcode1.DoPaint = True
             Else : MsgBox("Error: drawSelf does not support grapics with pageUnits of type: " & g.PageUnit) : Exit Sub
             End If
             Barcode1.PaintOnGraphics(g, xOffset, yOffset)
-            ' The caller's page unit is restored so later drawing on the same Graphics is
-            ' unaffected.
-            g.PageUnit = saveMeasureType
         Catch ex As Exception
             ' If drawing fails, the error text is drawn where the barcode would be.
             Using errorFont As New Font("ARIAL", 12), errorBrush As New SolidBrush(Color.Black)

@@ -205,15 +205,14 @@ errorHandler:
 
             Me.Barcode1.PaintOnGraphics(g, xOffset, yOffset)
 
-            ' The caller's page unit is restored, so later drawing on g is unaffected.
-            g.PageUnit = originalUnit
-
         Catch ex As Exception
             ' On failure, the message is drawn where the barcode would be, at the offsets as
             ' converted so far.
             Using errFont As New Font("ARIAL", 12), errBrush As New SolidBrush(Color.Black)
                 g.DrawString(ex.Message, errFont, errBrush, xOffset, yOffset)
             End Using
+        Finally
+            ' The caller's page unit is restored, so later drawing on g is unaffected.
             g.PageUnit = originalUnit
         End Try
     End Sub

@@ -153,13 +153,13 @@ errorOut:
 
             MICRControl1.PaintOnGraphics(g, xOffset, yOffset)
 
-            g.PageUnit = oldPageUnit
         Catch ex As Exception
             ' On failure the exception text is drawn where the line would be, so the problem shows
             ' on the canvas.
             Using errFont As New System.Drawing.Font("ARIAL", 12), errBrush As New SolidBrush(Color.Black)
                 g.DrawString(ex.Message, errFont, errBrush, xOffset, yOffset)
             End Using
+        Finally
             g.PageUnit = oldPageUnit
         End Try
     End Sub
