@@ -386,16 +386,9 @@ Partial Public Class FormulaControl
         labelNumber = mlabelNumber
 
         'calculate max rows for use in # and * offset macros
-        If mLinkedDataSet Is Nothing Then
-            maxRows = 0
-        ElseIf mLinkedDataSet.AllLinkedData.Count = 0 Then
-            maxRows = 0
-        ElseIf mLinkedDataSet(1) Is Nothing Then
-            maxRows = 0
-        ElseIf mLinkedDataSet(1).linkedDataTable Is Nothing Then
-            maxRows = 0
-        Else
-            maxRows = 0
+        maxRows = 0
+        If mLinkedDataSet IsNot Nothing AndAlso mLinkedDataSet.AllLinkedData.Count > 0 _
+           AndAlso mLinkedDataSet(1) IsNot Nothing AndAlso mLinkedDataSet(1).linkedDataTable IsNot Nothing Then
             ' Entries that have no loaded DataTable are skipped, so they add nothing to the
             ' maximum.
             For itemp As Integer = 1 To mLinkedDataSet.AllLinkedData.Count
