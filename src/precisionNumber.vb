@@ -28,8 +28,9 @@ Public Class precisionNumber
         If n.isPositive And Not Me.isPositive Then Return False
 
         'check for integer part length
-        Dim nIntLength As Integer = Len(Split(n.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0))
-        Dim meIntLength As Integer = Len(Split(Me.uValue, NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)(0))
+        ' int keeps any sign, but both signs are the same by now, so the lengths compare alike.
+        Dim nIntLength As Integer = Len(n.int)
+        Dim meIntLength As Integer = Len(Me.int)
         If nIntLength < meIntLength Then
             If Me.isPositive Then Return True
             Return False
@@ -40,11 +41,13 @@ Public Class precisionNumber
 
         'at this point, we know integer part lengths are equal, so the separators line up
         'and missing fraction digits count as zero
-        For iCounter = 1 To Math.Max(Len(n.uValue), Len(Me.uValue))
+        Dim nDigits As String = n.uValue, meDigits As String = Me.uValue
+        Dim separator As String = NumberFormatInfo.CurrentInfo.NumberDecimalSeparator
+        For iCounter = 1 To Math.Max(Len(nDigits), Len(meDigits))
             'compare the values
-            If Mid(n.uValue, iCounter, 1) = NumberFormatInfo.CurrentInfo.NumberDecimalSeparator Then Continue For
-            tmpByte = CByte(Val(Mid(n.uValue, iCounter, 1)))
-            currentByte = CByte(Val(Mid(Me.uValue, iCounter, 1)))
+            If Mid(nDigits, iCounter, 1) = separator Then Continue For
+            tmpByte = CByte(Val(Mid(nDigits, iCounter, 1)))
+            currentByte = CByte(Val(Mid(meDigits, iCounter, 1)))
 
             ' Equal lengths are compared digit by digit from the left. The first differing digit
             ' decides, and the result is flipped when both values are negative.
