@@ -337,13 +337,12 @@ errorout:
         ' Each paste shifts 10 units further. Example: the third paste of an item at (50, 20)
         ' lands at (80, 50).
         pasteCount = pasteCount + 1
-        Me.SuspendBackgroundUpdates = True
 
 
         If Me.xmlClipboard Is Nothing And mXmlClipboard Is Nothing Then
-            Me.SuspendBackgroundUpdates = False
             Exit Sub
         End If
+        Me.SuspendBackgroundUpdates = True
         ' The selection is cleared first, so the loop below offsets and brings to the front only
         ' what is selected after the blueprint loads.
         Me.unSelectAll()
@@ -369,7 +368,7 @@ errorout:
         Exit Sub
 errorout:
         Debugger.errorOut("DDCanvas:paste", False, True, 0, Nothing)
-        If Me.SuspendBackgroundUpdates Then Me.SuspendBackgroundUpdates = False
+        Me.SuspendBackgroundUpdates = False
     End Sub
     Public Sub alignVerticalLeftto(ByVal setter As DDComponent)
         On Error GoTo errorout

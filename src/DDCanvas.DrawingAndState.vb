@@ -367,13 +367,13 @@ L0:
         End Get
         Set(ByVal Value As Boolean)
             ' Ending a suspension forces an immediate background update to cover changes skipped
-            ' while suspended.
-            If Value = False And suspendingUpdateBackground Then
-                suspendingUpdateBackground = False
-                updateBackground(True)
-            Else
+            ' while suspended. Ending one when none is running does nothing.
+            If Value Then
                 Me.Cursor = Cursors.WaitCursor
                 suspendingUpdateBackground = True
+            ElseIf suspendingUpdateBackground Then
+                suspendingUpdateBackground = False
+                updateBackground(True)
             End If
         End Set
     End Property
