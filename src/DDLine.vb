@@ -312,9 +312,9 @@ errorHandler:
         Dim width As Single, height As Single, thickness As Single
 
 
-        ' The caller's smoothing mode is saved here and restored after drawing.
+        ' The caller's smoothing mode is saved here. It is switched to AntiAlias only just before
+        ' the line is drawn, and restored after drawing.
         Dim tmpSmoothMode As System.Drawing.Drawing2D.SmoothingMode = g.SmoothingMode
-        g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
         Dim tmpPageUnit As GraphicsUnit = g.PageUnit
         'Set page unit to pixels for simpler conversions
@@ -353,7 +353,6 @@ errorHandler:
 
             ' Without both handles there is nothing to draw.
             If .originPoint Is Nothing Or .endPoint Is Nothing Then
-                g.SmoothingMode = tmpSmoothMode
                 g.PageUnit = tmpPageUnit
                 Return
             End If
@@ -415,6 +414,7 @@ errorHandler:
             If yOffsetEnd < 0 Then yOffsetEnd = 0
         End If
         'draw the line
+        g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
         Dim linePen As New Pen(lineColor, thickness)
         g.DrawLine(linePen, xOffset + xOffsetStart, yOffset + yOffsetStart, xOffset + xOffsetEnd, yOffset + yOffsetEnd)
         linePen.Dispose()
