@@ -46,7 +46,7 @@ Public Class DDImage
             ' With an empty or missing path, a standard value keeps the last loaded picture, while
             ' a linked value drops it. The path is recorded here, so the file is not loaded until
             ' the path changes again.
-            If checkPictureOK(trimPicturePath(Me(1))) = False Then
+            If checkPictureOK(Me(1)) = False Then
                 tryedToLoadButFailed = True
                 mpictureLocation = Me(1)
                 If Me.LinkedDataValues(1).valueType <> linkedValueTypes.standard Then mimg = Nothing
@@ -194,7 +194,7 @@ errHandler:
                 End If
             Next
             For Each child As XmlNode In Value.ChildNodes
-                If child.NodeType = XmlNodeType.Text AndAlso embedded AndAlso Not checkPictureOK(trimPicturePath(Me(1))) Then
+                If child.NodeType = XmlNodeType.Text AndAlso embedded AndAlso Not checkPictureOK(Me(1)) Then
                     mimg = Image.FromStream(New MemoryStream(Convert.FromBase64String(child.Value)))
                     mpictureLocation = Me(1)
                     originalHeight = mimg.GetBounds(GraphicsUnit.Point).Height
@@ -589,10 +589,12 @@ errHandler:
 
     ''' <summary>
     ''' False for an empty path or a file that does not exist. On an error the function also returns
-    ''' False.
+    ''' False. The path is trimmed first, the same way as for loading, so the check tests the path
+    ''' that Image.FromFile gets.
     ''' </summary>
     Private Function checkPictureOK(ByVal value As String) As Boolean
         On Error GoTo errHandler
+        value = trimPicturePath(value)
 
         If value = "" Then
             Return False
