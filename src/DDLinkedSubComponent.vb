@@ -106,37 +106,39 @@ Public Class DDLinkedSubComponent
                         If getCanvas.ExternalData(LDV.mtableKey).updating = False Then
                             Try
                                 Dim RowVersion As DataRowVersion = DataRowVersion.Default
+                                Dim linkedTable As DataTable = getCanvas.ExternalData(LDV.mtableKey).linkedDataTable
                                 ' Label numbers past the last row reuse the last row: label 12
                                 ' with 10 rows reads Rows(9). An empty table gives Rows(-1),
                                 ' which throws and lands in the Catch below.
                                 Dim rowNumber As Integer = getCanvas.currentLabelNumber
-                                If getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows.Count < rowNumber Then
-                                    rowNumber = getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows.Count
+                                If linkedTable.Rows.Count < rowNumber Then
+                                    rowNumber = linkedTable.Rows.Count
                                 End If
+                                Dim row As DataRow = linkedTable.Rows(rowNumber - 1)
                                 ' A row deleted in the open data editor keeps its values until the editor's OK.
-                                If getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows(rowNumber - 1).RowState = DataRowState.Deleted Then RowVersion = DataRowVersion.Original
+                                If row.RowState = DataRowState.Deleted Then RowVersion = DataRowVersion.Original
                                 ' A DBNull cell shows the literal text "NULL", not the
                                 ' standard value.
-                                If getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows(rowNumber - 1).IsNull(getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Columns(LDV.mLinkedValueColumn), RowVersion) Then
+                                If row.IsNull(linkedTable.Columns(LDV.mLinkedValueColumn), RowVersion) Then
                                     rtn = "NULL"
                                 ElseIf LDV.mLinkedValueFullCell = False Then
                                     ' Array cell values fall back to the standard value, but
                                     ' valueType stays linked here, unlike the other failures.
-                                    If IsArray(getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows(rowNumber - 1).Item(LDV.mLinkedValueColumn, RowVersion)) Then
+                                    If IsArray(row.Item(LDV.mLinkedValueColumn, RowVersion)) Then
                                         rtn = LDV.mStandardValue
                                         MsgBox("Byte Arrays can not be linked to " & TypeName(Me) & "." & Chr(13) & "Resetting the value to the 'Standard Value'", MsgBoxStyle.Critical, "DDLinkedSubComponent:Value(Get) Error")
                                     Else
                                         ' Mid is 1-based: start 3 and length 2 on "ABCDEF"
                                         ' give "CD". A start below 1 throws and is caught
                                         ' below.
-                                        rtn = Mid(getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows(rowNumber - 1).Item(LDV.mLinkedValueColumn, RowVersion), LDV.mLinkedValueStart, LDV.mLinkedValueLength)
+                                        rtn = Mid(row.Item(LDV.mLinkedValueColumn, RowVersion), LDV.mLinkedValueStart, LDV.mLinkedValueLength)
                                     End If
                                 Else
-                                    If IsArray(getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows(rowNumber - 1).Item(LDV.mLinkedValueColumn, RowVersion)) Then
+                                    If IsArray(row.Item(LDV.mLinkedValueColumn, RowVersion)) Then
                                         rtn = LDV.mStandardValue
                                         MsgBox("Byte Arrays can not be linked to " & TypeName(Me) & "." & Chr(13) & "Resetting the value to the 'Standard Value'", MsgBoxStyle.Critical, "DDLinkedSubComponent:Value(Get) Error")
                                     Else
-                                        rtn = getCanvas.ExternalData(LDV.mtableKey).linkedDataTable.Rows(rowNumber - 1).Item(LDV.mLinkedValueColumn, RowVersion)
+                                        rtn = row.Item(LDV.mLinkedValueColumn, RowVersion)
                                     End If
                                 End If
                             Catch ex As Exception
