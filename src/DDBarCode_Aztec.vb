@@ -413,11 +413,11 @@ errorHandler:
 
     Public Overrides Sub showPropertyWindow()
         On Error GoTo errorHandler
-        ' A new dialog is created on every call. The field keeps it so Dispose can release it.
-        If propertyWindow_DDSubComponent IsNot Nothing Then propertyWindow_DDSubComponent.Dispose()
+        ' A new dialog is created on every call and disposed as soon as it closes.
         propertyWindow_DDSubComponent = New frmDDBarCode_Aztec(Me)
 
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
         ' The canvas is invalidated and revalidated whether the dialog was accepted or cancelled.
         Me.getCanvas.metaFileValid = False
         Me.getCanvas.validateSettings(True, True)

@@ -516,10 +516,10 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
 
-        ' Each call replaces the field with a new form. Dispose releases the last one.
-        If propertyWindow_DDSubComponent IsNot Nothing Then propertyWindow_DDSubComponent.Dispose()
+        ' Each call shows a new form, which is disposed as soon as it closes.
         propertyWindow_DDSubComponent = New frmDDBarCode_QRCode(Me)
         propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
 
         ' This runs after the modal dialog closes, so changes made in it are measured again and
         ' redrawn. A missing canvas ends in the error handler.

@@ -549,15 +549,12 @@ errorOut:
     Public Overrides Sub showPropertyWindow()
         On Error GoTo errorOut
 
-        ' A new dialog is created each time, disposing and replacing the last one; Dispose releases
-        ' whichever is held last.
-        If propertyWindow_DDSubComponent IsNot Nothing Then
-            propertyWindow_DDSubComponent.Dispose()
-        End If
+        ' A new dialog is created each time and disposed as soon as it closes.
         propertyWindow_DDSubComponent = New frmDDBarcode_DataMatrix(Me)
 
         ' The dialog is modal; the canvas is revalidated and redrawn only after it closes.
         Me.propertyWindow_DDSubComponent.ShowDialog(Me.ParentForm)
+        Me.propertyWindow_DDSubComponent.Dispose()
         Me.getCanvas.metaFileValid = False
         Me.getCanvas.validateSettings(True, True)
         Me.getCanvas.Refresh()

@@ -436,11 +436,10 @@ errorHandler:    Debugger.errorOut("DDImage:DDBarcode_Resize", False, True, 0, N
 
     Public Overrides Sub showPropertyWindow()
         On Error GoTo errorHandler
-        ' A new dialog is created on every call; the previous one is disposed first. Dispose
-        ' releases the last one.
-        If propertyWindow_DDSubComponent IsNot Nothing Then propertyWindow_DDSubComponent.Dispose()
+        ' A new dialog is created on every call and disposed as soon as it closes.
         propertyWindow_DDSubComponent = New frmDDBarcode_Maxicode(Me)
         propertyWindow_DDSubComponent.ShowDialog(ParentForm)
+        propertyWindow_DDSubComponent.Dispose()
 		' After the dialog closes, the canvas metafile is invalidated and rebuilt so edited
 		' settings show at once.
 		getCanvas.metaFileValid = False
