@@ -62,7 +62,8 @@ Public Class DialogsTests
                 ' Runs after this tick, so that boxes the edit opens are answered by later ticks.
                 f.BeginInvoke(edit, f)
             ElseIf f.GetType().Name = "DialogForm" Then
-                FillFileDialog(f, picture).PerformClick()
+                Dim open As Button = FillFileDialog(f, picture)
+                If open IsNot Nothing Then open.PerformClick()
             ElseIf f.Modal AndAlso f.OwnedForms.Length = 0 Then
                 Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))

@@ -59,12 +59,19 @@ Public Class DocumentsTests
     ''' Answers Mono's open or save file dialog (the form it shows) with fileName.
     ''' </summary>
     Private Shared Function FileDialogAnswer(ByVal fileName As String) As Func(Of Form, Boolean)
-        Return Function(f As Form)
-                   Dim openOrSave As Button = TestSupport.FillFileDialog(f, fileName)
-                   If openOrSave Is Nothing Then Return False
-                   openOrSave.PerformClick()
-                   Return True
-               End Function
+        Dim answer As Func(Of Form, Boolean) = Nothing
+        answer = Function(f As Form)
+                     If f.GetType().Name <> "DialogForm" Then Return False
+                     Dim openOrSave As Button = TestSupport.FillFileDialog(f, fileName)
+                     ' Not ready yet: asked again after what waits on the dialog's thread has run.
+                     If openOrSave Is Nothing Then
+                         f.BeginInvoke(Sub() answer(f))
+                         Return False
+                     End If
+                     openOrSave.PerformClick()
+                     Return True
+                 End Function
+        Return answer
     End Function
 
     ''' <summary>

@@ -305,8 +305,16 @@ Public Class EditingTests
         ' The first file dialog gets the picture, the second is cancelled.
         Dim answers As New Queue(Of String)({file, Nothing})
         WithDialog(Sub(f)
-                       Dim name As String = answers.Dequeue()
-                       If name Is Nothing Then f.Close() Else FillFileDialog(f, name).PerformClick()
+                       If answers.Peek() Is Nothing Then
+                           If Not StopThumbnails(f) Then Return
+                           answers.Dequeue()
+                           f.Close()
+                       Else
+                           Dim open As Button = FillFileDialog(f, answers.Peek())
+                           If open Is Nothing Then Return
+                           answers.Dequeue()
+                           open.PerformClick()
+                       End If
                    End Sub, Sub()
                                 main.miEditAddItemImage.PerformClick()
                                 main.miEditAddItemImage.PerformClick()

@@ -61,8 +61,9 @@ Public Class PrintingTests
                                             f.BeginInvoke(New MethodInvoker(Sub() fillOptions(dialog, n)))
                                             Exit For
                                         ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Not handled.Contains(f) Then
-                                            handled.Add(f)
                                             Dim save As Button = TestSupport.FillFileDialog(f, saveAs)
+                                            If save Is Nothing Then Exit For
+                                            handled.Add(f)
                                             f.BeginInvoke(New MethodInvoker(AddressOf save.PerformClick))
                                             Exit For
                                         End If
