@@ -208,13 +208,13 @@ ErrorHandler:
         'If launching chm files still fails, it may be that validators
         'are preventing unvalidated content from executing from the network, and since this 
         'application will not be signed, it will not be validated.
-        'To enable this, the allowed zone of the help viewer is set here.
+        'To enable this, the help viewer is allowed content up to the Local intranet zone (1).
         Try
             If isAdmin() Then
                 Dim registryKey As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\HTMLHelp\\1.x\\ItssRestrictions", True)
                 If registryKey Is Nothing Then registryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\\Microsoft\\HTMLHelp\\1.x\\ItssRestrictions")
                 If Not registryKey Is Nothing Then
-                    registryKey.SetValue("MaxAllowedZone", 4)
+                    registryKey.SetValue("MaxAllowedZone", 1)
                     registryKey.Close()
                 End If
             End If

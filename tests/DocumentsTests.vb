@@ -287,6 +287,8 @@ Public Class DocumentsTests
 
     ' The program's start asks for the print spooler: while CUPS runs, the stand-in for WMI finds it
     ' running, and the start shows no spooler message before the main window (which the user closes).
+    ' Run by an administrator (root here), it lets the help viewer show pages up to the local
+    ' intranet zone (1), not from restricted or internet sites.
     <Fact>
     Public Sub TheStartFindsThePrintSpoolerRunning()
         Dim started As Boolean = False
@@ -299,6 +301,7 @@ Public Class DocumentsTests
                                        End Function)
         Assert.True(started)
         Assert.DoesNotContain(msgs, Function(m) m.Contains("Print Spooler"))
+        Assert.Equal(1, CInt(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\HTMLHelp\1.x\ItssRestrictions").GetValue("MaxAllowedZone")))
     End Sub
 
     ''' <summary>
