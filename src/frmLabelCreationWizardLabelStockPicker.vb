@@ -89,19 +89,22 @@ Public Class frmLabelCreationWizardLabelStockPicker
         End Get
     End Property
     ''' <summary>
-    ''' Setting the combo index first refills lstLabelNames through
-    ''' cmboLabelProducts_SelectedValueChanged, so the label lookup runs against that product's
-    ''' list.
+    ''' Selects the product and refills lstLabelNames from it, also when the product was already
+    ''' selected, so the label lookup runs against that product's current list. Entries are named
+    ''' as in cmboLabelProducts_SelectedValueChanged.
     ''' </summary>
     Private Sub selectAStock(ByVal s As StockDefn)
         If Me.cmboLabelProducts.Items.Contains(s.ProductName) Then
             Me.cmboLabelProducts.SelectedIndex = Me.cmboLabelProducts.Items.IndexOf(s.ProductName)
+            Me.cmboLabelProducts_SelectedValueChanged(Nothing, Nothing)
         Else
             MsgBox("Can not select Stock Definitions " & s.LabelName & " UnKnown ProductName")
             Exit Sub
         End If
-        If Me.lstLabelNames.Items.Contains(s.LabelName) Then
-            Me.lstLabelNames.SelectedIndex = Me.lstLabelNames.Items.IndexOf(s.LabelName)
+        Dim entry As String = s.LabelName
+        If s.Description <> "" Then entry = s.LabelName & " - " & s.Description
+        If Me.lstLabelNames.Items.Contains(entry) Then
+            Me.lstLabelNames.SelectedIndex = Me.lstLabelNames.Items.IndexOf(entry)
         Else
             MsgBox("Can not select Stock Definitions " & s.LabelName & " UnKnown LabelName")
             Exit Sub
@@ -116,8 +119,8 @@ Public Class frmLabelCreationWizardLabelStockPicker
             If StrComp(Me.cmboLabelProducts.Items(Me.cmboLabelProducts.SelectedIndex).ToString, c.Name, CompareMethod.Text) = 0 Then
                 For Each s As StockDefn In c.stocks
                     ' List entries are "LabelName" or "LabelName - Description", built the same
-                    ' way as in cmboLabelProducts_SelectedValueChanged; change both together. The
-                    ' match is case-sensitive.
+                    ' way as in cmboLabelProducts_SelectedValueChanged and selectAStock; change
+                    ' them together. The match is case-sensitive.
                     If s.Description = "" Then
                         ' explicitly named w/o description
                         If StrComp(Me.lstLabelNames.Items(Me.lstLabelNames.SelectedIndex).ToString, s.LabelName, CompareMethod.Binary) = 0 Then
@@ -376,7 +379,7 @@ L0:
             End If
             ' The copy and the original are serialized into separate fresh nodes. Only a differing
             ' XML counts as an edit; just viewing adds nothing.
-            If s.bluePrint(a, True, "").InnerXml <> stock.bluePrint(b, True, "").InnerXml Then
+            If s.bluePrint(a, True, "").OuterXml <> stock.bluePrint(b, True, "").OuterXml Then
                 ' The copy keeps the selected stock's product and label name unless edited, so
                 ' adding it goes through the overwrite/rename prompt.
                 Me.addANewStockToKnownList(s)

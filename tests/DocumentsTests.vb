@@ -345,6 +345,52 @@ Public Class DocumentsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' In the stock picker, the selected stock's details changed and renamed at the name clash are
+    ''' added to the product shown and saved, and the list selects the stock as it names it, with its
+    ''' description.
+    ''' </summary>
+    <Fact>
+    Public Sub AStockChangedInItsDetailsIsSelected()
+        Dim template As String = OfferedAsUserStock("A4 Labels 70 x 37 mm")
+        File.WriteAllText(template, File.ReadAllText(template).Replace("ProductName=""Sheet Labels""", "ProductName=""Custom"""))
+        Dim renamed As String = StockDefn.CustomStockDefinitionsFolderName & "A4 Labels 70 x 37 mm-2.ids"
+        Dim main As frmMidaDexMain = NewMainWindow("")
+        Dim doc As New frmMidaDexDocument With {.MdiParent = main}
+        doc.Show()
+        Dim picker As New frmLabelCreationWizardLabelStockPicker(False, doc.DesignSpace1.LabelComponent1.PrintingLayout)
+        Dim details As Integer = 0
+        Try
+            Dim msgs = WithDialogsAnswered(Sub()
+                                               picker.Show()
+                                               picker.cmboLabelProducts.SelectedItem = "Custom"
+                                               picker.lstLabelNames.SelectedIndex = picker.lstLabelNames.FindString("A4 Labels 70 x 37 mm")
+                                               Click(picker, "butLabelStockDetails")
+                                           End Sub,
+                                           Function(f As Form)
+                                               If TypeOf f Is frmLabelCreationWizardStockDefinition Then
+                                                   details += 1
+                                                   ' Seven rows instead of eight, which fit A4 where eight with the margins don't.
+                                                   If details = 1 Then f.Controls.Find("nudRowsPerPage", True)(0).Text = "7"
+                                                   Click(f, "butNext")
+                                               ElseIf TypeOf f Is frmBut1But2But3Box Then
+                                                   f.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Rename").PerformClick()
+                                               Else
+                                                   Return False
+                                               End If
+                                               Return True
+                                           End Function)
+            Assert.Empty(msgs)
+            Assert.Equal("A4 Labels 70 x 37 mm-2", picker.lstLabelNames.SelectedItem)
+            Assert.True(File.Exists(renamed))
+        Finally
+            picker.Dispose()
+            CloseMainWindow(main)
+            File.Delete(template)
+            File.Delete(renamed)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AMissingStartFileIsReportedNotOpened()
         Dim main As frmMidaDexMain = Nothing
