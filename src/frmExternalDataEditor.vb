@@ -21,6 +21,7 @@ Public Class frmExternalDataEditor
             createdAInternalTable = True
         End If
         editedTable = data.linkedDataTable
+        originalTable = editedTable.Copy()
         DataGrid1.DataSource = editedTable
         Text = data.FriendlyName
         fixColumnsWidths()
@@ -54,6 +55,10 @@ Err_:
     End Sub
 
     Dim editedTable As DataTable
+    ''' <summary>
+    ''' The table as it was opened; rejectChanges puts back its columns and rows.
+    ''' </summary>
+    Dim originalTable As DataTable
     Dim OKorCancelPressed As Boolean
     Dim eDataSet As LinkedDataSet
     Dim id As Integer
@@ -67,6 +72,9 @@ Err_:
     End Sub
     Private Sub rejectChanges()
         editedTable.RejectChanges()
+        ' RejectChanges leaves added and removed columns as they are.
+        editedTable.Reset()
+        editedTable.Merge(originalTable)
         If eDataSet IsNot Nothing Then eDataSet.Remove(id, False)
     End Sub
     Private Sub saveChanges()

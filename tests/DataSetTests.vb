@@ -213,11 +213,12 @@ Public Class DataSetTests
     End Sub
 
     ''' <summary>
-    ''' A row deleted in the data set editor (right-click on its header, Delete) is back after
-    ''' Cancel, and a text linked to it shows it, with no error, while the editor is open.
+    ''' A row deleted in the data set editor (right-click on its header, Delete) and columns removed
+    ''' in it (Remove Column) are back after Cancel, and a text linked to the row shows it, with no
+    ''' error, while the editor is open.
     ''' </summary>
     <Fact>
-    Public Sub RowDeletedInTheEditorComesBackOnCancel()
+    Public Sub RowAndColumnsDeletedInTheEditorComeBackOnCancel()
         Dim main As frmMidaDexMain = Nothing
         Dim doc As frmMidaDexDocument = NewDocument(main)
         Dim data As LinkedData = Nothing, value As String = Nothing, shown As List(Of String)
@@ -234,6 +235,8 @@ Public Class DataSetTests
                                GetType(frmExternalDataEditor).GetField("hti", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(editor, editor.DataGrid1.HitTest(cell.X - 5, cell.Y + cell.Height \ 2))
                                editor.miRow_Delete.PerformClick()
                                value = text.Value
+                               Find(Of Button)(editor, "butRemoveColumn").PerformClick()
+                               Find(Of Button)(editor, "butRemoveColumn").PerformClick()
                                Find(Of Button)(editor, "butCancel").PerformClick()
                            End Sub)
         Finally
@@ -242,6 +245,7 @@ Public Class DataSetTests
         Assert.Empty(shown)
         Assert.Equal("first", value)
         Assert.Equal(3, data.linkedDataTable.Rows.Count)
+        Assert.Equal("AB003 third ", String.Join(" ", data.linkedDataTable.Rows(2).ItemArray))
     End Sub
 
     ''' <summary>
