@@ -29,6 +29,11 @@ Public Class PrintOptions
 
     Private WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
     Public WithEvents PrintDocument1 As New System.Drawing.Printing.PrintDocument
+    ''' <summary>
+    ''' The controller the document prints through. Mono's preview leaves its own on the document,
+    ''' so closing the preview puts this one back.
+    ''' </summary>
+    Private ReadOnly printingController As PrintController = PrintDocument1.PrintController
     Public ignoreMarginsOutofRange As Boolean
     Public ReadOnly Property GetDefaultPaperSizes() As System.Drawing.Printing.PaperSize
         Get
@@ -948,6 +953,7 @@ errorOut:
         ' releases it.
         e.Cancel = True
         Me.PrintPreviewDialog1.Visible = False
+        Me.PrintDocument1.PrintController = printingController
         ' The canvas is revalidated and redrawn so it shows the label state left after the
         ' preview.
         Me.LabelComponent1.DDCanvas1.validateSettings(False)

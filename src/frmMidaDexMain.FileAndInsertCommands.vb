@@ -258,8 +258,15 @@ ErrorHandler:
                 ' A document child prints with Print(False).
                 CType(Me.ActiveMdiChild, frmMidaDexDocument).DesignSpace1.LabelComponent1.PrintingLayout.Print(False)
             ElseIf TypeOf Me.ActiveMdiChild Is PrintPreviewDialog Then
+                ' The label printed is the one the preview shows. Once the preview is closed, the
+                ' active child may be another document.
+                Dim shown As Printing.PrintDocument = CType(Me.ActiveMdiChild, PrintPreviewDialog).Document
                 CType(Me.ActiveMdiChild, PrintPreviewDialog).Close()
-                CType(Me.ActiveMdiChild, frmMidaDexDocument).DesignSpace1.LabelComponent1.PrintingLayout.Print(True)
+                For Each doc As Form In Me.MdiChildren
+                    If TypeOf doc Is frmMidaDexDocument AndAlso CType(doc, frmMidaDexDocument).DesignSpace1.LabelComponent1.PrintingLayout.PrintDocument1 Is shown Then
+                        CType(doc, frmMidaDexDocument).DesignSpace1.LabelComponent1.PrintingLayout.Print(True)
+                    End If
+                Next
             End If
 
             Return

@@ -414,6 +414,30 @@ Public Class PrintingTests
         Assert.InRange((right - left) / dpi * 72, 0.85 * text.componentWidth, text.componentWidth)
     End Sub
 
+    ' In the classic view the print preview is a window of the main window. File > Print while it is
+    ' the active window closes it and prints the label it shows to the PDF queue, also when another
+    ' document was active in between (closing the preview then activates that one).
+    <Fact>
+    Public Sub PrintFromTheClassicViewsPreviewPrintsItsLabel()
+        MidaDexApp.registryUseRibbonsTheme = False
+        Dim layout As PrintOptions = NewDocument()
+        Dim main As frmMidaDexMain = CType(layout.LabelComponent1.DDCanvas1.ParentForm.MdiParent, frmMidaDexMain)
+        Dim other As New frmMidaDexDocument With {.MdiParent = main}
+        AsUser(Sub()
+                   other.Show()
+                   layout.LabelComponent1.DDCanvas1.ParentForm.Activate()
+                   main.miFilePrintPreview.PerformClick()
+               End Sub, Options("1", "1"))
+        Dim preview As Form = main.ActiveMdiChild
+        Assert.IsType(Of PrintPreviewDialog)(preview)
+        other.Activate()
+        preview.Activate()
+        Application.DoEvents()
+        Assert.Same(preview, main.ActiveMdiChild)
+        Dim job As String = Nothing
+        Assert.Equal("100000000000", Places(PrintedPage(main, Options("1", "1"), 50, job)))
+    End Sub
+
     ' File > Printer Selection opens the print options as the printer dialog, on the queue PDF.
     <Fact>
     Public Sub PrinterSelectionOpensThePrinterDialog()
