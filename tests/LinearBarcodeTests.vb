@@ -112,12 +112,13 @@ Public Class LinearBarcodeTests
 
     ''' <summary>
     ''' The property page holds every input it loads and applies: the text margin, the caption
-    ''' spacings and the check digit box, and the labels of the encoding tab's boxes.
+    ''' spacings and the check digit box, the text's place (above, below, none), and the labels of
+    ''' the encoding tab's boxes.
     ''' </summary>
     <Fact>
     Public Sub PropertyPageHoldsEveryInput()
         Dim page As New PropertyPage.frmBarcodeProperties(NewBarcode(Symbologies.Code128, "Page", ""), True)
-        For Each name As String In {"nbTextMargins", "nbUpperSpace", "nbBottomSpace", "ckShowCheckDigit", "lblShowCheckDigit", "lblApplyTilde", "lblUseCheckDigit"}
+        For Each name As String In {"nbTextMargins", "nbUpperSpace", "nbBottomSpace", "ckShowCheckDigit", "lblShowCheckDigit", "rbTextAbove", "rbTextBelow", "rbTextNone", "lblApplyTilde", "lblUseCheckDigit"}
             Assert.Single(page.Controls.Find(name, True))
         Next
         page.Dispose()

@@ -608,6 +608,12 @@ Partial Class frmBarcodeProperties
         Me.tpText.Controls.Add(Me.nbTextMargins)
         Me.tpText.Controls.Add(Me.ckShowCheckDigit)
         Me.tpText.Controls.Add(Me.lblShowCheckDigit)
+        Me.tpText.Controls.Add(Me.rbTextAbove)
+        Me.tpText.Controls.Add(Me.lblTextAbove)
+        Me.tpText.Controls.Add(Me.rbTextBelow)
+        Me.tpText.Controls.Add(Me.lblTextBelow)
+        Me.tpText.Controls.Add(Me.rbTextNone)
+        Me.tpText.Controls.Add(Me.lblTextNone)
         Me.tpText.Location = New System.Drawing.Point(4, 25)
         Me.tpText.Name = "tpText"
         Me.tpText.Size = New System.Drawing.Size(320, 280)
@@ -633,7 +639,7 @@ Partial Class frmBarcodeProperties
         '
         'lblFontName
         '
-        Me.lblFontName.Location = New System.Drawing.Point(61, 40)
+        Me.lblFontName.Location = New System.Drawing.Point(61, 153)
         Me.lblFontName.Name = "lblFontName"
         Me.lblFontName.Size = New System.Drawing.Size(89, 20)
         Me.lblFontName.TabIndex = 0
@@ -642,7 +648,7 @@ Partial Class frmBarcodeProperties
         '
         'cmboFontNames
         '
-        Me.cmboFontNames.Location = New System.Drawing.Point(152, 37)
+        Me.cmboFontNames.Location = New System.Drawing.Point(152, 150)
         Me.cmboFontNames.Name = "cmboFontNames"
         Me.cmboFontNames.Size = New System.Drawing.Size(144, 22)
         Me.cmboFontNames.TabIndex = 1
@@ -650,14 +656,14 @@ Partial Class frmBarcodeProperties
         'cmboFontSize
         '
         Me.cmboFontSize.Items.AddRange(New Object() {"1", "2", "3", "4", "5", "6", "7", "8", "9"})
-        Me.cmboFontSize.Location = New System.Drawing.Point(152, 5)
+        Me.cmboFontSize.Location = New System.Drawing.Point(152, 126)
         Me.cmboFontSize.Name = "cmboFontSize"
         Me.cmboFontSize.Size = New System.Drawing.Size(32, 22)
         Me.cmboFontSize.TabIndex = 3
         '
         'lblFontSize
         '
-        Me.lblFontSize.Location = New System.Drawing.Point(61, 5)
+        Me.lblFontSize.Location = New System.Drawing.Point(61, 126)
         Me.lblFontSize.Name = "lblFontSize"
         Me.lblFontSize.Size = New System.Drawing.Size(89, 20)
         Me.lblFontSize.TabIndex = 2
@@ -785,6 +791,7 @@ Partial Class frmBarcodeProperties
         Me.lblTextNone.Size = New System.Drawing.Size(119, 24)
         Me.lblTextNone.TabIndex = 5
         Me.lblTextNone.Text = "None"
+        Me.lblTextNone.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lblTextBelow
         '
@@ -793,6 +800,7 @@ Partial Class frmBarcodeProperties
         Me.lblTextBelow.Size = New System.Drawing.Size(119, 24)
         Me.lblTextBelow.TabIndex = 3
         Me.lblTextBelow.Text = "Below Bar Code"
+        Me.lblTextBelow.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lblTextAbove
         '
@@ -801,6 +809,7 @@ Partial Class frmBarcodeProperties
         Me.lblTextAbove.Size = New System.Drawing.Size(119, 24)
         Me.lblTextAbove.TabIndex = 1
         Me.lblTextAbove.Text = "Above Bar Code"
+        Me.lblTextAbove.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'tpBottomCaption
         '
