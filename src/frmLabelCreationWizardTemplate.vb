@@ -222,6 +222,7 @@ errorHandler:
     End Sub
     Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
         On Error GoTo errorHandler
+        MyBase.OnKeyUp(e)
 
         ' The form gets these keys even when a child control has focus, because KeyPreview is set
         ' in the designer.

@@ -114,6 +114,7 @@ Err:
     ''' </summary>
     Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
         On Error GoTo Err
+        MyBase.OnKeyUp(e)
         ' KeyPreview is set, so Escape and F1 reach here whichever control has focus. Setting
         ' Cancel first makes ShowDialog report Cancel.
         If e.KeyValue = Keys.Escape Then

@@ -106,6 +106,21 @@ Public Class DialogsTests
         Find(Of Button)(f, name).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' A key let go in a rounded dialog (the About box) or a wizard page (the stock picker) reaches
+    ''' the handlers of the form's KeyUp, beside the dialog's own Escape and F1 keys.
+    ''' </summary>
+    <Fact>
+    Public Sub DialogsPassTheirKeysOnToKeyUpHandlers()
+        Dim heard As New List(Of String)
+        For Each f As Form In New Form() {New frmAbout(), New frmLabelCreationWizardLabelStockPicker(False, Nothing)}
+            AddHandler f.KeyUp, Sub(sender As Object, e As KeyEventArgs) heard.Add(sender.GetType().Name & " " & e.KeyCode.ToString())
+            GetType(Form).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.A)})
+            f.Dispose()
+        Next
+        Assert.Equal({"frmAbout A", "frmLabelCreationWizardLabelStockPicker A"}, heard)
+    End Sub
+
     <Fact>
     Public Sub TextDialogShowsTheTextAndAppliesPlaceValueAndFontInOneUndoStep()
         Dim c As DDCanvas = TheCanvas()
