@@ -70,8 +70,8 @@ Public Class DDBarCode_Aztec
             ' Numbers are written here and read on load with the same CI_US format provider, so
             ' the decimal text round-trips.
             thisNodeAttribute = thisNodeDoc.CreateAttribute("CaptionBottomSpace") : thisNodeAttribute.Value = Barcode1.CaptionBottomSpace.ToString(CI_US) : thisNode.Attributes.Append(thisNodeAttribute)
-            thisNodeAttribute = thisNodeDoc.CreateAttribute("CaptionFontAbove") : thisNodeAttribute.Value = Barcode1.CaptionFontAbove.Name & "::" & Barcode1.CaptionFontAbove.Size.ToString(CI_US) & "::" & Barcode1.CaptionFontAbove.Style : thisNode.Attributes.Append(thisNodeAttribute)
-            thisNodeAttribute = thisNodeDoc.CreateAttribute("CaptionFontBelow") : thisNodeAttribute.Value = Barcode1.CaptionFontBelow.Name & "::" & Barcode1.CaptionFontBelow.Size.ToString(CI_US) & "::" & Barcode1.CaptionFontBelow.Style : thisNode.Attributes.Append(thisNodeAttribute)
+            thisNodeAttribute = thisNodeDoc.CreateAttribute("CaptionFontAbove") : thisNodeAttribute.Value = Barcode1.CaptionFontAbove.Name & "::" & captionFontSize(Barcode1.CaptionFontAbove) & "::" & Barcode1.CaptionFontAbove.Style : thisNode.Attributes.Append(thisNodeAttribute)
+            thisNodeAttribute = thisNodeDoc.CreateAttribute("CaptionFontBelow") : thisNodeAttribute.Value = Barcode1.CaptionFontBelow.Name & "::" & captionFontSize(Barcode1.CaptionFontBelow) & "::" & Barcode1.CaptionFontBelow.Style : thisNode.Attributes.Append(thisNodeAttribute)
             thisNodeAttribute = thisNodeDoc.CreateAttribute("CaptionTopAlignment") : thisNodeAttribute.Value = Barcode1.CaptionTopAlignment : thisNode.Attributes.Append(thisNodeAttribute)
             thisNodeAttribute = thisNodeDoc.CreateAttribute("CaptionTopColor") : thisNodeAttribute.Value = Barcode1.CaptionTopColor.ToArgb() : thisNode.Attributes.Append(thisNodeAttribute)
             thisNodeAttribute = thisNodeDoc.CreateAttribute("CaptionTopSpace") : thisNodeAttribute.Value = Barcode1.CaptionTopSpace.ToString(CI_US) : thisNode.Attributes.Append(thisNodeAttribute)

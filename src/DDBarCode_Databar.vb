@@ -331,13 +331,13 @@ err_:
                 newCompNode.Attributes.Append(newAttr)
 
                 newAttr = .CreateAttribute("CaptionFontAbove")
-                ' The size is written in the font's own unit, and loading assumes Pixel. The
-                ' style is written as its integer flags so CInt can read it back.
-                newAttr.Value = Barcode1.CaptionFontAbove.Name & "::" & Barcode1.CaptionFontAbove.Size.ToString(CI_US) & "::" & CInt(Barcode1.CaptionFontAbove.Style)
+                ' The size is written in pixels, the unit loading assumes. The style is written
+                ' as its integer flags so CInt can read it back.
+                newAttr.Value = Barcode1.CaptionFontAbove.Name & "::" & captionFontSize(Barcode1.CaptionFontAbove) & "::" & CInt(Barcode1.CaptionFontAbove.Style)
                 newCompNode.Attributes.Append(newAttr)
 
                 newAttr = .CreateAttribute("CaptionFontBelow")
-                newAttr.Value = Barcode1.CaptionFontBelow.Name & "::" & Barcode1.CaptionFontBelow.Size.ToString(CI_US) & "::" & CInt(Barcode1.CaptionFontBelow.Style)
+                newAttr.Value = Barcode1.CaptionFontBelow.Name & "::" & captionFontSize(Barcode1.CaptionFontBelow) & "::" & CInt(Barcode1.CaptionFontBelow.Style)
                 newCompNode.Attributes.Append(newAttr)
 
                 newAttr = .CreateAttribute("CaptionTopAlignment")

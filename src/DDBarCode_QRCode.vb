@@ -185,13 +185,13 @@ errorHandler:
             tempAttribute = xmlDoc.CreateAttribute("CaptionFontAbove")
             ' The style is written as its integer value, which the setter reads back with CInt.
             tempAttribute.Value = Me.Barcode1.CaptionFontAbove.Name & "::" & _
-                                    Me.Barcode1.CaptionFontAbove.Size.ToString(CI_US) & "::" & _
+                                    captionFontSize(Me.Barcode1.CaptionFontAbove) & "::" & _
                                     Me.Barcode1.CaptionFontAbove.Style
             tempNode.Attributes.Append(tempAttribute)
 
             tempAttribute = xmlDoc.CreateAttribute("CaptionFontBelow")
             tempAttribute.Value = Me.Barcode1.CaptionFontBelow.Name & "::" & _
-                                    Me.Barcode1.CaptionFontBelow.Size.ToString(CI_US) & "::" & _
+                                    captionFontSize(Me.Barcode1.CaptionFontBelow) & "::" & _
                                     Me.Barcode1.CaptionFontBelow.Style
             tempNode.Attributes.Append(tempAttribute)
 

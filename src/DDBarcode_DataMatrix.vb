@@ -194,11 +194,11 @@ errorOut:
             newChildNode.Attributes.Append(att)
 
             att = tmpXMLDoc.CreateAttribute("CaptionFontAbove")
-            att.Value = Me.Barcode1.CaptionFontAbove.Name & "::" & Me.Barcode1.CaptionFontAbove.Size.ToString(CI_US) & "::" & Me.Barcode1.CaptionFontAbove.Style
+            att.Value = Me.Barcode1.CaptionFontAbove.Name & "::" & captionFontSize(Me.Barcode1.CaptionFontAbove) & "::" & Me.Barcode1.CaptionFontAbove.Style
             newChildNode.Attributes.Append(att)
 
             att = tmpXMLDoc.CreateAttribute("CaptionFontBelow")
-            att.Value = Me.Barcode1.CaptionFontBelow.Name & "::" & Me.Barcode1.CaptionFontBelow.Size.ToString(CI_US) & "::" & Me.Barcode1.CaptionFontBelow.Style
+            att.Value = Me.Barcode1.CaptionFontBelow.Name & "::" & captionFontSize(Me.Barcode1.CaptionFontBelow) & "::" & Me.Barcode1.CaptionFontBelow.Style
             newChildNode.Attributes.Append(att)
 
             att = tmpXMLDoc.CreateAttribute("CaptionTopAlignment")

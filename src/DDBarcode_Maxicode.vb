@@ -80,10 +80,10 @@ Partial Public Class DDBarcode_Maxicode
             attribute = myDoc.CreateAttribute("CaptionFontAbove")
             ' Fonts are stored as name::size::style. The reader splits on "::" and needs exactly
             ' these three parts in this order, so a font name must not contain "::".
-            attribute.Value = Barcode1.CaptionFontAbove.Name & "::" & Barcode1.CaptionFontAbove.Size.ToString(CI_US) & "::" & CStr(Barcode1.CaptionFontAbove.Style)
+            attribute.Value = Barcode1.CaptionFontAbove.Name & "::" & captionFontSize(Barcode1.CaptionFontAbove) & "::" & CStr(Barcode1.CaptionFontAbove.Style)
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CaptionFontBelow")
-            attribute.Value = Barcode1.CaptionFontBelow.Name & "::" & Barcode1.CaptionFontBelow.Size.ToString(CI_US) & "::" & CStr(Barcode1.CaptionFontBelow.Style)
+            attribute.Value = Barcode1.CaptionFontBelow.Name & "::" & captionFontSize(Barcode1.CaptionFontBelow) & "::" & CStr(Barcode1.CaptionFontBelow.Style)
             mainNode.Attributes.Append(attribute)
             attribute = myDoc.CreateAttribute("CaptionTopAlignment")
             attribute.Value = CStr(Barcode1.CaptionTopAlignment)

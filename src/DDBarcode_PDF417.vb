@@ -25,8 +25,8 @@ Public Class DDBarcode_PDF417
             newAttrib = thisDoc.CreateAttribute("CaptionBottomColor") : newAttrib.Value = Me.Barcode1.CaptionBottomColor.ToArgb : newParentNode.Attributes.Append(newAttrib)
             ' Single values use CI_US so the decimal separator matches the setter on any locale.
             newAttrib = thisDoc.CreateAttribute("CaptionBottomSpace") : newAttrib.Value = Me.Barcode1.CaptionBottomSpace.ToString(CI_US) : newParentNode.Attributes.Append(newAttrib)
-            newAttrib = thisDoc.CreateAttribute("CaptionFontAbove") : newAttrib.Value = Me.Barcode1.CaptionFontAbove.Name & "::" & Me.Barcode1.CaptionFontAbove.Size.ToString(CI_US) & "::" & Me.Barcode1.CaptionFontAbove.Style : newParentNode.Attributes.Append(newAttrib)
-            newAttrib = thisDoc.CreateAttribute("CaptionFontBelow") : newAttrib.Value = Me.Barcode1.CaptionFontBelow.Name & "::" & Me.Barcode1.CaptionFontBelow.Size.ToString(CI_US) & "::" & Me.Barcode1.CaptionFontBelow.Style : newParentNode.Attributes.Append(newAttrib)
+            newAttrib = thisDoc.CreateAttribute("CaptionFontAbove") : newAttrib.Value = Me.Barcode1.CaptionFontAbove.Name & "::" & captionFontSize(Me.Barcode1.CaptionFontAbove) & "::" & Me.Barcode1.CaptionFontAbove.Style : newParentNode.Attributes.Append(newAttrib)
+            newAttrib = thisDoc.CreateAttribute("CaptionFontBelow") : newAttrib.Value = Me.Barcode1.CaptionFontBelow.Name & "::" & captionFontSize(Me.Barcode1.CaptionFontBelow) & "::" & Me.Barcode1.CaptionFontBelow.Style : newParentNode.Attributes.Append(newAttrib)
             newAttrib = thisDoc.CreateAttribute("CaptionTopAlignment") : newAttrib.Value = Me.Barcode1.CaptionTopAlignment : newParentNode.Attributes.Append(newAttrib)
             newAttrib = thisDoc.CreateAttribute("CaptionTopColor") : newAttrib.Value = Me.Barcode1.CaptionTopColor.ToArgb : newParentNode.Attributes.Append(newAttrib)
             newAttrib = thisDoc.CreateAttribute("CaptionTopSpace") : newAttrib.Value = Me.Barcode1.CaptionTopSpace.ToString(CI_US) : newParentNode.Attributes.Append(newAttrib)

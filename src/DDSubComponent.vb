@@ -18,6 +18,14 @@ Public Class DDSubComponent
     Public sizeToUpdateOnNextDrawing As exactSize
 
     Protected CI_US As CultureInfo                      ' should speed up decimals conversions
+    ''' <summary>
+    ''' A caption font's size as the barcode blueprints write it: in pixels, the unit they read it
+    ''' back in. A font in points, as the font dialog gives, is converted at 96 pixels to 72 points.
+    ''' </summary>
+    Protected Function captionFontSize(ByVal f As Font) As String
+        If f.Unit = GraphicsUnit.Point Then Return CSng(f.Size * 96 / 72).ToString(CI_US)
+        Return f.Size.ToString(CI_US)
+    End Function
     Public sizeToDraw As exactSize
     Public locationToDraw As exactPoint
 

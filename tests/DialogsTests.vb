@@ -215,6 +215,27 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
+    ''' Caption fonts in points, as the property pages' font dialog gives them, keep their sizes
+    ''' through the blueprint that a saved label holds (here a copy of the element pasted).
+    ''' </summary>
+    <Theory>
+    <InlineData("Aztec")>
+    <InlineData("QRCode")>
+    <InlineData("DataMatrix")>
+    <InlineData("PDF417")>
+    <InlineData("Maxicode")>
+    <InlineData("Databar")>
+    Public Sub CaptionFontsKeepTheirSizeInTheBlueprint(ByVal kind As String)
+        Dim c As DDCanvas = TheCanvas()
+        Dim element As Object = Add(c, kind)
+        element.Barcode.CaptionFontAbove = New Font("Arial", 12)
+        element.Barcode.CaptionFontBelow = New Font("Arial", 9)
+        c.pasteSubComponent(element)
+        Dim copy As Object = c.selectedDDComponents().Cast(Of DDComponent)().Single().DdSubComponent1
+        Assert.Equal({12.0, 9.0}, {Math.Round(copy.Barcode.CaptionFontAbove.SizeInPoints, 2), Math.Round(copy.Barcode.CaptionFontBelow.SizeInPoints, 2)})
+    End Sub
+
+    ''' <summary>
     ''' Both size boxes must hold numbers above zero, as in the label dialog; an emptied box reads
     ''' 0 (the box takes no letters) and leaves the size as it was, with a message.
     ''' </summary>
