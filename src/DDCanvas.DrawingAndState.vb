@@ -22,7 +22,6 @@ Partial Public Class DDCanvas
     Public Sub drawSelfExtended(ByVal g As Drawing.Graphics, ByVal xOffset As Single, ByVal yOffset As Single, ByVal printing As Boolean, Optional ByVal ShowDebugInfo As Boolean = False)
         On Error GoTo L0
         Dim b As Bitmap
-        g.PageUnit = GraphicsUnit.Point
         If g.PageUnit = GraphicsUnit.Pixel Then
             g.PageUnit = GraphicsUnit.Point
 

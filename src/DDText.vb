@@ -455,13 +455,14 @@ Err_Renamed:
         g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         g.TextContrast = 3
 
-        ' The stretchable path measures through getSizeAndValue. When AutoSizeHorizontally and
-        ' AutoWordWrap are both set, the single-line mode wins because it is tested first.
+        ' The stretchable path measures through getSizeAndValue. Auto-size and shrink-to-text
+        ' measure a single line; when AutoSizeHorizontally and AutoWordWrap are both set, the
+        ' single-line mode wins because it is tested first.
         If StretchableHorizontally Or StretchableVertically Then
             Dim stringToDraw As String = ""
             Dim measuredSize As SizeF
 
-            If AutoSizeHorizontally Then
+            If AutoSizeHorizontally Or ShrinkToText Then
                 getSizeAndValue(g, measuredSize, stringToDraw, 1)
             ElseIf AutoWordWrap Then
                 getSizeAndValue(g, measuredSize, stringToDraw, 2)
@@ -783,7 +784,7 @@ Err_Renamed:
                 End If
 
             End If
-            If AutoSizeHorizontally Then
+            If AutoSizeHorizontally Or ShrinkToText Then
                 getSizeAndValue(g, measuredSize, stringToDraw, 1)
             ElseIf AutoWordWrap Then
                 getSizeAndValue(g, measuredSize, stringToDraw, 2)

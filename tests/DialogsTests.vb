@@ -145,6 +145,49 @@ Public Class DialogsTests
         Assert.Equal(undoBefore + 1, c.undoListCount)
     End Sub
 
+    ''' <summary>
+    ''' A text that shrinks to its text (neither auto-size nor word wrap) still draws its text when
+    ''' its element is made stretchable through the text's Stretchable properties.
+    ''' </summary>
+    <Fact>
+    Public Sub StretchableTextThatShrinksToItsTextIsDrawn()
+        Dim c As DDCanvas = TheCanvas()
+        Dim text As DDText = c.addText()
+        text(1) = "MIDADEX"
+        text.StretchableHorizontally = True
+        text.validateSettings()
+        Dim picture As New Bitmap(CInt(text.componentWidth * 96 / 72), CInt(text.componentHeight * 96 / 72))
+        Using g As Graphics = Graphics.FromImage(picture)
+            g.Clear(Color.White)
+            g.PageUnit = GraphicsUnit.Point
+            text.drawSelf(g, 0, 0, False)
+        End Using
+        Dim dark As Integer = 0
+        For x As Integer = 0 To picture.Width - 1
+            For y As Integer = 0 To picture.Height - 1
+                If picture.GetPixel(x, y).GetBrightness() < 0.5 Then dark += 1
+            Next
+        Next
+        Assert.InRange(dark, 20, picture.Width * picture.Height \ 2)
+    End Sub
+
+    ''' <summary>
+    ''' The label drawn whole onto graphics in pixels (as the debug window draws it) lands at the
+    ''' offset given in pixels.
+    ''' </summary>
+    <Fact>
+    Public Sub LabelDrawnInPixelsLandsAtItsOffset()
+        Dim c As DDCanvas = TheCanvas()
+        c.labelColor = Color.Blue
+        Dim picture As New Bitmap(600, 300)
+        Using g As Graphics = Graphics.FromImage(picture)
+            g.Clear(Color.White)
+            g.PageUnit = GraphicsUnit.Pixel
+            c.drawSelf(g, 100, 0, False)
+        End Using
+        Assert.Equal({Color.White.ToArgb(), Color.Blue.ToArgb()}, {picture.GetPixel(95, 10).ToArgb(), picture.GetPixel(105, 10).ToArgb()})
+    End Sub
+
     <Theory>
     <InlineData("Line")>
     <InlineData("Shape")>
