@@ -624,10 +624,12 @@ ErrorHandler:
             myBitmap.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Gif)
           Case "emf" 'EMF
             myBitmap.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Emf)
-          Case "xif" 'ExifImage
-            myBitmap.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Exif)
-          Case "ico", "con" 'Icon
-            myBitmap.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Icon)
+          Case "xif" 'ExifImage, which is a JPEG: GDI+ has no Exif encoder
+            myBitmap.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+          Case "ico", "con" 'Icon: GDI+ has no icon encoder, an Icon writes the file
+            Using iconFile As New FileStream(SaveFileDialog1.FileName, FileMode.Create)
+              Icon.FromHandle(myBitmap.GetHicon()).Save(iconFile)
+            End Using
           Case "png" 'Png
             myBitmap.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Png)
           Case "tif", "iff" 'TIFFImage

@@ -484,6 +484,21 @@ Public Class PrintingTests
         Assert.Contains("MIDADEX-EXPORT", read)
     End Sub
 
+    ' Export Label named as an icon or an Exif image writes an icon, or a JPEG (which an Exif
+    ' image is), not PNG under that name.
+    <Theory>
+    <InlineData(".ico", "0-0-1-0")>
+    <InlineData(".xif", "255-216-255")>
+    Public Sub ExportLabelWritesTheFormatItsNameAsksFor(ByVal extension As String, ByVal start As String)
+        Dim layout As PrintOptions = NewDocument()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "midadex-export-" & Guid.NewGuid().ToString("N") & extension)
+        Dim seen = AsUser(Sub() CType(Inner(layout.LabelComponent1.DDCanvas1.ParentForm.MdiParent, "miToolsExportLabel"), MenuItem).PerformClick(), saveAs:=file)
+        Dim written As Byte() = IO.File.ReadAllBytes(file)
+        IO.File.Delete(file)
+        Assert.Empty(seen)
+        Assert.Equal(start, String.Join("-", written.Take(start.Split("-"c).Length)))
+    End Sub
+
     Private Shared Function Run(ByVal file As String, ByVal args As String) As String
         Using p As Process = Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim output As String = p.StandardOutput.ReadToEnd()
