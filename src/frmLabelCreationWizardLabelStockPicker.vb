@@ -427,8 +427,9 @@ L0:
             End If
         End If
 
-        ' Rebuilds the label list for the current product even when the editor was cancelled.
-        Me.cmboLabelProducts_SelectedValueChanged(Nothing, Nothing)
+        ' Rebuilds the label list for the current product when no stock ended up selected, as
+        ' after a cancelled editor; a stock that selectAStock selected stays selected.
+        If lstLabelNames.SelectedIndex = -1 Then Me.cmboLabelProducts_SelectedValueChanged(Nothing, Nothing)
     End Sub
 
 #End Region

@@ -347,8 +347,8 @@ Public Class DocumentsTests
 
     ''' <summary>
     ''' In the stock picker, the selected stock's details changed and renamed at the name clash are
-    ''' added to the product shown and saved, and the list selects the stock as it names it, with its
-    ''' description.
+    ''' added to the product shown and saved, and the list selects the stock; so does a stock made
+    ''' with New Label.
     ''' </summary>
     <Fact>
     Public Sub AStockChangedInItsDetailsIsSelected()
@@ -383,6 +383,15 @@ Public Class DocumentsTests
             Assert.Empty(msgs)
             Assert.Equal("A4 Labels 70 x 37 mm-2", picker.lstLabelNames.SelectedItem)
             Assert.True(File.Exists(renamed))
+            ' A new label made with New Label is selected too.
+            msgs = WithDialogsAnswered(Sub() Click(picker, "butNewLabel"),
+                                       Function(f As Form)
+                                           If Not TypeOf f Is frmLabelCreationWizardStockDefinition Then Return False
+                                           Click(f, "butNext")
+                                           Return True
+                                       End Function)
+            Assert.Empty(msgs)
+            Assert.Equal("New Custom Label Definition", picker.lstLabelNames.SelectedItem)
         Finally
             picker.Dispose()
             CloseMainWindow(main)
