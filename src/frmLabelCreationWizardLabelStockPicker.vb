@@ -89,9 +89,15 @@ Public Class frmLabelCreationWizardLabelStockPicker
         End Get
     End Property
     ''' <summary>
+    ''' The stock as lstLabelNames lists it: "LabelName", or "LabelName - Description".
+    ''' </summary>
+    Private Shared Function listEntry(ByVal s As StockDefn) As String
+        If s.Description = "" Then Return s.LabelName
+        Return s.LabelName & " - " & s.Description
+    End Function
+    ''' <summary>
     ''' Selects the product and refills lstLabelNames from it, also when the product was already
-    ''' selected, so the label lookup runs against that product's current list. Entries are named
-    ''' as in cmboLabelProducts_SelectedValueChanged.
+    ''' selected, so the label lookup runs against that product's current list.
     ''' </summary>
     Private Sub selectAStock(ByVal s As StockDefn)
         If Me.cmboLabelProducts.Items.Contains(s.ProductName) Then
@@ -101,10 +107,8 @@ Public Class frmLabelCreationWizardLabelStockPicker
             MsgBox("Can not select Stock Definitions " & s.LabelName & " UnKnown ProductName")
             Exit Sub
         End If
-        Dim entry As String = s.LabelName
-        If s.Description <> "" Then entry = s.LabelName & " - " & s.Description
-        If Me.lstLabelNames.Items.Contains(entry) Then
-            Me.lstLabelNames.SelectedIndex = Me.lstLabelNames.Items.IndexOf(entry)
+        If Me.lstLabelNames.Items.Contains(listEntry(s)) Then
+            Me.lstLabelNames.SelectedIndex = Me.lstLabelNames.Items.IndexOf(listEntry(s))
         Else
             MsgBox("Can not select Stock Definitions " & s.LabelName & " UnKnown LabelName")
             Exit Sub
@@ -118,19 +122,9 @@ Public Class frmLabelCreationWizardLabelStockPicker
         For Each c As LabelCategory In Me.allKnownStockDefs
             If StrComp(Me.cmboLabelProducts.Items(Me.cmboLabelProducts.SelectedIndex).ToString, c.Name, CompareMethod.Text) = 0 Then
                 For Each s As StockDefn In c.stocks
-                    ' List entries are "LabelName" or "LabelName - Description", built the same
-                    ' way as in cmboLabelProducts_SelectedValueChanged and selectAStock; change
-                    ' them together. The match is case-sensitive.
-                    If s.Description = "" Then
-                        ' explicitly named w/o description
-                        If StrComp(Me.lstLabelNames.Items(Me.lstLabelNames.SelectedIndex).ToString, s.LabelName, CompareMethod.Binary) = 0 Then
-                            Return s
-                        End If
-                    Else
-                        ' if explicitly named
-                        If StrComp(Me.lstLabelNames.Items(Me.lstLabelNames.SelectedIndex).ToString, s.LabelName & " - " & s.Description, CompareMethod.Binary) = 0 Then
-                            Return s
-                        End If
+                    ' The match is case-sensitive.
+                    If StrComp(Me.lstLabelNames.Items(Me.lstLabelNames.SelectedIndex).ToString, listEntry(s), CompareMethod.Binary) = 0 Then
+                        Return s
                     End If
                 Next
             End If
@@ -305,11 +299,7 @@ L0:
             If Me.cmboLabelProducts.SelectedIndex <> -1 Then
                 If StrComp(cmboLabelProducts.Items(cmboLabelProducts.SelectedIndex).ToString, p.Name, CompareMethod.Binary) = 0 Then
                     For Each s As StockDefn In p.stocks
-                        If s.Description <> "" Then
-                            lstLabelNames.Items.Add(s.LabelName & " - " & s.Description)
-                        Else
-                            lstLabelNames.Items.Add(s.LabelName)
-                        End If
+                        lstLabelNames.Items.Add(listEntry(s))
                     Next
                     Exit Sub
                 End If
