@@ -71,8 +71,8 @@ Err_:
         id = indexOfTable
     End Sub
     Private Sub rejectChanges()
-        editedTable.RejectChanges()
-        ' RejectChanges leaves added and removed columns as they are.
+        ' The copy taken at open puts back the rows and also the columns, which RejectChanges
+        ' would leave as they are.
         editedTable.Reset()
         editedTable.Merge(originalTable)
         If eDataSet IsNot Nothing Then eDataSet.Remove(id, False)
