@@ -263,8 +263,9 @@ ErrorHandler:
                 Dim shown As Printing.PrintDocument = CType(Me.ActiveMdiChild, PrintPreviewDialog).Document
                 CType(Me.ActiveMdiChild, PrintPreviewDialog).Close()
                 For Each doc As Form In Me.MdiChildren
-                    If TypeOf doc Is frmMidaDexDocument AndAlso CType(doc, frmMidaDexDocument).DesignSpace1.LabelComponent1.PrintingLayout.PrintDocument1 Is shown Then
-                        CType(doc, frmMidaDexDocument).DesignSpace1.LabelComponent1.PrintingLayout.Print(True)
+                    If TypeOf doc Is frmMidaDexDocument Then
+                        Dim layout As PrintOptions = CType(doc, frmMidaDexDocument).DesignSpace1.LabelComponent1.PrintingLayout
+                        If layout.PrintDocument1 Is shown Then layout.Print(True)
                     End If
                 Next
             End If
